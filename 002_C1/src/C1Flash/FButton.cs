@@ -1,0 +1,122 @@
+namespace C1.C1Flash
+{
+    using C1.C1Flash.Base;
+    using System.Collections;
+
+    /// <summary>
+    /// A clickable button made of four shapes. They are used in the order up, over, down and hit
+    /// test, matching ButtonState.
+    /// </summary>
+    public class FButton : FObject
+    {
+        internal ArrayList Shapes = new ArrayList();
+        private Hashtable actionTable = new Hashtable();
+
+        public FButton(FShape shapeUp, FShape shapeOver, FShape shapeDown, FShape shapeHit)
+        {
+            this.Shapes.Add(shapeUp);
+            this.Shapes.Add(shapeOver);
+            this.Shapes.Add(shapeDown);
+            this.Shapes.Add(shapeHit);
+        }
+
+        public void AddAction(FButtonEvent ev, FActionRecord record)
+        {
+            ButtonEvent buttonEvent = this.ToButtonEvent(ev);
+            ButtonActions actions = this.GetActions(buttonEvent);
+            actions.eq(record);
+        }
+
+        internal override void WriteDefinition(ShapeWriter writer, C1FlashMovie movie)
+        {
+            if (!base.IsDefinedInMovie(movie))
+            {
+                // Shapes are marked as embedded so their own WriteDefinition does not place them
+                // on the timeline. Only the button is placed. They are defined before the button,
+                // so their IDs exist when the button records refer to them.
+                foreach (FShape shape in this.Shapes)
+                {
+                    shape.IsEmbedded = true;
+                    shape.WriteDefinition(writer, movie);
+                }
+                ButtonDefinition definition = new ButtonDefinition(false);
+                base.SetID(definition.ID);
+                for (int i = 0; i < this.Shapes.Count; i++)
+                {
+                    FShape shape2 = (FShape) this.Shapes[i];
+                    Matrix matrix = new Matrix();
+                    ColorTransform transform = new ColorTransform(false, false, 0, 0, 0, 0, 0, 0, 0, 0);
+                    ButtonRecord buttonRecord = new ButtonRecord(i == 0, i == 1, i == 2, i == 3, shape2.ID, 1, matrix, transform);
+                    definition.jt(buttonRecord);
+                }
+                // One ButtonActions per event. The Hashtable gives no fixed order, so events may
+                // be written in any order.
+                foreach (ButtonActions actions in this.actionTable.Values)
+                {
+                    definition.js(actions);
+                }
+                writer.A0(definition);
+            }
+            base.PlaceOnTimeline(writer, movie);
+        }
+
+        /// <summary>
+        /// The first action for an event creates its entry. Later actions for the same event are
+        /// appended to it.
+        /// </summary>
+        private ButtonActions GetActions(ButtonEvent buttonEvent)
+        {
+            ButtonActions actions = (ButtonActions) this.actionTable[buttonEvent];
+            if (actions == null)
+            {
+                actions = new ButtonActions();
+                actions.er(buttonEvent);
+                this.actionTable.Add(buttonEvent, actions);
+            }
+            return actions;
+        }
+
+        private ButtonEvent ToButtonEvent(FButtonEvent ev)
+        {
+            switch (ev)
+            {
+                case FButtonEvent.MENU_DRAG_OUT:
+                    return ButtonEvent.HV;
+
+                case FButtonEvent.MENU_DRAG_OVER:
+                    return ButtonEvent.HW;
+
+                case FButtonEvent.PUSH_RELEASE_OUTSIDE:
+                    return ButtonEvent.HX;
+
+                case FButtonEvent.PUSH_DRAG_OVER:
+                    return ButtonEvent.HY;
+
+                case FButtonEvent.PUSH_DRAG_OUT:
+                    return ButtonEvent.HZ;
+
+                case FButtonEvent.RELEASE:
+                    return ButtonEvent.I0;
+
+                case FButtonEvent.PRESS:
+                    return ButtonEvent.I1;
+
+                case FButtonEvent.ROLL_OUT:
+                    return ButtonEvent.I2;
+
+                case FButtonEvent.ROLL_OVER:
+                    return ButtonEvent.I3;
+            }
+            // Any event not listed maps to the same value as RELEASE.
+            return ButtonEvent.I0;
+        }
+
+        private enum ButtonState
+        {
+            Up = 0,
+            Over = 1,
+            Down = 2,
+            HitTest = 3
+        }
+    }
+}

@@ -1,0 +1,62 @@
+namespace C1.C1Flash
+{
+    using C1.C1Flash.Base;
+    using System.Drawing;
+
+    public class FOval : FShape
+    {
+        public FOval(Rectangle rect) : base(rect)
+        {
+        }
+
+        /// <summary>
+        /// For ovals a radial gradient is shrunk to 70% of the diagonal-based scale.
+        /// </summary>
+        protected override void SetGradientFillMatrix(bool linear)
+        {
+            base.SetGradientFillMatrix(linear);
+            if (!linear && (this.GradientMatrix != null))
+            {
+                this.GradientMatrix.vk = (int) (this.GradientMatrix.vk * 0.7);
+                this.GradientMatrix.vl = (int) (this.GradientMatrix.vl * 0.7);
+            }
+        }
+
+        internal override void WriteDefinition(ShapeWriter writer, C1FlashMovie movie)
+        {
+            if (!base.IsDefinedInMovie(movie))
+            {
+                ShapeBuilder builder = new ShapeBuilder(this.Geometry);
+                base.SetID(builder.ID);
+                base.WriteFillStyle(writer, builder);
+                // The oval is drawn as 8 quadratic curves of 45 degrees each. 0.8535 is 0.5 +
+                // 0.3535 (half of cos 45) of the size, so the start point sits at 45 degrees on
+                // the lower right. 0.1465 is 0.5 - 0.3535, and 0.207 places each control on the
+                // tangents. The 8 curves return to the start.
+                double near = 0.1465;
+                double far = 0.207;
+                int width = this.Geometry.alf;
+                int height = this.Geometry.alg;
+                double startRatio = 0.8535;
+                int startX = (int) (this.Geometry.wd + (startRatio * width));
+                int startY = (int) (this.Geometry.we + (startRatio * height));
+                builder.ajx.kj(new StyleChangeRecord(false, true, true, false, true, startX, startY, this._fillStyleID0, this._fillStyleID1, this._lineStyleID, null, null));
+                builder.ajx.kj(new CurveRecord((int) (-near * width), (int) (near * height), (int) (-far * width), 0));
+                builder.ajx.kj(new CurveRecord((int) (-far * width), 0, (int) (-near * width), (int) (-near * height)));
+                builder.ajx.kj(new CurveRecord((int) (-near * width), (int) (-near * height), 0, (int) (-far * height)));
+                builder.ajx.kj(new CurveRecord(0, (int) (-far * height), (int) (near * width), (int) (-near * height)));
+                builder.ajx.kj(new CurveRecord((int) (near * width), (int) (-near * height), (int) (far * width), 0));
+                builder.ajx.kj(new CurveRecord((int) (far * width), 0, (int) (near * width), (int) (near * height)));
+                builder.ajx.kj(new CurveRecord((int) (near * width), (int) (near * height), 0, (int) (far * height)));
+                builder.ajx.kj(new CurveRecord(0, (int) (far * height), (int) (-near * width), (int) (near * height)));
+                builder.ajx.kj(new EndShapeRecord());
+                writer.A0(builder);
+                base._defineWritten = true;
+            }
+            if (!base._embedded)
+            {
+                base.PlaceOnTimeline(writer, movie);
+            }
+        }
+    }
+}

@@ -1,0 +1,64 @@
+Partial Class frmCustomer
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents txtUserDefined15 As System.Windows.Forms.TextBox
+    Friend WithEvents txtUserDefined16 As System.Windows.Forms.TextBox
+    Friend WithEvents lblUserDefined15 As System.Windows.Forms.Label
+    Friend WithEvents lblUserDefined16 As System.Windows.Forms.Label
+    Friend WithEvents C1ToolBar1 As C1.Win.C1Command.C1ToolBar
+    Friend WithEvents C1CommandHolder1 As C1.Win.C1Command.C1CommandHolder
+    Friend WithEvents C1CommandLink1 As C1.Win.C1Command.C1CommandLink
+    Friend WithEvents C1Command1 As C1.Win.C1Command.C1Command
+    Friend WithEvents C1CommandLink2 As C1.Win.C1Command.C1CommandLink
+    Friend WithEvents C1Command2 As C1.Win.C1Command.C1Command
+    Friend WithEvents C1CommandLink3 As C1.Win.C1Command.C1CommandLink
+    Friend WithEvents C1Command3 As C1.Win.C1Command.C1Command
+    Friend WithEvents C1CommandLink4 As C1.Win.C1Command.C1CommandLink
+    Friend WithEvents C1Command4 As C1.Win.C1Command.C1Command
+    Friend WithEvents C1CommandLink5 As C1.Win.C1Command.C1CommandLink
+    Friend WithEvents C1Command5 As C1.Win.C1Command.C1Command
+    Friend WithEvents C1Command_FilterSearch As C1.Win.C1Command.C1CommandLink
+    Friend WithEvents C1CommandLink7 As C1.Win.C1Command.C1CommandLink
+    Friend WithEvents C1Command7 As C1.Win.C1Command.C1Command
+    Friend WithEvents C1CommandLink8 As C1.Win.C1Command.C1CommandLink
+    Friend WithEvents C1Command8 As C1.Win.C1Command.C1Command
+    Friend WithEvents C1CommandLink9 As C1.Win.C1Command.C1CommandLink
+    Friend WithEvents C1Command9 As C1.Win.C1Command.C1Command
+    Friend WithEvents C1cmd_FilterCustomer As C1.Win.C1Command.C1Command
+    Friend WithEvents pictUD3 As System.Windows.Forms.PictureBox
+    Friend WithEvents pictUD16 As System.Windows.Forms.PictureBox
+    Friend WithEvents pictUD15 As System.Windows.Forms.PictureBox
+    Friend WithEvents pictUD14 As System.Windows.Forms.PictureBox
+    Friend WithEvents pictUD13 As System.Windows.Forms.PictureBox
+    Friend WithEvents pictUD12 As System.Windows.Forms.PictureBox
+    Friend WithEvents pictUD11 As System.Windows.Forms.PictureBox
+    Friend WithEvents pictUD10 As System.Windows.Forms.PictureBox
+    Friend WithEvents pictUD9 As System.Windows.Forms.PictureBox
+    Friend WithEvents pictUD8 As System.Windows.Forms.PictureBox
+    Friend WithEvents pictUD7 As System.Windows.Forms.PictureBox
+    Friend WithEvents pictUD6 As System.Windows.Forms.PictureBox
+    Friend WithEvents pictUD5 As System.Windows.Forms.PictureBox
+    Friend WithEvents pictUD4 As System.Windows.Forms.PictureBox
+    Friend WithEvents C1Command6 As C1.Win.C1Command.C1Command
+    Friend WithEvents cmdNotes_DateStamp As System.Windows.Forms.Button
+    Friend WithEvents cboPrefix As System.Windows.Forms.ComboBox
+    Friend WithEvents label_ClientName As System.Windows.Forms.Label
+    Friend WithEvents txtClientName As System.Windows.Forms.TextBox
+    Friend WithEvents pictClientFind As System.Windows.Forms.PictureBox
+    Friend WithEvents label_Company As System.Windows.Forms.Label
+    Friend WithEvents label_Title As System.Windows.Forms.Label
+    Friend WithEvents txtTitle As System.Windows.Forms.TextBox
+    Friend WithEvents txtPhone As C1.Win.C1Input.C1TextBox
+    Friend WithEvents label_Phone As System.Windows.Forms.Label
+    Friend WithEvents pictCompanyFind As System.Windows.Forms.PictureBox
+    Friend WithEvents lblPrefix As System.Windows.Forms.Label
+    Friend WithEvents C1cboState As C1.Win.C1List.C1Combo
+    Friend WithEvents label_Tax As System.Windows.Forms.Label
+    Friend WithEvents txtTax As System.Windows.Forms.TextBox
+    Friend WithEvents cboMethod As System.Windows.Forms.ComboBox
+    Friend WithEvents label_ContactBy As System.Windows.Forms.Label
+    Friend WithEvents pictWebsiteMaintain As System.Windows.Forms.PictureBox
+    Friend WithEvents pictWebsiteDelete As System.Windows.Forms.PictureBox
+    Friend WithEvents pictWebsiteAdd As System.Windows.Forms.PictureBox
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class frmEmail
+    Inherits System.Windows.Forms.Form
+
+End Class
