@@ -108,6 +108,7 @@ namespace ThesUtil
 			this.tbDictFile.Size = new System.Drawing.Size(336, 20);
 			this.tbDictFile.TabIndex = 2;
 			this.tbDictFile.Text = "";
+			this.tbDictFile.TextChanged += new System.EventHandler(this.Form1_TextChanged);
 			// 
 			// tbTextFile
 			// 
@@ -116,6 +117,7 @@ namespace ThesUtil
 			this.tbTextFile.Size = new System.Drawing.Size(336, 20);
 			this.tbTextFile.TabIndex = 6;
 			this.tbTextFile.Text = "";
+			this.tbTextFile.TextChanged += new System.EventHandler(this.Form1_TextChanged);
 			// 
 			// btnDictFile
 			// 
