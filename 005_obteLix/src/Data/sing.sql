@@ -1,0 +1,851 @@
+-- The program's database (Data\sing.add), as a SQLite script: the Advantage provider's stand-in
+-- (stubs/Advantage.Data.Provider) creates a missing sing.add from this file. Every table and
+-- column that the program's SQL, data rows and bindings use; then the rows that the start needs.
+-- Dates and times are kept as the program's texts, logical fields as 0/1, amounts as DOUBLE
+-- (Mono.Data.Sqlite reads a column declared REAL as Single).
+
+CREATE TABLE ap_ChartOfAccounts (
+  id INTEGER PRIMARY KEY AUTOINCREMENT,
+  quickbooks_id TEXT,
+  ap_Active INTEGER,
+  ap_AccountName TEXT,
+  ap_AccountFullName TEXT,
+  ap_Description TEXT,
+  ap_Balance DOUBLE,
+  ap_TypeName TEXT,
+  ap_TypeId INTEGER,
+  ap_TaxLineName TEXT,
+  ap_TaxLineId INTEGER,
+  ap_AccountType_Setting INTEGER,
+  ap_GLMapping TEXT,
+  ap_Note TEXT
+);
+CREATE TABLE ap_ChartOfAccounts_TaxLine (
+  id INTEGER PRIMARY KEY AUTOINCREMENT,
+  ap_TaxId TEXT,
+  ap_TaxName TEXT,
+  ap_Active INTEGER,
+  sAcctTaxName TEXT
+);
+CREATE TABLE ap_ChartOfAccounts_Type (
+  id INTEGER PRIMARY KEY AUTOINCREMENT,
+  ap_AccountType TEXT,
+  ap_QBMapName TEXT,
+  ap_Active INTEGER
+);
+CREATE TABLE ap_ItemType (
+  id INTEGER PRIMARY KEY,
+  ap_Description TEXT
+);
+CREATE TABLE Appointment (
+  appointment_guid TEXT,
+  cust_id INTEGER,
+  quote_id TEXT,
+  employee_id INTEGER,
+  provider_guid TEXT,
+  start_date TEXT,
+  start_time TEXT,
+  time_stamp TEXT,
+  length INTEGER,
+  subject TEXT,
+  text TEXT,
+  notes TEXT,
+  visible INTEGER,
+  priority INTEGER,
+  maxlength INTEGER,
+  minlength INTEGER,
+  alarm_allow_open INTEGER,
+  alarm_allow_snooze INTEGER,
+  alarm_is_armed INTEGER,
+  alarm_reminder INTEGER,
+  isflagged INTEGER
+);
+CREATE TABLE ref_AddressType (
+  id INTEGER PRIMARY KEY,
+  description TEXT
+);
+CREATE TABLE ref_ebay_counter (
+  id INTEGER PRIMARY KEY,
+  sDescription TEXT
+);
+CREATE TABLE ref_ebay_duration (
+  id INTEGER PRIMARY KEY,
+  sDescription TEXT
+);
+CREATE TABLE ref_ebay_gallery_picture (
+  id INTEGER PRIMARY KEY,
+  sDescription TEXT
+);
+CREATE TABLE ref_ebay_picture_services (
+  id INTEGER PRIMARY KEY,
+  sDescription TEXT
+);
+CREATE TABLE ref_ebay_ship_insurance (
+  id INTEGER PRIMARY KEY,
+  sDescription TEXT
+);
+CREATE TABLE refContactMethod (
+  id INTEGER PRIMARY KEY,
+  description TEXT
+);
+CREATE TABLE refContactStage (
+  id INTEGER PRIMARY KEY,
+  sDescription TEXT,
+  nActive INTEGER
+);
+CREATE TABLE refContactStatus (
+  id INTEGER PRIMARY KEY,
+  sDescription TEXT,
+  nActive INTEGER
+);
+CREATE TABLE refContactType (
+  id INTEGER PRIMARY KEY,
+  description TEXT
+);
+CREATE TABLE refCountry (
+  id INTEGER PRIMARY KEY,
+  sDescription TEXT
+);
+CREATE TABLE refCustomerCategory (
+  id INTEGER PRIMARY KEY,
+  custcat_name TEXT,
+  active INTEGER
+);
+CREATE TABLE refCustomerCompany (
+  id INTEGER PRIMARY KEY AUTOINCREMENT,
+  sDescription TEXT,
+  nActive INTEGER
+);
+CREATE TABLE refCustomerGroupings (
+  id INTEGER PRIMARY KEY AUTOINCREMENT,
+  sDescription TEXT,
+  nActive INTEGER
+);
+CREATE TABLE refCustomerSubCategory (
+  id INTEGER PRIMARY KEY,
+  custcat_id INTEGER,
+  custsubcat_name TEXT,
+  active INTEGER
+);
+CREATE TABLE refEmailMappings (
+  id INTEGER PRIMARY KEY,
+  field_name TEXT,
+  field_desc TEXT,
+  nActive INTEGER,
+  db_field TEXT
+);
+CREATE TABLE refFTP (
+  nUser_id INTEGER,
+  sFTP TEXT,
+  sUSER TEXT,
+  sPASS TEXT,
+  sFOLDER TEXT
+);
+CREATE TABLE refHistory (
+  active INTEGER,
+  id INTEGER PRIMARY KEY,
+  sDescription TEXT,
+  sType TEXT
+);
+CREATE TABLE refInvDefined (
+  id INTEGER PRIMARY KEY,
+  description TEXT
+);
+CREATE TABLE refInvDefined_General (
+  id INTEGER PRIMARY KEY,
+  description TEXT,
+  active INTEGER
+);
+CREATE TABLE refInventoryCategory (
+  id INTEGER PRIMARY KEY,
+  cat_name TEXT,
+  nRank INTEGER,
+  nTop INTEGER,
+  nActive INTEGER,
+  quickbooks_id TEXT
+);
+CREATE TABLE refInventoryCondition (
+  id INTEGER PRIMARY KEY,
+  short_name TEXT,
+  desc_condition TEXT
+);
+CREATE TABLE refInventoryLocation (
+  id INTEGER PRIMARY KEY,
+  desc_location TEXT
+);
+CREATE TABLE refInventorySpecTemplates (
+  id INTEGER PRIMARY KEY,
+  inv_description TEXT,
+  inv_spec TEXT,
+  nActive INTEGER
+);
+CREATE TABLE refInventoryStatus (
+  id INTEGER PRIMARY KEY,
+  short_name TEXT,
+  desc_status TEXT
+);
+CREATE TABLE refInventorySubCategory (
+  id INTEGER PRIMARY KEY,
+  invcat_id INTEGER,
+  invsubcat_name TEXT,
+  nActive INTEGER,
+  quickbooks_id TEXT
+);
+CREATE TABLE refInvoiceShip (
+  id INTEGER PRIMARY KEY,
+  sDescription TEXT,
+  quickbooks_id TEXT
+);
+CREATE TABLE refInvoiceTerms (
+  id INTEGER PRIMARY KEY,
+  sDescription TEXT,
+  quickbooks_id TEXT
+);
+CREATE TABLE refIP (
+  id INTEGER PRIMARY KEY,
+  sWin_UserName TEXT,
+  sWin_DataFolder TEXT,
+  sWin_DataDescription TEXT,
+  sINTERNET_IP TEXT,
+  sINTERNET_FOLDER TEXT,
+  sINTERNET_PORT TEXT
+);
+CREATE TABLE refNamePrefix (
+  id INTEGER PRIMARY KEY,
+  description TEXT
+);
+CREATE TABLE refOffline (
+  id INTEGER PRIMARY KEY,
+  sTableName TEXT,
+  sOnline_Description TEXT,
+  sOnline_Key TEXT,
+  sForeign_Key TEXT,
+  nParent INTEGER,
+  nChild INTEGER,
+  sOnline INTEGER
+);
+CREATE TABLE refQuote (
+  id INTEGER PRIMARY KEY,
+  sDescription TEXT,
+  sTag TEXT,
+  sType TEXT,
+  sTable TEXT,
+  sField TEXT,
+  nActive INTEGER
+);
+CREATE TABLE refQuoteForecastPercent (
+  id INTEGER PRIMARY KEY,
+  desc_percent TEXT
+);
+CREATE TABLE refQuoteMax_Mask (
+  nMax INTEGER
+);
+CREATE TABLE refQuotePriceLabels (
+  id INTEGER PRIMARY KEY,
+  sFieldName TEXT,
+  sPriceDescription TEXT
+);
+CREATE TABLE refQuotePriceMods (
+  id INTEGER PRIMARY KEY,
+  sPriceDescription TEXT,
+  nPriceDiscount DOUBLE,
+  nCalc INTEGER
+);
+CREATE TABLE refQuoteStatus (
+  id INTEGER PRIMARY KEY,
+  desc_status TEXT
+);
+CREATE TABLE refQuoteTemplate (
+  id INTEGER PRIMARY KEY,
+  sDescription TEXT,
+  sType TEXT,
+  nActive INTEGER,
+  bDEFAULT INTEGER,
+  bLocked INTEGER,
+  bEMBED INTEGER,
+  sEmbedLink TEXT,
+  sHTML TEXT,
+  pictLogo BLOB,
+  sQuoteCompany TEXT,
+  sQuoteAddress TEXT,
+  sQuoteCity TEXT,
+  sQuoteState TEXT,
+  sQuoteZip TEXT,
+  sQuotePhone TEXT,
+  sQuoteFax TEXT,
+  sQuoteEmail TEXT,
+  sQuoteWebsite TEXT,
+  sQuoteHeaderComment TEXT,
+  sQuoteFooterComment TEXT,
+  sQuoteSignature TEXT
+);
+CREATE TABLE refRegion (
+  id INTEGER PRIMARY KEY,
+  sDescription TEXT
+);
+CREATE TABLE refREPORT_GROUPS (
+  id INTEGER PRIMARY KEY,
+  sDescription TEXT,
+  nOrder INTEGER
+);
+CREATE TABLE refREPORTS (
+  id INTEGER PRIMARY KEY,
+  sREPORTDESCRIPTION TEXT,
+  sC1REPORT TEXT,
+  sREPORTNAME TEXT,
+  nGROUP INTEGER
+);
+CREATE TABLE refStates (
+  id INTEGER PRIMARY KEY,
+  address_state TEXT,
+  long_description TEXT
+);
+CREATE TABLE refUserDefined (
+  id INTEGER PRIMARY KEY,
+  description TEXT
+);
+CREATE TABLE refUserDefined_General (
+  id INTEGER PRIMARY KEY,
+  description TEXT,
+  active INTEGER
+);
+CREATE TABLE refzOptions (
+  id INTEGER PRIMARY KEY,
+  sDescription TEXT
+);
+CREATE TABLE tbAlter (
+  id INTEGER PRIMARY KEY,
+  nACTIVE INTEGER,
+  sTableName TEXT,
+  bENCRYPTED INTEGER,
+  sAlterSQL TEXT
+);
+CREATE TABLE tbClientAddresses2 (
+  address_id INTEGER PRIMARY KEY AUTOINCREMENT,
+  client_id INTEGER,
+  address_line_a TEXT,
+  address_line_b TEXT,
+  address_city TEXT,
+  address_state TEXT,
+  address_postalcode TEXT,
+  address_country TEXT,
+  nType INTEGER
+);
+CREATE TABLE tbClientBulkEmail (
+  bulk_id INTEGER,
+  bulk_plain TEXT,
+  bulk_html TEXT,
+  bulk_attached TEXT
+);
+CREATE TABLE tbClientCategory (
+  client_id INTEGER,
+  cat_id INTEGER,
+  subcat_id INTEGER
+);
+CREATE TABLE tbClientEmailMappings (
+  id INTEGER PRIMARY KEY AUTOINCREMENT,
+  email_map_id INTEGER,
+  free_form_text TEXT,
+  search_data TEXT,
+  user_id INTEGER,
+  nActive INTEGER
+);
+CREATE TABLE tbClientEmails (
+  id INTEGER PRIMARY KEY AUTOINCREMENT,
+  client_id INTEGER,
+  email_address TEXT
+);
+CREATE TABLE tbClientFiles (
+  id INTEGER PRIMARY KEY AUTOINCREMENT,
+  client_id INTEGER,
+  file_desc TEXT,
+  file_name TEXT,
+  user_id INTEGER
+);
+CREATE TABLE tbClientHistory (
+  history_id INTEGER PRIMARY KEY AUTOINCREMENT,
+  client_id INTEGER,
+  employee_id INTEGER,
+  quote_id TEXT,
+  type_id INTEGER,
+  history_title TEXT,
+  history_details TEXT,
+  remind_date TEXT,
+  remind_time TEXT,
+  remind_done INTEGER,
+  admin_datecreated TEXT,
+  outlook_id TEXT,
+  sName TEXT,
+  quote_status TEXT,
+  quote_proj_close TEXT,
+  quote_forecast_close DOUBLE,
+  nExtendPrice DOUBLE,
+  bulk_id INTEGER
+);
+CREATE TABLE tbClientHistory_Archive (
+  history_id INTEGER,
+  client_id INTEGER,
+  employee_id INTEGER,
+  quote_id TEXT,
+  type_id INTEGER,
+  history_title TEXT,
+  history_details TEXT,
+  remind_date TEXT,
+  remind_time TEXT,
+  remind_done INTEGER,
+  admin_datecreated TEXT,
+  outlook_id TEXT,
+  sName TEXT,
+  quote_status TEXT,
+  quote_proj_close TEXT,
+  quote_forecast_close DOUBLE,
+  nExtendPrice DOUBLE,
+  bulk_id INTEGER
+);
+CREATE TABLE tbClientInfo (
+  id INTEGER PRIMARY KEY AUTOINCREMENT,
+  nActive INTEGER,
+  client_isactive INTEGER,
+  orig_client_id TEXT,
+  parent_ref TEXT,
+  client_name TEXT,
+  contact_name TEXT,
+  contact_prefix INTEGER,
+  contact_title TEXT,
+  contact_email TEXT,
+  contact_website TEXT,
+  contact_prefermethod INTEGER,
+  address_line_a TEXT,
+  address_line_b TEXT,
+  address_city TEXT,
+  address_state TEXT,
+  address_postalcode TEXT,
+  address_country TEXT,
+  contact_phoneNumber TEXT,
+  contact_faxNumber TEXT,
+  contact_phoneMobile TEXT,
+  contact_phonePager TEXT,
+  contact_othernumber TEXT,
+  contact_type INTEGER,
+  contact_type_desc TEXT,
+  contact_stage_id INTEGER,
+  contact_stage_desc TEXT,
+  contact_status_id INTEGER,
+  contact_status_desc TEXT,
+  contact_salesperson_id INTEGER,
+  contact_salesperson_desc TEXT,
+  contact_leadsource_id INTEGER,
+  contact_leadsource_desc TEXT,
+  contact_notes TEXT,
+  lastUpdated TEXT,
+  lastContactDate TEXT,
+  nextContactDate TEXT,
+  nextContactTime TEXT,
+  ud1 TEXT,
+  ud2 TEXT,
+  billto_active INTEGER,
+  shipto_active INTEGER,
+  ship_line_a TEXT,
+  ship_line_b TEXT,
+  ship_city TEXT,
+  ship_state TEXT,
+  ship_postalcode TEXT,
+  ship_country TEXT,
+  nTaxRate DOUBLE,
+  employee_id INTEGER,
+  quickbooks_id TEXT,
+  outlook_id TEXT,
+  nQuickReminder INTEGER,
+  sOfflineStatus TEXT,
+  client_id INTEGER
+);
+CREATE TABLE tbClientInfo_UD (
+  client_id INTEGER,
+  ud3 TEXT,
+  ud4 TEXT,
+  ud5 TEXT,
+  ud6 TEXT,
+  ud7 TEXT,
+  ud8 TEXT,
+  ud9 TEXT,
+  ud10 TEXT,
+  ud11 TEXT,
+  ud12 TEXT,
+  ud13 TEXT,
+  ud14 TEXT,
+  ud15 TEXT,
+  ud16 TEXT
+);
+CREATE TABLE tbClientWanted (
+  id INTEGER PRIMARY KEY AUTOINCREMENT,
+  client_id INTEGER,
+  cat_id INTEGER,
+  subcat_id INTEGER,
+  date_needed TEXT,
+  description TEXT,
+  sActive INTEGER,
+  lastupdated_userid INTEGER
+);
+CREATE TABLE tbClientWebsites (
+  id INTEGER PRIMARY KEY AUTOINCREMENT,
+  client_id INTEGER,
+  website_address TEXT
+);
+CREATE TABLE tbEmployees (
+  employee_id INTEGER PRIMARY KEY AUTOINCREMENT,
+  employee_firstname TEXT,
+  employee_lastname TEXT,
+  employee_email TEXT,
+  employee_title TEXT,
+  login_password TEXT,
+  admin_isactive INTEGER,
+  quickbooks_id TEXT,
+  employee_listid TEXT,
+  quickbooks_name TEXT,
+  quickbooks_shortname TEXT,
+  quickbooks_type TEXT
+);
+CREATE TABLE tbInventory (
+  id INTEGER PRIMARY KEY AUTOINCREMENT,
+  item_num TEXT,
+  description TEXT,
+  detail TEXT,
+  manufacturer TEXT,
+  model TEXT,
+  ser_num TEXT,
+  notes TEXT,
+  cat_id INTEGER,
+  cat_name TEXT,
+  subcat_id INTEGER,
+  condition INTEGER,
+  desc_condition TEXT,
+  status INTEGER,
+  desc_status TEXT,
+  sLocWarehouse INTEGER,
+  desc_location TEXT,
+  item_type INTEGER,
+  ap_ChartOfAccountId INTEGER,
+  ap_Description TEXT,
+  ap_ChartOfAccountGLMap TEXT,
+  ap_ChartOfAccountNote TEXT,
+  quantity DOUBLE,
+  onOrder INTEGER,
+  reorderLevel INTEGER,
+  leadTime INTEGER,
+  price_as_is DOUBLE,
+  price_new DOUBLE,
+  price_gwc DOUBLE,
+  price_recondition DOUBLE,
+  price_belsatec DOUBLE,
+  purchase_cost DOUBLE,
+  purchase_date TEXT,
+  soldto_cost DOUBLE,
+  soldto_date TEXT,
+  cust_soldto TEXT,
+  cust_soldto_id INTEGER,
+  cust_owner TEXT,
+  cust_owner_id INTEGER,
+  cust_owner_percent DOUBLE,
+  date_listed TEXT,
+  invoice_num TEXT,
+  lastUpdated TEXT,
+  nActive INTEGER,
+  website_active INTEGER,
+  website_special INTEGER,
+  ud1 TEXT,
+  ud2 TEXT,
+  quickbooks_id TEXT,
+  sOfflineStatus TEXT
+);
+CREATE TABLE tbInventory_UD (
+  inv_id INTEGER,
+  ud3 TEXT,
+  ud4 TEXT,
+  ud5 TEXT,
+  ud6 TEXT,
+  ud7 TEXT,
+  ud8 TEXT,
+  ud9 TEXT,
+  ud10 TEXT,
+  ud11 TEXT,
+  ud12 TEXT,
+  ud13 TEXT,
+  ud14 TEXT,
+  ud15 TEXT,
+  ud16 TEXT
+);
+CREATE TABLE tbInventoryComponents (
+  id INTEGER PRIMARY KEY AUTOINCREMENT,
+  inventory_id INTEGER,
+  inv_component_id INTEGER,
+  inv_description TEXT,
+  purch_cost DOUBLE,
+  inv_quantity DOUBLE,
+  txn_date TEXT
+);
+CREATE TABLE tbInventoryCosts (
+  id INTEGER PRIMARY KEY AUTOINCREMENT,
+  inventory_id INTEGER,
+  expense_type TEXT,
+  expense_total DOUBLE
+);
+CREATE TABLE tbInventoryPictures (
+  id INTEGER PRIMARY KEY AUTOINCREMENT,
+  inventory_id INTEGER,
+  picture_name TEXT,
+  picture_file TEXT,
+  description TEXT,
+  pic_image BLOB,
+  last_updated TEXT
+);
+CREATE TABLE tbInventorySpecs (
+  inventory_id INTEGER,
+  inv_spec TEXT
+);
+CREATE TABLE tbInvoices (
+  id INTEGER PRIMARY KEY AUTOINCREMENT,
+  quote_id TEXT,
+  cust_id INTEGER,
+  st_cust_id INTEGER,
+  bt_add1 TEXT,
+  bt_add2 TEXT,
+  bt_city TEXT,
+  bt_state TEXT,
+  bt_zip TEXT,
+  bt_country TEXT,
+  st_add1 TEXT,
+  st_add2 TEXT,
+  st_city TEXT,
+  st_state TEXT,
+  st_zip TEXT,
+  st_country TEXT,
+  sTracking TEXT,
+  sNote TEXT,
+  sMemo TEXT,
+  sPONumber TEXT,
+  dt_Due TEXT,
+  terms_id INTEGER,
+  shipping_id INTEGER,
+  nPaid INTEGER,
+  bReversed TEXT,
+  nRefQuoteStatus_Id INTEGER,
+  quickbooks_id TEXT
+);
+CREATE TABLE tbPermissions (
+  employee_id INTEGER,
+  can_export INTEGER,
+  can_quickbooks INTEGER,
+  can_taskbar_customer INTEGER,
+  can_taskbar_inventory INTEGER,
+  can_taskbar_quote INTEGER,
+  can_taskbar_calendar INTEGER,
+  can_taskbar_execsuite INTEGER,
+  can_taskbar_inbox INTEGER,
+  can_taskbar_browser INTEGER,
+  can_taskbar_admin INTEGER,
+  show_only_my_activity INTEGER,
+  can_ebay INTEGER,
+  can_db_remote INTEGER,
+  can_db_internet INTEGER
+);
+CREATE TABLE tbQuotes (
+  id INTEGER PRIMARY KEY AUTOINCREMENT,
+  inv_id INTEGER,
+  quote_id TEXT,
+  client_id INTEGER,
+  item_num TEXT,
+  description TEXT,
+  detail TEXT,
+  model TEXT,
+  serialnum TEXT,
+  price_as_is DOUBLE,
+  active INTEGER,
+  nQuantity DOUBLE,
+  nPriceModifier INTEGER,
+  bTax INTEGER,
+  nTax DOUBLE,
+  nExtendPrice DOUBLE,
+  sVendorPartNo TEXT,
+  sVendor TEXT,
+  sManufPartNo TEXT,
+  sManuf TEXT,
+  nShipCost DOUBLE,
+  bShipEdit INTEGER,
+  nPurchNo TEXT,
+  sOrderDate TEXT,
+  sUnitWeight TEXT,
+  sExtendWeight TEXT,
+  purchase_cost DOUBLE,
+  bPURCHORDER INTEGER,
+  bINVOICE INTEGER,
+  quote_status TEXT,
+  quote_proj_close TEXT,
+  quote_forecast_close DOUBLE,
+  nSalesPersonId INTEGER,
+  sAttachments TEXT,
+  sQuoteTitle TEXT,
+  sQuoteSubject TEXT,
+  sQuoteCompany TEXT,
+  sQuoteAddress TEXT,
+  sQuoteCity TEXT,
+  sQuoteState TEXT,
+  sQuoteZip TEXT,
+  sQuotePhone TEXT,
+  sQuoteFax TEXT,
+  sQuoteEmail TEXT,
+  sQuoteEmailCC TEXT,
+  sQuoteEmailBCC TEXT,
+  sQuoteWebsite TEXT,
+  sQuoteHeaderComment TEXT,
+  sQuoteFooterComment TEXT,
+  sQuoteSignature TEXT,
+  last_updated_userid INTEGER,
+  last_updated TEXT,
+  date_created TEXT,
+  nQuote_Template INTEGER,
+  sOfflineStatus TEXT,
+  price_new DOUBLE,
+  price_gwc DOUBLE,
+  price_recondition DOUBLE,
+  soldto_cost DOUBLE,
+  sInvPics TEXT
+);
+CREATE TABLE tbQuotes_Audit (
+  id INTEGER,
+  inv_id INTEGER,
+  quote_id TEXT,
+  client_id INTEGER,
+  item_num TEXT,
+  description TEXT,
+  detail TEXT,
+  model TEXT,
+  serialnum TEXT,
+  price_as_is DOUBLE,
+  active INTEGER,
+  nQuantity DOUBLE,
+  nPriceModifier INTEGER,
+  bTax INTEGER,
+  nTax DOUBLE,
+  nExtendPrice DOUBLE,
+  sVendorPartNo TEXT,
+  sVendor TEXT,
+  sManufPartNo TEXT,
+  sManuf TEXT,
+  nShipCost DOUBLE,
+  bShipEdit INTEGER,
+  nPurchNo TEXT,
+  sOrderDate TEXT,
+  sUnitWeight TEXT,
+  sExtendWeight TEXT,
+  purchase_cost DOUBLE,
+  bPURCHORDER INTEGER,
+  bINVOICE INTEGER,
+  quote_status TEXT,
+  quote_proj_close TEXT,
+  quote_forecast_close DOUBLE,
+  nSalesPersonId INTEGER,
+  sAttachments TEXT,
+  sQuoteTitle TEXT,
+  sQuoteSubject TEXT,
+  sQuoteCompany TEXT,
+  sQuoteAddress TEXT,
+  sQuoteCity TEXT,
+  sQuoteState TEXT,
+  sQuoteZip TEXT,
+  sQuotePhone TEXT,
+  sQuoteFax TEXT,
+  sQuoteEmail TEXT,
+  sQuoteEmailCC TEXT,
+  sQuoteEmailBCC TEXT,
+  sQuoteWebsite TEXT,
+  sQuoteHeaderComment TEXT,
+  sQuoteFooterComment TEXT,
+  sQuoteSignature TEXT,
+  last_updated_userid INTEGER,
+  last_updated TEXT,
+  date_created TEXT,
+  nQuote_Template INTEGER,
+  sOfflineStatus TEXT,
+  price_new DOUBLE,
+  price_gwc DOUBLE,
+  price_recondition DOUBLE,
+  soldto_cost DOUBLE,
+  sInvPics TEXT
+);
+CREATE TABLE tbQuotes_Ext (
+  id INTEGER PRIMARY KEY AUTOINCREMENT,
+  quote_id TEXT,
+  employee_id INTEGER,
+  sHTML_EDIT TEXT,
+  last_updated TEXT
+);
+CREATE TABLE tbQuotesPictures (
+  id INTEGER PRIMARY KEY AUTOINCREMENT,
+  inventory_id INTEGER,
+  pic_id INTEGER,
+  picture_name TEXT,
+  quote_id TEXT,
+  last_updated TEXT,
+  bINVOICE INTEGER,
+  bPURCHORDER INTEGER
+);
+CREATE TABLE tbQuotesPictures_Audit (
+  id INTEGER,
+  inventory_id INTEGER,
+  pic_id INTEGER,
+  picture_name TEXT,
+  quote_id TEXT,
+  last_updated TEXT,
+  bINVOICE INTEGER,
+  bPURCHORDER INTEGER
+);
+CREATE TABLE tbRegister (
+  sName TEXT,
+  sSerial TEXT,
+  nDays INTEGER,
+  sEndDate TEXT,
+  sBulk TEXT,
+  nBulkTrialAttempts INTEGER
+);
+CREATE TABLE tbSalesLeadSource (
+  id INTEGER PRIMARY KEY,
+  sDescription TEXT,
+  nActive INTEGER
+);
+CREATE TABLE tbSalesPersons (
+  id INTEGER PRIMARY KEY,
+  sInitials TEXT,
+  sFirstName TEXT,
+  sLastName TEXT,
+  nActive INTEGER
+);
+CREATE TABLE zOptions (
+  id INTEGER PRIMARY KEY AUTOINCREMENT,
+  user_id INTEGER,
+  nActive INTEGER,
+  profile_desc TEXT,
+  email_POP TEXT,
+  email_SMTP TEXT,
+  email_Username TEXT,
+  email_Password TEXT,
+  email_POP_User TEXT,
+  email_POP_Pass TEXT,
+  email_From TEXT,
+  email_Signature TEXT,
+  email_Secure INTEGER,
+  email_LeavePOP INTEGER,
+  offlineTableNumber INTEGER,
+  offlineMaxInvId INTEGER,
+  offlineMaxCustId INTEGER,
+  sStatus INTEGER
+);
+
+-- The administrator (demo mode tells the user "* password is admin").
+INSERT INTO tbEmployees (employee_id, employee_firstname, employee_lastname, employee_email, login_password, admin_isactive) VALUES (1, 'Admin', 'User', '', 'admin', 1);
+INSERT INTO tbPermissions (employee_id, can_export, can_quickbooks, can_taskbar_customer, can_taskbar_inventory, can_taskbar_quote, can_taskbar_calendar, can_taskbar_execsuite, can_taskbar_inbox, can_taskbar_browser, can_taskbar_admin, show_only_my_activity, can_ebay, can_db_remote, can_db_internet) VALUES (1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1);
+INSERT INTO zOptions (id, user_id, nActive, profile_desc, email_POP, email_SMTP, email_Username, email_Password, email_POP_User, email_POP_Pass, email_From, email_Signature, email_Secure, email_LeavePOP, offlineTableNumber, offlineMaxInvId, offlineMaxCustId, sStatus) VALUES (1, 1, 1, 'Default', '', '', '', '', '', '', '', '', 0, 0, 0, 0, 0, 0);
+-- The login's connection check reads one customer.
+INSERT INTO tbClientInfo (id, nActive, client_isactive, orig_client_id, client_name, contact_name, billto_active, shipto_active) VALUES (1, 1, 1, '0', 'Sample Company', 'Sample Contact', 1, 0);
+-- Not registered: no serial, no trial uses, no bulk e-mail licence.
+INSERT INTO tbRegister (sName, sSerial, nDays, sEndDate, sBulk, nBulkTrialAttempts) VALUES ('', '', 0, '', '', 0);
+INSERT INTO refIP (id, sWin_UserName, sWin_DataFolder, sWin_DataDescription, sINTERNET_IP, sINTERNET_FOLDER, sINTERNET_PORT) VALUES (1, '', '', '', '', '', '');
