@@ -17,11 +17,6 @@ namespace C1.C1Flash.SlideDesigner
             this.Controls.Add(this._vBar.ScrollBarControl);
         }
 
-        internal VBar VerticalBar
-        {
-            get { return this._vBar; }
-        }
-
         internal void OnVScroll(ScrollEventArgs se)
         {
             this.OnScroll(se);
