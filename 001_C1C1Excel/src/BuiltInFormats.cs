@@ -21,6 +21,59 @@ namespace C1.C1Excel
 
 		#endregion Fields
 
+		#region Initialization
+
+		static BuiltInFormats()
+		{
+			// Number formats that every BIFF8 book has without a FORMAT record, by id.
+			Hashtable formats = new Hashtable();
+			formats[(short)0] = "General";
+			formats[(short)1] = "0";
+			formats[(short)2] = "0.00";
+			formats[(short)3] = "#,##0";
+			formats[(short)4] = "#,##0.00";
+			formats[(short)5] = "\"$\"#,##0_);(\"$\"#,##0)";
+			formats[(short)6] = "\"$\"#,##0_);[Red](\"$\"#,##0)";
+			formats[(short)7] = "\"$\"#,##0.00_);(\"$\"#,##0.00)";
+			formats[(short)8] = "\"$\"#,##0.00_);[Red](\"$\"#,##0.00)";
+			formats[(short)9] = "0%";
+			formats[(short)10] = "0.00%";
+			formats[(short)11] = "0.00E+00";
+			formats[(short)12] = "# ?/?";
+			formats[(short)13] = "# ??/??";
+			formats[(short)14] = "m/d/yy";
+			formats[(short)15] = "d-mmm-yy";
+			formats[(short)16] = "d-mmm";
+			formats[(short)17] = "mmm-yy";
+			formats[(short)18] = "h:mm AM/PM";
+			formats[(short)19] = "h:mm:ss AM/PM";
+			formats[(short)20] = "h:mm";
+			formats[(short)21] = "h:mm:ss";
+			formats[(short)22] = "m/d/yy h:mm";
+			formats[(short)37] = "#,##0_);(#,##0)";
+			formats[(short)38] = "#,##0_);[Red](#,##0)";
+			formats[(short)39] = "#,##0.00_);(#,##0.00)";
+			formats[(short)40] = "#,##0.00_);[Red](#,##0.00)";
+			formats[(short)41] = "_(* #,##0_);_(* (#,##0);_(* \"-\"_);_(@_)";
+			formats[(short)42] = "_(\"$\"* #,##0_);_(\"$\"* (#,##0);_(\"$\"* \"-\"_);_(@_)";
+			formats[(short)43] = "_(* #,##0.00_);_(* (#,##0.00);_(* \"-\"??_);_(@_)";
+			formats[(short)44] = "_(\"$\"* #,##0.00_);_(\"$\"* (#,##0.00);_(\"$\"* \"-\"??_);_(@_)";
+			formats[(short)45] = "mm:ss";
+			formats[(short)46] = "[h]:mm:ss";
+			formats[(short)47] = "mm:ss.0";
+			formats[(short)48] = "##0.0E+0";
+			formats[(short)49] = "@";
+			_formats = formats;
+			// Japanese eras from Meiji on, in the order of JapaneseCalendar's era numbers: full
+			// name (ggg), first character (gg) and initial (g).
+			_htEraGgg = new string[] { "\u660E\u6CBB", "\u5927\u6B63", "\u662D\u548C", "\u5E73\u6210", "\u4EE4\u548C" };
+			_htEraGg = new string[] { "\u660E", "\u5927", "\u662D", "\u5E73", "\u4EE4" };
+			_htEraG = new string[] { "M", "T", "S", "H", "R" };
+			// First day of the Meiji era, the first that the Japanese calendar knows.
+			_minJpDate = new DateTime(1868, 9, 8);
+		}
+		#endregion Initialization
+
 		#region Methods
 
 		// --------------------------------------------------------------------------------
