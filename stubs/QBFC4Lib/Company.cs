@@ -69,6 +69,9 @@ namespace QBFC4Lib
             record.AddFirst(new XElement(id, NextId()), new XElement("EditSequence", NextId()));
             foreach (XElement line in record.Descendants("InvoiceLine"))
                 line.AddFirst(new XElement("TxnLineID", NextId()));
+            // A new account starts with a zero balance.
+            if (rq.Kind == "Account")
+                record.Add(new XElement("Balance", 0));
             return Store(rq, record, null);
         }
 
@@ -146,12 +149,13 @@ namespace QBFC4Lib
             return new Response(rq, 0, "Status OK", new Node(new XElement(record), false));
         }
 
-        // Copies what a Mod sets onto the record: an empty field clears it, a reference is replaced
-        // whole, an address is changed field by field.
+        // Copies what a Mod sets onto the record: a field set empty clears it, a reference is
+        // replaced whole, an address is changed field by field, and what the Mod only reached on the
+        // way to other fields, or unset, stays as it was.
         static void Merge(XElement record, XElement changes)
         {
             string[] kept = { "ListID", "TxnID", "TxnLineID", "EditSequence", "InvoiceLines" };
-            foreach (XElement change in changes.Elements().Where(e => !kept.Contains(e.Name.LocalName)))
+            foreach (XElement change in changes.Elements().Where(e => !e.IsEmpty && !kept.Contains(e.Name.LocalName)))
             {
                 XElement field = record.Element(change.Name);
                 if (change.HasElements && field != null && !change.Name.LocalName.EndsWith("Ref"))
