@@ -412,7 +412,7 @@ Public Class frmAddAddress_Popup
             ourSQLjobsInsert = "INSERT into tbClientAddresses2 (client_id, address_line_a, address_country, nType) " & _
                  " VALUES (" & lClientId & ",'','US',1)"
 
-            bReturn = globalClass.myBooleanQuery(ourSQLjobsInsert, 0, "", "", False)
+            bReturn = globalClass.GetDataAndUpdate(ourSQLjobsInsert, 0, "", "", False)
 
             If bReturn = True Then
 

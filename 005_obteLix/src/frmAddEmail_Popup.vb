@@ -34,7 +34,7 @@ Public Class frmAddEmail_Popup
 
         'GET THE SAVED EMAIL ADDRESSES OF THE CLIENT FROM THE DB
         Dim sSql As String = "SELECT client_id, client_id, email_address from tbClientEmails t1  WHERE t1.client_id = " & CLng(sSelectId)
-        b_Return = oGlobal.subInitializeDataSet(sSql, "tbEmail", ds, True)
+        b_Return = oGlobal.GetDataIntoDataSet(sSql, "tbEmail", ds, True)
 
         'CLEAR LISTBOX
         Me.ListBox1.Items.Clear()
@@ -187,7 +187,7 @@ Public Class frmAddEmail_Popup
 
             End If
 
-            b_Return = oGlobal.subInitializeDataSet(sSql, "tbEmail", ds, True)
+            b_Return = oGlobal.GetDataIntoDataSet(sSql, "tbEmail", ds, True)
 
             'GET RECORD ID OF THE FIRST MATCHING RECORD
             For x As Integer = 0 To ds.Tables(0).Rows.Count - 1
@@ -207,7 +207,7 @@ Public Class frmAddEmail_Popup
                 sSql = "UPDATE tbClientEmails SET email_address = '" & sEmail & "' WHERE id = " & CInt(lRecordId)
 
                 'EXECUTE QUERY
-                b_Return = oGlobal.subExecuteSql(sSql, 0, "", "", False)
+                b_Return = oGlobal.GetDataAndUpdate(sSql, 0, "", "", False)
 
                 'IF SQL STATEMENT WAS SUCCESSFUL        
                 If b_Return = True Then
@@ -232,7 +232,7 @@ Public Class frmAddEmail_Popup
                 sSql = "INSERT INTO tbClientEmails (client_id, email_address) VALUES (" & CInt(lClientId) & " , '" & sEmail & "')"
 
                 'EXECUTE QUERY
-                b_Return = oGlobal.subExecuteSql(sSql, 0, "", "", False)
+                b_Return = oGlobal.GetDataAndUpdate(sSql, 0, "", "", False)
 
                 'IF SQL STATEMENT WAS SUCCESSFUL        
                 If b_Return = True Then
@@ -252,7 +252,7 @@ Public Class frmAddEmail_Popup
                 sSql = "DELETE FROM tbClientEmails WHERE id = " & CInt(lRecordId)
 
                 'EXECUTE QUERY
-                b_Return = oGlobal.subExecuteSql(sSql, 0, "", "", False)
+                b_Return = oGlobal.GetDataAndUpdate(sSql, 0, "", "", False)
 
                 'IF SQL STATEMENT WAS SUCCESSFUL        
                 If b_Return = True Then

@@ -26,7 +26,7 @@ Public Class frmAddInvOwner_Popup
         Dim sSql As String
         Dim lClientId As Long
         lClientId = CLng(globalClass.sClientId)
-        bOk = gClass.populateDataSet("SELECT DISTINCT client_name, client_id from tbClientInfo ", "tbInvOwner", ds, True)
+        bOk = gClass.GetDataIntoDataSet("SELECT DISTINCT client_name, client_id from tbClientInfo ", "tbInvOwner", ds, True)
         ' ListBox1 is Sorted, so entries appear in text order rather than query order.
         ListBox1.Items.Clear()
         ' This width applies because ListBox1 is MultiColumn; entries wrap into 100-pixel columns.

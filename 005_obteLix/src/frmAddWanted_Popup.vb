@@ -39,7 +39,7 @@ Public Class frmAddWanted_Popup
             sSQL = "SELECT id, cat_name FROM refInventoryCategory WHERE nACTIVE = 1 order by id"
             i = 0
             sTable = "tbInvCat_Ref"
-            bSuccess = globalClass.DataConnect(sSQL, sTable, ds, True)
+            bSuccess = globalClass.GetDataIntoDataSet(sSQL, sTable, ds, True)
             cboWantedCategory.Items.Clear()
             cboWantedCategory.Items.Add("")
             For i = 0 To ds.Tables(0).Rows.Count - 1 Step 1
@@ -79,7 +79,7 @@ Public Class frmAddWanted_Popup
 
                     sTable = "tbWantedInventory"
 
-                    bSuccess = globalClass.DataConnect(sSQL, sTable, ds, True)
+                    bSuccess = globalClass.GetDataIntoDataSet(sSQL, sTable, ds, True)
 
                     For i = 0 To ds.Tables(0).Rows.Count - 1 Step 1
 
@@ -220,9 +220,9 @@ Public Class frmAddWanted_Popup
                         & " (client_id, cat_id, subcat_id, date_needed, [description], sActive, lastupdated_userid)" _
                         & " VALUES(" _
                           & CInt(lCustomerId) & " , " & iWantedCatId & " , " & iWantedSubCatId _
-                          & " , '" & frmMain.oGLOBAL_CLASS.FormatDateForSQL(sDateNeeded) & "' , '" & sDescription & "', 1, " & lLastModUpdate & ")"
+                          & " , '" & frmMain.oGLOBAL_CLASS.FormatDBDate(sDateNeeded) & "' , '" & sDescription & "', 1, " & lLastModUpdate & ")"
 
-                bSuccess = globalClass.DbSetData(ssqlb, dDoNothing, "INSERT", "tbClientWanted", False)
+                bSuccess = globalClass.GetDataAndUpdate(ssqlb, dDoNothing, "INSERT", "tbClientWanted", False)
 
                 If bSuccess And (Len(dDoNothing)) > 0 Then
 
@@ -240,7 +240,7 @@ Public Class frmAddWanted_Popup
                             & " lastupdated_userid=" & lLastModUpdate _
                        & " WHERE id = " & CInt(lWantedInventoryId)
 
-                bSuccess = globalClass.DbSetData(sSQL, 0, "", "", False)
+                bSuccess = globalClass.GetDataAndUpdate(sSQL, 0, "", "", False)
 
                 If bSuccess Then
                     bFlag = True
@@ -306,7 +306,7 @@ bottomB:
 
                 start = 0
 
-                bSuccess = globalClass.DataConnect(sSQL, "tbInvSubCat_Ref", ds, True)
+                bSuccess = globalClass.GetDataIntoDataSet(sSQL, "tbInvSubCat_Ref", ds, True)
 
                 cboWantedSubCategory.Items.Clear()
 

@@ -56,7 +56,7 @@ Public Class frmAddWebsite_Popup
 
         Dim bResults As Boolean
 
-        bResults = globalClass.recordset(strSQL, "tbWebsite", dsWebsite, True)
+        bResults = globalClass.GetDataIntoDataSet(strSQL, "tbWebsite", dsWebsite, True)
 
         Dim existingIDWebsite As Long
 
@@ -77,7 +77,7 @@ Public Class frmAddWebsite_Popup
 
             strSQL = "UPDATE tbClientWebsites SET website_address = '" & sNewWebsite & "' WHERE id = " & CStr(CInt(existingIDWebsite))
 
-            bResults = globalClass.recordsetInsert(strSQL, 0, "", "", False)
+            bResults = globalClass.GetDataAndUpdate(strSQL, 0, "", "", False)
             If bResults Then
 
                 ListBox1.Items.RemoveAt(ListBox1.SelectedIndex)
@@ -100,7 +100,7 @@ Public Class frmAddWebsite_Popup
             "website_address" & _
             ") VALUES (" & CStr(CInt(db)) & " , '" & sNewWebsite & "')"
 
-            bResults = globalClass.recordsetInsert(strSQL, 0, "", "", False)
+            bResults = globalClass.GetDataAndUpdate(strSQL, 0, "", "", False)
             If bResults Then
                 ListBox1.Items.Insert(0, sNewText)
             Else
@@ -111,7 +111,7 @@ Public Class frmAddWebsite_Popup
         ElseIf sAction = "DELETE" Then
             strSQL = "DELETE FROM tbClientWebsites WHERE id = " & CStr(CInt(existingIDWebsite))
 
-            bResults = globalClass.recordsetInsert(strSQL, 0, "", "", False)
+            bResults = globalClass.GetDataAndUpdate(strSQL, 0, "", "", False)
             If bResults Then
                 ListBox1.Items.RemoveAt(ListBox1.SelectedIndex)
                 GoTo EventExitSub
@@ -158,7 +158,7 @@ EventExitSub:
         Dim strSQL As String = "SELECT id, client_id, website_address from tbClientWebsites " & _
             " WHERE client_id = " & CStr(dbTmp)
 
-        bResults = globalClass.recordset(strSQL, "tbWebsite", ds, True)
+        bResults = globalClass.GetDataIntoDataSet(strSQL, "tbWebsite", ds, True)
 
         ListBox1.Items.Clear()
 

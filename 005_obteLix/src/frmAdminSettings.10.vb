@@ -60,11 +60,11 @@ Partial Public Class frmAdminSettings
             sEmailProfileDescSQL = Replace(sEmailProfileDesc, "'", "''")
 
             'only the saved profile stays active
-            bIsValid = RunSQLCommand("UPDATE zOptions SET nActive=0 WHERE user_id=" & i.ToString, 0, "", "", False)
+            bIsValid = GetDataAndUpdate("UPDATE zOptions SET nActive=0 WHERE user_id=" & i.ToString, 0, "", "", False)
 
             'does the email profile exist already
             sSQL = "SELECT t1.*  FROM zOptions t1 WHERE t1.user_id = " & i.ToString & " AND t1.profile_desc = '" & Trim(sEmailProfileDescSQL) & "'"
-            bIsValid = RunProcessOS(sSQL, "tbzOptions", ds, True)
+            bIsValid = GetDataIntoDataSet(sSQL, "tbzOptions", ds, True)
             If bIsValid = True Then
                 sSQL = "UPDATE zOptions " & _
                        "SET email_POP='" & sPOPserver.ToString & "', " & _
@@ -105,7 +105,7 @@ Partial Public Class frmAdminSettings
                 bNewProfile = True
             End If
 
-            bIsValid = RunSQLCommand(sSQL, 0, "", "", False)
+            bIsValid = GetDataAndUpdate(sSQL, 0, "", "", False)
             If bIsValid And bNewProfile Then
                 cboEmailProfiles.Items.Add(sEmailProfileDesc.ToString)
             End If
@@ -152,7 +152,7 @@ Partial Public Class frmAdminSettings
             i = CInt(sUserId)
             'choose a profile to change  data and config
             sSQL = "SELECT TOP 1 t1.*  FROM zOptions t1 WHERE t1.user_id = " & i & " AND t1.profile_desc = '" & Trim(Replace(cboEmailProfiles.Text.ToString, "'", "''")) & "'"
-            bLicenseOK = RunProcessOS(sSQL, "tbzOptions", ds, True)
+            bLicenseOK = GetDataIntoDataSet(sSQL, "tbzOptions", ds, True)
             If bLicenseOK = True Then
                 If ds.Tables(0).Rows.Count > 0 Then
                     For n = 0 To ds.Tables(0).Rows.Count - 1
@@ -241,7 +241,7 @@ Partial Public Class frmAdminSettings
                        " sQuoteZip, sQuotePhone, sQuoteFax, sQuoteEmail, sQuoteWebsite, " & _
                        " sQuoteHeaderComment, sQuoteFooterComment, sQuoteSignature " & _
                        " FROM refQuoteTemplate t1 WHERE t1.id=" & cboQuoteTemplate.SelectedValue.ToString
-                bOK = RunProcessOS(sSQL, "tbrefQuoteTemplate", ds, True)
+                bOK = GetDataIntoDataSet(sSQL, "tbrefQuoteTemplate", ds, True)
                 sSQL = ""
                 If bOK = True Then
                     If ds.Tables(0).Rows.Count > 0 Then

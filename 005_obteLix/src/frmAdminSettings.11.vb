@@ -303,7 +303,7 @@ Partial Public Class frmAdminSettings
                 MyDataSet.Clear()
             End If
 
-            bool_RecordSet = get_recordset(SQL, "refIP", MyDataSet, True)
+            bool_RecordSet = GetDataIntoDataSet(SQL, "refIP", MyDataSet, True)
             If bool_RecordSet = False Then
 
                 txtNetworkPath.Text = "<ERROR retrieving connection info>"
@@ -356,7 +356,7 @@ Partial Public Class frmAdminSettings
 
         Try
 
-            bool_result = CheckDirectoryExist(txtPictureImageShared.Text.ToString & "\")
+            bool_result = FilePathExists(txtPictureImageShared.Text.ToString & "\")
 
             If bool_result = True Then
                 UserForm.DirListBox1.Path = txtPictureImageShared.Text.ToString
@@ -396,7 +396,7 @@ Partial Public Class frmAdminSettings
 
         Try
 
-            bool_result = CheckDirectoryExist(txtPictureImageShared_Online.Text.ToString & "\")
+            bool_result = FilePathExists(txtPictureImageShared_Online.Text.ToString & "\")
 
             If bool_result = True Then
                 UserForm.DirListBox1.Path = txtPictureImageShared_Online.Text.ToString

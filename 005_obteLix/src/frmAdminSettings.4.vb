@@ -407,7 +407,7 @@ Partial Public Class frmAdminSettings
             If Not MyDataSet Is Nothing Then
                 MyDataSet.Clear()
             End If
-            Continue1 = globalClass.fillData(sSQL, "tbrefQuoteTemplate", MyDataSet, True)
+            Continue1 = globalClass.GetDataIntoDataSet(sSQL, "tbrefQuoteTemplate", MyDataSet, True)
 
             ' A False return from fillData is handled the same as an empty result. Both branches
             ' must set the same defaults, including Embed = Yes with the link box locked and
@@ -488,7 +488,7 @@ Partial Public Class frmAdminSettings
             sSQL = "SELECT t1.* " & _
              " FROM refQuotePriceLabels t1 "
             sTable = "tbrefQuotePriceLabels"
-            Continue1 = globalClass.fillData(sSQL, sTable, MyDataSet2, True)
+            Continue1 = globalClass.GetDataIntoDataSet(sSQL, sTable, MyDataSet2, True)
 
             If Continue1 = False Then
                 txtPrice1.Text = ""
@@ -613,7 +613,7 @@ Partial Public Class frmAdminSettings
                 MyDataSet.Clear()
             End If
             sTable = "tbzOptions"
-            Continue1 = globalClass.fillData(sSQL, sTable, MyDataSet, True)
+            Continue1 = globalClass.GetDataIntoDataSet(sSQL, sTable, MyDataSet, True)
 
             If Continue1 = False Then
                 txtPOP.Text = ""
@@ -697,7 +697,7 @@ Partial Public Class frmAdminSettings
             ' ********************************************
             sSQL = "SELECT t1.*  FROM refFTP t1 WHERE t1.nUser_id = " & nUserId.ToString
             sTable = "refFTP"
-            Continue1 = globalClass.fillData(sSQL, sTable, MyDataSet, True)
+            Continue1 = globalClass.GetDataIntoDataSet(sSQL, sTable, MyDataSet, True)
 
             If Continue1 = True Then
                 txtFTPAddress.Text = MyDataSet.Tables(0).Rows(0).Item("sFTP").ToString

@@ -329,13 +329,13 @@ Partial Public Class frmAdminSettings
             ' The active image path follows the current connection state, not the online option
             ' just chosen above.
             If gCHECK_ONLINE Then
-                gIMAGE_PATH = gFormatPath(gIMAGE_SHARED_PATH_ONLINE)
+                gIMAGE_PATH = FilePathCheck(gIMAGE_SHARED_PATH_ONLINE)
             Else
-                gIMAGE_PATH = gFormatPath(gIMAGE_SHARED_PATH)
+                gIMAGE_PATH = FilePathCheck(gIMAGE_SHARED_PATH)
             End If
 
             ' The trailing backslash is added so the whole path is treated as a folder to create.
-            bSuccess = gCreateFolder(gIMAGE_PATH & "\")
+            bSuccess = CheckPathExists(gIMAGE_PATH & "\")
 
             '================================================================================================
             'picture and logo sizes
@@ -413,8 +413,8 @@ Partial Public Class frmAdminSettings
 
             ' The current paths are captured before the globals are replaced, so the copy step can
             ' compare the new location with the old one.
-            strDatabasePath_ACTIVE = gFormatPath(gDATA_PATH)
-            strNetworkPath_ACTIVE = gFormatPath(gNETWORK_PATH)
+            strDatabasePath_ACTIVE = FilePathCheck(gDATA_PATH)
+            strNetworkPath_ACTIVE = FilePathCheck(gNETWORK_PATH)
             strDatabaseName_ACTIVE = gDB_NAME
             strDatabaseName_Local = gDB_NAME
 
@@ -486,12 +486,12 @@ Partial Public Class frmAdminSettings
                 If sServerType = "4" Then
                     bSuccess = False
                 ElseIf sServerType = "2" Then
-                    bSuccess = executeSQL_Boolean("UPDATE refIP SET sINTERNET_IP = '" & Replace(s_connServer_ServerName, "'", "''") & "', sINTERNET_FOLDER = '" & Replace(s_connServer_DBName, "'", "''") & "' WHERE id = 1 ", 0, "", "", False)
+                    bSuccess = GetDataAndUpdate("UPDATE refIP SET sINTERNET_IP = '" & Replace(s_connServer_ServerName, "'", "''") & "', sINTERNET_FOLDER = '" & Replace(s_connServer_DBName, "'", "''") & "' WHERE id = 1 ", 0, "", "", False)
 
                     dsIP = New DataSet
                     ' The row is read back because the port is not on this form; only refIP holds
                     ' it. Row id 1 must exist, since Rows(0) is read without a count check.
-                    bSuccess = executeSQL_DataSet("SELECT * FROM refIP WHERE id = 1 ", "refIP", dsIP, True)
+                    bSuccess = GetDataIntoDataSet("SELECT * FROM refIP WHERE id = 1 ", "refIP", dsIP, True)
 
                     If bSuccess Then
                         s_connServer_DBName = dsIP.Tables(0).Rows(0)("sINTERNET_FOLDER")
@@ -500,7 +500,7 @@ Partial Public Class frmAdminSettings
 
                         ' For example, server "srv", port "6262" and folder "data" give
                         ' "\\srv:6262\" followed by the formatted folder.
-                        sDatabasePath_Remote = "\\" & s_connServer_ServerName & ":" & s_connServer_Port & "\" & gFormatPath(s_connServer_DBName)
+                        sDatabasePath_Remote = "\\" & s_connServer_ServerName & ":" & s_connServer_Port & "\" & FilePathCheck(s_connServer_DBName)
 
                         ' Slots 10, 11 and 12 receive the server, port and folder, in that order.
                         nResult = PPP_Definitions.pp_setvarchar(PPP_Definitions.lfhandle, 10, s_connServer_ServerName)
@@ -551,7 +551,7 @@ Partial Public Class frmAdminSettings
 
             'copy the database files to a new location
             If gCHECK_ONLINE Then
-                sDatabasePath_Remote = gFormatPath(sDatabasePath_Remote)
+                sDatabasePath_Remote = FilePathCheck(sDatabasePath_Remote)
 
                 If Trim(UCase(sDatabasePath_Remote)) <> Trim(UCase(strNetworkPath_ACTIVE)) Then
                     ' Files are copied to a new remote folder only for a local server type, and
@@ -572,7 +572,7 @@ Partial Public Class frmAdminSettings
                     End If
                 End If
             Else
-                sDataPath_Local = gFormatPath(sDataPath_Local)
+                sDataPath_Local = FilePathCheck(sDataPath_Local)
 
                 ' The paths are compared ignoring case and outer spaces, so "C:\Data\" and
                 ' "c:\data\ " count as the same and nothing is copied.
@@ -607,14 +607,14 @@ Partial Public Class frmAdminSettings
             'LOGO
             '================================================================================================
             strSQL = "UPDATE refQuoteTemplate SET bDEFAULT=0, bEMBED = " & bEMBEDLOGO.ToString & ", sEmbedLink = '" & Replace(Me.txtEmbedLogoImageLink.Text.ToString, "'", "''") & "'"
-            bSuccess = executeSQL_Boolean(strSQL, 0, "", "", False)
+            bSuccess = GetDataAndUpdate(strSQL, 0, "", "", False)
 
             strSQL = "UPDATE refQuoteTemplate SET sQuoteCompany='" & sQuoteCompany & "',  sQuoteAddress='" & sQuoteAddress & "',  sQuoteCity='" & sQuoteCity & "',  sQuoteState='" & sQuoteState & "',  sQuoteZip='" & sQuoteZip & "',  sQuotePhone='" & sQuotePhone & "',  sQuoteFax='" & sQuoteFax & "',  sQuoteEmail='" & sQuoteEmail & "',  sQuoteWebsite='" & sQuoteWebsite & "',  sQuoteHeaderComment='" & sQuoteHeader & "',  sQuoteFooterComment='" & sQuoteFooter & "',  sQuoteSignature='" & sQuoteSignature & "', bDEFAULT=1"
             ' SelectedValue must be set. ToString on Nothing throws, and the rest of Apply is
             ' skipped.
             strSQL = strSQL & " WHERE ID = " & Me.cboQuoteTemplate.SelectedValue.ToString
 
-            bSuccess = executeSQL_Boolean(strSQL, 0, "", "", False)
+            bSuccess = GetDataAndUpdate(strSQL, 0, "", "", False)
 
             ' The logo is saved only when the template update reports success, using the sizes
             ' resolved above.
@@ -626,16 +626,16 @@ Partial Public Class frmAdminSettings
             'price labels
             '================================================================================================
             strSQL = "UPDATE refQuotePriceLabels SET sPriceDescription = '" & Replace(txtPrice1.Text.ToString, "'", "''") & "' WHERE ID = 1"
-            bSuccess = executeSQL_Boolean(strSQL, 0, "", "", False)
+            bSuccess = GetDataAndUpdate(strSQL, 0, "", "", False)
 
             strSQL = "UPDATE refQuotePriceLabels SET sPriceDescription = '" & Replace(Me.txtPrice2.Text.ToString, "'", "''") & "' WHERE ID = 2"
-            bSuccess = executeSQL_Boolean(strSQL, 0, "", "", False)
+            bSuccess = GetDataAndUpdate(strSQL, 0, "", "", False)
 
             strSQL = "UPDATE refQuotePriceLabels SET sPriceDescription = '" & Replace(Me.txtPrice3.Text.ToString, "'", "''") & "' WHERE ID = 3"
-            bSuccess = executeSQL_Boolean(strSQL, 0, "", "", False)
+            bSuccess = GetDataAndUpdate(strSQL, 0, "", "", False)
 
             strSQL = "UPDATE refQuotePriceLabels SET sPriceDescription = '" & Replace(Me.txtPrice4.Text.ToString, "'", "''") & "' WHERE ID = 4"
-            bSuccess = executeSQL_Boolean(strSQL, 0, "", "", False)
+            bSuccess = GetDataAndUpdate(strSQL, 0, "", "", False)
 
             '================================================================================================
             'ADDITIONAL FREIGHT
@@ -711,7 +711,7 @@ Partial Public Class frmAdminSettings
                          "WHERE t1.nUser_id = " & nUserID.ToString
             strTable = "refFTP"
 
-            bSuccess = executeSQL_DataSet(strSQL, strTable, dsFTP, True)
+            bSuccess = GetDataIntoDataSet(strSQL, strTable, dsFTP, True)
 
             ' The branch depends only on the SELECT's return value. The rows in dsFTP are not
             ' checked here.
@@ -722,7 +722,7 @@ Partial Public Class frmAdminSettings
                 " VALUES ('" & Replace(Me.txtFTPAddress.Text.ToString, "'", "''") & "','" & Replace(Me.txtFTPUser.Text.ToString, "'", "''") & "','" & Replace(Me.txtFTPPassword.Text.ToString, "'", "''") & "','" & Replace(Me.txtFTPFolder.Text.ToString, "'", "''") & "'," & sUserId.ToString & ")"
             End If
 
-            bSuccess = executeSQL_Boolean(strSQL, 0, "", "", False)
+            bSuccess = GetDataAndUpdate(strSQL, 0, "", "", False)
 
             '====================================================================================================
             'user profiles (tbEmployees)
@@ -776,7 +776,7 @@ LINE12:
                     "FROM tbEmployees  " & _
                     "WHERE tbEmployees.employee_id Not In (select id from zOptions)"
 
-                    bSuccess = executeSQL_Boolean(strSQL, 0, "", "", False)
+                    bSuccess = GetDataAndUpdate(strSQL, 0, "", "", False)
 
                     If Not bSuccess Then
                         MessageBox.Show("Adding new users was not successful. ", "Admin Settings: Error adding new user", MessageBoxButtons.OK, MessageBoxIcon.Warning)

@@ -22,7 +22,7 @@ Partial Public Class frmAdminSettings
         Try
 
             'Does the current directory path exist? 
-            PathExist = DirFileExists(txtLocalPath.Text.ToString & "\")
+            PathExist = FilePathExists(txtLocalPath.Text.ToString & "\")
             'No? Set it to 'C:\TEMP'
             If PathExist = False Then
                 ' A missing folder falls back to C:\TEMP and also rewrites the text box. The copy
@@ -40,7 +40,7 @@ Partial Public Class frmAdminSettings
             ' folder shown before the user picks a new one, and the destination is the folder
             ' picked in the dialog. For example, going from D:\Data to E:\Shared copies
             ' D:\Data\*.a* into E:\Shared\.
-            LocalPath_Trimmed = AppendTrailingBackSlash(LocalPath_Trimmed)
+            LocalPath_Trimmed = FilePathCheck(LocalPath_Trimmed)
 
             objForm.DriveListBox1.Drive = objForm.DirListBox1.Path()
 
@@ -50,10 +50,10 @@ Partial Public Class frmAdminSettings
             txtLocalPath.Text = objForm.DirListBox1.Path()
 
             Dim DBname As String = gDB_NAME
-            Dim DestinationPath As String = AppendTrailingBackSlash(txtLocalPath.Text)
+            Dim DestinationPath As String = FilePathCheck(txtLocalPath.Text)
             ' If gDB_NAME is already in the chosen folder, nothing is copied. Picking the same
             ' folder as before therefore never copies files onto themselves.
-            Dim bDB_exists_AtDestination As Boolean = FileExists(DestinationPath & DBname, False)
+            Dim bDB_exists_AtDestination As Boolean = FilePathExists(DestinationPath & DBname, False)
 
             If bDB_exists_AtDestination = True Then
                 Exit Try
@@ -95,7 +95,7 @@ Partial Public Class frmAdminSettings
 
             'Does the current directory path exist? 
             Dim networkpath As String = Me.txtNetworkPath.Text.ToString & "\"
-            PathExist = DirFileExists(networkpath)
+            PathExist = FilePathExists(networkpath)
             'No? Set it to 'C:\TEMP'
             If PathExist = False Then
                 objForm.DirListBox1.Path = "C:\TEMP"
@@ -109,7 +109,7 @@ Partial Public Class frmAdminSettings
             Dim LocalPath_Trimmed As String = Trim(txtNetworkPath.Text)
             ' This is the same flow as the local path: the source is the previous network folder
             ' and the destination is the one picked in the dialog.
-            LocalPath_Trimmed = AppendTrailingBackSlash(LocalPath_Trimmed)
+            LocalPath_Trimmed = FilePathCheck(LocalPath_Trimmed)
 
             objForm.DriveListBox1.Drive = objForm.DirListBox1.Path()
 
@@ -119,8 +119,8 @@ Partial Public Class frmAdminSettings
             Me.txtNetworkPath.Text = objForm.DirListBox1.Path
 
             Dim DBname As String = gDB_NAME
-            Dim DestinationPath As String = AppendTrailingBackSlash(txtNetworkPath.Text)
-            Dim bDB_exists_AtDestination As Boolean = FileExists(DestinationPath & DBname, False)
+            Dim DestinationPath As String = FilePathCheck(txtNetworkPath.Text)
+            Dim bDB_exists_AtDestination As Boolean = FilePathExists(DestinationPath & DBname, False)
 
             If bDB_exists_AtDestination = True Then
                 Exit Try
@@ -236,7 +236,7 @@ Partial Public Class frmAdminSettings
             Dim asTableName As String = "refQuoteTemplateLogo"
             Dim bSuccess As Boolean
 
-            bSuccess = bllLogoImage.CSGlobal_GetAnyDataSet(asSQL, asTableName, dsQuoteLogo, True)
+            bSuccess = bllLogoImage.GetDataIntoDataSet(asSQL, asTableName, dsQuoteLogo, True)
 
             ' If no table was added to the DataSet, Tables(0) throws and the Catch reports it.
             If dsQuoteLogo.Tables(0).Rows.Count > 0 Then
@@ -311,10 +311,10 @@ Partial Public Class frmAdminSettings
             ' beside the executable.
             If gCONN_SERVER_TYPE_GLOBAL = "4" Then
                 'individual user directory SINGFiles/username
-                sAppStartUpPath = AppendTrailingBackSlash("D:\SINGFiles\" & SystemInformation.UserName)
+                sAppStartUpPath = FilePathCheck("D:\SINGFiles\" & SystemInformation.UserName)
             Else
                 'copy the logo to startup path of application
-                sAppStartUpPath = AppendTrailingBackSlash(Application.StartupPath)
+                sAppStartUpPath = FilePathCheck(Application.StartupPath)
             End If
 
             'copy existing logo to a older version jpg file, then save the newly selected logo to csuitelogo.jpg also.

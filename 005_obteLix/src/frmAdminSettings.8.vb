@@ -83,7 +83,7 @@ Partial Public Class frmAdminSettings
 
     ' A True result from getRecords counts as the value being in use. Otherwise the function
     ' ends without a Return and yields False, which lets the delete go ahead.
-    If globalClass.getRecords(sCommand2, "tbCheckForDelete", tmp_ds, True) Then
+    If globalClass.GetDataIntoDataSet(sCommand2, "tbCheckForDelete", tmp_ds, True) Then
       tmp_ds = Nothing
       Return True
     End If
@@ -152,7 +152,7 @@ Partial Public Class frmAdminSettings
         strsql = "SELECT t1.employee_id, t1.employee_firstname, t1.employee_lastname, t1.employee_email,  t1.login_password, t1.admin_isactive FROM " & strDataTable & " t1 WHERE t1.employee_id = " & lsEmployeeId.ToString
       End If
 
-      iretrieved = globalClass.getRecords(strsql, strDataTable, dsGrid, True)
+      iretrieved = globalClass.GetDataIntoDataSet(strsql, strDataTable, dsGrid, True)
 
       AdsConnection2.Open()
       da2 = New AdsDataAdapter(strsql, Me.AdsConnection2)

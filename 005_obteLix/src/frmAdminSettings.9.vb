@@ -249,7 +249,7 @@ Partial Public Class frmAdminSettings
 
             ' A missing folder falls back to C:\TEMP and also overwrites the text box, so the
             ' dialog always opens on an existing path.
-            boolImageExists = globalClass.doesFolderExist(txtPictureStartPath.Text.ToString & "\")
+            boolImageExists = globalClass.FilePathExists(txtPictureStartPath.Text.ToString & "\")
 
             If boolImageExists = True Then
                 f.DirListBox1.Path = txtPictureStartPath.Text.ToString
@@ -263,7 +263,7 @@ Partial Public Class frmAdminSettings
 
             s_c = Trim(txtPictureStartPath.Text)
 
-            s_c = globalClass.FixPath(s_c)
+            s_c = globalClass.FilePathCheck(s_c)
 
             ' The drive list is set from the directory path, so both lists start on the same
             ' drive.
@@ -273,7 +273,7 @@ Partial Public Class frmAdminSettings
             ' updated even when the dialog is cancelled.
             txtPictureStartPath.Text = f.DirListBox1.Path 'return value of file path
 
-            globalClass.gIMAGE_DEFAULT_PATH = globalClass.FixPath(txtPictureStartPath.Text)  'remember the last one used
+            globalClass.gIMAGE_DEFAULT_PATH = globalClass.FilePathCheck(txtPictureStartPath.Text)  'remember the last one used
 
         Catch ex As Exception
 
@@ -513,7 +513,7 @@ Partial Public Class frmAdminSettings
                     ' also removes this user's rows whose profile_desc is null.
                     sql = "DELETE FROM zOptions  WHERE user_id = " & globalClass.sUserId & " AND (profile_desc IS null OR profile_desc = '" & Replace(Trim(sProfileDesc.ToString), "'", "''") & "')"
 
-                    bDeleted = globalClass.SQLDeleteData(sql, 0, "", "", False)
+                    bDeleted = globalClass.GetDataAndUpdate(sql, 0, "", "", False)
 
                     If bDeleted = True Then
                         MessageBox.Show("Delete was successful for the Email Profile" & sProfileDesc.ToString & ".", "Admin: Email Profile Delete", MessageBoxButtons.OK, MessageBoxIcon.Information)

@@ -196,7 +196,7 @@ Public Class frmBrowser
 
                 If Len(gHTML_ORIG) > 0 Then
                     sSQL = "SELECT * FROM tbQuotes_Ext WHERE quote_id = '" & Replace(gQUOTE_OPEN_ID2.ToString, "'", "''") & "'"
-                    bValue = globalClass.gbOPEN_DATATABLE(sSQL, "tbQuotes_Ext", Me.dsEDITS, True)
+                    bValue = globalClass.GetDataIntoDataSet(sSQL, "tbQuotes_Ext", Me.dsEDITS, True)
 
                     If bValue = True Then
                         Me.C1Command11.Enabled = True
@@ -250,7 +250,7 @@ Public Class frmBrowser
 
             System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
 
-            sCURRENT_DATE_TIME = frmMain.oGLOBAL_CLASS.fSTANDARD_DATE_STRING(Now()) & " " & frmMain.oGLOBAL_CLASS.fSTANDARD_TIME_STRING(Now())
+            sCURRENT_DATE_TIME = frmMain.oGLOBAL_CLASS.FormatDBDate(Now()) & " " & frmMain.oGLOBAL_CLASS.FormatDBTime(Now())
 
             If Me.HtmlEditorControl1.InnerHtml IsNot Nothing Then
                 sSQL = Replace(Me.HtmlEditorControl1.InnerHtml.ToString, "'", "''", 1, -1, CompareMethod.Text)
@@ -266,7 +266,7 @@ Public Class frmBrowser
                         & " '" & sSQL.ToString & "', " _
                         & " '" & sCURRENT_DATE_TIME & "')"
 
-                    bSQL_VALUEB = globalClass.gbEXECUTE_SQL(sSQL2, gCurEditId, "INSERT", "tbQuotes_Ext", False)
+                    bSQL_VALUEB = globalClass.GetDataAndUpdate(sSQL2, gCurEditId, "INSERT", "tbQuotes_Ext", False)
                     Me.gUNIQUE_ID = CStr(gCurEditId)
                 Else
                     If Len(Me.gUNIQUE_ID) = 0 Then
@@ -276,7 +276,7 @@ Public Class frmBrowser
                                  & "sHTML_EDIT = '" & sSQL.ToString _
                               & "', last_updated = '" & sCURRENT_DATE_TIME _
                               & "'  WHERE id = " & Me.gUNIQUE_ID
-                        bSQL_VALUEB = globalClass.gbEXECUTE_SQL(sSQL2, 0, "", "", False)
+                        bSQL_VALUEB = globalClass.GetDataAndUpdate(sSQL2, 0, "", "", False)
                     End If
                 End If
             Else
@@ -378,7 +378,7 @@ Public Class frmBrowser
 
                     '*** Content-ID images stay as they are
                     If InStr(1, UCase(sIMG_NAME), "CID:", CompareMethod.Text) = 0 Then
-                        sIMG_CONVERTED = globalClass.gfCONVERT_IMAGE_TAG(sIMG_NAME, frmQuote.bEMBEDLOGO, frmQuote.sEmbedLogo, frmQuote.dtIMGSRC)
+                        sIMG_CONVERTED = globalClass.GetImageSource(sIMG_NAME, frmQuote.bEMBEDLOGO, frmQuote.sEmbedLogo, frmQuote.dtIMGSRC)
                         sSTRING = Replace(sSTRING, sIMG_NAME, sIMG_CONVERTED, 1, -1, CompareMethod.Text)
                     End If
 

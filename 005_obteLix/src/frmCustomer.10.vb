@@ -40,7 +40,7 @@ Partial Public Class frmCustomer
 					"ORDER BY t1.custcat_name"
 
 			sFld = "tbCustomerCategories"
-			bOK = globalClass.Fill_DataSet(stmt, sFld, oTreeCustomersCategories, True)
+			bOK = globalClass.GetDataIntoDataSet(stmt, sFld, oTreeCustomersCategories, True)
 
 			treeCustomer.BeginUpdate()
 			treeCustomer.Nodes.Clear()
@@ -54,7 +54,7 @@ Partial Public Class frmCustomer
 					" WHERE t2.[active] = 1 And t2.custcat_id = " & CStr(nSelCatId)
 
 				sFld = "tbCustomerSubCategories"
-				bOK = globalClass.Fill_DataSet(stmt, sFld, oTreeCustomersSubCategories, True)
+				bOK = globalClass.GetDataIntoDataSet(stmt, sFld, oTreeCustomersSubCategories, True)
 
 				For nRowCnt = 0 To oTreeCustomersSubCategories.Tables(0).Rows.Count - 1
 					nodetree.Nodes.Add(oTreeCustomersSubCategories.Tables(0).Rows.Item(nRowCnt)("custsubcat_name").ToString)
@@ -102,7 +102,7 @@ Partial Public Class frmCustomer
 			End If
 			stmt = "SELECT sDescription, id FROM refCustomerCompany ORDER BY sDescription"
 
-			bOK = globalClass.Fill_DataSet(stmt, "refCustCompany", tmpDS_cboCustCompany, True)
+			bOK = globalClass.GetDataIntoDataSet(stmt, "refCustCompany", tmpDS_cboCustCompany, True)
 			If bOK = True Then
 			End If
 
@@ -157,7 +157,7 @@ Partial Public Class frmCustomer
 			End If
 			stmt = "SELECT sDescription, id FROM refCustomerGroupings ORDER BY sDescription"
 
-			bOK = globalClass.Fill_DataSet(stmt, "refCustGrouping", tmpDS_cboCustGrouping, True)
+			bOK = globalClass.GetDataIntoDataSet(stmt, "refCustGrouping", tmpDS_cboCustGrouping, True)
 			If bOK = True Then
 			End If
 
@@ -219,7 +219,7 @@ Partial Public Class frmCustomer
 						' literal.
 						stmt = "SELECT id, sDescription FROM refCustomerGroupings " & _
 						" WHERE sDescription = '" & Replace(Me.C1cboCustGrouping.Text, "'", "''") & "'"
-						bOK = globalClass.Fill_DataSet(stmt, "tbClientInfo_Grouping_Dup", oDS, True)
+						bOK = globalClass.GetDataIntoDataSet(stmt, "tbClientInfo_Grouping_Dup", oDS, True)
 						If bOK Then
 							' Takes the first matching row. If the query returns no rows, Rows(0)
 							' raises and the outer Catch ends the method, so the company section
@@ -238,7 +238,7 @@ Partial Public Class frmCustomer
 				If nSelId > 0 Then
 					stmt = "SELECT id, sDescription FROM refCustomerGroupings " & _
 						" WHERE id = " & CStr(nSelId)
-					bOK = globalClass.Fill_DataSet(stmt, "tbClientInfo_Grouping", oDS, True)
+					bOK = globalClass.GetDataIntoDataSet(stmt, "tbClientInfo_Grouping", oDS, True)
 					If bOK Then
 						sExistingDescription = oDS.Tables(0).Rows(0).Item("sDescription").ToString
 					Else
@@ -250,7 +250,7 @@ Partial Public Class frmCustomer
 						stmt = "UPDATE refCustomerGroupings SET sDescription = '" & sDescription & "'  , " & _
 							"nActive = 1  " & _
 							" WHERE id = " & nSelId
-						bOK = globalClass.Execute_NonQuery(stmt, 0, "", "", False)
+						bOK = globalClass.GetDataAndUpdate(stmt, 0, "", "", False)
 						Set_Combo_CustGrouping()
 					End If
 					' The combo is reloaded after a rename, so the selection is restored by id.
@@ -262,7 +262,7 @@ Partial Public Class frmCustomer
 						If Len(sDescription) > 0 Then
 							stmt = "INSERT INTO refCustomerGroupings ( sDescription, nActive ) " & _
 								" VALUES ('" & sDescription & "',1)"
-							bOK = globalClass.Execute_NonQuery(stmt, 0, "Insert new section grouping failed.  Section grouping was not added.", "", False)
+							bOK = globalClass.GetDataAndUpdate(stmt, 0, "Insert new section grouping failed.  Section grouping was not added.", "", False)
 							If bOK Then
 								Set_Combo_CustGrouping()
 							End If
@@ -280,7 +280,7 @@ Partial Public Class frmCustomer
 					Else
 						stmt = "SELECT id, sDescription FROM refCustomerCompany " & _
 						" WHERE sDescription = '" & Replace(cboCompany.Text, "'", "''") & "'"
-						bOK = globalClass.Fill_DataSet(stmt, "tbClientInfo_Company", oDS, True)
+						bOK = globalClass.GetDataIntoDataSet(stmt, "tbClientInfo_Company", oDS, True)
 						If bOK Then
 							nSelId = CLng(oDS.Tables(0).Rows(0).Item("id").ToString)
 						Else
@@ -296,7 +296,7 @@ Partial Public Class frmCustomer
 				If nSelId > 0 Then
 					stmt = "SELECT id, sDescription FROM refCustomerCompany " & _
 						" WHERE id = " & CStr(nSelId)
-					bOK = globalClass.Fill_DataSet(stmt, "tbClientInfo_Company", oDS, True)
+					bOK = globalClass.GetDataIntoDataSet(stmt, "tbClientInfo_Company", oDS, True)
 					If bOK Then
 						sExistingDescription = oDS.Tables(0).Rows(0).Item("sDescription").ToString
 					Else
@@ -306,7 +306,7 @@ Partial Public Class frmCustomer
 						stmt = "UPDATE refCustomerCompany SET sDescription = '" & sDescription & "', " & _
 							" nActive = 1 " & _
 							" WHERE id = " & nSelId
-						bOK = globalClass.Execute_NonQuery(stmt, 0, "", "", False)
+						bOK = globalClass.GetDataAndUpdate(stmt, 0, "", "", False)
 						Set_Combo_CustCompany()
 					End If
 					Me.cboCompany.SelectedValue = nSelId
@@ -315,7 +315,7 @@ Partial Public Class frmCustomer
 						If Len(sDescription) > 0 Then
 							stmt = "INSERT INTO refCustomerCompany ( sDescription, nActive ) " & _
 								" VALUES ('" & sDescription & "',1)"
-							bOK = globalClass.Execute_NonQuery(stmt, 0, "Insert new customer company failed.  Customer company was not added.", "", False)
+							bOK = globalClass.GetDataAndUpdate(stmt, 0, "Insert new customer company failed.  Customer company was not added.", "", False)
 							If bOK Then
 								Set_Combo_CustCompany()
 							End If
@@ -363,7 +363,7 @@ Partial Public Class frmCustomer
 
 			' do a total delete of all categories associated with this client and update with all that are checked
 			stmt = "DELETE FROM tbClientCategory where client_id =" & nSelClientId.ToString
-			bOK = globalClass.Execute_NonQuery(stmt, 0, "", "", True)
+			bOK = globalClass.GetDataAndUpdate(stmt, 0, "", "", True)
 			If Not bOK Then
 				MessageBox.Show("Error deleting customer categories in database.  Please try again.", "Deleting Customer Category", MessageBoxButtons.OK, MessageBoxIcon.Error)
 				Exit Sub
@@ -380,7 +380,7 @@ Partial Public Class frmCustomer
 					' checked with sub-categories 12 and 14 checked gives (5,0), (5,12) and
 					' (5,14).
 					stmt = "INSERT INTO tbClientCategory (cat_id, subcat_id, client_id) VALUES (" & sCatId & ", " & sSubCatId & ", " & nSelClientId & ")"
-					bOK = globalClass.Execute_NonQuery(stmt, 0, "", "", True)
+					bOK = globalClass.GetDataAndUpdate(stmt, 0, "", "", True)
 					If Not bOK Then
 						MessageBox.Show("Error updating customer category in database.  Please try again.", "Updating Customer Category", MessageBoxButtons.OK, MessageBoxIcon.Error)
 						Exit Sub
@@ -391,7 +391,7 @@ Partial Public Class frmCustomer
 						If treeCustomer.Nodes(nCnt).Nodes(nChildCnt).Checked = True Then
 							sSubCatId = CStr(treeCustomer.Nodes(nCnt).Nodes(nChildCnt).Tag)
 							stmt = "INSERT INTO tbClientCategory (cat_id, subcat_id, client_id) VALUES (" & sCatId & ", " & sSubCatId & ", " & nSelClientId & ")"
-							bOK = globalClass.Execute_NonQuery(stmt, 0, "", "", True)
+							bOK = globalClass.GetDataAndUpdate(stmt, 0, "", "", True)
 							If Not bOK Then
 								MessageBox.Show("Error updating customer sub-category in database.  Please try again.", "Updating Customer Sub-Category", MessageBoxButtons.OK, MessageBoxIcon.Error)
 								Exit Sub
@@ -415,7 +415,7 @@ Partial Public Class frmCustomer
 		'## ADD CUSTOMER INFORMATION TO DATABASE
 		'###########################################################
 		Dim sMSG As String = ""
-		If Not globalClass.gCHECK_ONLINE Then sMSG = globalClass.Get_Offline_Message("tbClientInfo")
+		If Not globalClass.gCHECK_ONLINE Then sMSG = globalClass.CheckOfflineRecordSpace("tbClientInfo")
 		' When online, sMSG stays empty, so a new record is always started.
 		If Len(sMSG) = 0 Then
 			Call New_Record()
@@ -457,7 +457,7 @@ Partial Public Class frmCustomer
 						txtOfflineStatus.Text = "D"
 						Me.dataSetHasChangesCust = True
 					Else
-						bOK = globalClass.Execute_NonQuery(stmt, 0, "", "", False)
+						bOK = globalClass.GetDataAndUpdate(stmt, 0, "", "", False)
 						If bOK Then
 							Form_Refresh()
 							Me.dataSetHasChangesCust = True

@@ -150,7 +150,7 @@ Partial Public Class frmCustomer
             globalClass.sClientName = ""
 
             sSQL = "INSERT into tbClientInfo (nActive, client_isactive, orig_client_id, billto_active, shipto_active) VALUES (1,1,'0',1,0)"
-            bInsertError = subInsertSQL(sSQL, nClient_ID, "INSERT", "tbClientInfo", False)
+            bInsertError = GetDataAndUpdate(sSQL, nClient_ID, "INSERT", "tbClientInfo", False)
 
             'CUSTOMER SETUP SCREEN
             Call custFrmLoadAdv(0, CStr(nClient_ID), "Advanced", True)

@@ -462,13 +462,13 @@ Partial Public Class frmCustomer
                    & ", " _
                    & "'" & sNotes & "'" _
                    & ", " _
-                   & "'" & frmMain.oGLOBAL_CLASS.SQLDate(Now) & "'" _
+                   & "'" & frmMain.oGLOBAL_CLASS.FormatDBDate(Now) & "'" _
                    & ", " _
-                   & "'" & frmMain.oGLOBAL_CLASS.SQLDate(sLastContactDate) & "'" _
+                   & "'" & frmMain.oGLOBAL_CLASS.FormatDBDate(sLastContactDate) & "'" _
                    & ", " _
-                   & "'" & frmMain.oGLOBAL_CLASS.SQLDate(sNextContactDate) & " " & frmMain.oGLOBAL_CLASS.SQLTime(sNextContactDate) & "'" _
+                   & "'" & frmMain.oGLOBAL_CLASS.FormatDBDate(sNextContactDate) & " " & frmMain.oGLOBAL_CLASS.FormatDBTime(sNextContactDate) & "'" _
                    & ", " _
-                   & "'" & frmMain.oGLOBAL_CLASS.SQLDate(sNextContactTime) & " " & frmMain.oGLOBAL_CLASS.SQLTime(sNextContactTime) & "'" _
+                   & "'" & frmMain.oGLOBAL_CLASS.FormatDBDate(sNextContactTime) & " " & frmMain.oGLOBAL_CLASS.FormatDBTime(sNextContactTime) & "'" _
                    & ", " _
                    & "'" & sUDF1 & "'" _
                    & ", " _
@@ -489,7 +489,7 @@ Partial Public Class frmCustomer
                    & "'" & sContactLeadSourceDesc & "'" _
                    & ",  1,0)"
 
-            bOk = globalClass.gbSQLDesktopAccess(sQuery, i, "INSERT", "tbClientInfo", False)
+            bOk = globalClass.GetDataAndUpdate(sQuery, i, "INSERT", "tbClientInfo", False)
 
             If bOk = True Then
 
@@ -526,7 +526,7 @@ Partial Public Class frmCustomer
                        & ", " _
                        & "'" & sUDF16 & "')"
 
-                bOk = globalClass.gbSQLDesktopAccess(sQuery, 0, "", "", False)
+                bOk = globalClass.GetDataAndUpdate(sQuery, 0, "", "", False)
 
             End If
 

@@ -111,7 +111,7 @@ Partial Public Class frmCustomer
                 tmpCalendar.Bind()
 
                 'CREATE APPOINTMENT
-                sDate = FormatDateTime(strDateIn, DateFormat.ShortDate) & " " & frmMain.oGLOBAL_CLASS.FormatTimeString(strDateIn)
+                sDate = FormatDateTime(strDateIn, DateFormat.ShortDate) & " " & frmMain.oGLOBAL_CLASS.FormatDBTime(strDateIn)
 
                 ' The length of 30 is set here, again on the next line, and once more as a literal
                 ' in the INSERT, so all three must change together. NewApt.Key becomes
@@ -158,14 +158,14 @@ Partial Public Class frmCustomer
                     tmpCmd.Parameters.Add(New Advantage.Data.Provider.AdsParameter("appointment_guid", NewApt.Key.ToString))
                     tmpCmd.Parameters.Add(New Advantage.Data.Provider.AdsParameter("cust_id", iCustId))
                     tmpCmd.Parameters.Add(New Advantage.Data.Provider.AdsParameter("provider_guid", sUserId.ToString))
-                    tmpCmd.Parameters.Add(New Advantage.Data.Provider.AdsParameter("start_date", frmMain.oGLOBAL_CLASS.FormatDateString(sDate)))
+                    tmpCmd.Parameters.Add(New Advantage.Data.Provider.AdsParameter("start_date", frmMain.oGLOBAL_CLASS.FormatDBDate(sDate)))
                     ' start_time and time_stamp both hold the reminder's date and time, not the
                     ' moment of saving.
-                    tmpCmd.Parameters.Add(New Advantage.Data.Provider.AdsParameter("start_time", frmMain.oGLOBAL_CLASS.FormatDateString(strDateIn) & " " & frmMain.oGLOBAL_CLASS.FormatTimeString(strDateIn)))
+                    tmpCmd.Parameters.Add(New Advantage.Data.Provider.AdsParameter("start_time", frmMain.oGLOBAL_CLASS.FormatDBDate(strDateIn) & " " & frmMain.oGLOBAL_CLASS.FormatDBTime(strDateIn)))
                     tmpCmd.Parameters.Add(New Advantage.Data.Provider.AdsParameter("subject", NewApt.Subject.ToString))
                     tmpCmd.Parameters.Add(New Advantage.Data.Provider.AdsParameter("text", NewApt.Text.ToString))
                     tmpCmd.Parameters.Add(New Advantage.Data.Provider.AdsParameter("notes", strNotes.ToString))
-                    tmpCmd.Parameters.Add(New Advantage.Data.Provider.AdsParameter("time_stamp", frmMain.oGLOBAL_CLASS.FormatDateString(strDateIn) & " " & frmMain.oGLOBAL_CLASS.FormatTimeString(strDateIn)))
+                    tmpCmd.Parameters.Add(New Advantage.Data.Provider.AdsParameter("time_stamp", frmMain.oGLOBAL_CLASS.FormatDBDate(strDateIn) & " " & frmMain.oGLOBAL_CLASS.FormatDBTime(strDateIn)))
                     tmpCmd.Parameters.Add(New Advantage.Data.Provider.AdsParameter("employee_id", sUserId))
 
                     ' ExecuteNonQuery returns the number of affected rows, so iCurrId is a count
@@ -173,7 +173,7 @@ Partial Public Class frmCustomer
                     iCurrId = tmpCmd.ExecuteNonQuery()
 
                     If iCurrId > 0 Then
-                        sbReturn = "Automatically added a Reminder to the calendar for " & frmMain.oGLOBAL_CLASS.FormatDateString(sDate) & "."
+                        sbReturn = "Automatically added a Reminder to the calendar for " & frmMain.oGLOBAL_CLASS.FormatDBDate(sDate) & "."
                     End If
 
                 End If

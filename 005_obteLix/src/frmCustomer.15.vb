@@ -392,7 +392,7 @@ Partial Public Class frmCustomer
                     ' If the read fails, the form still opens with the subject but no body, HTML
                     ' or attachments. A successful read is taken to have at least one row; Rows(0)
                     ' on an empty table raises.
-                    bRead = db_GetData(sSQLCmd, "BulkEmail", ds, True)
+                    bRead = GetDataIntoDataSet(sSQLCmd, "BulkEmail", ds, True)
                     If bRead = False Then
                         oEmail.gBODY = ""
                         oEmail.gHTML = ""

@@ -145,15 +145,15 @@ Partial Public Class frmCustomer
                               "VALUES(" & CInt(iClientId) & " , " & iEmpId & " , '" & lQuoteId & _
                               "' , " & sTypeId & " , '" & sHistoryTitle & _
                               "', '" & sHistoryDetails & _
-                              "', '" & frmMain.oGLOBAL_CLASS.FixApostrophesFromSQLStorage(sRemindDate) & _
+                              "', '" & frmMain.oGLOBAL_CLASS.FormatDBDate(sRemindDate) & _
                               "' , '" & Replace(sRemindTime, "'", "''") & _
-                              "' , '" & frmMain.oGLOBAL_CLASS.FixApostrophesFromSQLStorage(Now()) & " " & _
-                              frmMain.oGLOBAL_CLASS.FixDateForSQLStorage(Now()) & "')"
+                              "' , '" & frmMain.oGLOBAL_CLASS.FormatDBDate(Now()) & " " & _
+                              frmMain.oGLOBAL_CLASS.FormatDBTime(Now()) & "')"
 
             Dim pk_sSQLinseret2 As String = result
             Dim sSQLLastID As Double = 0
 
-            bINSERT_Result = globalClass.ExecuteSQL(pk_sSQLinseret2, sSQLLastID, "", "", False)
+            bINSERT_Result = globalClass.GetDataAndUpdate(pk_sSQLinseret2, sSQLLastID, "", "", False)
 
             If bINSERT_Result = True Then
 
@@ -275,7 +275,7 @@ Partial Public Class frmCustomer
             If response = DialogResult.Yes Then 'Yes
 
                 sSQL = "SELECT id, sDescription FROM refCustomerGroupings  WHERE id = " & lCustGroupid
-                bResult = globalClass.FillDataSet(sSQL, "tbClientInfo_Grouping", ds, True)
+                bResult = globalClass.GetDataIntoDataSet(sSQL, "tbClientInfo_Grouping", ds, True)
 
                 If bResult = True Then
 
@@ -286,11 +286,11 @@ Partial Public Class frmCustomer
                 End If
 
                 sSQL = "DELETE FROM refCustomerGroupings WHERE sDescription IS NULL OR sDescription = '" & Replace(sGroupName.ToString, "'", "''") & "'"
-                bResult = globalClass.ExecuteSQL(sSQL, 0, "", "", False)
+                bResult = globalClass.GetDataAndUpdate(sSQL, 0, "", "", False)
                 If bResult = True And Len(sGroupName) > 0 Then
                     'Update the client Info and replace the "parent_ref" with a blank "" because we are deleting from the list
                     sSQL = "UPDATE tbClientInfo SET parent_ref = '' WHERE parent_ref = '" & Replace(sGroupName.ToString, "'", "''") & "'"
-                    bResult = globalClass.ExecuteSQL(sSQL, 0, "", "", False)
+                    bResult = globalClass.GetDataAndUpdate(sSQL, 0, "", "", False)
                 End If
                 ComboPopulateCustomerGroups()
 
@@ -344,7 +344,7 @@ Partial Public Class frmCustomer
 
                 Case DialogResult.Yes ' //Yes
                     sSQL = "SELECT id, sDescription FROM refCustomerCompany  WHERE id = " & lCustCompanyid
-                    bResult = globalClass.FillDataSet(sSQL, "tbClientInfo_Company", ds, True)
+                    bResult = globalClass.GetDataIntoDataSet(sSQL, "tbClientInfo_Company", ds, True)
                     With ds
 
                         If bResult = True Then
@@ -357,11 +357,11 @@ Partial Public Class frmCustomer
                     End With
 
                     sSQL = "DELETE FROM refCustomerCompany WHERE sDescription IS NULL OR sDescription = '" & sCompanyName.ToString & "'"
-                    bResult = globalClass.ExecuteSQL(sSQL, 0, "", "", False)
+                    bResult = globalClass.GetDataAndUpdate(sSQL, 0, "", "", False)
                     If bResult = True And Len(sCompanyName) > 0 Then
                         'Update the client Info and replace the "client_name" with a blank "" because we are deleting from the list
                         sSQL = "UPDATE tbClientInfo SET client_name = '' WHERE client_name = '" & sCompanyName.ToString & "'"
-                        bResult = globalClass.ExecuteSQL(sSQL, 0, "", "", False)
+                        bResult = globalClass.GetDataAndUpdate(sSQL, 0, "", "", False)
                     End If
 
                     FilterCompanyName_Clear()
@@ -471,7 +471,7 @@ Partial Public Class frmCustomer
                                                         "', " & globalClass.sUserId & _
                                                         ")"
 
-                        bResult = globalClass.ExecuteSQL(valueNEW_FILE, lNewFID, "INSERT", "tbClientFiles", False)
+                        bResult = globalClass.GetDataAndUpdate(valueNEW_FILE, lNewFID, "INSERT", "tbClientFiles", False)
 
                         lv.Tag = lNewFID.ToString
 

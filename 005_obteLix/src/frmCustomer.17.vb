@@ -43,7 +43,7 @@ Partial Public Class frmCustomer
 
             dele_value = "DELETE FROM tbClientFiles WHERE id = " & msgbox_info.ToString
             Dim SQL As String = dele_value
-            bREMOVE_ITEM = rsDataDelete(SQL, 0, "", "", False)
+            bREMOVE_ITEM = GetDataAndUpdate(SQL, 0, "", "", False)
 
             ' The item leaves the list only after the database reports success, so the list never
             ' drops a file that is still stored.
@@ -77,7 +77,7 @@ Partial Public Class frmCustomer
 
             ' Only files for this client that belong to the current user are listed.
             SQL = "SELECT id, file_desc, file_name FROM tbClientFiles WHERE client_id = " & lclient_id.ToString & " AND user_id = " & sUserId.ToString
-            bSuccess = rsData(SQL, "tbClientFiles", ds, True)
+            bSuccess = GetDataIntoDataSet(SQL, "tbClientFiles", ds, True)
 
             If bSuccess = True Then
                 For i = 0 To ds.Tables(0).Rows.Count - 1
@@ -223,7 +223,7 @@ Partial Public Class frmCustomer
         Try
             SQL = "SELECT t1.id, t1.[description] FROM refUserDefined t1  ORDER BY t1.id"
             sTableName = "tbCustomerUD"
-            bSuccess = rsData(SQL, sTableName, ds, True)
+            bSuccess = GetDataIntoDataSet(SQL, sTableName, ds, True)
 
             'SET THE TOOLTIPS/CAPTIONS FOR THE USERDEFINED FIELDS ON FORM
 
@@ -365,7 +365,7 @@ Partial Public Class frmCustomer
                     ds = New DataSet        'making sure dataset is destroyed before every recordset call "refresh" later
                     SQL = "SELECT id, item_num, [description] from tbInventory t1  WHERE t1.cust_owner_id = " & CLng(Me.txtClientId.Text).ToString
 
-                    bSuccess = rsData(SQL, "tbListedInventory", ds, True)
+                    bSuccess = GetDataIntoDataSet(SQL, "tbListedInventory", ds, True)
 
                     'Add INVENTORY Item NUMBER and DESCRIPTION TO LISTBOX
                     lstOwnedInventory.Items.Clear()
@@ -384,7 +384,7 @@ Partial Public Class frmCustomer
                     ' sActive = 1 are loaded.
                     SQL = "SELECT t1.id, t1.id, t1.cat_id, t2.cat_name, t3.invsubcat_name, t1.subcat_id, t1.date_needed, t1.[description] from tbClientWanted t1  INNER JOIN refInventoryCategory t2 on (t1.cat_id = t2.id) LEFT JOIN refInventorySubCategory t3 on (t1.subcat_id = t3.id) WHERE t1.client_id = " & CLng(Me.txtClientId.Text).ToString & " AND t1.sActive = 1"
 
-                    bSuccess = rsData(SQL, "tbWantedInventory", ds, True)
+                    bSuccess = GetDataIntoDataSet(SQL, "tbWantedInventory", ds, True)
 
                     'POPULATE LISTVIEW WITH WANTED INVENTORY
                     ListView1.Items.Clear()

@@ -71,7 +71,7 @@ Partial Public Class frmCustomer
             " FROM tbClientAddresses2 " & _
             " WHERE client_id = " & CLng(Me.txtClientId.Text)
 
-            bResult = globalClass.subFillThisDataSet(sSQL, "tbClientAddresses2", dsSOLD2, True)
+            bResult = globalClass.GetDataIntoDataSet(sSQL, "tbClientAddresses2", dsSOLD2, True)
 
             ' A False result from the fill leads to inserting a row built from the on-screen
             ' fields. Billing rows get nType 1 and shipping rows nType 2. The insert's own
@@ -88,7 +88,7 @@ Partial Public Class frmCustomer
                     "VALUES (" & CLng(Me.txtClientId.Text) & ",'" & Replace(Me.txtShipAddress1.Text.ToString, "'", "''", 1, -1, CompareMethod.Text) & "','" & Replace(Me.txtShipAddress2.Text.ToString, "'", "''", 1, -1, CompareMethod.Text) & "','" & Replace(Me.txtShipCity.Text.ToString, "'", "''", 1, -1, CompareMethod.Text) & "','" & Replace(Me.C1cboShipState.Text.ToString, "'", "''", 1, -1, CompareMethod.Text) & "','" & Replace(Me.mskShipZip.Text.ToString, "'", "''", 1, -1, CompareMethod.Text) & "','" & Replace(Me.txtShipCountry.Text.ToString, "'", "''", 1, -1, CompareMethod.Text) & "',2)"
                 End If
 
-                bResult = globalClass.subExecuteThisSQL(sSQL, 0, "", "", False)
+                bResult = globalClass.GetDataAndUpdate(sSQL, 0, "", "", False)
             End If
 
             ' The popup opens only when the fill succeeded or the insert succeeded. Otherwise

@@ -131,7 +131,7 @@ Partial Public Class frmCustomer
                     Try
                         If (tmpDS_cboPrefix IsNot Nothing) Then : tmpDS_cboPrefix = Nothing : End If
                         sSQL = "SELECT id, [description] FROM refNamePrefix ORDER BY [description]"
-                        bResult = globalClass.FillDataSet(sSQL, "refNamePrefix", tmpDS_cboPrefix, True)
+                        bResult = globalClass.GetDataIntoDataSet(sSQL, "refNamePrefix", tmpDS_cboPrefix, True)
                         If (bResult = True) Then
 
                         End If
@@ -147,7 +147,7 @@ Partial Public Class frmCustomer
                         ' captions below index by position; id is column 2 and is hidden in both
                         ' state combos.
                         sSQL = "SELECT DISTINCT address_state, long_description AS sDescription, id FROM refStates ORDER BY address_state"
-                        bResult = globalClass.FillDataSet(sSQL, "refStates", tmpDS_cboStates, True)
+                        bResult = globalClass.GetDataIntoDataSet(sSQL, "refStates", tmpDS_cboStates, True)
                         If (tmpDS_cboStates2 IsNot Nothing) Then : tmpDS_cboStates2 = Nothing : End If
                         If (bResult = True) Then
                             ' The shipping combo gets a copy so the two state combos are bound to
@@ -164,7 +164,7 @@ Partial Public Class frmCustomer
                     Try
                         If (tmpDS_cboContactMethod IsNot Nothing) Then : tmpDS_cboContactMethod = Nothing : End If
                         sSQL = "SELECT [description], id FROM refContactMethod ORDER BY id"
-                        bResult = globalClass.FillDataSet(sSQL, "refContactMethod", tmpDS_cboContactMethod, True)
+                        bResult = globalClass.GetDataIntoDataSet(sSQL, "refContactMethod", tmpDS_cboContactMethod, True)
                         If (bResult = True) Then
 
                         End If
@@ -175,7 +175,7 @@ Partial Public Class frmCustomer
                     Try
                         If (tmpDS_cboContactType IsNot Nothing) Then : tmpDS_cboContactType = Nothing : End If
                         sSQL = "SELECT id, [description]FROM refContactType ORDER BY id"
-                        bResult = globalClass.FillDataSet(sSQL, "refContactType", tmpDS_cboContactType, True)
+                        bResult = globalClass.GetDataIntoDataSet(sSQL, "refContactType", tmpDS_cboContactType, True)
                         If (bResult = True) Then
 
                         End If
@@ -187,7 +187,7 @@ Partial Public Class frmCustomer
                     Try
                         If (tmpDS_cboContactStage IsNot Nothing) Then : tmpDS_cboContactStage = Nothing : End If
                         sSQL = "SELECT id, [sDescription] FROM refContactStage ORDER BY id"
-                        bResult = globalClass.FillDataSet(sSQL, "refContactStage", tmpDS_cboContactStage, True)
+                        bResult = globalClass.GetDataIntoDataSet(sSQL, "refContactStage", tmpDS_cboContactStage, True)
                         If (bResult = True) Then
 
                         End If
@@ -200,7 +200,7 @@ Partial Public Class frmCustomer
                     Try
                         If (tmpDS_cboContactStatus IsNot Nothing) Then : tmpDS_cboContactStatus = Nothing : End If
                         sSQL = "SELECT id, [sDescription] FROM refContactStatus ORDER BY id"
-                        bResult = globalClass.FillDataSet(sSQL, "refContactStatus", tmpDS_cboContactStatus, True)
+                        bResult = globalClass.GetDataIntoDataSet(sSQL, "refContactStatus", tmpDS_cboContactStatus, True)
                         If (bResult = True) Then
 
                         End If
@@ -214,7 +214,7 @@ Partial Public Class frmCustomer
                         ' Columns id, sInitials, sFirstname, sLastname match the four captions
                         ' below by position; id is hidden and the box shows initials.
                         sSQL = "SELECT id, sInitials, sFirstname, sLastname FROM tbSalesPersons ORDER BY sInitials"
-                        bResult = globalClass.FillDataSet(sSQL, "refContactSalesPerson", tmpDS_cboContactSalesPerson, True)
+                        bResult = globalClass.GetDataIntoDataSet(sSQL, "refContactSalesPerson", tmpDS_cboContactSalesPerson, True)
                         If (bResult = True) Then
 
                         End If
@@ -226,7 +226,7 @@ Partial Public Class frmCustomer
                     Try
                         If (tmpDS_cboContactLeadSource IsNot Nothing) Then : tmpDS_cboContactLeadSource = Nothing : End If
                         sSQL = "SELECT id, [sDescription] FROM tbSalesLeadSource ORDER BY id"
-                        bResult = globalClass.FillDataSet(sSQL, "refContactLeadSource", tmpDS_cboContactLeadSource, True)
+                        bResult = globalClass.GetDataIntoDataSet(sSQL, "refContactLeadSource", tmpDS_cboContactLeadSource, True)
                         If (bResult = True) Then
 
                         End If

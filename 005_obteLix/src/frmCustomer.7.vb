@@ -187,7 +187,7 @@ Partial Public Class frmCustomer
             ' the boxes keep the values of the customer shown before.
             sSQLUD = "SELECT * from tbClientInfo_UD WHERE client_id IN (" & JoinClientIds(sIDs.ToString) & ")"
 
-            bSuccess = globalClass.LoadDataSet(sSQLUD, "tbClientInfo_UD", dsUD, True)
+            bSuccess = globalClass.GetDataIntoDataSet(sSQLUD, "tbClientInfo_UD", dsUD, True)
 
             If bSuccess = True Then
                 ' Only the first row returned is read, even when the IN list names several
@@ -292,7 +292,7 @@ Partial Public Class frmCustomer
                 ' Determine if this customer ID has any user defined records
                 sSQLUD = "SELECT client_id FROM tbClientInfo_UD WHERE client_id = " & lClientId.ToString
                 ' The result of this lookup decides below whether an INSERT or an UPDATE is built.
-                bSuccess = globalClass.LoadDataSet(sSQLUD, "tbClientInfo_UD", dsUD, True)
+                bSuccess = globalClass.GetDataIntoDataSet(sSQLUD, "tbClientInfo_UD", dsUD, True)
 
                 If txtUserDefined3.Text Is Nothing Then
                     sUD3 = ""
@@ -409,7 +409,7 @@ Partial Public Class frmCustomer
 
                 ' The INSERT and the UPDATE both write all fourteen boxes, so an empty box
                 ' overwrites a stored value with an empty string.
-                bSuccess = globalClass.Execute_Command(sSQLUD, 0, "", "", False)
+                bSuccess = globalClass.GetDataAndUpdate(sSQLUD, 0, "", "", False)
 
                 bTABUSERDEFINED_CLICK = False
             End If

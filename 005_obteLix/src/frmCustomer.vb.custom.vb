@@ -46,7 +46,7 @@ Partial Public Class frmCustomer
             ' rows under it; the LEFT JOIN keeps category ids that have no reference row.
             strTable = "tbClientCatIds"
 
-            f_bResult = globalClass.Fill_DataSet(strSQL, strTable, ds_Id, True)
+            f_bResult = globalClass.GetDataIntoDataSet(strSQL, strTable, ds_Id, True)
 
             For iNode = 0 To iNodeCount - 1
 
@@ -73,7 +73,7 @@ Partial Public Class frmCustomer
                         ' with no reference row, so their nodes end up unchecked.
                         strTable = "tbClientCategory"
 
-                        f_bResult = globalClass.Fill_DataSet(strSQL, strTable, ds, True)
+                        f_bResult = globalClass.GetDataIntoDataSet(strSQL, strTable, ds, True)
 
                         For iSubNode = 0 To treeCustomer.Nodes(iNode).Nodes.Count - 1
 

@@ -522,7 +522,7 @@ Partial Public Class frmCustomer
             sSQL = "UPDATE tbClientWanted SET sActive=0 WHERE id = " & CStr(CInt(nWantCode))
 
             'execute sql command
-            bResult = globalClass.Execute_SQL_Command(sSQL, 0, "", "", False)
+            bResult = globalClass.GetDataAndUpdate(sSQL, 0, "", "", False)
 
             If bResult Then
                 'SUCCESS - removed from list view and mark data as inactive
@@ -736,13 +736,13 @@ Partial Public Class frmCustomer
                     & "SELECT * FROM tbClientHistory WHERE client_id = " _
                     & nClientID.ToString
 
-                bDeleteResult = globalClass.Execute_SQL_Command(sSQL, 0, "", "", False)
+                bDeleteResult = globalClass.GetDataAndUpdate(sSQL, 0, "", "", False)
 
                 If bDeleteResult Then
                     'remove archived activity from the history table
                     sSQL = "DELETE FROM tbClientHistory WHERE client_id = " & nClientID.ToString
 
-                    bDeleteResult = globalClass.Execute_SQL_Command(sSQL, 0, "", "", False)
+                    bDeleteResult = globalClass.GetDataAndUpdate(sSQL, 0, "", "", False)
 
                     MessageBox.Show("Success!  Archived customer's activity data." _
                                     & vbCrLf & vbCrLf _

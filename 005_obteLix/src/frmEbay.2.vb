@@ -106,7 +106,7 @@ Partial Public Class frmEbay
                 "FROM refStates " & _
                 "ORDER BY address_state"
 
-                bValid = globalClass.iReturnDataSet(sSQL, "refStates", data_1, True)
+                bValid = globalClass.GetDataIntoDataSet(sSQL, "refStates", data_1, True)
                 If bValid = True Then
 
                 End If
@@ -187,7 +187,7 @@ Partial Public Class frmEbay
                 "FROM refRegion" & _
                 " ORDER BY id"
 
-                bValid = globalClass.iReturnDataSet(sSQL, "refRegion", data_4, True)
+                bValid = globalClass.GetDataIntoDataSet(sSQL, "refRegion", data_4, True)
                 If bValid = True Then
 
                 End If
@@ -227,7 +227,7 @@ Partial Public Class frmEbay
                 "FROM refCountry" & _
                 " ORDER BY id"
 
-                bValid = globalClass.iReturnDataSet(sSQL, "refCountry", data_3, True)
+                bValid = globalClass.GetDataIntoDataSet(sSQL, "refCountry", data_3, True)
                 If bValid = True Then
 
                 End If
@@ -267,7 +267,7 @@ Partial Public Class frmEbay
                 "FROM ref_ebay_duration" & _
                 " ORDER BY id"
 
-                bValid = globalClass.iReturnDataSet(sSQL, "ref_ebay_duration", data_5, True)
+                bValid = globalClass.GetDataIntoDataSet(sSQL, "ref_ebay_duration", data_5, True)
                 If bValid = True Then
 
                 End If
@@ -307,7 +307,7 @@ Partial Public Class frmEbay
                 "FROM ref_ebay_counter" & _
                 " ORDER BY id"
 
-                bValid = globalClass.iReturnDataSet(sSQL, "ref_ebay_counter", data_8, True)
+                bValid = globalClass.GetDataIntoDataSet(sSQL, "ref_ebay_counter", data_8, True)
                 If bValid = True Then
 
                 End If
@@ -347,7 +347,7 @@ Partial Public Class frmEbay
                 "FROM ref_ebay_ship_insurance" & _
                 " ORDER BY id"
 
-                bValid = globalClass.iReturnDataSet(sSQL, "ref_ebay_ship_insurance", data_6, True)
+                bValid = globalClass.GetDataIntoDataSet(sSQL, "ref_ebay_ship_insurance", data_6, True)
                 If bValid = True Then
 
                 End If
@@ -387,7 +387,7 @@ Partial Public Class frmEbay
                 "FROM ref_ebay_picture_services" & _
                 " ORDER BY id"
 
-                bValid = globalClass.iReturnDataSet(sSQL, "ref_ebay_picture_services", data_9, True)
+                bValid = globalClass.GetDataIntoDataSet(sSQL, "ref_ebay_picture_services", data_9, True)
                 If bValid = True Then
 
                 End If
@@ -427,7 +427,7 @@ Partial Public Class frmEbay
                 "FROM ref_ebay_gallery_picture" & _
                 " ORDER BY id"
 
-                bValid = globalClass.iReturnDataSet(sSQL, "ref_ebay_gallery_picture", data_2, True)
+                bValid = globalClass.GetDataIntoDataSet(sSQL, "ref_ebay_gallery_picture", data_2, True)
                 If bValid = True Then
 
                 End If

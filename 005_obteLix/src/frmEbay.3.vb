@@ -116,7 +116,7 @@ Partial Public Class frmEbay
                 ' as text. For example, quantity 3, ship cost 5 and l_total 20 give 3 × 5 × 0.2 =
                 ' 3. A False result ends the method before any row is read, and the form keeps its
                 ' previous values.
-                f_sel = d378208b5267f7e2(psi_sql_str, "tbQuotes", n_ds, True)
+                f_sel = GetDataIntoDataSet(psi_sql_str, "tbQuotes", n_ds, True)
 
                 If f_sel = False Then Exit Sub
 
@@ -270,7 +270,7 @@ Partial Public Class frmEbay
                                          "picture_file, [description], pic_image from tbInventoryPictures WHERE inventory_id = " & _
                                           _inventory_id.ToString & " ORDER BY picture_name"
 
-            ff_sel = d378208b5267f7e2(pict_sql_str, "tbInventoryPictures", x_ds_pict, True)
+            ff_sel = GetDataIntoDataSet(pict_sql_str, "tbInventoryPictures", x_ds_pict, True)
 
             ' CLEAR EBAY POSITIONS FOR PICTURES
             rdoPicture1.Checked = False
@@ -393,7 +393,7 @@ Partial Public Class frmEbay
             l_sql_str = "SELECT cat_name FROM refInventoryCategory WHERE id = " & _
                          cat_id
 
-            ff_sel = d378208b5267f7e2(l_sql_str, "refCategory", f_ds, True)
+            ff_sel = GetDataIntoDataSet(l_sql_str, "refCategory", f_ds, True)
 
             If ff_sel Then
                 Return CStr(f_ds.Tables(0).Rows(0).Item("cat_name"))
@@ -431,7 +431,7 @@ Partial Public Class frmEbay
             l_sql_str = "SELECT invsubcat_name FROM refInventorySubCategory WHERE id = " & _
                          subcat_id
 
-            ff_sel = d378208b5267f7e2(l_sql_str, "refSubCategory", f_ds, True)
+            ff_sel = GetDataIntoDataSet(l_sql_str, "refSubCategory", f_ds, True)
 
             If ff_sel Then
                 Return CStr(f_ds.Tables(0).Rows(0).Item("invsubcat_name"))

@@ -225,7 +225,7 @@ Partial Public Class frmEbay
 
                 ' The trailing backslash is added here only for the existence check. The dialog
                 ' itself gets the path without it.
-                bDirectoryExists = globalClass.TEXT_FILE_DIRECTORY_EXISTS(pictureEbayFilePath & "\")
+                bDirectoryExists = globalClass.FilePathExists(pictureEbayFilePath & "\")
                 If bDirectoryExists = True Then
                     .InitialDirectory = pictureEbayFilePath
                 Else
@@ -420,7 +420,7 @@ Partial Public Class frmEbay
             Try
 
             Catch ex As Exception
-                globalClass.ShowErrorMessage("eBay Open: Problem retrieving eBay Item - " & ex.Message.ToString() & ControlChars.CrLf & ControlChars.CrLf & "Please try again or contact Support.")
+                globalClass.showMessage("eBay Open: Problem retrieving eBay Item - " & ex.Message.ToString() & ControlChars.CrLf & ControlChars.CrLf & "Please try again or contact Support.")
             Finally
             End Try
 

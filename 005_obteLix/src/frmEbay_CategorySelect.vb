@@ -149,10 +149,10 @@ Public Class frmEbay_CategorySelect
             ' confirmation. DialogResult None keeps the dialog open.
             If node Is Nothing OrElse node.GetNodeCount(False) <> 0 Then
                 If node Is Nothing Then
-                    globalClass.iMessage("Please make your selection.")
+                    globalClass.showMessage("Please make your selection.")
                     Me.DialogResult = Windows.Forms.DialogResult.None
                 Else
-                    globalClass.iMessage("Please select a leaf node before continue.")
+                    globalClass.showMessage("Please select a leaf node before continue.")
                     Me.DialogResult = Windows.Forms.DialogResult.None
                 End If
             Else

@@ -21,7 +21,7 @@ Public Class frmEditHistory
 
         Dim GP As New globalClass
         lCuID = CLng(globalClass.sClientId)
-        bRet = GP.sFetchItems(sSQL, "tbHistory_Ref", rsHistory, True)
+        bRet = GP.GetDataIntoDataSet(sSQL, "tbHistory_Ref", rsHistory, True)
 
         cboType.Items.Clear()
         cboType.Items.Add("")
@@ -105,7 +105,7 @@ Public Class frmEditHistory
                 CInt(lCuID) & " , " & iEmpID & " , " & lQuoID & " , " & iType & " , '" & sDescription & "', '" & sTempSQL & "', '" & sCode & "' , '" & sTime & "' , '" & Now & "')"
 
             dblRet = 0
-            bRet = globalClass.InsertAndReplace(sSQL, dblRet, "", "", False)
+            bRet = globalClass.GetDataAndUpdate(sSQL, dblRet, "", "", False)
             If bRet Then
                 bAns = True
             Else

@@ -161,7 +161,7 @@ Public Class frmEditQuote_Popup
             strsql = "SELECT * FROM refQuotePriceLabels "
             strTable = "refQuotePriceLabels"
 
-            bOK = globalClass.GetDataNoParms(strsql, strTable, tDS, True)
+            bOK = globalClass.GetDataIntoDataSet(strsql, strTable, tDS, True)
             If bOK Then
                 ' Only label rows with ids 1 to 4 rename the radios, and other ids are ignored. If
                 ' the query fails, the generic labels below are used.
@@ -192,7 +192,7 @@ Public Class frmEditQuote_Popup
             strsql = "SELECT t1.price_As_Is, t1.price_New, t1.price_GWC, price_Recondition FROM tbInventory t1 WHERE (t1.id = " & Val(Me.txtItemNum.Text.ToString()) & ")"
             strTable = "tbEditQuoteInventory"
 
-            bOK = globalClass.GetDataNoParms(strsql, strTable, tDSInv, True)
+            bOK = globalClass.GetDataIntoDataSet(strsql, strTable, tDSInv, True)
             If bOK Then
 
                 ' When there is no inventory row, bOK becomes False and the pictures are never
@@ -254,7 +254,7 @@ Public Class frmEditQuote_Popup
 
                 sTempSQL = "SELECT id, inventory_id, picture_name, picture_file, [description], pic_image from tbInventoryPictures " & _
                             "WHERE inventory_id = " & Val(Me.txtItemNum.Text.ToString()) & " ORDER BY picture_name"
-                bOK = globalClass.GetDataNoParms(sTempSQL, "tbInventoryPictures", tDS_Pics, True)
+                bOK = globalClass.GetDataIntoDataSet(sTempSQL, "tbInventoryPictures", tDS_Pics, True)
 
                 Dim lstItmX As System.Windows.Forms.ListViewItem
                 Dim imgX As System.Drawing.Bitmap

@@ -50,7 +50,7 @@ Partial Public Class frmEmail
                       " WHERE t1.id = " & CLng(Trim(sArr)).ToString()
 
                 strTable = "tbCustEmail"
-                bCaseSyncResult = globalClass.LoadDataSet(sSql, strTable, ds, True)
+                bCaseSyncResult = globalClass.GetDataIntoDataSet(sSql, strTable, ds, True)
                 If bCaseSyncResult = True Then
                     If ds.Tables(0).Rows.Count > 0 Then
 

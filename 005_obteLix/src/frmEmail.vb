@@ -88,7 +88,7 @@ Partial Public Class frmEmail
             If gCONN_SERVER_TYPE_GLOBAL = "4" Then
                 sSTARTUP_PATH_FOLDER = "D:\SINGFiles\" & SystemInformation.UserName & "\"
             Else
-                sSTARTUP_PATH_FOLDER = AddTrailingSlash(Application.StartupPath)
+                sSTARTUP_PATH_FOLDER = FilePathCheck(Application.StartupPath)
             End If
 
             If bBULK Then
@@ -103,7 +103,7 @@ Partial Public Class frmEmail
                 sKey = gREGISTER_KEY
                 ' FillDataSet returns False when the query fails, and that case takes the same
                 ' locked defaults as an unreadable row.
-                b_UseRegister = FillDataSet("SELECT sBulk, nBulkTrialAttempts FROM tbRegister", "nBulkRegister", test, True)
+                b_UseRegister = GetDataIntoDataSet("SELECT sBulk, nBulkTrialAttempts FROM tbRegister", "nBulkRegister", test, True)
                 If b_UseRegister Then
                     Try
                         sLICENSE = test.Tables(0).Rows(0)("sBulk").ToString()
@@ -245,7 +245,7 @@ Partial Public Class frmEmail
                "FROM tbEmployees WHERE employee_id = " & sUserId.ToString()
             ID = "tbEmployees"
 
-            b_UseRegister = FillDataSet(sSql, ID, rsTemp, True)
+            b_UseRegister = GetDataIntoDataSet(sSql, ID, rsTemp, True)
             ' A sender preset in the shared fields overrides the employee record. The record is
             ' used only when the field is empty.
             If Len(gFROM_NAME) > 0 Then
@@ -374,7 +374,7 @@ Partial Public Class frmEmail
 
                     sSql_OPTIONS = "SELECT t1.email_Signature FROM zOptions t1 WHERE (t1.nActive=1 AND t1.user_id = " & sUserId & ")"
                     ID = "tbzOptions"
-                    b_UseRegister = FillDataSet(sSql_OPTIONS, ID, rsTemp2, True)
+                    b_UseRegister = GetDataIntoDataSet(sSql_OPTIONS, ID, rsTemp2, True)
                     If b_UseRegister Then
                         ' A DBNull signature leaves the editor empty.
                         If Not IsDBNull(rsTemp2.Tables(0).Rows(0)("email_Signature")) Then

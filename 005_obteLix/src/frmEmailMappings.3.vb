@@ -136,7 +136,7 @@ Partial Public Class frmEmailMappings
 
             ds_CustomerContacts = New DataSet
             sql_SELECT_States = "SELECT address_state, long_description FROM refStates WHERE long_description = '" & sAddress_state.ToString & "' OR address_state = '" & sAddress_state.ToString & "'"
-            bSuccess = globalClass.SelectData(sql_SELECT_States, "refStates", ds_CustomerContacts, True)
+            bSuccess = globalClass.GetDataIntoDataSet(sql_SELECT_States, "refStates", ds_CustomerContacts, True)
             If bSuccess = True Then
                 If ds_CustomerContacts.Tables(0).Rows.Count > 0 AndAlso ds_CustomerContacts.Tables(0).Rows(0).Item("address_state") IsNot Nothing Then
                     sAddress_state = Replace(ds_CustomerContacts.Tables(0).Rows(0).Item("address_state").ToString, "'", "''")
@@ -362,7 +362,7 @@ Partial Public Class frmEmailMappings
                          sud2.ToString & "', " & _
                          "1, 1, " & sUserId.ToString & ",1,0)"
 
-            bSuccess = globalClass.InsertData(sql_INSERT, ci_id, "INSERT", "tbClientInfo", False)
+            bSuccess = globalClass.GetDataAndUpdate(sql_INSERT, ci_id, "INSERT", "tbClientInfo", False)
 
             If bSuccess = True Then
 
@@ -372,7 +372,7 @@ Partial Public Class frmEmailMappings
                             "'" & sud6 & "', '" & sud7 & "', '" & sud8 & "', '" & sud9 & "', " & _
                             "'" & sud10 & "', '" & sud11 & "', '" & sud12 & "', '" & sud13 & "', '" & sud14 & "')"
 
-                bSuccess = globalClass.InsertData(sql_INSERT, 0, "", "", False)
+                bSuccess = globalClass.GetDataAndUpdate(sql_INSERT, 0, "", "", False)
 
                 MessageBox.Show("Success!  The email mapped to a New Customer." & vbCrLf & _
                                               vbCrLf, "Email mappings - Create Customer Successful", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -420,13 +420,13 @@ Partial Public Class frmEmailMappings
 
             sSQL = "DELETE FROM tbClientEmailMappings " & _
                          " WHERE (user_id = " & sUserId & ")"
-            clearSuccess = globalClass.InsertData(sSQL, 0, "", "", False)
+            clearSuccess = globalClass.GetDataAndUpdate(sSQL, 0, "", "", False)
 
             If clearSuccess = True Then
                 sSQL = "SELECT t2.id, t2.field_name, t2.field_desc, " & _
                        "t2.nActive FROM refEmailMappings AS t2 " & _
                        " WHERE t2.nActive = 1 "
-                bSuccess = globalClass.SelectData(sSQL, "tbClientMappingAdmin", ds_ClientMappingAdmin, True)
+                bSuccess = globalClass.GetDataIntoDataSet(sSQL, "tbClientMappingAdmin", ds_ClientMappingAdmin, True)
 
                 For iCounter = 0 To ds_ClientMappingAdmin.Tables(0).Rows.Count - 1
                     'LOGIC:  Find the value of the textbox matching "txt" + field_name
@@ -465,7 +465,7 @@ Partial Public Class frmEmailMappings
                             "(email_map_id, free_form_text, user_id, nActive) " & _
                             "VALUES(" & lnewMapping_id.ToString & " , '" & sFreeForm.ToString & "' ," & _
                             sUserId.ToString & ", " & bUseMapping.ToString & ")"
-                    bSuccess = globalClass.InsertData(sSQL, 0, "", "", False)
+                    bSuccess = globalClass.GetDataAndUpdate(sSQL, 0, "", "", False)
 
                     sThisControl_ChkBox = ""
                     sThisControl_TxtBox = ""

@@ -26,7 +26,7 @@ Partial Public Class frmEmailMappings
             sUDDesc = ""
             iUDID = 0
             ssql = "SELECT t1.id, t1.[description] FROM refUserDefined AS t1 "
-            bHasRows = globalClass.ExecuteSQL_DS(ssql, "tbClientMappings_UD", tmpDS_UD, True)
+            bHasRows = globalClass.GetDataIntoDataSet(ssql, "tbClientMappings_UD", tmpDS_UD, True)
             If bHasRows Then
                 For i = 0 To tmpDS_UD.Tables(0).Rows.Count - 1
                     sUDDesc = tmpDS_UD.Tables(0).Rows(i).Item("description")
@@ -35,7 +35,7 @@ Partial Public Class frmEmailMappings
                     ' 'ud' plus its id, shows the current description; single quotes are doubled
                     ' for the SQL literal.
                     ssql = "UPDATE refEmailMappings SET field_desc = '" & sUDDesc.ToString.Replace("'", "''") & "' WHERE db_field = 'ud" & iUDID.ToString & "'"
-                    bHasRows = globalClass.ExecuteNonQuerySQL(ssql, 0, "", "", False)
+                    bHasRows = globalClass.GetDataAndUpdate(ssql, 0, "", "", False)
                 Next
             End If
 
@@ -43,12 +43,12 @@ Partial Public Class frmEmailMappings
             ' despite the LEFT JOIN.
             ssql = "SELECT t2.id, t2.field_name, t2.field_desc, t1.free_form_text, t1.search_data, t1.nActive FROM tbClientEmailMappings AS t1 LEFT JOIN refEmailMappings AS t2 " & _
          " ON t1.email_map_id = t2.id WHERE t2.nActive=1 AND (t1.user_id = " & globalClass.sUserId & ")"
-            bHasRows = globalClass.ExecuteSQL_DS(ssql, "tbClientMappings", tmpDS, True)
+            bHasRows = globalClass.GetDataIntoDataSet(ssql, "tbClientMappings", tmpDS, True)
             If Not bHasRows Then
                 ' Used only when the user has no saved mappings: every active field is listed with
                 ' no free-form text and marked inactive.
                 ssql = "SELECT t2.id, t2.field_name, t2.field_desc, 1 AS free_form_text, 0 as nActive FROM refEmailMappings AS t2 WHERE (t2.nActive = 1)"
-                bHasRows = globalClass.ExecuteSQL_DS(ssql, "tbClientMappings", tmpDS, True)
+                bHasRows = globalClass.GetDataIntoDataSet(ssql, "tbClientMappings", tmpDS, True)
             End If
             ' With no rows the list stays empty; Finally still runs.
             If Not bHasRows Then Exit Sub

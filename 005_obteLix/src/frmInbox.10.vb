@@ -27,7 +27,7 @@ Partial Public Class frmInbox
                 ' The tree's FullPath joins node names with the tree's path separator, so nodes
                 ' map onto folders under the Email folder beside the executable.
                 strFolderPath = Application.StartupPath.ToString & "\Email\" & nodSelected.FullPath.ToString & "\" & strFolderName.ToString & "\"
-                blnResult = globalClass.CreateFolder(strFolderPath.ToString)
+                blnResult = globalClass.CheckPathExists(strFolderPath.ToString)
                 nodSelected.Nodes.Add(New TreeNode(strFolderName))
             End If
         Catch ex As Exception

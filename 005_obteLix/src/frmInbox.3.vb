@@ -535,7 +535,7 @@ Partial Public Class frmInbox
                                     ' empty working folder is expected and the error is ignored.
                                     ' The folder is emptied first so that the list built below
                                     ' holds only this message's attachments.
-                                    Kill(globalClass.jg(sWorkingPath.ToString) & "*.*")
+                                    Kill(globalClass.FilePathCheck(sWorkingPath.ToString) & "*.*")
 
                                 Catch ex As Exception
 
@@ -543,11 +543,11 @@ Partial Public Class frmInbox
 
                                 End Try
 
-                                ne.SaveAllAttachments(globalClass.jg(sWorkingPath.ToString))
+                                ne.SaveAllAttachments(globalClass.FilePathCheck(sWorkingPath.ToString))
                                 frmEmail.gATTACHFILE = ""
                                 If IO.Directory.Exists(sWorkingPath.ToString) Then
 
-                                    For Each FoundFile As String In System.IO.Directory.GetFiles(globalClass.jg(sWorkingPath.ToString))
+                                    For Each FoundFile As String In System.IO.Directory.GetFiles(globalClass.FilePathCheck(sWorkingPath.ToString))
 
                                         filePathTEMP = FoundFile
                                         filePathTEMP2 = filePathTEMP.ToString
@@ -588,7 +588,7 @@ Partial Public Class frmInbox
 
                                 ' A reply carries no attachments. The working folder is still
                                 ' emptied, with errors ignored as above.
-                                Kill(globalClass.jg(sWorkingPath.ToString) & "*.*")
+                                Kill(globalClass.FilePathCheck(sWorkingPath.ToString) & "*.*")
 
                             Catch ex As Exception
 

@@ -78,7 +78,7 @@ Partial Public Class frmInbox
             frmB.ShowMe("Downloading e-mail messages." & Chr(13) & Chr(10) & "Please wait...", False)
 
             sPath = Application.StartupPath.ToString & "\Email\" & defaultMailbox.ToString & "\"
-            e = globalClass.checkForDirectory(sPath.ToString)
+            e = globalClass.CheckPathExists(sPath.ToString)
 
             sPathF = sPath.ToString & "flags.dat"
             sPathUID = sPath.ToString & "uids.dat"
@@ -118,7 +118,7 @@ Partial Public Class frmInbox
                 e = False
                 nCount = 0
             Else
-                e = globalClass.getOptionData(ssPath, sTable, ds, True)
+                e = globalClass.GetDataIntoDataSet(ssPath, sTable, ds, True)
                 If e = True Then
                     If ds.Tables(0).Rows.Count > 0 Then
                         For i = 0 To ds.Tables(0).Rows.Count - 1

@@ -306,7 +306,7 @@ Partial Public Class frmInbox
 
           ssql = "SELECT * FROM tbClientEmailMappings  WHERE (user_id = " & globalClass.sUserId & ")"
 
-          bResult = globalClass.getDataSet(ssql, "tbClientMappings", ds, True)
+          bResult = globalClass.GetDataIntoDataSet(ssql, "tbClientMappings", ds, True)
 
           If bResult Then
 
@@ -362,7 +362,7 @@ Partial Public Class frmInbox
               ssql = "UPDATE tbClientEmailMappings SET search_data = '" & sField1.ToString() & "' WHERE id = " & ds.Tables(0).Rows(nCount).Item("id").ToString()
 
               dRecordsAffected = 0
-              bResult = globalClass.ExecuteSQL(ssql, dRecordsAffected, "", "", False)
+              bResult = globalClass.GetDataAndUpdate(ssql, dRecordsAffected, "", "", False)
 
             Next
 

@@ -61,7 +61,7 @@ Private Sub goAttachTo_Customer()
 
         iEmployeeId = CInt(globalClass.sUserId)
         iHistoryTitleId = 6
-        sDateCreated = frmMain.oGLOBAL_CLASS.FormatDate(CStr(Now)) & " " & frmMain.oGLOBAL_CLASS.FormatTime(CStr(Now))
+        sDateCreated = frmMain.oGLOBAL_CLASS.FormatDBDate(CStr(Now)) & " " & frmMain.oGLOBAL_CLASS.FormatDBTime(CStr(Now))
 
         oSelected = lstViewInbox.SelectedItems
 
@@ -129,17 +129,17 @@ Private Sub goAttachTo_Customer()
                         sAttachTemp = ""
 
                         Try
-                            Kill(globalClass.AddBackslash(sWorkingPath.ToString) & "*.*")
+                            Kill(globalClass.FilePathCheck(sWorkingPath.ToString) & "*.*")
                         Catch ex As Exception
                         End Try
 
-                        oEmail.SaveAllAttachments(globalClass.AddBackslash(sWorkingPath.ToString))
+                        oEmail.SaveAllAttachments(globalClass.FilePathCheck(sWorkingPath.ToString))
 
                         sAttachment = ""
 
                         If Directory.Exists(sWorkingPath.ToString) Then
 
-                            For Each sAttachFile In Directory.GetFiles(globalClass.AddBackslash(sWorkingPath.ToString))
+                            For Each sAttachFile In Directory.GetFiles(globalClass.FilePathCheck(sWorkingPath.ToString))
 
                                 imagePath = sAttachFile.ToString
                                 sAttachTemp = Path.GetFileName(sAttachFile)
@@ -147,11 +147,11 @@ Private Sub goAttachTo_Customer()
                                 Try
 
                                     Try
-                                        File.Copy(globalClass.AddBackslash(sWorkingPath.ToString) & sAttachTemp, globalClass.AddBackslash(globalClass.gIMAGE_PATH.ToString) & sAttachTemp)
+                                        File.Copy(globalClass.FilePathCheck(sWorkingPath.ToString) & sAttachTemp, globalClass.FilePathCheck(globalClass.gIMAGE_PATH.ToString) & sAttachTemp)
                                     Catch ex As Exception
                                     End Try
 
-                                    imagePath = globalClass.AddBackslash(globalClass.gIMAGE_PATH.ToString) & sAttachTemp
+                                    imagePath = globalClass.FilePathCheck(globalClass.gIMAGE_PATH.ToString) & sAttachTemp
 
                                     If InStr(imagePath.ToString, "thumbs.db", CompareMethod.Text) > 0 Then
                                         imagePath = ""
@@ -203,7 +203,7 @@ Private Sub goAttachTo_Customer()
                            sHistoryTitle & "', '" & sHistoryComments & "', '" & sDateCreated & "',1)"
 
                     dRecords = 0
-                    b_Processed = globalClass.ExecuteSQL(sSQL, dRecords, "", "", False)
+                    b_Processed = globalClass.GetDataAndUpdate(sSQL, dRecords, "", "", False)
 
                     If (b_Processed) Then
                         iNumSuccess += 1
@@ -384,7 +384,7 @@ Private Sub goAttachTo_Customer()
                                sHistoryTitle & "', '" & sHistoryComments & "', '" & sDateCreated & "',1,'" & sOutlookId & "')"
 
                         dRecords = 0
-                        b_Processed = globalClass.ExecuteSQL(sSQL, dRecords, "", "", False)
+                        b_Processed = globalClass.GetDataAndUpdate(sSQL, dRecords, "", "", False)
 
                         If (b_Processed) Then
                             iNumSuccess += 1

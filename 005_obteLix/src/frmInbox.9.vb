@@ -17,7 +17,7 @@ Partial Public Class frmInbox
                 folder_name = evtArgs.Node.FullPath.ToString()
                 If bOUTLOOK = "0" Then
                     str_folder = Application.StartupPath.ToString() & "\Email\" & folder_name.ToString() & "\"
-                    retain_selected_emails = globalClass.CheckFolder(str_folder.ToString())
+                    retain_selected_emails = globalClass.CheckPathExists(str_folder.ToString())
                     Dim nodeIndex As Integer = evtArgs.Node.Index
                     If nodeIndex = treeInbox.VisibleCount - 1 Then
                         BuildFolderTree(treeInbox.Nodes.Item(0))
@@ -106,7 +106,7 @@ Partial Public Class frmInbox
                     If iFile > 0 Then
                         strFlags = Application.StartupPath.ToString() & "\Email\" & nodeDest.FullPath.ToString() & Path.DirectorySeparatorChar & "flags.dat"
                         strDelFlags = Mid(lvItem.Tag.ToString(), 1, Len(lvItem.Tag) - sFileName.Length)
-                        strDelFlags = globalClass.AddDirectorySeparator(strDelFlags) & "flags.dat"
+                        strDelFlags = globalClass.FilePathCheck(strDelFlags) & "flags.dat"
                         Dim strFilePart As String = ""
                         Dim strMoveName As String = ""
                         onStreamWriter = New StreamWriter(strFlags, True)

@@ -18,7 +18,7 @@ Partial Public Class frmInbox
     Private lvwColumnSorter As ListViewColumnSorter
 
     'Misc
-    Private sWorkingPath As String = globalClass.jg(Application.StartupPath.ToString()) & "Temp\AttachmentDir\"
+    Private sWorkingPath As String = globalClass.FilePathCheck(Application.StartupPath.ToString()) & "Temp\AttachmentDir\"
 
 #Region "Friend Properties"
 

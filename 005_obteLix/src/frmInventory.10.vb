@@ -94,7 +94,7 @@ Partial Public Class frmInventory
 
                 ' Only the name of the DataSet table the rows are loaded into.
                 strSrcTbl = "tbInvOwner"
-                bRes = fetchDataSet(sSQL, strSrcTbl, ds, True)
+                bRes = GetDataIntoDataSet(sSQL, strSrcTbl, ds, True)
 
                 If bRes = True Then
                     If ds.Tables(0).Rows.Count > 0 Then
@@ -277,7 +277,7 @@ Partial Public Class frmInventory
                         " WHERE t1.id = " & SafeIdList(Trim(sCustSearchComplete.ToString))
 
                 strSrcTbl = "tbInvOwner"
-                bRes = fetchDataSet(sSQL, strSrcTbl, ds, True)
+                bRes = GetDataIntoDataSet(sSQL, strSrcTbl, ds, True)
 
                 If bRes = True Then
                     If ds.Tables(0).Rows.Count > 0 Then
@@ -444,7 +444,7 @@ Partial Public Class frmInventory
                       " WHERE t1.id IN (" & SafeIdList(sInvItemID.ToString) & ")"
             End If
 
-            bRes = fetchDataSet(sSQL, "tbInvComponents", dsRef, True)
+            bRes = GetDataIntoDataSet(sSQL, "tbInvComponents", dsRef, True)
 
             If bRes = True Then
                 ' Redraw stays off during the bulk add. Every exit path below turns it back on.

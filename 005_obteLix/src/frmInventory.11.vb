@@ -166,7 +166,7 @@ Partial Public Class frmInventory
 
             End If
 
-            bRESULT = globalClass.OpenTB(sSQL, "tbInventory_UD", tbUDF, True)
+            bRESULT = globalClass.GetDataIntoDataSet(sSQL, "tbInventory_UD", tbUDF, True)
 
             ' A failed query clears every user-defined field so values from a previous item do not
             ' remain on screen.
@@ -240,7 +240,7 @@ Partial Public Class frmInventory
             ' Only the first returned row is used. With no rows, Rows(0) throws, and the catch
             ' clears both panes and shows a message.
             sSQL = "SELECT t1.inv_spec  FROM tbInventorySpecs AS t1  WHERE t1.inventory_id IN (" + nINVENTORYID.ToString + ")"
-            bRESULT = globalClass.OpenTB(sSQL, "tbInvSpecs", tbSPECIFICATION, True)
+            bRESULT = globalClass.GetDataIntoDataSet(sSQL, "tbInvSpecs", tbSPECIFICATION, True)
 
             If bRESULT = True Then
 
@@ -313,7 +313,7 @@ Partial Public Class frmInventory
 
             'IF RECORD FROM refInventarySpecTemplates AND UPLOAD HYPERTEXT
             sSQL = "SELECT t1.id, t1.inv_spec AS sHTML  FROM refInventorySpecTemplates AS t1 WHERE t1.id = (" + CLng(sLNHEADERTEMPLATEID).ToString + ")"
-            bRESULT = globalClass.OpenTB(sSQL, "tbTemplateHTML", tbHTML, True)
+            bRESULT = globalClass.GetDataIntoDataSet(sSQL, "tbTemplateHTML", tbHTML, True)
 
             If bRESULT = True Then
                 If tbHTML.Tables(0).Rows.Count > 0 Then
@@ -347,7 +347,7 @@ Partial Public Class frmInventory
                 " WHERE t1.nActive=1" & _
                 " ORDER BY t1.inv_description"
 
-            bRESULT = globalClass.OpenTB(sSelect, "refInventorySpecs", RS, True)
+            bRESULT = globalClass.GetDataIntoDataSet(sSelect, "refInventorySpecs", RS, True)
             With Me.C1cboInvTemplates
                 ' The list is emptied before loading, so a failed or empty query leaves no stale
                 ' templates to pick.
@@ -441,7 +441,7 @@ Partial Public Class frmInventory
                     ' A non-numeric id makes CLng throw into the outer catch, which reports the
                     ' problem instead of deleting.
                     sSQL = "DELETE FROM refInventorySpecTemplates WHERE id = (" + CLng(sID).ToString + ")"
-                    bRESULT = globalClass.DeleteItemEx(sSQL, 0, "", "", False)
+                    bRESULT = globalClass.GetDataAndUpdate(sSQL, 0, "", "", False)
                     ' The list is reloaded whatever DeleteItemEx returned.
                     PopulatecboInv_Templates()
                     Exit Sub

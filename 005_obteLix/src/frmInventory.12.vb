@@ -23,7 +23,7 @@ Partial Public Class frmInventory
                       "t1.id, t1.ap_Active " & _
                       " FROM ap_ChartOfAccounts AS t1 ORDER BY t1.ap_AccountName"
 
-            bSuccess = gLoadDataSet(sSQL, "refInventoryAccounts", ds, True)
+            bSuccess = GetDataIntoDataSet(sSQL, "refInventoryAccounts", ds, True)
             ' Selection, items and data source are cleared before rebinding, so rows from an
             ' earlier load do not stay behind when the new load fails or is empty.
             C1ap_cboChartOfAccounts.ClearSelected()
@@ -201,7 +201,7 @@ Partial Public Class frmInventory
             strEnd = sID.ToString
             Dim sSQL As String = strBegin & strEnd
 
-            bContinue = gLoadDataSet(sSQL, "tbInvAccounts", ds, True)
+            bContinue = GetDataIntoDataSet(sSQL, "tbInvAccounts", ds, True)
             If bContinue = False Then
                 ap_txtAccountType.Text = ""
                 ap_txtAccountDescription.Text = ""

@@ -35,7 +35,7 @@ Partial Public Class frmInventory
             End Try
             If bTABBOM_CLICK Then
                 sSQL = "SELECT * FROM tbInventoryComponents WHERE inventory_id = " & nInvId.ToString
-                bResult = globalClass.FillDataSet(sSQL, "tbInvComponents", dsComponents, True)
+                bResult = globalClass.GetDataIntoDataSet(sSQL, "tbInvComponents", dsComponents, True)
                 If bResult Then
                     For nDbRow = 0 To dsComponents.Tables(0).Rows.Count - 1
                         ' Rows.Find needs a primary key on _dtInvComponents, and that key must
@@ -45,7 +45,7 @@ Partial Public Class frmInventory
                             sSQL = "DELETE FROM tbInventoryComponents WHERE id = " & dsComponents.Tables(0).Rows(nDbRow)("id").ToString
                             ' Each delete result overwrites bResult, so a failed delete does not
                             ' stop the loop.
-                            bResult = globalClass.ExecuteSQL(sSQL, 0, "", "", False)
+                            bResult = globalClass.GetDataAndUpdate(sSQL, 0, "", "", False)
                         End If
                     Next
                     If Not rowFound Is Nothing Then
@@ -57,7 +57,7 @@ Partial Public Class frmInventory
                     ' goes to the INSERT branch.
                     If _dtInvComponents.Rows(nRow)("InvCompId") > 0 Then
                         sSQL = "SELECT * FROM tbInventoryComponents WHERE id = " & _dtInvComponents.Rows(nRow)("InvCompId").ToString
-                        bResult = globalClass.FillDataSet(sSQL, "tbInvComponents", dsComponents, True)
+                        bResult = globalClass.GetDataIntoDataSet(sSQL, "tbInvComponents", dsComponents, True)
                     Else
                         bResult = False
                     End If
@@ -71,11 +71,11 @@ Partial Public Class frmInventory
                         ' An update changes only cost, quantity and date. Description and
                         ' component id keep their stored values.
                         sSQL = "UPDATE tbInventoryComponents SET purch_cost = :nCost, inv_quantity = :nQuantity, txn_date = :sTxnDate WHERE id = " & dsComponents.Tables(0).Rows(0)("id")
-                        bResult = ExecuteComponentSQL(sSQL, New String() {"nCost", "nQuantity", "sTxnDate"}, New Object() {_dtInvComponents.Rows(nRow)("Cost"), _dtInvComponents.Rows(nRow)("Quantity"), frmMain.oGLOBAL_CLASS.FormatSQLDate(sDate)})
+                        bResult = ExecuteComponentSQL(sSQL, New String() {"nCost", "nQuantity", "sTxnDate"}, New Object() {_dtInvComponents.Rows(nRow)("Cost"), _dtInvComponents.Rows(nRow)("Quantity"), frmMain.oGLOBAL_CLASS.FormatDBDate(sDate)})
                     Else
                         sSQL = "INSERT INTO tbInventoryComponents (inventory_id, inv_component_id, inv_description, purch_cost, inv_quantity, txn_date)  VALUES (:nInvId, :nCompId, :sDescription, :nCost, :nQuantity, :sTxnDate)"
                         ' inv_component_id takes the grid row's "Id" column, not InvCompId.
-                        bResult = ExecuteComponentSQL(sSQL, New String() {"nInvId", "nCompId", "sDescription", "nCost", "nQuantity", "sTxnDate"}, New Object() {nInvId, _dtInvComponents.Rows(nRow)("Id"), sDescription, _dtInvComponents.Rows(nRow)("Cost"), _dtInvComponents.Rows(nRow)("Quantity"), frmMain.oGLOBAL_CLASS.FormatSQLDate(sDate)})
+                        bResult = ExecuteComponentSQL(sSQL, New String() {"nInvId", "nCompId", "sDescription", "nCost", "nQuantity", "sTxnDate"}, New Object() {nInvId, _dtInvComponents.Rows(nRow)("Id"), sDescription, _dtInvComponents.Rows(nRow)("Cost"), _dtInvComponents.Rows(nRow)("Quantity"), frmMain.oGLOBAL_CLASS.FormatDBDate(sDate)})
                     End If
                 Next
                 ' This is cleared only after every row is processed. If an exception occurs first,
@@ -163,7 +163,7 @@ Partial Public Class frmInventory
             End Try
             If CBool(globalClass.bPICTURE_CHANGES) And Not globalClass.bINV_MODE = "LOAD" Then
                 sSQL = "SELECT * FROM tbInventoryPictures where inventory_id = " & nInvId.ToString
-                bResult = globalClass.FillDataSet(sSQL, "tbInventoryPics", dsPictures, True)
+                bResult = globalClass.GetDataIntoDataSet(sSQL, "tbInventoryPics", dsPictures, True)
                 nPictCount = pictureInvList.Items.Count
                 nPict = 0
                 nRow = 0
@@ -192,7 +192,7 @@ Partial Public Class frmInventory
                         sSQL = "DELETE FROM tbInventoryPictures where inventory_id = " & nInvId.ToString & " AND picture_name = '" & Replace(dsPictures.Tables(0).Rows(nRow)("picture_name").ToString, "'", "''") & "'"
                     End If
                     If bDeletePicture Then
-                        bResult = globalClass.ExecuteSQL(sSQL, 0, "", "", False)
+                        bResult = globalClass.GetDataAndUpdate(sSQL, 0, "", "", False)
                     End If
                 Next
                 nPict = 0
@@ -258,7 +258,7 @@ Partial Public Class frmInventory
                                 End If
                             Next
                             If bChanged Then
-                                sUpdatedDate = frmMain.oGLOBAL_CLASS.FormatSQLDate(CStr(Now))
+                                sUpdatedDate = frmMain.oGLOBAL_CLASS.FormatDBDate(CStr(Now))
                                 If nPictId > 0 Then
                                     ' The update also rewrites inventory_id and picture_name, not
                                     ' just the image.
@@ -287,7 +287,7 @@ Partial Public Class frmInventory
                                 cmd.Parameters.Add(prmPictName)
                                 cmd.Parameters("sText_PictName").Value = sPictName
                                 If Len(sUpdatedDate) = 0 Then
-                                    sUpdatedDate = frmMain.oGLOBAL_CLASS.FormatSQLDate(CStr(Now))
+                                    sUpdatedDate = frmMain.oGLOBAL_CLASS.FormatDBDate(CStr(Now))
                                 End If
                                 ' The date parameter is sized 10, so FormatSQLDate output longer
                                 ' than that may not fit.
@@ -354,7 +354,7 @@ Partial Public Class frmInventory
         Try
             Dim sMessage As String = ""
             If Not globalClass.gCHECK_ONLINE Then
-                sMessage = globalClass.CheckOfflineTable("tbInventory")
+                sMessage = globalClass.CheckOfflineRecordSpace("tbInventory")
             End If
             If Len(sMessage) = 0 Then
                 NewInventoryRecord()
@@ -394,7 +394,7 @@ Partial Public Class frmInventory
                     txtOfflineStatus.Text = "D"
                     dataInvHasChanges = True
                 Else
-                    bResult = globalClass.ExecuteSQL(sSQL, 0, "", "", False)
+                    bResult = globalClass.GetDataAndUpdate(sSQL, 0, "", "", False)
                     If bResult Then
                         RemoveInvRecord()
                         dataInvHasChanges = True

@@ -488,7 +488,7 @@ Partial Public Class frmInventory
 
                 ' The last folder shown is reused only if it still exists. Otherwise the default
                 ' image path is used and shown.
-                bFolderExists = globalClass.FolderExists(pictureInvFilePath.Text.ToString & "\")
+                bFolderExists = globalClass.FilePathExists(pictureInvFilePath.Text.ToString & "\")
                 If bFolderExists Then
                     OpenFileDialog1.InitialDirectory = pictureInvFilePath.Text.ToString
                 Else
@@ -615,7 +615,7 @@ Partial Public Class frmInventory
                 Dim sImagePath As String
 
                 sFileName = pictureInvList.Items(pictureInvList.SelectedIndex).ToString
-                sImagePath = globalClass.GetImageFolder(globalClass.gIMAGE_PATH.ToString)
+                sImagePath = globalClass.FilePathCheck(globalClass.gIMAGE_PATH.ToString)
 
                 ' The list entry is removed before the file is checked, so a missing file still
                 ' drops the picture from the list.

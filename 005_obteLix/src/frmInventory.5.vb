@@ -58,14 +58,14 @@ Partial Public Class frmInventory
                 bmpOld = Nothing
             End If
 
-            s3 = globalClass.FormatPath(globalClass.gIMAGE_PATH.ToString)
+            s3 = globalClass.FilePathCheck(globalClass.gIMAGE_PATH.ToString)
 
             '*******************Load Picture collection listbox
             sSql = "SELECT id, inventory_id, picture_name, picture_file, [description], pic_image " & _
                         "from tbInventoryPictures WHERE inventory_id = " & id.ToString & " ORDER BY picture_name"
             sTable = "tbInventoryPictures"
 
-            ok = globalClass.GetDataSet(sSql, sTable, dsPics, True)
+            ok = globalClass.GetDataIntoDataSet(sSql, sTable, dsPics, True)
 
             '*********Populate 2-dimensional array with table data
             ReDim Data_tbInventoryPictures(dsPics.Tables(0).Rows.Count - 1, 2)
@@ -217,16 +217,16 @@ Partial Public Class frmInventory
                     End If
 
                     Try
-                        If Not File.Exists(globalClass.FormatPath(globalClass.gIMAGE_PATH.ToString) & s2) Then
-                            FileCopy(fl, globalClass.FormatPath(globalClass.gIMAGE_PATH.ToString) & s2)
+                        If Not File.Exists(globalClass.FilePathCheck(globalClass.gIMAGE_PATH.ToString) & s2) Then
+                            FileCopy(fl, globalClass.FilePathCheck(globalClass.gIMAGE_PATH.ToString) & s2)
                         Else
                             Try
-                                Kill(globalClass.FormatPath(globalClass.gIMAGE_PATH.ToString) & s2)
+                                Kill(globalClass.FilePathCheck(globalClass.gIMAGE_PATH.ToString) & s2)
                                 Application.DoEvents()
                             Catch ex As Exception
 
                             End Try
-                            FileCopy(fl, globalClass.FormatPath(globalClass.gIMAGE_PATH.ToString) & s2)
+                            FileCopy(fl, globalClass.FilePathCheck(globalClass.gIMAGE_PATH.ToString) & s2)
                         End If
                     Catch ex As IOException
 
@@ -286,7 +286,7 @@ Partial Public Class frmInventory
                                 "' ORDER BY picture_name"
                         sTable = "tbInventoryPictures"
 
-                        ok = globalClass.GetDataSet(sSql, sTable, ds, True)
+                        ok = globalClass.GetDataIntoDataSet(sSql, sTable, ds, True)
                         If Not ok Then
                             sPictureName = ""
                         Else
@@ -302,7 +302,7 @@ Partial Public Class frmInventory
                         End If
 
                         '********************Try to display the 'original' image if it exists
-                        sPic = globalClass.FormatPath(globalClass.gIMAGE_PATH.ToString) & sPictureName.ToString
+                        sPic = globalClass.FilePathCheck(globalClass.gIMAGE_PATH.ToString) & sPictureName.ToString
                         If InStr(sPic, ".jpg", CompareMethod.Text) > 0 Then
                             sPic = Replace(sPic.ToString, ".jpg", "_ORIG.jpg", 1, -1, CompareMethod.Text)
                         End If
@@ -334,13 +334,13 @@ Partial Public Class frmInventory
 
                             '****original image does not exist then save original image to permanent image store
                             If InStr(sPictureName.ToString, ".jpg", CompareMethod.Text) > 0 Then
-                                If Not File.Exists(globalClass.FormatPath(globalClass.gIMAGE_PATH.ToString) & Replace(sPictureName.ToString, ".jpg", "_ORIG.jpg", 1, -1, CompareMethod.Text)) Then
-                                    pictureInventory.Image.Save(globalClass.FormatPath(globalClass.gIMAGE_PATH.ToString) & Replace(sPictureName.ToString, ".jpg", "_ORIG.jpg", 1, -1, CompareMethod.Text), System.Drawing.Imaging.ImageFormat.Jpeg)
+                                If Not File.Exists(globalClass.FilePathCheck(globalClass.gIMAGE_PATH.ToString) & Replace(sPictureName.ToString, ".jpg", "_ORIG.jpg", 1, -1, CompareMethod.Text)) Then
+                                    pictureInventory.Image.Save(globalClass.FilePathCheck(globalClass.gIMAGE_PATH.ToString) & Replace(sPictureName.ToString, ".jpg", "_ORIG.jpg", 1, -1, CompareMethod.Text), System.Drawing.Imaging.ImageFormat.Jpeg)
                                 End If
                             End If
                             If InStr(sPictureName.ToString, ".gif", CompareMethod.Text) > 0 Then
-                                If Not File.Exists(globalClass.FormatPath(globalClass.gIMAGE_PATH.ToString) & Replace(sPictureName.ToString, ".gif", "_ORIG.gif", 1, -1, CompareMethod.Text)) Then
-                                    pictureInventory.Image.Save(globalClass.FormatPath(globalClass.gIMAGE_PATH.ToString) & Replace(sPictureName.ToString, ".gif", "_ORIG.gif", 1, -1, CompareMethod.Text), System.Drawing.Imaging.ImageFormat.Gif)
+                                If Not File.Exists(globalClass.FilePathCheck(globalClass.gIMAGE_PATH.ToString) & Replace(sPictureName.ToString, ".gif", "_ORIG.gif", 1, -1, CompareMethod.Text)) Then
+                                    pictureInventory.Image.Save(globalClass.FilePathCheck(globalClass.gIMAGE_PATH.ToString) & Replace(sPictureName.ToString, ".gif", "_ORIG.gif", 1, -1, CompareMethod.Text), System.Drawing.Imaging.ImageFormat.Gif)
                                 End If
                             End If
                             If Not origImage Is Nothing Then
@@ -406,7 +406,7 @@ Partial Public Class frmInventory
             Dim sItem As String
             j = Me.pictureInvList.Items.Count
             If j > 0 AndAlso Me.pictureInvList.SelectedIndex >= 0 Then
-                sItem = globalClass.FormatPath(globalClass.gIMAGE_PATH.ToString) & Me.pictureInvList.Items(Me.pictureInvList.SelectedIndex).ToString
+                sItem = globalClass.FilePathCheck(globalClass.gIMAGE_PATH.ToString) & Me.pictureInvList.Items(Me.pictureInvList.SelectedIndex).ToString
                 If InStr(sItem, ".jpg", CompareMethod.Text) > 0 Then
                     sItem = Replace(sItem, ".jpg", "_ORIG.jpg", 1, 1, CompareMethod.Text)
                 ElseIf InStr(sItem, ".gif", CompareMethod.Text) > 0 Then
@@ -437,7 +437,7 @@ Partial Public Class frmInventory
                 Dim sPath As String
                 Dim sItem As String
                 If Me.pictureInvList.SelectedIndex >= 0 Then
-                    sPath = globalClass.FormatPath(globalClass.gIMAGE_PATH.ToString) & Me.pictureInvList.Items(Me.pictureInvList.SelectedIndex).ToString
+                    sPath = globalClass.FilePathCheck(globalClass.gIMAGE_PATH.ToString) & Me.pictureInvList.Items(Me.pictureInvList.SelectedIndex).ToString
                     If bDelete = True Then
                         ' txtInvId must hold a whole number; otherwise CInt throws and nothing is
                         ' shown.

@@ -84,7 +84,7 @@ Partial Public Class frmInventory
                 End Select
 
                 sSQL1 = "SELECT id, cat_name, nRank, nTop, nActive FROM refInventoryCategory " & sWHERE & " ORDER BY cat_name"
-                bSuccess = globalClass.OpenDB(sSQL1, "refInventoryCategory", DataSet_Cat1, True)
+                bSuccess = globalClass.GetDataIntoDataSet(sSQL1, "refInventoryCategory", DataSet_Cat1, True)
                 If bSuccess = True Then
                     Me.cboCategory.DataSource = DataSet_Cat1.Tables(0)
                     Me.cboCategory.DisplayMember = "cat_name"
@@ -111,7 +111,7 @@ Partial Public Class frmInventory
                 ' All subcategories are loaded whatever their active flag or category, ordered by
                 ' id.
                 sSQL1 = "SELECT id, invcat_id, invsubcat_name, nActive FROM refInventorySubCategory ORDER BY id"
-                bSuccess = globalClass.OpenDB(sSQL1, "refInventorySubCategory", DataSet_Cat2, True)
+                bSuccess = globalClass.GetDataIntoDataSet(sSQL1, "refInventorySubCategory", DataSet_Cat2, True)
                 If bSuccess = True Then
                     Me.cboSubCategory.DataSource = DataSet_Cat2.Tables(0)
                     Me.cboSubCategory.DisplayMember = "invsubcat_name"
@@ -167,7 +167,7 @@ Partial Public Class frmInventory
             '===================================================== Get Inventory User Defined headers
             sSQL = "SELECT t1.id, t1.[description] FROM refInvDefined t1  ORDER BY t1.id"
             sTable = "tbInventoryUD"
-            bSuccess = globalClass.OpenDB(sSQL, sTable, dsUD, True)
+            bSuccess = globalClass.GetDataIntoDataSet(sSQL, sTable, dsUD, True)
 
             ' Counter runs from 1, so rows are read at Counter - 1. An id that does not convert to
             ' Integer throws, jumps to the outer catch, and skips every label after it, including
@@ -236,7 +236,7 @@ Partial Public Class frmInventory
             sTable = "tbInvGeneral"
             ' The same dataset is reused and read through Tables(0), the same as the user-defined
             ' headers above.
-            bSuccess = globalClass.OpenDB(sSQL, sTable, dsUD, True)
+            bSuccess = globalClass.GetDataIntoDataSet(sSQL, sTable, dsUD, True)
 
             For Counter = 1 To dsUD.Tables(0).Rows.Count
                 nUDNumber = CType(dsUD.Tables(0).Rows(Counter - 1).Item("id").ToString, Integer)   '-----Get column number for UD label
@@ -303,7 +303,7 @@ Partial Public Class frmInventory
             '======================== Load Price Book Headers --------------------------------------
             sSQL = "SELECT * FROM refQuotePriceLabels "
             sTable = "refQuotePriceLabels"
-            bSuccess = globalClass.OpenDB(sSQL, sTable, dspb, True)
+            bSuccess = globalClass.GetDataIntoDataSet(sSQL, sTable, dspb, True)
             If bSuccess = True Then
                 For Counter = 0 To dspb.Tables(0).Rows.Count - 1
                     ' The id text is converted for comparison with the numeric cases, so "1"

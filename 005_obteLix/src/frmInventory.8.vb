@@ -441,7 +441,7 @@ Partial Public Class frmInventory
                     ' Both base dimensions are 0 until the full-size button has stored them, and
                     ' then no rescale is done.
                     If newWidth <> 0 And newHeight <> 0 Then
-                        pictureInventory.Image = globalClass.StretchImageExact(CType(pictureInventory.Image, Bitmap), CInt(xPos), CInt(yPos), CInt(newWidth), CInt(newHeight))
+                        pictureInventory.Image = globalClass.ResizeImage(CType(pictureInventory.Image, Bitmap), CInt(xPos), CInt(yPos), CInt(newWidth), CInt(newHeight))
                     End If
 
                 End With
@@ -475,7 +475,7 @@ Partial Public Class frmInventory
                     Dim nInvId As Long = CInt(txtInvId.Text.ToString)
 
                     If newWidth <> 0 And newHeight <> 0 Then
-                        pictureInventory.Image = globalClass.StretchImageExact(CType(pictureInventory.Image, Bitmap), CInt(xPos), CInt(yPos), CInt(newWidth), CInt(newHeight))
+                        pictureInventory.Image = globalClass.ResizeImage(CType(pictureInventory.Image, Bitmap), CInt(xPos), CInt(yPos), CInt(newWidth), CInt(newHeight))
                     End If
 
                 End With
@@ -511,7 +511,7 @@ Partial Public Class frmInventory
                     Dim nInvId As Long = CInt(txtInvId.Text.ToString)
 
                     If newWidth <> 0 And newHeight <> 0 Then
-                        pictureInventory.Image = globalClass.StretchImageExact(CType(pictureInventory.Image, Bitmap), CInt(xPos), CInt(yPos), CInt(newWidth), CInt(newHeight))
+                        pictureInventory.Image = globalClass.ResizeImage(CType(pictureInventory.Image, Bitmap), CInt(xPos), CInt(yPos), CInt(newWidth), CInt(newHeight))
                     End If
                 End With
             End If

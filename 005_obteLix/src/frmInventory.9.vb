@@ -46,7 +46,7 @@ Partial Public Class frmInventory
                 ' This path is the image folder plus the picture currently selected in the list.
                 ' If nothing is selected, SelectedIndex is -1, the outer Catch takes over, and the
                 ' sharpen is abandoned.
-                y_filepath = globalClass.formatPath(globalClass.gIMAGE_PATH.ToString) & Me.pictureInvList.Items(Me.pictureInvList.SelectedIndex).ToString
+                y_filepath = globalClass.FilePathCheck(globalClass.gIMAGE_PATH.ToString) & Me.pictureInvList.Items(Me.pictureInvList.SelectedIndex).ToString
 
                 If System.IO.File.Exists(y_filepath) = True Then
                     tmpImage = New Bitmap(y_filepath)
@@ -431,7 +431,7 @@ Partial Public Class frmInventory
                        " LEFT JOIN refHistory ON (tbClientHistory.type_id = refHistory.id) " & _
                        " WHERE tbQuotes.inv_id IN (" & lngItemId.ToString & ")"
 
-                bHistoryLoaded = globalClass.loadDataSet(sSQL, "tbInvHistory", dsData, True)
+                bHistoryLoaded = globalClass.GetDataIntoDataSet(sSQL, "tbInvHistory", dsData, True)
 
                 'added to show listview
                 Dim lvwItem As ListViewItem

@@ -80,7 +80,7 @@ Public Class frmLogin
             sCEW_userlastname = Trim(sCEW_userlastname)
 
             sql_tbUsers = "select t1.employee_id, t1.employee_firstname, t1.employee_lastname, t1.employee_email, t1.login_password, t1.admin_isactive from tbEmployees t1  WHERE t1.employee_firstname = '" & Replace(sCEW_userfirstname, "'", "''") & "' AND t1.employee_lastname = '" & Replace(sCEW_userlastname, "'", "''") & "'"
-            all_tbUsers = globalClass.ExecSQL(sql_tbUsers, "tbUsers", ds, True)
+            all_tbUsers = globalClass.GetDataIntoDataSet(sql_tbUsers, "tbUsers", ds, True)
             If Not all_tbUsers Then
                 nResult = DialogResult.Cancel
                 MessageBox.Show("Problem retrieving Customer Account information." & vbCrLf & vbCrLf & "Please contact support.", "Login Exception (9004)", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -338,7 +338,7 @@ Public Class frmLogin
             If Not bStandalone Then
                 sTemp = ""
                 sLicCheckFile = ""
-                If Not File.Exists(globalClass.AddBackslash(Environment.SystemDirectory) & sLicCheckFile) Then
+                If Not File.Exists(globalClass.FilePathCheck(Environment.SystemDirectory) & sLicCheckFile) Then
                     MessageBox.Show("Fatal Error loading licensing information.  The application is going to shut down.  Please contact Support.", "Registration error {1129}", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End
                 End If
@@ -367,7 +367,7 @@ Public Class frmLogin
                 End If
 
                 If bSuccess Then
-                    sNetworkPath = "\\" & sInternetIP & ":" & sInternetPort & "\" & globalClass.AddBackslash(sInternetFolder)
+                    sNetworkPath = "\\" & sInternetIP & ":" & sInternetPort & "\" & globalClass.FilePathCheck(sInternetFolder)
                     globalClass.gNETWORK_PATH = sNetworkPath
                 Else
                     MessageBox.Show("We are automatically switching to Offline Database." & vbCrLf & vbCrLf & "Please click OK to continue.", "Offline connecting...", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -380,12 +380,12 @@ Public Class frmLogin
             End If
 
             '<[CONNECT TO DATABASE]
-            bSuccess = globalClass.ConnectNetworkDatabase()
+            bSuccess = globalClass.SetConnection()
             bShutdown = False
 
             dsClient = New DataSet
             If bSuccess And Not globalClass.gCONN_SERVER_TYPE_GLOBAL = "4" Then
-                bSuccess = globalClass.ExecSQL("SELECT TOP 1 id FROM tbClientInfo ", "tbClientInfo", dsClient, False)
+                bSuccess = globalClass.GetDataIntoDataSet("SELECT TOP 1 id FROM tbClientInfo ", "tbClientInfo", dsClient, False)
             Else
                 bSuccess = True
             End If
@@ -398,7 +398,7 @@ Public Class frmLogin
                         globalClass.gCHECK_ONLINE = False
                         globalClass.gCONN_SERVER_TYPE = "1"
                         globalClass.gNETWORK_PATH = sNetworkPath
-                        bSuccess = globalClass.ConnectNetworkDatabase()
+                        bSuccess = globalClass.SetConnection()
                         If bSuccess Then
                             bShutdown = False
                         Else
@@ -425,7 +425,7 @@ Public Class frmLogin
                     bProfileError = False
                     If Len(sWinUser) > 0 Then
                         dsIP = New DataSet
-                        bSuccess = globalClass.ExecSQL("SELECT id, sWin_UserName, sWin_DataFolder, sWin_DataDescription, sINTERNET_IP, sINTERNET_FOLDER FROM refIP WHERE sWin_UserName = '" & Replace(sWinUser, "'", "''") & "'", "refIP", dsIP, True)
+                        bSuccess = globalClass.GetDataIntoDataSet("SELECT id, sWin_UserName, sWin_DataFolder, sWin_DataDescription, sINTERNET_IP, sINTERNET_FOLDER FROM refIP WHERE sWin_UserName = '" & Replace(sWinUser, "'", "''") & "'", "refIP", dsIP, True)
                         If bSuccess Then
                             'more than one database: let the user choose
                             If dsIP.Tables(0).Rows.Count > 1 Then
@@ -455,9 +455,9 @@ Public Class frmLogin
                             End If
                             If Len(sDataFolder) > 0 Then
                                 bProfileError = False
-                                sNetworkPath = "\\" & sInternetIP & ":" & sInternetPort & "\" & globalClass.AddBackslash(sDataFolder)
+                                sNetworkPath = "\\" & sInternetIP & ":" & sInternetPort & "\" & globalClass.FilePathCheck(sDataFolder)
                                 globalClass.gNETWORK_PATH = sNetworkPath
-                                bSuccess = globalClass.ConnectNetworkDatabase()
+                                bSuccess = globalClass.SetConnection()
                             Else
                                 bProfileError = True
                             End If
@@ -477,14 +477,14 @@ Public Class frmLogin
                     End If
                 End If
 
-                bSuccess = globalClass.CheckConnection("")
+                bSuccess = globalClass.UpdateDatabaseStructure("")
 
                 '<[INTERNET SERVER: store IP and folder once]
                 If Not bStandalone And globalClass.gCONN_SERVER_TYPE_GLOBAL = "2" Then
                     dsRefIP = New DataSet
                     sInternetFolderDB = ""
                     sInternetIPDB = ""
-                    bSuccess = globalClass.ExecSQL("SELECT id, sINTERNET_IP, sINTERNET_FOLDER FROM refIP WHERE id = 1 ", "refIP", dsRefIP, True)
+                    bSuccess = globalClass.GetDataIntoDataSet("SELECT id, sINTERNET_IP, sINTERNET_FOLDER FROM refIP WHERE id = 1 ", "refIP", dsRefIP, True)
                     If bSuccess Then
                         If IsDBNull(dsRefIP.Tables(0).Rows(0)("sINTERNET_FOLDER")) Then
                             sInternetFolderDB = ""
@@ -499,7 +499,7 @@ Public Class frmLogin
                         If Len(sInternetFolderDB) = 0 Or Len(sInternetIPDB) = 0 Then
                             sUpdateSQL = "UPDATE refIP SET sINTERNET_IP = '" & Replace(sInternetIP, "'", "''") & "', sINTERNET_FOLDER = '" & Replace(sInternetFolder, "'", "''") & "' WHERE id = 1 "
                             dRows = 0
-                            bSuccess = globalClass.ExecNonQuery(sUpdateSQL, dRows, "", "", False)
+                            bSuccess = globalClass.GetDataAndUpdate(sUpdateSQL, dRows, "", "", False)
                         End If
                     End If
                     If Not dsRefIP Is Nothing Then
@@ -508,8 +508,8 @@ Public Class frmLogin
                 End If
 
                 FillCBO()
-                globalClass.LoadCustomerData()
-                globalClass.LoadInventoryData()
+                globalClass.LoadGlobalCustomers()
+                globalClass.LoadGlobalInventory()
                 globalClass.LoadLookupData("")
 
                 If Not globalClass.DATA_GLOBAL_CUST.Tables(0).PrimaryKey Is Nothing AndAlso globalClass.DATA_GLOBAL_CUST.Tables(0).PrimaryKey.Length = 0 Then
@@ -549,7 +549,7 @@ Public Class frmLogin
             dsRegister = New DataSet
             sSQL = "SELECT sName, sSerial, nDays, sEndDate FROM tbRegister"
             sTable = "tbRegisterDemo"
-            bSuccess = globalClass.ExecSQL(sSQL, sTable, dsRegister, True)
+            bSuccess = globalClass.GetDataIntoDataSet(sSQL, sTable, dsRegister, True)
             If bSuccess Then
                 If dsRegister.Tables(0).Rows.Count > 0 Then
                     sSerialKey = Trim(dsRegister.Tables(0).Rows(0)("sSerial").ToString())
@@ -627,7 +627,7 @@ Public Class frmLogin
             '<[GET USER ACCOUNTS]
             sql_tbUsers = "select t1.employee_id, t1.employee_firstname, t1.employee_lastname, t1.login_password from tbEmployees t1 "
             sTable = "tbUsers"
-            all_tbUsers = globalClass.ExecSQL(sql_tbUsers, sTable, ds, True)
+            all_tbUsers = globalClass.GetDataIntoDataSet(sql_tbUsers, sTable, ds, True)
 
             cboUsername.Items.Clear()
             If all_tbUsers Then
@@ -709,7 +709,7 @@ Public Class frmLogin
                 "FROM zOptions t1 " & _
                 "WHERE (t1.user_id = 1)"
 
-            success = globalClass.ExecSQL(sql_email, "tbzOptions", ds, True)
+            success = globalClass.GetDataIntoDataSet(sql_email, "tbzOptions", ds, True)
             secure = 0
             If success Then
                 If ds.Tables(0).Rows.Count > 0 Then

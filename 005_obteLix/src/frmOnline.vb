@@ -36,7 +36,7 @@ Public Class frmOnline
 
             globalClass.gCHECK_ONLINE = False
             'make sure to pop the user back into the main app type
-            errcode = globalClass.sb_ConvertOnline()
+            errcode = globalClass.SetConnection()
 
             txtOnline.Text = "Close"
 
@@ -71,10 +71,10 @@ Public Class frmOnline
             errcode = False
 
             'check that the offline database exists
-            filepath = globalClass.jpath(globalClass.gDATA_PATH) & globalClass.gDB_NAME
+            filepath = globalClass.FilePathCheck(globalClass.gDATA_PATH) & globalClass.gDB_NAME
             ' A missing offline database ends Apply at once with result "False", and the Finally
             ' block still restores the server type.
-            If Not globalClass.jFileExists(filepath, False) Then
+            If Not globalClass.FilePathExists(filepath, False) Then
 
                 'can't find database then exit
                 MessageBox.Show("There is something wrong with your offline database. Please contact your system administrator.", "Online - Cannot find offline database", MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -106,11 +106,11 @@ Public Class frmOnline
             globalClass.gCONN_SERVER_TYPE = globalClass.gCONN_SERVER_TYPE_GLOBAL 'make sure that you are back to main app type
             globalClass.gCHECK_ONLINE = True
 
-            bret = globalClass.sb_ConvertOnline()
+            bret = globalClass.SetConnection()
 
             'set the offline data path for later use
-            data_path = globalClass.jpath(globalClass.gDATA_PATH)
-            network_path = globalClass.jpath(globalClass.gNETWORK_PATH)
+            data_path = globalClass.FilePathCheck(globalClass.gDATA_PATH)
+            network_path = globalClass.FilePathCheck(globalClass.gNETWORK_PATH)
 
             'this condition will check if the adt file exists in the target online directory
             If Not File.Exists(network_path & "tbAlter.adt") Then
@@ -138,14 +138,14 @@ Public Class frmOnline
 
 
             'need to attach it to the new directory
-            bret = globalClass.sb_Connect("")
+            bret = globalClass.UpdateDatabaseStructure("")
 
             'ok set server type to network for valiation and compatibility reason for code
             globalClass.gCONN_SERVER_TYPE = "1"
 
             globalClass.gCHECK_ONLINE = False
             'make sure to pop the user back into the main app type
-            bret = globalClass.sb_ConvertOnline()
+            bret = globalClass.SetConnection()
 
 
             Select Case onlinetype
@@ -265,8 +265,8 @@ Public Class frmOnline
 
             'get both database directories in a variable so that it could be used to verify the transfer
             '-------------------------------------------------------------------------------------------------
-            data_path = globalClass.jpath(globalClass.gDATA_PATH)
-            network_path = globalClass.jpath(globalClass.gNETWORK_PATH)
+            data_path = globalClass.FilePathCheck(globalClass.gDATA_PATH)
+            network_path = globalClass.FilePathCheck(globalClass.gNETWORK_PATH)
 
             tablename = globalClass.gDB_NAME
             orig_db = globalClass.gDB_NAME
@@ -274,7 +274,7 @@ Public Class frmOnline
 
             Try
 
-                Call globalClass.sb_SetOfflineCopyData(False)
+                Call globalClass.ShowBackupFolder(False)
                 result = DialogResult.Yes
 
             Catch ex As Exception
@@ -317,7 +317,7 @@ Public Class frmOnline
                         tsql = "SELECT t1.id, t1.sTableName, t1.sOnline_Description, t1.sOnline_Key, t1.sForeign_Key, t1.nParent FROM refOffline t1  WHERE (t1.sOnline = 1 AND t1.nParent <> 0) ORDER BY t1.id"
                         tablename = "tbRefOfflineCategories"
 
-                        bErrFlag = globalClass.sbOpenDBFileMaster(tsql, tablename, ds2, True)
+                        bErrFlag = globalClass.GetDataIntoDataSet(tsql, tablename, ds2, True)
 
                         For rcount = 0 To ds2.Tables(0).Rows.Count - 1
 
@@ -348,13 +348,13 @@ Public Class frmOnline
                                 ProgressBar1.Increment(flashit)
                                 Thread.Sleep(2000)
 
-                                offline_dataset = oGLOBAL_ONLINE.run_query(tablename, action, parent, "", 0, True)
+                                offline_dataset = oGLOBAL_ONLINE.GetOfflineDataSet(tablename, action, parent, "", 0, True)
                                 bpost = False
 
                                 '------------------------------------------------------------------------------------------------------------------
                                 '                   Main function call that appends all data from the data set
                                 '------------------------------------------------------------------------------------------------------------------
-                                bputvalue = oGLOBAL_ONLINE.sbOpenOnlineDataSet(offline_dataset, online_dataset, parent, tablename, skey_value, action)
+                                bputvalue = oGLOBAL_ONLINE.UpdateOnlineDataSet(offline_dataset, online_dataset, parent, tablename, skey_value, action)
                                 If bputvalue Then
                                     bpost = True
                                 End If
@@ -371,7 +371,7 @@ Public Class frmOnline
                                     tsql = "SELECT t1.id, t1.sTableName, t1.sOnline_Description, t1.sOnline_Key, t1.nChild, t1.nParent FROM refOffline t1  WHERE (t1.sOnline = 1 AND t1.nChild = " & parent & ") ORDER BY t1.id"
                                     tablename = "tbRefOfflineChildren"
 
-                                    bErrFlag = globalClass.sbOpenDBFileMaster(tsql, tablename, ds1, True)
+                                    bErrFlag = globalClass.GetDataIntoDataSet(tsql, tablename, ds1, True)
 
                                     'this loop cycles through the child tables to make sure that the right data is appended in the right place
                                     For child = 0 To ds1.Tables(0).Rows.Count - 1
@@ -391,9 +391,9 @@ Public Class frmOnline
                                             online_dataset.Clear()
                                         End If
 
-                                        offline_dataset = oGLOBAL_ONLINE.run_query(tablename, action, parent, "", 0, True)
+                                        offline_dataset = oGLOBAL_ONLINE.GetOfflineDataSet(tablename, action, parent, "", 0, True)
 
-                                        bputvalue = oGLOBAL_ONLINE.sbOpenOnlineDataSet(offline_dataset, online_dataset, parent, tablename, skey_value, action)
+                                        bputvalue = oGLOBAL_ONLINE.UpdateOnlineDataSet(offline_dataset, online_dataset, parent, tablename, skey_value, action)
 
                                     Next
                                 End If
@@ -476,16 +476,16 @@ Public Class frmOnline
             ' designer default.
             If globalClass.gCONN_SERVER_TYPE_GLOBAL = "1" Then
                 donotalter = True
-                filepath = globalClass.jpath(globalClass.gNETWORK_PATH) & globalClass.gDB_NAME
+                filepath = globalClass.FilePathCheck(globalClass.gNETWORK_PATH) & globalClass.gDB_NAME
             ElseIf globalClass.gCONN_SERVER_TYPE_GLOBAL = "2" Then
                 donotalter = True
-                filepath = globalClass.jpath(globalClass.gNETWORK_MAPPED) & globalClass.gDB_NAME
+                filepath = globalClass.FilePathCheck(globalClass.gNETWORK_MAPPED) & globalClass.gDB_NAME
             Else
                 donotalter = False
             End If
 
             If donotalter Then
-                If Not globalClass.jFileExists(filepath, False) Then
+                If Not globalClass.FilePathExists(filepath, False) Then
                     btnOnline.Checked = False
                     btnOnline2.Checked = False
                     btnOnline3.Checked = True

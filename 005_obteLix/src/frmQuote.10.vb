@@ -209,8 +209,8 @@ Partial Public Class frmQuote
 
         Try
             ' These timestamps are used only for last_updated on picture rows inserted below.
-            sTimeStamp = oGLOBAL_QUOTE.ja(Now.ToShortTimeString)
-            sLastUpdated = Me.oGLOBAL_QUOTE.ef1f6ad2b7752a83(CStr(Now)) & " " & sTimeStamp
+            sTimeStamp = oGLOBAL_QUOTE.FormatDBTime(Now.ToShortTimeString)
+            sLastUpdated = Me.oGLOBAL_QUOTE.FormatDBDate(CStr(Now)) & " " & sTimeStamp
             sCustForQuote = gCUST_FOR_QUOTE
             sInvForQuote = gINV_FOR_QUOTE
 
@@ -239,7 +239,7 @@ Partial Public Class frmQuote
             ' only lines with 0 or NULL in those columns match. The same filter is repeated in the
             ' line, price-modifier and picture queries, and all of them must stay in step.
             sSQL = "SELECT id, inv_id from tbQuotes WHERE quote_id = '" & sQuoteIdSql & "' AND (bINVOICE = " & dInvoiceNum & " OR bINVOICE IS NULL) AND (bPURCHORDER = " & dPurchOrderNum & " OR bPURCHORDER IS NULL) ORDER BY id "
-            bOK = globalClass.d378208b5267f7e2(sSQL, "tbQuoteId", dsQuoteIds, True)
+            bOK = globalClass.GetDataIntoDataSet(sSQL, "tbQuoteId", dsQuoteIds, True)
             If bOK Then
                 iInvCount = 0
                 ' Only lines with a positive inv_id go into the id list. The array grows after
@@ -293,7 +293,7 @@ Partial Public Class frmQuote
             Else
                 sTemplateSQL = "select id, bLocked, sHTML, sDescription, bEMBED, sEmbedLink from refQuoteTemplate WHERE id = " & iTemplateId
             End If
-            bOK = globalClass.d378208b5267f7e2(sTemplateSQL, "refQuoteTemplate", dsTemplate, True)
+            bOK = globalClass.GetDataIntoDataSet(sTemplateSQL, "refQuoteTemplate", dsTemplate, True)
 
             If Not dsClient Is Nothing Then
                 dsClient.Clear()
@@ -309,7 +309,7 @@ Partial Public Class frmQuote
 
             If lCustId > 0 Then
                 sSQL = "SELECT contact_name, client_name, address_line_a, address_line_b,  address_city, address_state, address_postalcode,  address_country, contact_phonenumber, contact_faxnumber,  contact_email, contact_website, ud1, ud2, billto_active, shipto_active FROM tbClientInfo t1  WHERE t1.id = " & lCustId.ToString
-                bOK = globalClass.d378208b5267f7e2(sSQL, "tbClients", dsClient, True)
+                bOK = globalClass.GetDataIntoDataSet(sSQL, "tbClients", dsClient, True)
             Else
                 MessageBox.Show("Error retrieving customer information for document.  Please contact your administrator.", "Quote - error writing file for document [1]", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 bResult = False
@@ -350,7 +350,7 @@ Partial Public Class frmQuote
                     sSQLAddr = "SELECT * FROM tbClientAddresses2 t1  INNER JOIN ref_AddressType t2 on t2.id = t1.nType  WHERE (t1.client_id = " & lCustId & ")  AND UCase(t2.[description]) = 'SHIPPING'"
                     ' Only the first shipping address row is used. When the lookup does not
                     ' succeed, the client address below is used instead.
-                    If globalClass.d378208b5267f7e2(sSQLAddr, "tbClientAddresses2", dsShipAddr, True) Then
+                    If globalClass.GetDataIntoDataSet(sSQLAddr, "tbClientAddresses2", dsShipAddr, True) Then
                         bUseClientAddress = False
                         If Not IsDBNull(dsShipAddr.Tables(0).Rows(0)("address_line_a")) Then
                             sCustAddress1 = CStr(dsShipAddr.Tables(0).Rows(0)("address_line_a"))
@@ -489,7 +489,7 @@ Partial Public Class frmQuote
                 dsInvoice.Clear()
             End If
             sSQL = "SELECT top 1 refInvoiceShip.sDescription AS sShipMeth, refInvoiceTerms.sDescription AS sTerms,  tbInvoices.id, tbInvoices.cust_id, tbInvoices.st_cust_id, tbInvoices.bt_add1, tbInvoices.bt_add2, tbInvoices.bt_city, tbInvoices.bt_state,   tbInvoices.bt_zip, tbInvoices.bt_country, tbInvoices.st_add1, tbInvoices.st_add2, tbInvoices.st_city,  tbInvoices.st_state, tbInvoices.st_zip, tbInvoices.st_country,  tbInvoices.sTracking, tbInvoices.sNote, tbInvoices.sMemo, tbInvoices.sPONumber, tbInvoices.dt_Due  FROM tbInvoices LEFT JOIN refInvoiceTerms ON (tbInvoices.terms_id = refInvoiceTerms.id) LEFT JOIN refInvoiceShip ON (tbInvoices.shipping_id = refInvoiceShip.id) WHERE tbInvoices.quote_id = '" & sQuoteIdSql & "'"
-            bOK = globalClass.d378208b5267f7e2(sSQL, "tbInvoices", dsInvoice, True)
+            bOK = globalClass.GetDataIntoDataSet(sSQL, "tbInvoices", dsInvoice, True)
             ' Only the first invoice row for the quote is read. When the query does not succeed,
             ' every invoice field is blank.
             If bOK Then
@@ -544,7 +544,7 @@ Partial Public Class frmQuote
             If Not dsTags Is Nothing Then
                 dsTags.Clear()
             End If
-            bOK = globalClass.d378208b5267f7e2("select id, sDescription, sTag, sType, sTable, sField from refQuote WHERE sType IN ('Invoice', 'Both', 'Quote') AND nActive = 1", "refQuote", dsTags, True)
+            bOK = globalClass.GetDataIntoDataSet("select id, sDescription, sTag, sType, sTable, sField from refQuote WHERE sType IN ('Invoice', 'Both', 'Quote') AND nActive = 1", "refQuote", dsTags, True)
             If bOK Then
                 dsCustCheck = New DataSet
                 For iTag = 0 To dsTags.Tables(0).Rows.Count - 1
@@ -679,7 +679,7 @@ Partial Public Class frmQuote
                                 If Not dsCustCheck Is Nothing Then
                                     dsCustCheck.Clear()
                                 End If
-                                bOK = globalClass.d378208b5267f7e2("SELECT top 1 client_name FROM tbClientInfo where id = " & sValue, "tbInvoiceCustCheck", dsCustCheck, True)
+                                bOK = globalClass.GetDataIntoDataSet("SELECT top 1 client_name FROM tbClientInfo where id = " & sValue, "tbInvoiceCustCheck", dsCustCheck, True)
                                 If bOK Then
                                     If Not IsDBNull(dsCustCheck.Tables(0).Rows(0)("client_name")) Then
                                         sValue = CStr(dsCustCheck.Tables(0).Rows(0)("client_name"))
@@ -696,7 +696,7 @@ Partial Public Class frmQuote
                                 If Not dsCustCheck Is Nothing Then
                                     dsCustCheck.Clear()
                                 End If
-                                bOK = globalClass.d378208b5267f7e2("SELECT top 1 contact_name FROM tbClientInfo where id = " & sValue, "tbInvoiceCustCheck", dsCustCheck, True)
+                                bOK = globalClass.GetDataIntoDataSet("SELECT top 1 contact_name FROM tbClientInfo where id = " & sValue, "tbInvoiceCustCheck", dsCustCheck, True)
                                 If bOK Then
                                     If Not IsDBNull(dsCustCheck.Tables(0).Rows(0)("contact_name")) Then
                                         sValue = CStr(dsCustCheck.Tables(0).Rows(0)("contact_name"))
@@ -713,7 +713,7 @@ Partial Public Class frmQuote
                                 If Not dsCustCheck Is Nothing Then
                                     dsCustCheck.Clear()
                                 End If
-                                bOK = globalClass.d378208b5267f7e2("SELECT top 1 client_name FROM tbClientInfo where id = " & sValue, "tbInvoiceCustCheck", dsCustCheck, True)
+                                bOK = globalClass.GetDataIntoDataSet("SELECT top 1 client_name FROM tbClientInfo where id = " & sValue, "tbInvoiceCustCheck", dsCustCheck, True)
                                 If bOK Then
                                     If Not IsDBNull(dsCustCheck.Tables(0).Rows(0)("client_name")) Then
                                         sValue = CStr(dsCustCheck.Tables(0).Rows(0)("client_name"))
@@ -730,7 +730,7 @@ Partial Public Class frmQuote
                                 If Not dsCustCheck Is Nothing Then
                                     dsCustCheck.Clear()
                                 End If
-                                bOK = globalClass.d378208b5267f7e2("SELECT top 1 contact_name FROM tbClientInfo where id = " & sValue, "tbInvoiceCustCheck", dsCustCheck, True)
+                                bOK = globalClass.GetDataIntoDataSet("SELECT top 1 contact_name FROM tbClientInfo where id = " & sValue, "tbInvoiceCustCheck", dsCustCheck, True)
                                 If bOK Then
                                     If Not IsDBNull(dsCustCheck.Tables(0).Rows(0)("contact_name")) Then
                                         sValue = CStr(dsCustCheck.Tables(0).Rows(0)("contact_name"))
@@ -833,7 +833,7 @@ Partial Public Class frmQuote
                     If Not dsQuoteItems Is Nothing Then
                         dsQuoteItems.Clear()
                     End If
-                    bOK = globalClass.d378208b5267f7e2(sSQL, "QuoteCustomer", dsQuoteItems, True)
+                    bOK = globalClass.GetDataIntoDataSet(sSQL, "QuoteCustomer", dsQuoteItems, True)
                 Catch ex As Exception
                     bOK = False
                 End Try
@@ -873,7 +873,7 @@ Partial Public Class frmQuote
                                     sSQLInv = ""
                                     ' Only the first spec row is used.
                                     sSQLInv = "SELECT t1.inv_spec  FROM tbInventorySpecs t1  WHERE t1.inventory_id IN (" & sInvId.ToString & ")"
-                                    bOK = globalClass.d378208b5267f7e2(sSQLInv, "tbInvSpecs", dsInvExtra, True)
+                                    bOK = globalClass.GetDataIntoDataSet(sSQLInv, "tbInvSpecs", dsInvExtra, True)
                                     If bOK Then
                                         sInvSpecs = IIf(Not IsDBNull(dsInvExtra.Tables(0).Rows(0)("inv_spec")), dsInvExtra.Tables(0).Rows(0)("inv_spec").ToString, "")
                                     Else
@@ -884,7 +884,7 @@ Partial Public Class frmQuote
                                     End If
 
                                     sSQLInv = "SELECT t1.ud1, t1.ud2  FROM tbInventory t1  WHERE t1.id IN (" & sInvId.ToString & ")"
-                                    bOK = globalClass.d378208b5267f7e2(sSQLInv, "tbInvUD", dsInvExtra, True)
+                                    bOK = globalClass.GetDataIntoDataSet(sSQLInv, "tbInvUD", dsInvExtra, True)
                                     If bOK Then
                                         If Not IsDBNull(dsInvExtra.Tables(0).Rows(0)("ud1")) Then
                                             sInvUD1 = IIf(Not IsDBNull(dsInvExtra.Tables(0).Rows(0)("ud1")), dsInvExtra.Tables(0).Rows(0)("ud1").ToString, "")
@@ -964,7 +964,7 @@ Partial Public Class frmQuote
                                 sSQLPriceMod = ""
                                 dsPriceMod = New DataSet
                                 sSQLPriceMod = "SELECT t1.nPriceModifier, t2.nPriceDiscount, t2.nCalc FROM tbQuotes t1  INNER JOIN refQuotePriceMods t2  ON (t1.nPriceModifier = t2.id)  WHERE t1.id = " & dsQuoteItems.Tables(0).Rows(iItem)("id") & " AND t1.quote_id = '" & sQuoteIdSql & "' AND (bINVOICE = " & dInvoiceNum & " OR bINVOICE IS NULL) AND (bPURCHORDER = " & dPurchOrderNum & " OR bPURCHORDER IS NULL) "
-                                bOK = globalClass.d378208b5267f7e2(sSQLPriceMod, "tbQuotesMarkup", dsPriceMod, True)
+                                bOK = globalClass.GetDataIntoDataSet(sSQLPriceMod, "tbQuotesMarkup", dsPriceMod, True)
                                 ' The discount percentage is reset for each priced line, so the
                                 ' discount note appears only on lines with a discount-type
                                 ' modifier.
@@ -1082,13 +1082,13 @@ Partial Public Class frmQuote
                                 sBasePriceList = ""
                                 sExtPriceList = ""
                                 sSQL = "SELECT t1.id, t1.sFieldName, sPriceDescription  FROM refQuotePriceLabels t1  ORDER BY t1.id"
-                                bOK = globalClass.d378208b5267f7e2(sSQL, "tbInventoryUD", dsPriceLabels, True)
+                                bOK = globalClass.GetDataIntoDataSet(sSQL, "tbInventoryUD", dsPriceLabels, True)
 
                                 dsInvPrices = New DataSet
                                 ' Prices 2–4 are read again from tbInventory, so they show current
                                 ' inventory prices. Price 1 stays the quote line's price after the
                                 ' modifier.
-                                bOK = globalClass.d378208b5267f7e2("SELECT id, price_as_is, price_new, price_gwc, price_recondition FROM tbInventory WHERE id = " & sInvId, "tbInventory", dsInvPrices, True)
+                                bOK = globalClass.GetDataIntoDataSet("SELECT id, price_as_is, price_new, price_gwc, price_recondition FROM tbInventory WHERE id = " & sInvId, "tbInventory", dsInvPrices, True)
                                 If bOK Then
                                     sPrice2 = IIf(Not IsDBNull(dsInvPrices.Tables(0).Rows(0)("price_new")), dsInvPrices.Tables(0).Rows(0)("price_new").ToString, "")
                                     sPrice3 = IIf(Not IsDBNull(dsInvPrices.Tables(0).Rows(0)("price_gwc")), dsInvPrices.Tables(0).Rows(0)("price_gwc").ToString, "")
@@ -1238,7 +1238,7 @@ Partial Public Class frmQuote
                                 ' when the row template uses their placeholders.
                                 If InStr(sRowPreview, "[QUOTE_INV_PRICE_2]", CompareMethod.Text) > 0 Or InStr(sRowPreview, "[QUOTE_INV_PRICE_3]", CompareMethod.Text) > 0 Or InStr(sRowPreview, "[QUOTE_INV_PRICE_4]", CompareMethod.Text) > 0 Then
                                     dsInvPrices2 = New DataSet
-                                    bOK = globalClass.d378208b5267f7e2("SELECT id, price_as_is, price_new, price_gwc, price_recondition FROM tbInventory WHERE id = " & sInvId, "tbInventory", dsInvPrices2, True)
+                                    bOK = globalClass.GetDataIntoDataSet("SELECT id, price_as_is, price_new, price_gwc, price_recondition FROM tbInventory WHERE id = " & sInvId, "tbInventory", dsInvPrices2, True)
                                     If bOK Then
                                         sPrice2 = IIf(Not IsDBNull(dsInvPrices2.Tables(0).Rows(0)("price_new")), dsInvPrices2.Tables(0).Rows(0)("price_new").ToString, "")
                                         sPrice3 = IIf(Not IsDBNull(dsInvPrices2.Tables(0).Rows(0)("price_gwc")), dsInvPrices2.Tables(0).Rows(0)("price_gwc").ToString, "")
@@ -1293,7 +1293,7 @@ Partial Public Class frmQuote
 
                                 sSQLPicList = "SELECT DISTINCT id, inventory_id, pic_id, quote_id, picture_name from tbQuotesPictures WHERE quote_id = '" & sQuoteIdSql & "' AND inventory_id = " & sInvId.ToString & " AND (bINVOICE = " & dInvoiceNum & " OR bINVOICE IS NULL) AND (bPURCHORDER = " & dPurchOrderNum & " OR bPURCHORDER IS NULL) ORDER BY inventory_id"
                                 sPicTable = "tbQuotesPictures"
-                                bOK = globalClass.d378208b5267f7e2(sSQLPicList, sPicTable, dsQuotePics, True)
+                                bOK = globalClass.GetDataIntoDataSet(sSQLPicList, sPicTable, dsQuotePics, True)
                                 ' When tbQuotesPictures returns rows for this quote and item,
                                 ' exactly those saved pictures are used. Otherwise the first
                                 ' inventory picture by picture_name is taken, and bInsertPics
@@ -1324,7 +1324,7 @@ Partial Public Class frmQuote
                                             sSQLPic = "SELECT TOP 1 id, inventory_id, picture_file, [description], pic_image, picture_name from tbInventoryPictures WHERE id = " & dsQuotePics.Tables(0).Rows(iPic)("pic_id").ToString & " AND inventory_id = " & dsQuotePics.Tables(0).Rows(iPic)("inventory_id").ToString & " ORDER BY picture_name"
                                         End If
                                         sPicTable = "tbInventoryPictures"
-                                        bOK = globalClass.d378208b5267f7e2(sSQLPic, sPicTable, dsPicture, True)
+                                        bOK = globalClass.GetDataIntoDataSet(sSQLPic, sPicTable, dsPicture, True)
 
                                         If bOK Then
                                             For iImg = 0 To dsPicture.Tables(0).Rows.Count - 1
@@ -1345,7 +1345,7 @@ Partial Public Class frmQuote
                                                         ' runs reuse the same picture.
                                                         sSQL = "INSERT INTO tbQuotesPictures (inventory_id, pic_id, picture_name, quote_id, last_updated) VALUES (" & dsPicture.Tables(0).Rows(iImg)("inventory_id") & " , " & dsPicture.Tables(0).Rows(iImg)("id") & " , '" & sPicName.ToString & "' , '" & sQuoteIdSql & "', '" & sLastUpdated.ToString & "')"
                                                         dNewId = 0
-                                                        bOK = globalClass.a388634853b86710(sSQL, dNewId, "", "", False)
+                                                        bOK = globalClass.GetDataAndUpdate(sSQL, dNewId, "", "", False)
                                                     End If
 
                                                     bytImage = CType(dsPicture.Tables(0).Rows(iImg)("pic_image"), Byte())
@@ -1371,31 +1371,31 @@ Partial Public Class frmQuote
                                                                 If sngHeight > sngMaxHeight Then
                                                                     sngHeight = sngMaxHeight
                                                                 End If
-                                                                pictureQuote.Image = globalClass.ju(CType(pictureQuote.Image, Bitmap), CInt(sngLeft), CInt(sngTop), CInt(sngWidth), CInt(sngHeight))
+                                                                pictureQuote.Image = globalClass.ResizeImage(CType(pictureQuote.Image, Bitmap), CInt(sngLeft), CInt(sngTop), CInt(sngWidth), CInt(sngHeight))
 
                                                                 If InStr(sPicFile.ToString, ".jpg", CompareMethod.Text) > 0 Then
                                                                     ' An existing file of the same name is deleted
                                                                     ' first. A failed delete is ignored, and the Save
                                                                     ' that follows then decides the outcome.
-                                                                    If File.Exists(globalClass.jg(globalClass.gIMAGE_PATH) & Replace(sPicFile.ToString, ".jpg", "_LRG.jpg", 1, -1, CompareMethod.Text)) Then
+                                                                    If File.Exists(globalClass.FilePathCheck(globalClass.gIMAGE_PATH) & Replace(sPicFile.ToString, ".jpg", "_LRG.jpg", 1, -1, CompareMethod.Text)) Then
                                                                         Try
-                                                                            Kill(globalClass.jg(globalClass.gIMAGE_PATH) & Replace(sPicFile.ToString, ".jpg", "_LRG.jpg", 1, -1, CompareMethod.Text))
+                                                                            Kill(globalClass.FilePathCheck(globalClass.gIMAGE_PATH) & Replace(sPicFile.ToString, ".jpg", "_LRG.jpg", 1, -1, CompareMethod.Text))
                                                                             Application.DoEvents()
                                                                         Catch ex As Exception
                                                                         End Try
                                                                     End If
-                                                                    pictureQuote.Image.Save(globalClass.jg(globalClass.gIMAGE_PATH) & Replace(sPicFile.ToString, ".jpg", "_LRG.jpg", 1, -1, CompareMethod.Text), ImageFormat.Jpeg)
+                                                                    pictureQuote.Image.Save(globalClass.FilePathCheck(globalClass.gIMAGE_PATH) & Replace(sPicFile.ToString, ".jpg", "_LRG.jpg", 1, -1, CompareMethod.Text), ImageFormat.Jpeg)
                                                                 End If
 
                                                                 If InStr(sPicFile.ToString, ".gif", CompareMethod.Text) > 0 Then
-                                                                    If File.Exists(globalClass.jg(globalClass.gIMAGE_PATH) & Replace(sPicFile.ToString, ".gif", "_LRG.gif", 1, -1, CompareMethod.Text)) Then
+                                                                    If File.Exists(globalClass.FilePathCheck(globalClass.gIMAGE_PATH) & Replace(sPicFile.ToString, ".gif", "_LRG.gif", 1, -1, CompareMethod.Text)) Then
                                                                         Try
-                                                                            Kill(globalClass.jg(globalClass.gIMAGE_PATH) & Replace(sPicFile.ToString, ".gif", "_LRG.gif", 1, -1, CompareMethod.Text))
+                                                                            Kill(globalClass.FilePathCheck(globalClass.gIMAGE_PATH) & Replace(sPicFile.ToString, ".gif", "_LRG.gif", 1, -1, CompareMethod.Text))
                                                                             Application.DoEvents()
                                                                         Catch ex As Exception
                                                                         End Try
                                                                     End If
-                                                                    pictureQuote.Image.Save(globalClass.jg(globalClass.gIMAGE_PATH) & Replace(sPicFile.ToString, ".gif", "_LRG.gif", 1, -1, CompareMethod.Text), ImageFormat.Gif)
+                                                                    pictureQuote.Image.Save(globalClass.FilePathCheck(globalClass.gIMAGE_PATH) & Replace(sPicFile.ToString, ".gif", "_LRG.gif", 1, -1, CompareMethod.Text), ImageFormat.Gif)
                                                                 End If
                                                             Catch ex As Exception
                                                             End Try
@@ -1457,20 +1457,20 @@ Partial Public Class frmQuote
                                                             ' the tag.
                                                             iThumbWidth = CInt(sngWidth)
                                                             iThumbHeight = CInt(sngHeight)
-                                                            pictureQuote.Image = globalClass.ju(CType(pictureQuote.Image, Bitmap), CInt(sngLeft), CInt(sngTop), CInt(sngWidth), CInt(sngHeight))
+                                                            pictureQuote.Image = globalClass.ResizeImage(CType(pictureQuote.Image, Bitmap), CInt(sngLeft), CInt(sngTop), CInt(sngWidth), CInt(sngHeight))
 
-                                                            If File.Exists(globalClass.jg(globalClass.gIMAGE_PATH) & sPicFile.ToString) Then
+                                                            If File.Exists(globalClass.FilePathCheck(globalClass.gIMAGE_PATH) & sPicFile.ToString) Then
                                                                 Try
-                                                                    Kill(globalClass.jg(globalClass.gIMAGE_PATH) & sPicFile.ToString)
+                                                                    Kill(globalClass.FilePathCheck(globalClass.gIMAGE_PATH) & sPicFile.ToString)
                                                                     Application.DoEvents()
                                                                 Catch ex As Exception
                                                                 End Try
                                                             End If
                                                             If InStr(sPicFile.ToString, ".jpg", CompareMethod.Text) > 0 Then
-                                                                Me.pictureQuote.Image.Save(globalClass.jg(globalClass.gIMAGE_PATH) & sPicFile.ToString, ImageFormat.Jpeg)
+                                                                Me.pictureQuote.Image.Save(globalClass.FilePathCheck(globalClass.gIMAGE_PATH) & sPicFile.ToString, ImageFormat.Jpeg)
                                                             End If
                                                             If InStr(sPicFile.ToString, ".gif", CompareMethod.Text) > 0 Then
-                                                                pictureQuote.Image.Save(globalClass.jg(globalClass.gIMAGE_PATH) & sPicFile.ToString, ImageFormat.Gif)
+                                                                pictureQuote.Image.Save(globalClass.FilePathCheck(globalClass.gIMAGE_PATH) & sPicFile.ToString, ImageFormat.Gif)
                                                             End If
                                                         Catch ex As Exception
                                                         End Try
@@ -1491,14 +1491,14 @@ Partial Public Class frmQuote
                                                 ' An <IMG> tag is added only when globalClass.jf
                                                 ' accepts the saved file path. Several pictures are
                                                 ' joined with <BR>.
-                                                If globalClass.jf(globalClass.jg(globalClass.gIMAGE_PATH) & sPicFile.ToString, False) Then
+                                                If globalClass.FilePathExists(globalClass.FilePathCheck(globalClass.gIMAGE_PATH) & sPicFile.ToString, False) Then
                                                     If Len(sPicsPreview) > 0 Then
                                                         sPicsPreview = sPicsPreview & "<BR>"
                                                     End If
                                                     If Len(sPicsOutput) > 0 Then
                                                         sPicsOutput &= "<BR>"
                                                     End If
-                                                    sPicsPreview = sPicsPreview & "<IMG src=""" & globalClass.jg(globalClass.gIMAGE_PATH) & sPicFile.ToString & """"
+                                                    sPicsPreview = sPicsPreview & "<IMG src=""" & globalClass.FilePathCheck(globalClass.gIMAGE_PATH) & sPicFile.ToString & """"
                                                     ' The preview points at the local file. The mail
                                                     ' file refers to the content id "cid:INV-" plus the
                                                     ' file name with spaces turned into dashes, for
@@ -1716,7 +1716,7 @@ Partial Public Class frmQuote
                 ' Sources already written as "cid:" (the product thumbnails) are left alone. Only
                 ' sHtmlOutput is rewritten; the preview keeps its original sources.
                 If InStr(1, UCase(sSrcAttr), "CID:", CompareMethod.Text) = 0 Then
-                    sImgSrc = globalClass.jh(sSrcAttr, bEMBEDLOGO, sEmbedLogo, dtIMGSRC)
+                    sImgSrc = globalClass.GetImageSource(sSrcAttr, bEMBEDLOGO, sEmbedLogo, dtIMGSRC)
                     sHtmlOutput = Replace(sHtmlOutput, sSrcAttr, sImgSrc, 1, -1, CompareMethod.Text)
                 End If
             Loop

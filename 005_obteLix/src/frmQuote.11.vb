@@ -69,10 +69,10 @@ Partial Public Class frmQuote
             ' A stored path is used as is, trying AcroRd32.exe first. If neither executable is
             ' there, PDF_Path is wiped so the next call asks for the folder again.
             If strPDFPath.Length > 0 Then
-                If System.IO.File.Exists(globalClass.AddBackslash(strPDFPath.ToString) & "AcroRd32.exe") Then
-                    strPDF_Exe = globalClass.AddBackslash(strPDFPath.ToString) & "AcroRd32.exe"
-                ElseIf System.IO.File.Exists(globalClass.AddBackslash(strPDFPath.ToString) & "Acrobat.exe") Then
-                    strPDF_Exe = globalClass.AddBackslash(strPDFPath.ToString) & "Acrobat.exe"
+                If System.IO.File.Exists(globalClass.FilePathCheck(strPDFPath.ToString) & "AcroRd32.exe") Then
+                    strPDF_Exe = globalClass.FilePathCheck(strPDFPath.ToString) & "AcroRd32.exe"
+                ElseIf System.IO.File.Exists(globalClass.FilePathCheck(strPDFPath.ToString) & "Acrobat.exe") Then
+                    strPDF_Exe = globalClass.FilePathCheck(strPDFPath.ToString) & "Acrobat.exe"
                 Else
                     SaveSetting("CEWApp", "Startup", "PDF_Path", "")
                     MessageBox.Show("You must have Adobe Acrobat Reader 5.0 or greater in order to view Pdf files." & vbCrLf & vbCrLf & "Cannot find the AcroRd32.exe or Acrobat.exe application in order to launch Adobe Reader." & vbCrLf & vbCrLf & "Please locate the folder where the .EXE application resides on your computer and try again.", "Pdf Viewer {1}", MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
@@ -91,10 +91,10 @@ Partial Public Class frmQuote
                     ' The chosen folder is saved before it is checked, then cleared again below if
                     ' it holds neither executable.
                     SaveSetting("CEWApp", "Startup", "PDF_Path", strPDFPath.ToString)
-                    If System.IO.File.Exists(globalClass.AddBackslash(strPDFPath.ToString) & "AcroRd32.exe") Then
-                        strPDF_Exe = globalClass.AddBackslash(strPDFPath.ToString) & "AcroRd32.exe"
-                    ElseIf System.IO.File.Exists(globalClass.AddBackslash(strPDFPath.ToString) & "Acrobat.exe") Then
-                        strPDF_Exe = globalClass.AddBackslash(strPDFPath.ToString) & "Acrobat.exe"
+                    If System.IO.File.Exists(globalClass.FilePathCheck(strPDFPath.ToString) & "AcroRd32.exe") Then
+                        strPDF_Exe = globalClass.FilePathCheck(strPDFPath.ToString) & "AcroRd32.exe"
+                    ElseIf System.IO.File.Exists(globalClass.FilePathCheck(strPDFPath.ToString) & "Acrobat.exe") Then
+                        strPDF_Exe = globalClass.FilePathCheck(strPDFPath.ToString) & "Acrobat.exe"
                     Else
                         SaveSetting("CEWApp", "Startup", "PDF_Path", "")
                         MessageBox.Show("You must have Adobe Acrobat Reader 5.0 or greater in order to view Pdf files." & vbCrLf & vbCrLf & "Cannot find the AcroRd32.exe or Acrobat.exe application in order to launch Adobe Reader." & vbCrLf & vbCrLf & "Please locate the folder where the .EXE application resides on your computer and try again.", "Pdf Viewer {1}", MessageBoxButtons.OK, MessageBoxIcon.Asterisk)

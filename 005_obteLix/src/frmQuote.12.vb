@@ -177,7 +177,7 @@ Partial Public Class frmQuote
                             Else
                                 sC = "t1.price_as_is"
                             End If
-                            bVendor = globalClass.get_tax(sSt, sCo_State, nTax)
+                            bVendor = globalClass.GetUnitPrice(sSt, sCo_State, nTax)
                             ' The lookup runs only when arrInvQuote is non-empty, but the IN list
                             ' holds just the edited nQuoteIdx. Otherwise arrInvQuote and
                             ' gINV_FOR_QUOTE are cleared and freight becomes "0".
@@ -199,7 +199,7 @@ Partial Public Class frmQuote
                                 gINV_FOR_QUOTE = ""
                             End If
                             If Len(sVendor) > 0 Then
-                                bVendor = globalClass.dbQUERY(sVendor, "tbQuoteFreight", oDs, True)
+                                bVendor = globalClass.GetDataIntoDataSet(sVendor, "tbQuoteFreight", oDs, True)
                                 If bVendor = True Then
                                     ' A successful query with no rows makes Rows(0) throw, which
                                     ' the outer handler reports. A failed query leaves freight at

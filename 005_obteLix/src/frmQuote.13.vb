@@ -71,7 +71,7 @@ Partial Public Class frmQuote
                 ' numeric pick. Otherwise bRtn stays False and the error path below clears the
                 ' customer.
                 If IsNumeric(Trim(sVAL)) Then
-                    bRtn = globalClass.ExecuteQry(sSQL, sTABLE, ds, True)
+                    bRtn = globalClass.GetDataIntoDataSet(sSQL, sTABLE, ds, True)
                 End If
 
                 '***bRtn True means the query executed successfully
@@ -154,7 +154,7 @@ Partial Public Class frmQuote
 
                                 ' If the shipping query fails, rtn returns to True and the billing
                                 ' fields below fill the address.
-                                If globalClass.ExecuteQry(sSQL2, "tbClientAddresses2", ds2, True) = False Then
+                                If globalClass.GetDataIntoDataSet(sSQL2, "tbClientAddresses2", ds2, True) = False Then
                                     rtn = True
                                 Else
                                     rtn = False

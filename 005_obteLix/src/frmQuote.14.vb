@@ -245,7 +245,7 @@ Partial Public Class frmQuote
                         m_Price_Column = "t1.price_as_is"
                     End If
 
-                    bIsIvalid = globalClass.getMarginQty(m_price_column_result, m_sMarginRate, m_nMarginRate)
+                    bIsIvalid = globalClass.GetUnitPrice(m_price_column_result, m_sMarginRate, m_nMarginRate)
                     ' Shipping is the line price times the margin percent. A price of 80 at a
                     ' margin of 5 gives 4.00. A negative result becomes 0.
                     nShipCost = nPrice_I * (m_nMarginRate / 100)
@@ -269,9 +269,9 @@ Partial Public Class frmQuote
                         End If
 
                         'LOOK UP PRICE BASED ON ID
-                        bIsIvalid = globalClass.getMarginQty(m_price_column_result, m_sMarginRate, m_nMarginRate)
+                        bIsIvalid = globalClass.GetUnitPrice(m_price_column_result, m_sMarginRate, m_nMarginRate)
                         sSql = "SELECT TOP 1 t1.quantity, t1.manufacturer, (" & m_price_column_result & ") AS nBasePrice  FROM tbInventory t1 WHERE t1.id = " & C1QuoteView2.Columns("inv_id").Value
-                        bIsIvalid = globalClass.getDataSet(sSql, "tbShipCost", ds, True)
+                        bIsIvalid = globalClass.GetDataIntoDataSet(sSql, "tbShipCost", ds, True)
                         If bIsIvalid = True Then
                             ' This uses the inventory base price, not the grid price. If the
                             ' lookup fails, the grid's shipping cost is kept when it is positive

@@ -116,7 +116,7 @@ Partial Public Class frmQuote
                         "FROM refQuoteTemplate t1 " & _
                         "WHERE t1.id=" & Me.cboQuoteTemplate.SelectedValue.ToString
 
-                    bBoth = globalClass.PopulateDataset(sSqlString, "tbrefQuoteTemplate", dv, True)
+                    bBoth = globalClass.GetDataIntoDataSet(sSqlString, "tbrefQuoteTemplate", dv, True)
                 Else
                     bBoth = False
                     bTemp = True
@@ -359,9 +359,9 @@ Partial Public Class frmQuote
                  ", '" & _serNum & "'" & _
                  ", '" & _desc & "'" & _
                  ", " & _baseprice & _
-                 ", '" & oGLOBAL_QUOTE.PrepString(Now()) & "')"
+                 ", '" & oGLOBAL_QUOTE.FormatDBDate(Now()) & "')"
 
-            bInsertOk = globalClass.ExecuteSqlStatement(strInsert, rtnCurrItemId, "INSERT", "tbInventory", False)
+            bInsertOk = globalClass.GetDataAndUpdate(strInsert, rtnCurrItemId, "INSERT", "tbInventory", False)
 
             If bInsertOk = False Then
                 bSAVE_inv = False

@@ -62,7 +62,7 @@ Partial Public Class frmQuote
                         ' sNow is always empty at this point, so the timestamp is always the
                         ' current time. It is formatted as text and then turned back into a date
                         ' by CDate.
-                        If Len(sNow) = 0 Then sNow = oGLOBAL_QUOTE.uFormat_SQL_DateTime(Now())
+                        If Len(sNow) = 0 Then sNow = oGLOBAL_QUOTE.FormatDBDate(Now())
 
                         pLastUpdate = New Advantage.Data.Provider.AdsParameter("sUpdatedDate", DbType.Date, 0, ParameterDirection.Input, False, CType(0, Byte), CType(0, Byte), "last_updated", DataRowVersion.Current, Nothing)
                         .Parameters.Add(pLastUpdate)

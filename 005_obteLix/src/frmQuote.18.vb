@@ -25,7 +25,7 @@ Partial Public Class frmQuote
             End If
 
             strSQL = "SELECT t1.id, t1.sFieldName, sPriceDescription  FROM refQuotePriceLabels t1  ORDER BY t1.id"
-            bResult = globalClass.d378208b5267f7e2(strSQL, "tbInventoryUD", DS1, True)
+            bResult = globalClass.GetDataIntoDataSet(strSQL, "tbInventoryUD", DS1, True)
 
             For iRow = 1 To DS1.Tables(0).Rows.Count
                 ' CInt throws on an id outside the Integer range. The catch then stops the loop,
@@ -108,7 +108,7 @@ Partial Public Class frmQuote
             End If
             ' The highest quote_id as text is taken as the latest revision. When the lookup
             ' reports no match, the passed ID is used as is.
-            bFound = globalClass.d378208b5267f7e2(strSQL, "tbCount_REV", dsQuote, True)
+            bFound = globalClass.GetDataIntoDataSet(strSQL, "tbCount_REV", dsQuote, True)
             If bFound Then
                 strQuoteID = dsQuote.Tables(0).Rows(0)("quote_id")
             End If

@@ -63,10 +63,10 @@ Partial Public Class frmQuote
 			' With server type "4", quote files go into a per-user folder named after the Windows
 			' user. Otherwise they go under the application folder.
 			If globalClass.gCONN_SERVER_TYPE_GLOBAL = "4" Then
-				sAPP_USER_PATH = globalClass.FixPath("D:\SINGFiles\" & SystemInformation.UserName)
+				sAPP_USER_PATH = globalClass.FilePathCheck("D:\SINGFiles\" & SystemInformation.UserName)
 				gPATH = "D:\SINGFiles\" & SystemInformation.UserName & "\Quotes\"
 			Else
-				sAPP_USER_PATH = globalClass.FixPath(Application.StartupPath)
+				sAPP_USER_PATH = globalClass.FilePathCheck(Application.StartupPath)
 				gPATH = Application.StartupPath.ToString & "\Quotes\"
 			End If
 			InitQuoteSettings()
@@ -130,13 +130,13 @@ Partial Public Class frmQuote
 			sSQL = ""
 
 			If globalClass.gCHECK_ONLINE = True Then
-				sDataPath = globalClass.FixPath(globalClass.gNETWORK_PATH)
+				sDataPath = globalClass.FilePathCheck(globalClass.gNETWORK_PATH)
 			Else
-				sDataPath = globalClass.FixPath(globalClass.gDATA_PATH)
+				sDataPath = globalClass.FilePathCheck(globalClass.gDATA_PATH)
 			End If
 
 			' Stops the load if the quote folder is missing. The Finally block below still runs.
-			bOk = globalClass.CheckForPath(gPATH)
+			bOk = globalClass.CheckPathExists(gPATH)
 			If bOk = False Then
 				MessageBox.Show("Error - Cannot find specified path for documents - " & tmpPATH & " .  Please verify that your path information is setup correctly in Options/Settings. ", "Quote: Cannot find path", MessageBoxButtons.OK, MessageBoxIcon.Error)
 				Return
@@ -232,7 +232,7 @@ Partial Public Class frmQuote
 			dsInvCat = New DataSet
 			Try
 				sSQLCombo = "SELECT cat_name AS sDescription, id FROM refInventoryCategory ORDER BY id"
-				bOk = globalClass.FillDataSet(sSQLCombo, "refInventoryCategory", dsInvCat, True)
+				bOk = globalClass.GetDataIntoDataSet(sSQLCombo, "refInventoryCategory", dsInvCat, True)
 				If bOk Then
 					C1cboQuickAdd_InvCat.DataSource = dsInvCat.Tables(0)
 					C1cboQuickAdd_InvCat.DisplayMember = "refInventoryCategory.sDescription"
@@ -260,7 +260,7 @@ Partial Public Class frmQuote
 			dsItemType = New DataSet
 			Try
 				sSQLCombo = "SELECT ap_Description AS sDescription, id FROM ap_ItemType ORDER BY ap_Description"
-				bOk = globalClass.FillDataSet(sSQLCombo, "refap_ItemType", dsItemType, True)
+				bOk = globalClass.GetDataIntoDataSet(sSQLCombo, "refap_ItemType", dsItemType, True)
 				If bOk Then
 					C1cboQuickAdd_InvType.DataSource = dsItemType.Tables(0)
 					C1cboQuickAdd_InvType.DisplayMember = "refap_ItemType.sDescription"
@@ -287,7 +287,7 @@ Partial Public Class frmQuote
 			dsSalesPersons = New DataSet
 			Try
 				sSQLCombo = "SELECT sInitials, sFirstname, sLastname, id FROM tbSalesPersons ORDER BY sInitials"
-				bOk = globalClass.FillDataSet(sSQLCombo, "tbSalesPersons", dsSalesPersons, True)
+				bOk = globalClass.GetDataIntoDataSet(sSQLCombo, "tbSalesPersons", dsSalesPersons, True)
 				If bOk Then
 					C1cboSalesPerson.DataSource = dsSalesPersons.Tables(0)
 					C1cboSalesPerson.DisplayMember = "tbEmployees.sInitials"
@@ -325,7 +325,7 @@ Partial Public Class frmQuote
 			dsQuoteStatus = New DataSet
 			Try
 				sSQLCombo = "SELECT DISTINCT desc_status AS sDescription, id FROM refQuoteStatus ORDER BY desc_status"
-				bOk = globalClass.FillDataSet(sSQLCombo, "refQuoteStatus", dsQuoteStatus, True)
+				bOk = globalClass.GetDataIntoDataSet(sSQLCombo, "refQuoteStatus", dsQuoteStatus, True)
 				If bOk Then
 					C1cboQuoteStatus.DataSource = dsQuoteStatus.Tables(0)
 					C1cboQuoteStatus.DisplayMember = "refQuoteStatus.sDescription"
@@ -351,7 +351,7 @@ Partial Public Class frmQuote
 
 			Try
 				sSQLCombo = "SELECT DISTINCT desc_percent AS sDescription, id FROM refQuoteForecastPercent ORDER BY id DESC "
-				bOk = globalClass.FillDataSet(sSQLCombo, "refQuoteForcastPercent", dsQuoteStatus, True)
+				bOk = globalClass.GetDataIntoDataSet(sSQLCombo, "refQuoteForcastPercent", dsQuoteStatus, True)
 				If bOk Then
 					C1cbo_ClosePercentage.DataSource = dsQuoteStatus.Tables(0)
 					C1cbo_ClosePercentage.DisplayMember = "refQuoteStatus.sDescription"
@@ -405,13 +405,13 @@ Partial Public Class frmQuote
 						sSQLStr = sSQLStr & " AND t1.client_id = " & nQuote_ClientId.ToString
 					End If
 					sTableName = "tbOpenQuote"
-					bOk = globalClass.FillDataSet(sSQLStr & " ORDER BY id ", sTableName, dsOpenQuote, True)
+					bOk = globalClass.GetDataIntoDataSet(sSQLStr & " ORDER BY id ", sTableName, dsOpenQuote, True)
 					' If the first lookup fails, the audit table is tried with no revision date
 					' and no client filter. bUseAudit ends True only when this fallback succeeds,
 					' and later queries then read lines and heading text from the audit table.
 					If Not bOk Then
 						sSQLStr = "SELECT t1.client_id, t1.inv_id, t1.sQuoteEmailCC, t1.sQuoteEmailBCC FROM tbQuotes_Audit t1 WHERE t1.quote_id = '" & Replace(bQUOTE_OPEN_ID2.ToString, "'", "''") & "' " & sDocFilter & " ORDER BY t1.id "
-						bOk = globalClass.FillDataSet(sSQLStr, sTableName, dsOpenQuote, True)
+						bOk = globalClass.GetDataIntoDataSet(sSQLStr, sTableName, dsOpenQuote, True)
 						If bOk Then
 							bUseAudit = True
 						Else
@@ -459,7 +459,7 @@ Partial Public Class frmQuote
 					' text is loaded.
 					nQuoteId = bQUOTE_OPEN_ID2
 					sPrintFile = "q-" & nQuoteId.ToString & "_Print.HTM"
-					If Not globalClass.CheckFileExists(gPATH & sPrintFile, False) Then
+					If Not globalClass.FilePathExists(gPATH & sPrintFile, False) Then
 						bSaveNewFile = True
 					Else
 						bSaveNewFile = False
@@ -505,7 +505,7 @@ Partial Public Class frmQuote
 						sPriceField = "t1.price_as_is"
 					End If
 
-					bOk = globalClass.GetQuoteRevInfo(sPriceAdditional, sQuoteParentId, nCurRevQuoteId)
+					bOk = globalClass.GetUnitPrice(sPriceAdditional, sQuoteParentId, nCurRevQuoteId)
 					If UCase(sQuoteMode) = "COPY" Then
 						If gINV_FOR_QUOTE.Length > 0 Then
 							sSQL = "SELECT t1.id AS inv_id, t1.item_num, t1.[description], t1.[model], t1.[detail],  t1.ser_num AS serialnum,  t1.price_as_is,  ((t1.[quantity] * t1.price_as_is) * 0.18) AS nShipCost,  0 AS bTax, 0 AS nSalesPersonId, 1.00 AS quantity_quote ,     t1.[quantity] AS nQuantity,   soldto_cost, purchase_cost  FROM tbInventory t1   WHERE t1.id IN (" & gINV_FOR_QUOTE.ToString & ") "
@@ -615,7 +615,7 @@ Partial Public Class frmQuote
 									sSQLShip = "SELECT * FROM tbClientAddresses2 t1  INNER JOIN ref_AddressType t2 on t2.id = t1.nType  WHERE (t1.client_id = " & lblCustId.Text & ")  AND UCase(t2.[description]) = 'SHIPPING'"
 									' The first SHIPPING-type address is used. If the lookup
 									' fails, the customer's own address below is used instead.
-									If globalClass.FillDataSet(sSQLShip, "tbClientAddresses2", dsShipAddress, True) Then
+									If globalClass.GetDataIntoDataSet(sSQLShip, "tbClientAddresses2", dsShipAddress, True) Then
 										bUseClientAddress = False
 										If IsDBNull(dsShipAddress.Tables(0).Rows(0)("address_line_a")) Then
 											lblAddress1.Text = ""
@@ -704,7 +704,7 @@ Partial Public Class frmQuote
 					' An empty line query counts as a failed fill. The grid is then cleared and
 					' bSAVE_inv stays False.
 					If Len(sSQL) > 0 Then
-						bOk = globalClass.FillDataSet(sSQL, sTableName, dsQuote, True)
+						bOk = globalClass.GetDataIntoDataSet(sSQL, sTableName, dsQuote, True)
 					Else
 						bOk = False
 					End If
@@ -792,7 +792,7 @@ Partial Public Class frmQuote
 								sSQLStr = "SELECT DISTINCT t1.id, t1.inventory_id, t1.pic_id, t1.quote_id, t1.picture_name FROM tbQuotesPictures t1 WHERE t1.inventory_id = " & sInvId.ToString & " AND t1.quote_id = '" & Replace(bQUOTE_OPEN_ID2, "'", "''") & "' " & sDocFilter
 							End If
 							sTableName = "tbOpenQuotePictures"
-							bOk = globalClass.FillDataSet(sSQLStr, sTableName, dsOpenQuote, True)
+							bOk = globalClass.GetDataIntoDataSet(sSQLStr, sTableName, dsOpenQuote, True)
 
 							sInvQuote_Pics = ""
 							' Builds names from pic_id plus extension, such as "7.jpg,9.gif".
@@ -914,11 +914,11 @@ Partial Public Class frmQuote
 						dsInvoice = New DataSet
 						iStatusId = 0
 						If bQUOTE_OPEN_INVOICE > 0 Then
-							bOk = globalClass.FillDataSet("SELECT id, nPaid, bReversed, nRefQuoteStatus_Id from tbInvoices WHERE id = " & bQUOTE_OPEN_INVOICE, "tbInvoices", dsInvoice, True)
+							bOk = globalClass.GetDataIntoDataSet("SELECT id, nPaid, bReversed, nRefQuoteStatus_Id from tbInvoices WHERE id = " & bQUOTE_OPEN_INVOICE, "tbInvoices", dsInvoice, True)
 						ElseIf bQUOTE_OPEN_PURCHORDER <> 0 Then
-							bOk = globalClass.FillDataSet("SELECT id, nPaid, bReversed, nRefQuoteStatus_Id from tbInvoices WHERE id = " & bQUOTE_OPEN_PURCHORDER, "tbInvoices", dsInvoice, True)
+							bOk = globalClass.GetDataIntoDataSet("SELECT id, nPaid, bReversed, nRefQuoteStatus_Id from tbInvoices WHERE id = " & bQUOTE_OPEN_PURCHORDER, "tbInvoices", dsInvoice, True)
 						Else
-							bOk = globalClass.FillDataSet("SELECT id, nPaid, bReversed, nRefQuoteStatus_Id from tbInvoices WHERE quote_id = '" & Replace(lblQuoteId.Text.ToString, "'", "''") & "'", "tbInvoices", dsInvoice, True)
+							bOk = globalClass.GetDataIntoDataSet("SELECT id, nPaid, bReversed, nRefQuoteStatus_Id from tbInvoices WHERE quote_id = '" & Replace(lblQuoteId.Text.ToString, "'", "''") & "'", "tbInvoices", dsInvoice, True)
 						End If
 
 						If bOk Then
@@ -1030,7 +1030,7 @@ Partial Public Class frmQuote
 			End If
 
 			sTableName = "tbrefQuoteTemplate"
-			bOk = globalClass.FillDataSet(sSQL, sTableName, dsQuote, True)
+			bOk = globalClass.GetDataIntoDataSet(sSQL, sTableName, dsQuote, True)
 
 			sSQL = ""
 			If bOk Then
@@ -1110,7 +1110,7 @@ Partial Public Class frmQuote
 						sInitials = ""
 						dsEmployee = New DataSet
 						sSQL = "SELECT employee_id, employee_firstname, employee_lastname FROM tbEmployees WHERE employee_id = " & globalClass.sUserId
-						bOk = globalClass.FillDataSet(sSQL, "tbTmpEmpInitials", dsEmployee, True)
+						bOk = globalClass.GetDataIntoDataSet(sSQL, "tbTmpEmpInitials", dsEmployee, True)
 						If bOk Then
 							If Not IsDBNull(dsEmployee.Tables(0).Rows(0)("employee_firstname")) And Not IsDBNull(dsEmployee.Tables(0).Rows(0)("employee_lastname")) Then
 								sInitials = VB.Left(CStr(dsEmployee.Tables(0).Rows(0)("employee_firstname")), 1) & VB.Left(CStr(dsEmployee.Tables(0).Rows(0)("employee_lastname")), 1)

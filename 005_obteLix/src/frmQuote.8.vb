@@ -53,8 +53,8 @@ Partial Public Class frmQuote
             bQUOTE_OPEN_ID2 = lblQuoteId.Text
             globalClass.bQUOTE_OPEN_ID = bQUOTE_OPEN_ID2
 
-            sTime = oGLOBAL_QUOTE.FormatTime(Now.ToShortTimeString())
-            sTimeStamp = oGLOBAL_QUOTE.FormatDate(CStr(Now)) & " " & sTime
+            sTime = oGLOBAL_QUOTE.FormatDBTime(Now.ToShortTimeString())
+            sTimeStamp = oGLOBAL_QUOTE.FormatDBDate(CStr(Now)) & " " & sTime
 
             If cboQuoteTemplate.SelectedValue IsNot Nothing Then
                 nTemplateId = CInt(cboQuoteTemplate.SelectedValue)
@@ -104,7 +104,7 @@ Partial Public Class frmQuote
                 Else
                     sSQL = "SELECT TOP 1 id, quote_id, bINVOICE, bPURCHORDER FROM tbQuotes WHERE  quote_id = '" & lblQuoteId.Text & "' AND (bPURCHORDER = " & nPO_Number & " OR bPURCHORDER IS NULL) "
                 End If
-                bOK = globalClass.OpenTableBySQL(sSQL, "tbQuotes", rsCheckQuote, True)
+                bOK = globalClass.GetDataIntoDataSet(sSQL, "tbQuotes", rsCheckQuote, True)
                 If bOK Then
                     bQuoteExists = True
                 Else
@@ -456,15 +456,15 @@ Partial Public Class frmQuote
                         & sInvQuote_ItemNum2 & "' , '" & sInvQuote_Description & "' , '" & sInvQuote_Detail & "', '" & sInvQuote_Model & "' , '" & sInvQuote_SerNum & "', " _
                         & sInvQuote_Price & ", 1, " & CDbl(sInvQuote_Quantity) & " , " & CDbl(sInvQuote_PriceMod) & " , " & sInvQuote_bTax & " , " & CDbl(sInvQuote_TaxRate) & " , " & CDbl(sInvQuote_ExtendPrice) & " , '" _
                         & sInvQuote_VendorPartNo & "' , '" & sInvQuote_Vendor & "' , '" & sInvQuote_ManufPartNo & "' , '" & sInvQuote_Manuf & "' , '" _
-                        & Replace(CStr(sInvQuote_ShipCost), "'", "''") & "' , " & CDbl(sInvQuote_ShipEdit) & " , '" & Replace(CStr(sInvQuote_PONum), "'", "''") & "' , '" & oGLOBAL_QUOTE.FormatDate(sInvQuote_OrderDate) & "' , '" & Replace(CStr(sInvQuote_UnitWeight), "'", "''") & "' , '" _
+                        & Replace(CStr(sInvQuote_ShipCost), "'", "''") & "' , " & CDbl(sInvQuote_ShipEdit) & " , '" & Replace(CStr(sInvQuote_PONum), "'", "''") & "' , '" & oGLOBAL_QUOTE.FormatDBDate(sInvQuote_OrderDate) & "' , '" & Replace(CStr(sInvQuote_UnitWeight), "'", "''") & "' , '" _
                         & Replace(CStr(sInvQuote_ExtWeight), "'", "''") & "' , " & CDbl(sInvQuote_Cost) & ", " & nPO_Number & ", " & nInvoiceNum & ", '" & Replace(sInvQuote_Status, "'", "''") & "' , '" _
-                        & oGLOBAL_QUOTE.FormatDate(sInvQuote_CloseDate) & "' , " & CDbl(sInvQuote_ProjClosePercent) & " , " & nSalesPersonId & " , '" & sAttachments & "' , '" _
+                        & oGLOBAL_QUOTE.FormatDBDate(sInvQuote_CloseDate) & "' , " & CDbl(sInvQuote_ProjClosePercent) & " , " & nSalesPersonId & " , '" & sAttachments & "' , '" _
                         & sTitle & "' , '" & sSubject & "' , '" & sCompany & "' , '" & sAddress & "' , '" & sCity & "' , '" & sState & "' , '" & sZip & "' , '" & sPhone & "' , '" & sFax & "' , '" _
                         & sEmail & "' , '" & sEmailCC.ToString() & "' , '" & sEmailBCC.ToString() & "' , '" & sWebsite & "' , '" & sHeader & "' , '" & sFooter & "' , '" _
-                        & sSignature & "' , " & sLastUpdatedBy & " , '" & sTimeStamp.ToString() & "', '" & oGLOBAL_QUOTE.FormatDate(CStr(Now)) & "', " & nTemplateId & ", 'A')"
+                        & sSignature & "' , " & sLastUpdatedBy & " , '" & sTimeStamp.ToString() & "', '" & oGLOBAL_QUOTE.FormatDBDate(CStr(Now)) & "', " & nTemplateId & ", 'A')"
 
                     nRecords = 0
-                    bOK = globalClass.ExecuteQuery(sSQL, nRecords, "", "", False)
+                    bOK = globalClass.GetDataAndUpdate(sSQL, nRecords, "", "", False)
                     If bOK Then
                         bInserted = True
                     Else
@@ -500,7 +500,7 @@ Partial Public Class frmQuote
                                     sSQL = "INSERT INTO tbQuotesPictures (inventory_id, pic_id, picture_name, quote_id, last_updated) VALUES (" _
                                         & CInt(nINV_ID) & " , " & CLng(sPicId) & " , '" & Replace(arrPics(nPic).ToString(), "'", "''") & "' , '" & nQuoteId & "', '" & sTimeStamp.ToString() & "')"
                                     nRecords = 0
-                                    bOK = globalClass.ExecuteQuery(sSQL, nRecords, "", "", False)
+                                    bOK = globalClass.GetDataAndUpdate(sSQL, nRecords, "", "", False)
                                 End If
                             Else
                                 MessageBox.Show("The picture file name is too long.  Please check your Inventory record to make sure that there are valid file name extentsions saved for Item # " & nINV_ID.ToString() & "." & vbCrLf & vbCrLf & "For example, the picture must have a valid .JPG or .GIF file extension in the name." & vbCrLf & vbCrLf & "Please try again or contact Support.", "Attaching picture to Quote {1}", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -515,13 +515,13 @@ Partial Public Class frmQuote
                     bSUCCESS = False
                     Dim nEmployeeId As Integer = CInt(globalClass.sUserId)
                     Dim nTypeId As Integer = 4
-                    Dim sDateCreated As String = oGLOBAL_QUOTE.FormatDate(CStr(Now)) & " " & oGLOBAL_QUOTE.FormatTime(CStr(Now))
+                    Dim sDateCreated As String = oGLOBAL_QUOTE.FormatDBDate(CStr(Now)) & " " & oGLOBAL_QUOTE.FormatDBTime(CStr(Now))
                     Dim sHistoryTitle As String = "Generated document # " & nQuoteId.ToString()
                     Dim sHistoryDetails As String = "Items are: " & globalClass.arrInvQuote
                     Dim rsTotal As DataSet = New System.Data.DataSet
 
                     sSQL = "SELECT t1.quote_id, Sum(t1.nExtendPrice) AS nExtendPrice,  Max(t1.nSalesPersonId) AS nSalesPersonId, Max(t1.quote_status) AS quote_status,  Max(t1.quote_proj_close) AS quote_proj_close, Max(t1.quote_forecast_close) AS quote_forecast_close FROM  tbQuotes t1  WHERE t1.quote_id = '" & bQUOTE_OPEN_ID2 & "'  GROUP by t1.quote_id "
-                    bOK = globalClass.OpenTableBySQL(sSQL, "tbQuoteTotal", rsTotal, True)
+                    bOK = globalClass.GetDataIntoDataSet(sSQL, "tbQuoteTotal", rsTotal, True)
                     If bOK Then
                         If Not IsDBNull(rsTotal.Tables(0).Rows(0)("quote_status")) Then
                             sStatus = Replace(CStr(rsTotal.Tables(0).Rows(0)("quote_status")), "'", "''")
@@ -531,7 +531,7 @@ Partial Public Class frmQuote
                         If IsDBNull(rsTotal.Tables(0).Rows(0)("quote_proj_close")) Then
                             sCloseDate = ""
                         Else
-                            sCloseDate = oGLOBAL_QUOTE.FormatDate(CStr(rsTotal.Tables(0).Rows(0)("quote_proj_close")))
+                            sCloseDate = oGLOBAL_QUOTE.FormatDBDate(CStr(rsTotal.Tables(0).Rows(0)("quote_proj_close")))
                         End If
                         If Not IsDBNull(rsTotal.Tables(0).Rows(0)("quote_forecast_close")) Then
                             nForecast = CDbl(rsTotal.Tables(0).Rows(0)("quote_forecast_close"))
@@ -553,7 +553,7 @@ Partial Public Class frmQuote
                             If rsTotal IsNot Nothing Then
                                 rsTotal.Clear()
                             End If
-                            bOK = globalClass.OpenTableBySQL(sSQL, "tbQuoteTotal", rsTotal, True)
+                            bOK = globalClass.GetDataIntoDataSet(sSQL, "tbQuoteTotal", rsTotal, True)
                             If bOK Then
                                 If IsDBNull(rsTotal.Tables(0).Rows(0)("sName")) Then
                                     sSalesPersonName = ""
@@ -588,7 +588,7 @@ Partial Public Class frmQuote
                     End If
 
                     nRecords = 0
-                    bOK = globalClass.ExecuteQuery(sSQL, nRecords, "", "", True)
+                    bOK = globalClass.GetDataAndUpdate(sSQL, nRecords, "", "", True)
                     If bOK Then
                         bSUCCESS = True
                     Else
@@ -600,7 +600,7 @@ Partial Public Class frmQuote
                         If Len(globalClass.gQUOTE_MAX_ID) > 0 Then
                             sSQL = "UPDATE refQuoteMax_Mask SET nMax = " & globalClass.gQUOTE_MAX_ID
                             nRecords = 0
-                            bOK = globalClass.ExecuteQuery(sSQL, nRecords, "", "", False)
+                            bOK = globalClass.GetDataAndUpdate(sSQL, nRecords, "", "", False)
                         End If
 
                         'create the print and email files
@@ -667,7 +667,7 @@ Partial Public Class frmQuote
                             If Not globalClass.gCHECK_ONLINE Then
                                 sSQL = "UPDATE tbClientInfo SET sOfflineStatus = 'M' WHERE id = " & CInt(nCUST_ID)
                                 nRecords = 0
-                                bOK = globalClass.ExecuteQuery(sSQL, nRecords, "", "", False)
+                                bOK = globalClass.GetDataAndUpdate(sSQL, nRecords, "", "", False)
                             End If
                         Else
                             sMsg = "Successfully saved document #" & nQuoteId.ToString() & "."
@@ -678,7 +678,7 @@ Partial Public Class frmQuote
                             If Not globalClass.gCHECK_ONLINE Then
                                 sSQL = "UPDATE tbClientInfo SET sOfflineStatus = 'M' WHERE id = " & CInt(nCUST_ID)
                                 nRecords = 0
-                                bOK = globalClass.ExecuteQuery(sSQL, nRecords, "", "", False)
+                                bOK = globalClass.GetDataAndUpdate(sSQL, nRecords, "", "", False)
                             End If
                         End If
                     Else
@@ -713,33 +713,33 @@ Partial Public Class frmQuote
                         rsAuditInsert.Clear()
                     End If
 
-                    bOK = globalClass.OpenTableBySQL(sSQL, "tmpInsertQuoteAudit", rsAuditInsert, True)
+                    bOK = globalClass.GetDataIntoDataSet(sSQL, "tmpInsertQuoteAudit", rsAuditInsert, True)
                     If bOK Then
                         sSQL = "SELECT id FROM tbQuotes_Audit WHERE quote_id = '" & nQuoteId.ToString() & "' AND (bINVOICE = " & nInvoiceNum & " OR bINVOICE IS NULL) AND (bPURCHORDER = " & nPO_Number & " OR bPURCHORDER IS NULL) "
-                        bOK = globalClass.OpenTableBySQL(sSQL, "tmpDeleteQuoteAudit", rsAuditDelete, True)
+                        bOK = globalClass.GetDataIntoDataSet(sSQL, "tmpDeleteQuoteAudit", rsAuditDelete, True)
                         If bOK Then
                             sSQL = "DELETE FROM tbQuotes_Audit WHERE quote_id = '" & nQuoteId.ToString() & "' AND (bINVOICE = " & nInvoiceNum & " OR bINVOICE IS NULL) AND (bPURCHORDER = " & nPO_Number & " OR bPURCHORDER IS NULL) "
                             nRecords = 0
-                            bOK = globalClass.ExecuteQuery(sSQL, nRecords, "", "", False)
+                            bOK = globalClass.GetDataAndUpdate(sSQL, nRecords, "", "", False)
                         End If
 
                         sSQL = "INSERT INTO tbQuotes_Audit SELECT * FROM tbQuotes WHERE quote_id = '" & nQuoteId.ToString() & "' AND (bINVOICE = " & nInvoiceNum & " OR bINVOICE IS NULL) AND (bPURCHORDER = " & nPO_Number & " OR bPURCHORDER IS NULL) "
                         nRecords = 0
-                        bOK = globalClass.ExecuteQuery(sSQL, nRecords, "", "", False)
+                        bOK = globalClass.GetDataAndUpdate(sSQL, nRecords, "", "", False)
                     End If
 
                     sSQL = "DELETE FROM tbQuotesPictures WHERE quote_id = '" & nQuoteId.ToString() & "' AND (bINVOICE = " & nInvoiceNum & " OR bINVOICE IS NULL) AND (bPURCHORDER = " & nPO_Number & " OR bPURCHORDER IS NULL) "
                     nRecords = 0
-                    bOK = globalClass.ExecuteQuery(sSQL, nRecords, "", "", False)
+                    bOK = globalClass.GetDataAndUpdate(sSQL, nRecords, "", "", False)
 
                     sSQL = "DELETE FROM tbQuotes WHERE quote_id = '" & nQuoteId.ToString() & "' AND (bINVOICE = " & nInvoiceNum & " OR bINVOICE IS NULL) AND (bPURCHORDER = " & nPO_Number & " OR bPURCHORDER IS NULL) "
                     nRecords = 0
-                    bOK = globalClass.ExecuteQuery(sSQL, nRecords, "", "", False)
+                    bOK = globalClass.GetDataAndUpdate(sSQL, nRecords, "", "", False)
 
                     If bOK And bSaveAudit Then
                         sSQL = "INSERT INTO tbQuotesPictures_Audit SELECT * FROM tbQuotesPictures WHERE quote_id = '" & nQuoteId.ToString() & "' AND (bINVOICE = " & nInvoiceNum & " OR bINVOICE IS NULL) AND (bPURCHORDER = " & nPO_Number & " OR bPURCHORDER IS NULL) "
                         nRecords = 0
-                        bOK = globalClass.ExecuteQuery(sSQL, nRecords, "", "", False)
+                        bOK = globalClass.GetDataAndUpdate(sSQL, nRecords, "", "", False)
                         If bOK Then
                             bSUCCESS = True
                         Else
@@ -752,14 +752,14 @@ Partial Public Class frmQuote
                 Else
                     sSQL = "DELETE FROM tbQuotes WHERE quote_id = '" & nQuoteId & "' AND (bINVOICE = " & nInvoiceNum & " OR bINVOICE IS NULL) AND (bPURCHORDER = " & nPO_Number & " OR bPURCHORDER IS NULL) "
                     nRecords = 0
-                    bOK = globalClass.ExecuteQuery(sSQL, nRecords, "", "", False)
+                    bOK = globalClass.GetDataAndUpdate(sSQL, nRecords, "", "", False)
                     If Not bOK Then
                         MessageBox.Show("Error updating Quote# " & nQuoteId.ToString() & " in database.  Please try again.", "Updating Quoted Inventory - Audit Information {2}", MessageBoxButtons.OK, MessageBoxIcon.Information)
                         bSUCCESS = False
                     Else
                         sSQL = "DELETE FROM tbQuotesPictures WHERE quote_id = '" & nQuoteId.ToString() & "' AND (bINVOICE = " & nInvoiceNum & " OR bINVOICE IS NULL) AND (bPURCHORDER = " & nPO_Number & " OR bPURCHORDER IS NULL) "
                         nRecords = 0
-                        bOK = globalClass.ExecuteQuery(sSQL, nRecords, "", "", False)
+                        bOK = globalClass.GetDataAndUpdate(sSQL, nRecords, "", "", False)
                         If bOK Then
                             bSUCCESS = True
                         Else
@@ -1035,15 +1035,15 @@ Partial Public Class frmQuote
                             & sInvQuote_ItemNum2 & "' , '" & sInvQuote_Description & "' , '" & sInvQuote_Detail & "', '" & sInvQuote_Model & "' , '" & sInvQuote_SerNum & "', " _
                             & sInvQuote_Price & ", 1, " & CDbl(sInvQuote_Quantity) & " , " & CDbl(sInvQuote_PriceMod) & " , " & sInvQuote_bTax & " , " & CDbl(sInvQuote_TaxRate) & " , " & CDbl(sInvQuote_ExtendPrice) & " , '" _
                             & sInvQuote_VendorPartNo & "' , '" & sInvQuote_Vendor & "' , '" & sInvQuote_ManufPartNo & "' , '" & sInvQuote_Manuf & "' , '" _
-                            & Replace(CStr(sInvQuote_ShipCost), "'", "''") & "' , " & CDbl(sInvQuote_ShipEdit) & " , '" & Replace(CStr(sInvQuote_PONum), "'", "''") & "' , '" & oGLOBAL_QUOTE.FormatDate(sInvQuote_OrderDate) & "' , '" & Replace(CStr(sInvQuote_UnitWeight), "'", "''") & "' , '" _
+                            & Replace(CStr(sInvQuote_ShipCost), "'", "''") & "' , " & CDbl(sInvQuote_ShipEdit) & " , '" & Replace(CStr(sInvQuote_PONum), "'", "''") & "' , '" & oGLOBAL_QUOTE.FormatDBDate(sInvQuote_OrderDate) & "' , '" & Replace(CStr(sInvQuote_UnitWeight), "'", "''") & "' , '" _
                             & Replace(CStr(sInvQuote_ExtWeight), "'", "''") & "' , " & CDbl(sInvQuote_Cost) & " , " & nPO_Number & " , " & nInvoiceNum & " , '" & Replace(sInvQuote_Status, "'", "''") & "' , '" _
-                            & oGLOBAL_QUOTE.FormatDate(sInvQuote_CloseDate) & "' , " & CDbl(sInvQuote_ProjClosePercent) & " , " & nSalesPersonId & " , '" & sAttachments & "' , '" _
+                            & oGLOBAL_QUOTE.FormatDBDate(sInvQuote_CloseDate) & "' , " & CDbl(sInvQuote_ProjClosePercent) & " , " & nSalesPersonId & " , '" & sAttachments & "' , '" _
                             & sTitle & "' , '" & sSubject & "' , '" & sCompany & "' , '" & sAddress & "' , '" & sCity & "' , '" & sState & "' , '" & sZip & "' , '" & sPhone & "' , '" & sFax & "' , '" _
                             & sEmail & "' , '" & sEmailCC.ToString() & "' , '" & sEmailBCC.ToString() & "' , '" & sWebsite & "' , '" & sHeader & "' , '" & sFooter & "' , '" _
-                            & sSignature & "' , " & sLastUpdatedBy & " , '" & sTimeStamp.ToString() & "', '" & oGLOBAL_QUOTE.FormatDate(lblDateCreated.Text) & "', " & nTemplateId & ", 'A')"
+                            & sSignature & "' , " & sLastUpdatedBy & " , '" & sTimeStamp.ToString() & "', '" & oGLOBAL_QUOTE.FormatDBDate(lblDateCreated.Text) & "', " & nTemplateId & ", 'A')"
 
                         nRecords = 0
-                        bOK = globalClass.ExecuteQuery(sSQL, nRecords, "", "", False)
+                        bOK = globalClass.GetDataAndUpdate(sSQL, nRecords, "", "", False)
                         If Not bOK Then
                             bInserted = False
                         Else
@@ -1071,12 +1071,12 @@ Partial Public Class frmQuote
                             rsPics = New System.Data.DataSet
 
                             sSQL = "SELECT id, pic_id, inventory_id FROM tbQuotesPictures WHERE quote_id = '" & nQuoteId.ToString() & "' AND inventory_id = " & CInt(nINV_ID) & " AND (bINVOICE = " & nInvoiceNum & " OR bINVOICE IS NULL) AND (bPURCHORDER = " & nPO_Number & " OR bPURCHORDER IS NULL) "
-                            bOK = globalClass.OpenTableBySQL(sSQL, "checkPics", rsPics, True)
+                            bOK = globalClass.GetDataIntoDataSet(sSQL, "checkPics", rsPics, True)
                             If bOK Then
                                 If rsPics.Tables(0).Rows.Count > 1 Then
                                     sSQL = "DELETE FROM tbQuotesPictures WHERE quote_id = '" & nQuoteId.ToString() & "' AND inventory_id = " & CInt(nINV_ID) & " AND (bINVOICE = " & nInvoiceNum & " OR bINVOICE IS NULL) AND (bPURCHORDER = " & nPO_Number & " OR bPURCHORDER IS NULL) "
                                     nRecords = 0
-                                    bOK = globalClass.ExecuteQuery(sSQL, nRecords, "", "", False)
+                                    bOK = globalClass.GetDataAndUpdate(sSQL, nRecords, "", "", False)
                                     Exit For
                                 End If
                             End If
@@ -1097,7 +1097,7 @@ Partial Public Class frmQuote
                                         sSQL = "INSERT INTO tbQuotesPictures (inventory_id, pic_id, picture_name, quote_id, last_updated) VALUES (" _
                                             & CInt(nINV_ID) & " , " & CLng(sPicId) & " , '" & Replace(arrPics(nPic).ToString(), "'", "''") & "' , '" & nQuoteId.ToString() & "', '" & sTimeStamp.ToString() & "')"
                                         nRecords = 0
-                                        bOK = globalClass.ExecuteQuery(sSQL, nRecords, "", "", False)
+                                        bOK = globalClass.GetDataAndUpdate(sSQL, nRecords, "", "", False)
                                     End If
                                 Else
                                     MessageBox.Show("The picture file name is too long.  Please check your Inventory record to make sure that there are valid file name extentsions saved for Item # " & nINV_ID.ToString() & "." & vbCrLf & vbCrLf & "For example, the picture must have a valid .JPG or .GIF file extension in the name." & vbCrLf & vbCrLf & "Please try again or contact Support.", "Attaching picture to document {2}", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -1113,13 +1113,13 @@ Partial Public Class frmQuote
                     bSUCCESS = False
                     Dim nEmployeeId As Integer = CInt(globalClass.sUserId)
                     Dim nTypeId As Integer = 4
-                    Dim sDateCreated As String = oGLOBAL_QUOTE.FormatDate(CStr(Now)) & " " & oGLOBAL_QUOTE.FormatTime(CStr(Now))
+                    Dim sDateCreated As String = oGLOBAL_QUOTE.FormatDBDate(CStr(Now)) & " " & oGLOBAL_QUOTE.FormatDBTime(CStr(Now))
                     Dim sHistoryTitle As String = "Updated document # " & bQUOTE_OPEN_ID2.ToString()
                     Dim sHistoryDetails As String = "Items are: " & globalClass.arrInvQuote
                     Dim rsTotal As DataSet = New System.Data.DataSet
 
                     sSQL = "SELECT t1.quote_id, Sum(t1.nExtendPrice) AS nExtendPrice,  Max(t1.nSalesPersonId) AS nSalesPersonId, Max(t1.quote_status) AS quote_status,  Max(t1.quote_proj_close) AS quote_proj_close, Max(t1.quote_forecast_close) AS quote_forecast_close FROM  tbQuotes t1  WHERE t1.quote_id = '" & bQUOTE_OPEN_ID2 & "'  GROUP by t1.quote_id "
-                    bOK = globalClass.OpenTableBySQL(sSQL, "tbQuoteTotal", rsTotal, True)
+                    bOK = globalClass.GetDataIntoDataSet(sSQL, "tbQuoteTotal", rsTotal, True)
                     If bOK Then
                         If IsDBNull(rsTotal.Tables(0).Rows(0)("quote_status")) Then
                             sStatus = ""
@@ -1127,7 +1127,7 @@ Partial Public Class frmQuote
                             sStatus = Replace(CStr(rsTotal.Tables(0).Rows(0)("quote_status")), "'", "''")
                         End If
                         If Not IsDBNull(rsTotal.Tables(0).Rows(0)("quote_proj_close")) Then
-                            sCloseDate = oGLOBAL_QUOTE.FormatDate(CStr(rsTotal.Tables(0).Rows(0)("quote_proj_close")))
+                            sCloseDate = oGLOBAL_QUOTE.FormatDBDate(CStr(rsTotal.Tables(0).Rows(0)("quote_proj_close")))
                         Else
                             sCloseDate = ""
                         End If
@@ -1151,7 +1151,7 @@ Partial Public Class frmQuote
                             If rsTotal IsNot Nothing Then
                                 rsTotal.Clear()
                             End If
-                            bOK = globalClass.OpenTableBySQL(sSQL, "tbQuoteTotal", rsTotal, True)
+                            bOK = globalClass.GetDataIntoDataSet(sSQL, "tbQuoteTotal", rsTotal, True)
                             If Not bOK Then
                                 sSalesPersonName = ""
                             ElseIf IsDBNull(rsTotal.Tables(0).Rows(0)("sName")) Then
@@ -1184,7 +1184,7 @@ Partial Public Class frmQuote
                     End If
 
                     nRecords = 0
-                    bOK = globalClass.ExecuteQuery(sSQL, nRecords, "", "", True)
+                    bOK = globalClass.GetDataAndUpdate(sSQL, nRecords, "", "", True)
                     If bOK Then
                         bSUCCESS = True
                     Else
@@ -1259,7 +1259,7 @@ Partial Public Class frmQuote
                             If Not globalClass.gCHECK_ONLINE Then
                                 sSQL = "UPDATE tbClientInfo SET sOfflineStatus = 'M' WHERE id = " & CInt(nCUST_ID)
                                 nRecords = 0
-                                bOK = globalClass.ExecuteQuery(sSQL, nRecords, "", "", False)
+                                bOK = globalClass.GetDataAndUpdate(sSQL, nRecords, "", "", False)
                             End If
                         Else
                             notePopup = NotificationWindow1.Notify("Successfully updated document #" & bQUOTE_OPEN_ID2.ToString() & ".")
@@ -1269,7 +1269,7 @@ Partial Public Class frmQuote
                             If Not globalClass.gCHECK_ONLINE Then
                                 sSQL = "UPDATE tbClientInfo SET sOfflineStatus = 'M' WHERE id = " & CInt(nCUST_ID)
                                 nRecords = 0
-                                bOK = globalClass.ExecuteQuery(sSQL, nRecords, "", "", False)
+                                bOK = globalClass.GetDataAndUpdate(sSQL, nRecords, "", "", False)
                             End If
                         End If
                     Else
@@ -1291,7 +1291,7 @@ Partial Public Class frmQuote
                 If Not globalClass.gCHECK_ONLINE Then
                     Dim rsOffline As DataSet = New System.Data.DataSet
                     nRecords = 0
-                    bOK = globalClass.ExecuteQuery("UPDATE tbClientInfo SET sOfflineStatus = 'M' WHERE id = " & nCUST_ID, nRecords, "", "", False)
+                    bOK = globalClass.GetDataAndUpdate("UPDATE tbClientInfo SET sOfflineStatus = 'M' WHERE id = " & nCUST_ID, nRecords, "", "", False)
                     If rsOffline IsNot Nothing Then
                         rsOffline = Nothing
                     End If

@@ -27,7 +27,7 @@ Partial Public Class frmQuote
                 ' reminder for any id sharing that prefix. Quotes are doubled for the literal.
                 ' An id with no dot makes Mid raise, and the outer handler then returns "".
                 SQL = "SELECT * FROM Appointment WHERE quote_id LIKE '" & Replace(Mid(bQUOTE_OPEN_ID2, 1, InStr(bQUOTE_OPEN_ID2, ".", CompareMethod.Text) - 1), "'", "''") & "%' AND cust_id = " & custId.ToString
-                recFound = globalClass.getRecord(SQL, "tbCalendarReminder", dsReminder, True)
+                recFound = globalClass.GetDataIntoDataSet(SQL, "tbCalendarReminder", dsReminder, True)
 
                 If recFound Then
                     'There is a record, update it.
@@ -98,7 +98,7 @@ Partial Public Class frmQuote
                         If ds.HasChanges Then
                             conn.Open()
                             command.Connection = conn
-                            startTime = oGLOBAL_QUOTE.FormatSqlDate(d) & " 08:00:00"
+                            startTime = oGLOBAL_QUOTE.FormatDBDate(d) & " 08:00:00"
                             ' The appointment key becomes appointment_guid. The quote id,
                             ' subject and text are passed as parameters rather than joined
                             ' into the SQL.
@@ -109,7 +109,7 @@ Partial Public Class frmQuote
                                                        "alarm_reminder, " &
                                                        "appointment_guid, cust_id, isflagged, [length], provider_guid, quote_id, start_date, start_time, [subject], [text], [visible], [priority], [maxlength], [minlength], time_stamp, employee_id) " &
                                                    "VALUES (" &
-                                                       "True,True,True,-10,'" & App.Key.ToString & "'," & custId.ToString & ",True," & 30 & ",'" & globalClass.sUserId.ToString & "',:quote_id,'" & oGLOBAL_QUOTE.FormatSqlDate(d) & "','" & startTime & "',:subject,:text,True,False," & -1 & "," & -1 & ",'" & startTime & "'," & globalClass.sUserId & ")"
+                                                       "True,True,True,-10,'" & App.Key.ToString & "'," & custId.ToString & ",True," & 30 & ",'" & globalClass.sUserId.ToString & "',:quote_id,'" & oGLOBAL_QUOTE.FormatDBDate(d) & "','" & startTime & "',:subject,:text,True,False," & -1 & "," & -1 & ",'" & startTime & "'," & globalClass.sUserId & ")"
                             command.Parameters.Add(New Advantage.Data.Provider.AdsParameter("quote_id", bQUOTE_OPEN_ID2.ToString))
                             command.Parameters.Add(New Advantage.Data.Provider.AdsParameter("subject", App.Subject.ToString))
                             command.Parameters.Add(New Advantage.Data.Provider.AdsParameter("text", App.Text.ToString))

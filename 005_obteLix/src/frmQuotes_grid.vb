@@ -229,7 +229,7 @@ Partial Public Class frmQuote
                 sPriceCol = "t1.price_as_is"
             End If
 
-            bRES = globalClass.getSHIPPING_rates(sShipRate, sShipVia, nShipPercent)
+            bRES = globalClass.GetUnitPrice(sShipRate, sShipVia, nShipPercent)
 
             ' With sID given, sID is a grid row index; sText decides which cell of that row is
             ' read and which inventory column it is matched against.
@@ -299,7 +299,7 @@ Partial Public Class frmQuote
                         sSQL = "SELECT TOP 1 t1.id, t1.item_num, t1.quantity, t1.manufacturer, " & sPriceCol & ", ((t1.quantity * " & sShipRate & ") * " & (nShipPercent / 100) & ") AS nShipCost, soldto_cost, purchase_cost FROM tbInventory t1 WHERE t1.id = " & sqlIdLiteral(itemsTMP(iJ))
                     End If
 
-                    bRES = globalClass.getQUOTE_SHIPPING_data_REV1(sSQL, "tbQuotes", dsFIND, True)
+                    bRES = globalClass.GetDataIntoDataSet(sSQL, "tbQuotes", dsFIND, True)
 
                     If Len(sID) > 0 Then
                         If bRES Then
@@ -340,7 +340,7 @@ Partial Public Class frmQuote
                         vendor_id = ""
                         sfSOVQUOTE = ""
                         DATE_FULFILLED = ""
-                        DateREQ = oGLOBAL_QUOTE.InvoiceCreationDate(CStr(Now))
+                        DateREQ = oGLOBAL_QUOTE.FormatDBDate(CStr(Now))
                         POQTY_MFG = ""
                         sfBookDONE_invoice = ""
                         n_InvCost = ""
@@ -362,7 +362,7 @@ Partial Public Class frmQuote
                         sfSOVQUOTE = ""
                         sMFG = ""
                         DATE_FULFILLED = ""
-                        DateREQ = oGLOBAL_QUOTE.InvoiceCreationDate(CStr(Now))
+                        DateREQ = oGLOBAL_QUOTE.FormatDBDate(CStr(Now))
                         POQTY_MFG = ""
                         sfBookDONE_invoice = ""
                         n_InvCost = ""

@@ -118,7 +118,7 @@ Public Class frmRegister
                     sMessage = "You are continuing in trial mode and you will have " & nDays & " uses left next time that you run SING."
 
             End Select
-            bResult = globalClass.ExecuteSQLStatement(strSQL, 0, "", "", False)
+            bResult = globalClass.GetDataAndUpdate(strSQL, 0, "", "", False)
             If bResult Then
                 MessageBox.Show(sMessage, "Registration", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Me.Close()

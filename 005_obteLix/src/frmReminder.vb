@@ -37,7 +37,7 @@ Public Class frmReminder
             "WHERE t1.remind_date <= #" & Now() & "# AND t1.remind_time <= #" & sCurrRemindTime & "#" & _
             " AND t1.remind_done = 0"
 
-			bNewData = oGETDATA.GetData(sFilter, "tbCustReminders", oDS, True)
+			bNewData = oGETDATA.GetDataIntoDataSet(sFilter, "tbCustReminders", oDS, True)
 
 			_dtCustReminders.Clear()
 			For iCnt = 0 To oDS.Tables(0).Rows.Count - 1
@@ -131,7 +131,7 @@ Public Class frmReminder
             End If
             If Len(sList) > 0 Then
                 Dim sSQL As String = "UPDATE tbClientHistory SET remind_done = 1 WHERE  history_id IN (" + sList + ")"
-				Dim bRetVal As Boolean = oGETDATA.UpdateData(sSQL, 0, "", "", False)
+				Dim bRetVal As Boolean = oGETDATA.GetDataAndUpdate(sSQL, 0, "", "", False)
                 If bRetVal Then
                     Return True
                 Else

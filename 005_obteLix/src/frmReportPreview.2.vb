@@ -189,7 +189,7 @@ Partial Public Class frmReportPreview
             ' -------------------------------------------------------------------------
             SQLSTRING = "SELECT t1.id, t1.sDescription, t1.nOrder FROM refREPORT_GROUPS t1  ORDER BY t1.nOrder"
             SELECTFROM = "refREPORT_GROUPS"
-            isDATAAVAILABLE = globalClass.fn_RETURN_DATASET(SQLSTRING, SELECTFROM, dsTMP, True)
+            isDATAAVAILABLE = globalClass.GetDataIntoDataSet(SQLSTRING, SELECTFROM, dsTMP, True)
 
             treeReportViewer.BeginUpdate()
             treeReportViewer.Nodes.Clear()
@@ -212,7 +212,7 @@ Partial Public Class frmReportPreview
                 SELECTFROM = "refREPORTS"
                 ' The same DataSet is passed for every group, and Tables(0) is read as this
                 ' group's report rows.
-                isDATAAVAILABLE = globalClass.fn_RETURN_DATASET(SQLSTRING, SELECTFROM, dsTREE_SUBSET, True)
+                isDATAAVAILABLE = globalClass.GetDataIntoDataSet(SQLSTRING, SELECTFROM, dsTREE_SUBSET, True)
 
                 ' - create the children nodes from the subrecords of the group
                 For x As Integer = 0 To dsTREE_SUBSET.Tables(0).Rows.Count - 1

@@ -43,13 +43,13 @@ Partial Public Class frmReportPreview
           End Try
 
           Try
-              sStartDate = frmMain.oGLOBAL_CLASS.GetLocalDateFromUTC(FormatDateTime(CDate(iStartDate), DateFormat.ShortDate)) & " 00:00:00 "
+              sStartDate = frmMain.oGLOBAL_CLASS.FormatDBDate(FormatDateTime(CDate(iStartDate), DateFormat.ShortDate)) & " 00:00:00 "
           Catch ex As Exception
               sStartDate = iStartDate & " 00:00:00 "
           End Try
 
           Try
-              sEndDate = frmMain.oGLOBAL_CLASS.GetLocalDateFromUTC(FormatDateTime(CDate(sEndDate), DateFormat.ShortDate)) & " 11:59:59 "
+              sEndDate = frmMain.oGLOBAL_CLASS.FormatDBDate(FormatDateTime(CDate(sEndDate), DateFormat.ShortDate)) & " 11:59:59 "
           Catch ex As Exception
               sEndDate = sEndDate & " 11:59:59 "
           End Try

@@ -62,7 +62,7 @@ Public Class frmSearch_CustomerType
             sRS = "tbCustomerCategories"
 
 
-            bAns = oCustSearchType.FillDisconnectedDataSetEX(sSQL, sRS, rsData, True)
+            bAns = oCustSearchType.GetDataIntoDataSet(sSQL, sRS, rsData, True)
 
             ' Repainting and check handling are switched off while the whole tree is rebuilt.
             treeCustomerSearch.BeginUpdate()
@@ -80,7 +80,7 @@ Public Class frmSearch_CustomerType
                     " WHERE (t2.active = 1 And t2.custcat_id = " & iID & ")"
                 sRS2 = "tbCustomerSubCategories"
 
-                bAns = oCustSearchType.FillDisconnectedDataSetEX(sSQL2, sRS2, rsSub, True)
+                bAns = oCustSearchType.GetDataIntoDataSet(sSQL2, sRS2, rsSub, True)
 
                 For n = 0 To rsSub.Tables(0).Rows.Count - 1
                     NodeX.Nodes.Add(rsSub.Tables(0).Rows(n).Item("custsubcat_name").ToString)

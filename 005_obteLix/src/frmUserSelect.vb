@@ -151,7 +151,7 @@ Public Class frmUserSelect
                     "employee_lastname " + _
                     "FROM tbEmployees "
 
-            bGET_DATA = globalClass.GET_SQLSERVER_DATA(sSQL, "tbUserSelect", oDS, True)
+            bGET_DATA = globalClass.GetDataIntoDataSet(sSQL, "tbUserSelect", oDS, True)
 
             Me.lstUserSelect.Items.Clear()
 

@@ -41,7 +41,7 @@ Partial Module modQuickBooks
             ' Only the first ap_ItemType row is read, and it selects the kind of QuickBooks item
             ' (1 inventory to 5 other charge). If the read fails, the item is treated as
             ' inventory.
-            bWasError = globalClass.GetDataSet_AP(sSQL, "ap_ItemType", db, True)
+            bWasError = globalClass.GetDataIntoDataSet(sSQL, "ap_ItemType", db, True)
             If Not bWasError Then
                 nItemType = 1
             Else
@@ -67,7 +67,7 @@ Partial Module modQuickBooks
 
             ' GetDataSet_AP returns False when the read fails, and the function then exits
             ' returning False.
-            bWasError = globalClass.GetDataSet_AP(sSQL, "refInventoryCategory", ds, True)
+            bWasError = globalClass.GetDataIntoDataSet(sSQL, "refInventoryCategory", ds, True)
             If Not bWasError Then
                 ' Error 
                 GoTo qb_exit
@@ -238,7 +238,7 @@ Partial Module modQuickBooks
                         sSQL = "UPDATE tbInventory SET quickbooks_id = '" & sItem_ListId.ToString.Replace("'", "''") & "'  WHERE id = " & nInvId.ToString
                 End Select
 
-                bWasError = globalClass.ExecuteSQL_AP(sSQL, 0, "", "", False)
+                bWasError = globalClass.GetDataAndUpdate(sSQL, 0, "", "", False)
             End If
 
             If bErrorOccurred Then

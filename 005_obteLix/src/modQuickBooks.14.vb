@@ -55,7 +55,7 @@ Partial Module modQuickBooks
             ' The query uses inner joins to the customer, shipping and terms tables. An invoice
             ' whose cust_id, shipping_id or terms_id has no matching row returns nothing and stops
             ' here.
-            bExists = globalClass.GetDataSet(sSql, "tbInvoiceDetail", rsInv, True)
+            bExists = globalClass.GetDataIntoDataSet(sSql, "tbInvoiceDetail", rsInv, True)
             If bExists = False Then
                 MessageBox.Show("There were problems sending Invoice.  Please try again - {BuildInvoiceAddRq}" & vbCrLf & vbCrLf & "If the problem persists, please contact Support.", "Invoice Send [5]", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub
@@ -283,7 +283,7 @@ Partial Module modQuickBooks
                     ' QB_ItemExists call as the parent. sMSG builds the colon-joined full name.
                     ' For example, category "Parts" and subcategory "Bolts" give "Parts:Bolts".
                     sSql = "SELECT * FROM refInventoryCategory WHERE id = " & nCat_Id.ToString
-                    bExists = globalClass.GetDataSet(sSql, "tbInv_Cat", rsItem, True)
+                    bExists = globalClass.GetDataIntoDataSet(sSql, "tbInv_Cat", rsItem, True)
                     If bExists = True Then
                         If IsDBNull(rsItem.Tables(0).Rows(0).Item("quickbooks_id")) = False Then
                             sInvCatListId = rsItem.Tables(0).Rows(0).Item("quickbooks_id").ToString
@@ -318,7 +318,7 @@ Partial Module modQuickBooks
                         ' comes back, level 2 is skipped and the item is checked with the
                         ' category's ListID as its parent.
                         sSql = "SELECT * FROM refInventorySubCategory WHERE id = " & nSubCat_Id.ToString & " AND invcat_id = " & nCat_Id.ToString
-                        bExists = globalClass.GetDataSet(sSql, "tbInv_SubCat", rsItem, True)
+                        bExists = globalClass.GetDataIntoDataSet(sSql, "tbInv_SubCat", rsItem, True)
                         If bExists = True Then
                             If IsDBNull(rsItem.Tables(0).Rows(0).Item("quickbooks_id")) = False Then
                                 sInvSubCatListId = rsItem.Tables(0).Rows(0).Item("quickbooks_id").ToString
@@ -425,7 +425,7 @@ Partial Module modQuickBooks
                     rsPriceMod = New DataSet
                     sDiscountType = "Amount"
                     sSql = "SELECT id, nPriceDiscount from refQuotePriceMods WHERE id = " & nPriceMod.ToString
-                    bExists = globalClass.GetDataSet(sSql, "refPriceMod", rsPriceMod, True)
+                    bExists = globalClass.GetDataIntoDataSet(sSql, "refPriceMod", rsPriceMod, True)
                     If bExists = True Then
                         If rsPriceMod.Tables(0).Rows(0).Item("nPriceDiscount") Is Nothing = False Then
                             If IsDBNull(rsPriceMod.Tables(0).Rows(0).Item("nPriceDiscount")) = False Then
@@ -473,7 +473,7 @@ Partial Module modQuickBooks
                 ' the id stays inside the SQL string literal.
                 If Len(sInvTxnId) > 0 And bINSERT Then
                     sSql = "UPDATE tbInvoices SET quickbooks_id = '" & sInvTxnId.ToString.Replace("'", "''") & "' WHERE id = " & nInvoiceId.ToString
-                    bExists = globalClass.ExecuteSql(sSql, 0, "", "", False)
+                    bExists = globalClass.GetDataAndUpdate(sSql, 0, "", "", False)
                 End If
                 bERROR = False
             Else

@@ -44,7 +44,7 @@ Partial Module modQuickBooks
                 "INNER JOIN refInvoiceTerms t4 ON t1.terms_id=t4.id  WHERE t1.cust_id=" & nCustId.ToString & " AND t1.id=" & nInvoiceId.ToString
             ' Only the first row is read. The query keys on both customer and invoice id, so an
             ' invoice under another customer is not found.
-            bFound = globalClass.GetData(sSQL, "tbInvoiceDetail", oRst, True)
+            bFound = globalClass.GetDataIntoDataSet(sSQL, "tbInvoiceDetail", oRst, True)
 
             If bFound = False Then
                 ' If the header is missing, the method leaves here and nothing is sent.
@@ -282,7 +282,7 @@ Partial Module modQuickBooks
                 ''''Category name''''
                 sSQL = "SELECT * FROM refInventoryCategory WHERE id = " & nCat.ToString
 
-                bFound = globalClass.GetData(sSQL, "tbInv_Cat", oDs_item, True)
+                bFound = globalClass.GetDataIntoDataSet(sSQL, "tbInv_Cat", oDs_item, True)
 
                 If bFound = True Then
                     If IsDBNull(oDs_item.Tables(0).Rows(0)("quickbooks_id")) = False Then sQBcat_ListId = oDs_item.Tables(0).Rows(0)("quickbooks_id").ToString() Else sQBcat_ListId = ""
@@ -305,7 +305,7 @@ Partial Module modQuickBooks
                     ''''Sub-category name''''
                     sSQL = "SELECT * FROM refInventorySubCategory WHERE id = " & nSubCat.ToString & " AND invcat_id = " & nCat.ToString
 
-                    bFound = globalClass.GetData(sSQL, "tbInv_SubCat", oDs_item, True)
+                    bFound = globalClass.GetDataIntoDataSet(sSQL, "tbInv_SubCat", oDs_item, True)
 
                     If bFound = True Then
                         If IsDBNull(oDs_item.Tables(0).Rows(0)("quickbooks_id")) = False Then sQBSubCat_ListId = oDs_item.Tables(0).Rows(0)("quickbooks_id").ToString() Else sQBSubCat_ListId = ""
@@ -409,7 +409,7 @@ Partial Module modQuickBooks
                     oPriceModDS = New DataSet
                     sPriceMod = "Amount"
                     sSQL = "SELECT id, nPriceDiscount from refQuotePriceMods WHERE id = " & nPriceMod.ToString
-                    bFound = globalClass.GetData(sSQL, "refPriceMod", oPriceModDS, True)
+                    bFound = globalClass.GetDataIntoDataSet(sSQL, "refPriceMod", oPriceModDS, True)
 
                     If bFound = True Then
                         If Not oPriceModDS.Tables(0).Rows(0)("nPriceDiscount") Is Nothing Then
@@ -455,7 +455,7 @@ Partial Module modQuickBooks
                     sSQL = "UPDATE tbInvoices SET quickbooks_id = '" & Replace(sInvoiceNumber.ToString, "'", "''") & _
                         "' WHERE id = " & nInvoiceId.ToString
 
-                    bFound = globalClass.ExecuteSQL(sSQL, 0, "", "", False)    'Now set invoice txnId to table
+                    bFound = globalClass.GetDataAndUpdate(sSQL, 0, "", "", False)    'Now set invoice txnId to table
                 End If
 
                 bERROR = False

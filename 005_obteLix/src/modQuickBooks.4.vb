@@ -153,7 +153,7 @@ Partial Module modQuickBooks
                     sqlQuery = "SELECT ID FROM ap_ChartOfAccounts WHERE quickbooks_id = '" & QuoteSqlText(q_id.ToString) & "'"
                     ' A True result means a row with this ListID already exists, so the account is
                     ' updated. Otherwise a new active row is inserted.
-                    lRetCode = globalClass.FillDataSet(sqlQuery, "apChartOfAccounts", ds, True)
+                    lRetCode = globalClass.GetDataIntoDataSet(sqlQuery, "apChartOfAccounts", ds, True)
                     If lRetCode = True Then
                         sqlQuery = "UPDATE ap_ChartOfAccounts  SET  " & _
                                     "ap_AccountName = '" & QuoteSqlText(sAcctName.ToString) & "',  " & _
@@ -172,7 +172,7 @@ Partial Module modQuickBooks
                                     " VALUES (  '" & QuoteSqlText(q_id.ToString) & "', 1 ,  '" & QuoteSqlText(sAcctName.ToString) & "',  '" & QuoteSqlText(sAcctFullName.ToString) & "',  '" & QuoteSqlText(sAcctDescs.ToString) & "',  '" & QuoteSqlText(sAcctBal.ToString) & "',  '" & QuoteSqlText(sAcctType.ToString) & "',  " & sAcctTypeId.ToString & ",  '" & QuoteSqlText(strAcctTaxName.ToString) & "',  " & sTaxLineId.ToString & " ) "
                     End If
 
-                    lRetCode = globalClass.Save(sqlQuery, 0, "", "", False)
+                    lRetCode = globalClass.GetDataAndUpdate(sqlQuery, 0, "", "", False)
                     ' One failed save does not stop the loop. bError is reset on each account, so
                     ' after the loop it reflects only the last one.
                     If lRetCode = False Then
@@ -221,7 +221,7 @@ Partial Module modQuickBooks
 
         Try
             sSQL = "SELECT * FROM ap_ChartOfAccounts WHERE quickbooks_id = '" & QuoteSqlText(nListId.ToString) & "'"
-            bln = globalClass.FillDataSet(sSQL, "ap_ChartOfAccountsId", ds, True)
+            bln = globalClass.GetDataIntoDataSet(sSQL, "ap_ChartOfAccountsId", ds, True)
             If bln = True Then
                 ' Rows(0) relies on a True result from FillDataSet meaning at least one row came
                 ' back.
@@ -254,7 +254,7 @@ Partial Module modQuickBooks
 
         Try
             sSQL = "SELECT * FROM ap_ChartOfAccounts_Type WHERE ap_QBMapName = '" & QuoteSqlText(sAcctTypeName.ToString) & "'"
-            bln = globalClass.FillDataSet(sSQL, "ap_ChartOfAccounts_Type", ds, True)
+            bln = globalClass.GetDataIntoDataSet(sSQL, "ap_ChartOfAccounts_Type", ds, True)
             If bln = True Then
                 If Not ds.Tables(0).Rows(0)("ap_AccountType") Is Nothing Then
                     sAcctTypeName = ds.Tables(0).Rows(0)("ap_AccountType").ToString
@@ -272,7 +272,7 @@ Partial Module modQuickBooks
                 " VALUES ('" & QuoteSqlText(Replace(sAcctTypeName.ToString, "at", "", 1, 1)) & "', '" & QuoteSqlText(sAcctTypeName.ToString) & "', 1)"
                 ' dTaxRate is read after Save as the new type id. It stays 0.0 unless Save changes
                 ' it.
-                bln = globalClass.Save(sSQL, dTaxRate, "INSERT", "ap_ChartOfAccounts_Type", False)
+                bln = globalClass.GetDataAndUpdate(sSQL, dTaxRate, "INSERT", "ap_ChartOfAccounts_Type", False)
                 If Not IsNothing(dTaxRate) Then
                     nAcctTypeId = dTaxRate.ToString
                 Else
@@ -297,7 +297,7 @@ Partial Module modQuickBooks
             ' A tax line matches only when both its name and its id agree. The id is compared as
             ' text.
             sSQL = "SELECT * FROM ap_ChartOfAccounts_TaxLine WHERE ap_TaxName = '" & QuoteSqlText(sAcctTaxName.ToString) & "' AND ap_TaxId = '" & QuoteSqlText(nAcctTaxId.ToString) & "'"
-            bln = globalClass.FillDataSet(sSQL, "ap_ChartOfAccounts_TaxLine", ds, True)
+            bln = globalClass.GetDataIntoDataSet(sSQL, "ap_ChartOfAccounts_TaxLine", ds, True)
             If bln = True Then
                 If Not ds.Tables(0).Rows(0)("sAcctTaxName") Is Nothing Then
                     sAcctTaxName = ds.Tables(0).Rows(0)("sAcctTaxName").ToString
@@ -313,7 +313,7 @@ Partial Module modQuickBooks
                 'setup new
                 sSQL = "INSERT INTO ap_ChartOfAccounts_TaxLine (ap_TaxId, ap_TaxName, ap_Active) " & _
                 " VALUES ('" & QuoteSqlText(nAcctTaxId.ToString) & "', '" & QuoteSqlText(sAcctTaxName.ToString) & "', 1)"
-                bln = globalClass.Save(sSQL, dTaxRate, "INSERT", "ap_ChartOfAccounts_TaxLine", False)
+                bln = globalClass.GetDataAndUpdate(sSQL, dTaxRate, "INSERT", "ap_ChartOfAccounts_TaxLine", False)
                 If Not IsNothing(dTaxRate) Then
                     nAcctTaxPrimaryId = dTaxRate.ToString
                 Else

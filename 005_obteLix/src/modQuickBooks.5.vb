@@ -368,7 +368,7 @@ Partial Module modQuickBooks
             tempInsertStr = "SELECT ID FROM tbClientInfo WHERE employee_id = " & tmpEmpId.ToString & " AND quickbooks_id = '" & strListId.ToString & "'"
 
             If Len(strListId) > 0 Then
-                cmdInsert = globalClass.Sql_OpenDataSet(tempInsertStr, "tbClientQuickBooks", rsTData, True)
+                cmdInsert = globalClass.GetDataIntoDataSet(tempInsertStr, "tbClientQuickBooks", rsTData, True)
 
                 Select Case cmdInsert
                     Case True
@@ -378,7 +378,7 @@ Partial Module modQuickBooks
 
                 End Select
 
-                cmdInsert = globalClass.Sql_Execute(tempInsertStr, 0, "", "", False)
+                cmdInsert = globalClass.GetDataAndUpdate(tempInsertStr, 0, "", "", False)
             Else
                 cmdInsert = False
             End If

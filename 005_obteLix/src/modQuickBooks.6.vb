@@ -75,7 +75,7 @@ Partial Module modQuickBooks
 
             ' Exits without a message if the query fails. Rows(0) below assumes the query returned
             ' at least one row for nCustId.
-            bResult = globalClass.TBGetSQL(sSQL, "tb_Customer", dsCust, True)
+            bResult = globalClass.GetDataIntoDataSet(sSQL, "tb_Customer", dsCust, True)
             If bResult = False Then Exit Function
 
             If Not IsDBNull(dsCust.Tables(0).Rows(0)("contact_name")) Then
@@ -377,7 +377,7 @@ Partial Module modQuickBooks
                     Replace(sCust_ListId.ToString, "'", "''") & "' " & _
                     "WHERE id = " & nCustId.ToString
 
-                bResult = globalClass.TBSaveSQL(sSQL, 0, "", "", False)
+                bResult = globalClass.GetDataAndUpdate(sSQL, 0, "", "", False)
             End If
 
         Catch ex As Exception
@@ -422,7 +422,7 @@ Partial Module modQuickBooks
             sSQL = "SELECT id, quickbooks_id, sDescription " & _
                 "FROM refInvoiceTerms " & _
                 "WHERE id = " & nTermId.ToString
-            bResult = globalClass.TBGetSQL(sSQL, "tb_Terms", dsTerm, True)
+            bResult = globalClass.GetDataIntoDataSet(sSQL, "tb_Terms", dsTerm, True)
             If bResult = False Then Exit Function
 
             If Not (dsTerm.Tables(0).Rows(0)("quickbooks_id") Is Nothing) Then
@@ -504,7 +504,7 @@ Partial Module modQuickBooks
                     Replace(sTerm_ListId.ToString, "'", "''") & "' " & _
                     "WHERE id = " & nTermId.ToString
 
-                bResult = globalClass.TBSaveSQL(sSQL, 0, "", "", False)
+                bResult = globalClass.GetDataAndUpdate(sSQL, 0, "", "", False)
             End If
 
             If bError = True Then
@@ -557,7 +557,7 @@ Partial Module modQuickBooks
             sSQL = "SELECT id, quickbooks_id, sDescription " & _
                 "FROM refInvoiceShip " & _
                 "WHERE id = " & nShipId.ToString
-            bResult = globalClass.TBGetSQL(sSQL, "tb_Ship", dsShip, True)
+            bResult = globalClass.GetDataIntoDataSet(sSQL, "tb_Ship", dsShip, True)
             If bResult = False Then Exit Function
 
             sDescription = ""
@@ -648,7 +648,7 @@ Partial Module modQuickBooks
                     Replace(sShip_ListId.ToString, "'", "''") & "' " & _
                     "WHERE id = " & nShipId.ToString
 
-                bResult = globalClass.TBSaveSQL(sSQL, 0, "", "", False)
+                bResult = globalClass.GetDataAndUpdate(sSQL, 0, "", "", False)
             End If
 
             If bError = True Then

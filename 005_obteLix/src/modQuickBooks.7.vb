@@ -176,7 +176,7 @@ Partial Module modQuickBooks
                    " FROM tbEmployees " & _
                    "WHERE employee_id = " & nSalesRepId.ToString
 
-            bResult = globalClass.GetDataSet(sSql, "tb_SalesRep", ds, True)
+            bResult = globalClass.GetDataIntoDataSet(sSql, "tb_SalesRep", ds, True)
             If bResult Then
                 ' First and last name are joined by one space and cut to 30 characters, so a
                 ' 35-character full name loses its last 5.
@@ -391,7 +391,7 @@ Partial Module modQuickBooks
             ' doubled so each value stays inside its SQL string literal.
             If (Len(sSalesRep_ListId) > 0) And bTypeAdded Then
                 sSql = "UPDATE tbEmployees SET quickbooks_id = '" & sSalesRep_ListId.ToString().Replace("'", "''") & "',  quickbooks_name = '" & sSalesRep_Name.ToString().Replace("'", "''") & "',  quickbooks_shortname = '" & sShort.ToString().Replace("'", "''") & "',  quickbooks_type = '" & sTypeCode.ToString().Replace("'", "''") & "' WHERE employee_id = " & nSalesRepId.ToString
-                bResult = globalClass.ExecuteSQL(sSql, 0, "", "", False)
+                bResult = globalClass.GetDataAndUpdate(sSql, 0, "", "", False)
             End If
 
             ' This runs after the write-back, so the table keeps the full name while the caller

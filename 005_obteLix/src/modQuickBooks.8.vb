@@ -35,7 +35,7 @@ Partial Module modQuickBooks
             If requestMsgSet Is Nothing Then Exit Function
 
             sSQL = "SELECT employee_id, quickbooks_id, employee_listid, employee_email, employee_firstname, employee_lastname, " & " quickbooks_name, quickbooks_shortname, quickbooks_type " & " FROM tbEmployees WHERE employee_id = " & nEmpId.ToString()
-            ok = globalClass.Fetch2DS(sSQL, "tb_Emp", Ds, True)
+            ok = globalClass.GetDataIntoDataSet(sSQL, "tb_Emp", Ds, True)
             If ok Then
                 ' An empty employee_listid is treated the same as a missing one. Only the first
                 ' returned row is read.
@@ -197,7 +197,7 @@ Partial Module modQuickBooks
             ' employee_listid gets the new ID.
             If (Len(sEmp_ListId) > 0) And (bNeedsUpdate = True) Then
                 sSQL = "UPDATE tbEmployees SET quickbooks_id = '" & Replace(sNewID.ToString(), "'", "''") & "', " & " employee_listid = '" & Replace(sEmp_ListId.ToString(), "'", "''") & "' " & " WHERE employee_id = " & nEmpId.ToString()
-                ok = globalClass.Write2DB(sSQL, 0, "", "", False)
+                ok = globalClass.GetDataAndUpdate(sSQL, 0, "", "", False)
             End If
 
             ' On an error the list ID is cleared, but the return value keeps whatever the status
@@ -250,16 +250,16 @@ Partial Module modQuickBooks
                 End If
             End If
 
-            ok = globalClass.Fetch2DS(sSQL, "tb_Account", Ds, True)
+            ok = globalClass.GetDataIntoDataSet(sSQL, "tb_Account", Ds, True)
             ' When the first lookup fails, this falls back to name alone and then to type alone.
             ' Each fallback takes the lowest id. The row found may therefore differ from the name
             ' and type passed in.
             If Not ok Then
                 sSQL = "SELECT TOP 1 quickbooks_id, id, ap_AccountName, ap_TypeName " & " FROM ap_ChartOfAccounts WHERE UCase(ap_AccountName) = '" & UCase(Replace(ap_Acct_Name, "'", "''")) & "' " & " ORDER BY id "
-                ok = globalClass.Fetch2DS(sSQL, "tb_Account", Ds, True)
+                ok = globalClass.GetDataIntoDataSet(sSQL, "tb_Account", Ds, True)
                 If Not ok Then
                     sSQL = "SELECT TOP 1 quickbooks_id, id, ap_AccountName, ap_TypeName " & " FROM ap_ChartOfAccounts WHERE UCase(ap_TypeName) = '" & UCase(Replace(ap_Acct_Type, "'", "''")) & "' " & " ORDER BY id "
-                    ok = globalClass.Fetch2DS(sSQL, "tb_Account", Ds, True)
+                    ok = globalClass.GetDataIntoDataSet(sSQL, "tb_Account", Ds, True)
                 End If
             End If
 
@@ -392,7 +392,7 @@ Partial Module modQuickBooks
                         ' find this row by setting later.
                         sSQL = "UPDATE ap_ChartOfAccounts SET quickbooks_id = '" & Replace(sAccount_ListId.ToString(), "'", "''") & "', " & " ap_TypeName = '" & Replace(sAccount_Name.ToString(), "'", "''") & "', ap_AccountType_Setting = " & sTYPE & " WHERE id = " & qbId.ToString()
                     End If
-                    ok = globalClass.Write2DB(sSQL, 0, "", "", False)
+                    ok = globalClass.GetDataAndUpdate(sSQL, 0, "", "", False)
                 End If
 
                 ' On an error both outputs are cleared after the write-back has already run.
@@ -428,7 +428,7 @@ Partial Module modQuickBooks
 
             sSQL = "SELECT id, quickbooks_id, ap_TypeName, ap_AccountType_Setting FROM ap_ChartOfAccounts " & " WHERE ap_AccountType_Setting = " & sTYPE
 
-            ok = globalClass.Fetch2DS(sSQL, "ap_AccountType_Setting", Ds, True)
+            ok = globalClass.GetDataIntoDataSet(sSQL, "ap_AccountType_Setting", Ds, True)
             If ok Then
                 ErrFlag = False
                 If Not Ds.Tables(0).Rows(0)("quickbooks_id") Is Nothing Then

@@ -229,19 +229,19 @@ ErrorHandler:
                     ' returned. Each QueryAction result replaces bErr, so only the last one is
                     ' kept.
                     sQuery = "UPDATE tbInventory SET cat_name = t2.[cat_name] from tbInventory t1 Inner Join refInventoryCategory t2 ON t1.cat_id = t2.id "
-                    bErr = globalClass.QueryAction(sQuery, Nothing, "", "", False)
+                    bErr = globalClass.GetDataAndUpdate(sQuery, Nothing, "", "", False)
 
                     sQuery = "UPDATE tbInventory SET desc_status = t2.[desc_status] from tbInventory t1 Inner Join refInventoryStatus t2 ON t1.status = t2.id "
-                    bErr = globalClass.QueryAction(sQuery, Nothing, "", "", False)
+                    bErr = globalClass.GetDataAndUpdate(sQuery, Nothing, "", "", False)
 
                     sQuery = "UPDATE tbInventory SET desc_location = t2.[desc_location] from tbInventory t1 Inner Join refInventoryLocation t2 ON t1.sLocWarehouse = t2.id "
-                    bErr = globalClass.QueryAction(sQuery, Nothing, "", "", False)
+                    bErr = globalClass.GetDataAndUpdate(sQuery, Nothing, "", "", False)
 
                     sQuery = "UPDATE tbInventory SET desc_condition = t2.[desc_condition] from tbInventory t1 Inner Join refInventoryCondition t2 ON t1.condition = t2.id "
-                    bErr = globalClass.QueryAction(sQuery, Nothing, "", "", False)
+                    bErr = globalClass.GetDataAndUpdate(sQuery, Nothing, "", "", False)
 
                     sQuery = "UPDATE tbInventory SET ap_Description = t2.[ap_Description] from tbInventory t1 Inner Join ap_ItemType t2 ON t1.ap_ChartOfAccountId = t2.id "
-                    bErr = globalClass.QueryAction(sQuery, Nothing, "", "", False)
+                    bErr = globalClass.GetDataAndUpdate(sQuery, Nothing, "", "", False)
 
                     If Not SyncSuccessful Then
                         SetLastTimeSync(d)
