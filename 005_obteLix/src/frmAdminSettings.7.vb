@@ -274,7 +274,7 @@ Partial Public Class frmAdminSettings
         Dim stream As New System.IO.MemoryStream
         Try
             ' Scale the image to the requested size
-            Me.pictQuoteLogo.Image = ScaleImage(CType(Me.pictQuoteLogo.Image, Bitmap), CInt(fWidth), CInt(fHeight), nWidth, nHeight)
+            Me.pictQuoteLogo.Image = ResizeImage(CType(Me.pictQuoteLogo.Image, Bitmap), CInt(fWidth), CInt(fHeight), nWidth, nHeight)
 
             'Saves the image via a memory stream and saves the buffer
             '  into the database

@@ -352,7 +352,7 @@ Partial Public Class frmCustomer
             ' CheckOnlineLock returns "" when the table can be used, or a message when it is
             ' locked; that message is shown instead of copying.
             If gCHECK_ONLINE = False Then 'make sure we have an active online connection
-                strOnline = CheckOnlineLock("tbClientInfo") '( "" is good - can use it, "msg" = locked - can't use)
+                strOnline = CheckOfflineRecordSpace("tbClientInfo") '( "" is good - can use it, "msg" = locked - can't use)
             End If
             If Len(strOnline) = 0 Then
                 ' With no customer rows there is nothing to copy, so a new record is started

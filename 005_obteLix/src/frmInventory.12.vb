@@ -296,7 +296,7 @@ Partial Public Class frmInventory
             sTemp = ""
             'online /offline mode
             If gCHECK_ONLINE = False Then
-                sTemp = gCheckSyncStatus("tbInventory")
+                sTemp = CheckOfflineRecordSpace("tbInventory")
             End If
             If Len(sTemp) = 0 Then
                 ' An empty table has nothing to copy, so a new record is added instead.

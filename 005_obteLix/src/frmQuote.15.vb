@@ -274,7 +274,7 @@ Partial Public Class frmQuote
                     Dim resp As DialogResult
                     If Not gCHECK_ONLINE Then
                         sSQL_DELETE = "UPDATE tbQuotes SET sOfflineStatus = 'D' WHERE quote_id IN ('" & Replace(sID.ToString, "'", "''") & "')"
-                        bSuccess = dbExecuteQuery(sSQL_DELETE, 0, "", "", False)
+                        bSuccess = GetDataAndUpdate(sSQL_DELETE, 0, "", "", False)
                         If bSuccess Then
                             MessageBox.Show("Successfully deleted Quote # " & sID.ToString & ".", "Quote deleted", MessageBoxButtons.OK, MessageBoxIcon.Information)
                             Me.lblQuoteId.Text = "0"
@@ -287,23 +287,23 @@ Partial Public Class frmQuote
 
                     'Online
                     sSQL_DELETE = "DELETE FROM tbQuotesPictures_Audit WHERE quote_id IN ('" & Replace(sID.ToString, "'", "''") & "')"
-                    bSuccess = dbExecuteQuery(sSQL_DELETE, 0, "", "", False)
+                    bSuccess = GetDataAndUpdate(sSQL_DELETE, 0, "", "", False)
                     sSQL_DELETE = "DELETE FROM tbQuotes_Audit WHERE quote_id IN ('" & Replace(sID.ToString, "'", "''") & "')"
-                    bSuccess = dbExecuteQuery(sSQL_DELETE, 0, "", "", False)
+                    bSuccess = GetDataAndUpdate(sSQL_DELETE, 0, "", "", False)
                     sSQL_DELETE = "DELETE FROM tbQuotesPictures WHERE quote_id IN ('" & Replace(sID.ToString, "'", "''") & "')"
-                    bSuccess = dbExecuteQuery(sSQL_DELETE, 0, "", "", False)
+                    bSuccess = GetDataAndUpdate(sSQL_DELETE, 0, "", "", False)
                     If Not bSuccess Then
                         resp = MessageBox.Show("Error attempting to delete quote.  Please try again.", "Error deleting quote {1002}", MessageBoxButtons.OK, MessageBoxIcon.Information)
                         Exit Sub
                     End If
                     sSQL_DELETE = "DELETE FROM tbQuotes WHERE quote_id IN ('" & Replace(sID.ToString, "'", "''") & "')"
-                    bSuccess = dbExecuteQuery(sSQL_DELETE, 0, "", "", False)
+                    bSuccess = GetDataAndUpdate(sSQL_DELETE, 0, "", "", False)
                     If Not bSuccess Then
                         MessageBox.Show("Error attempting to delete quote.  Please try again.", "Error deleting quote {1001}", MessageBoxButtons.OK, MessageBoxIcon.Information)
                         Exit Sub
                     End If
                     sSQL_DELETE = "DELETE FROM Appointment WHERE quote_id IN ('" & Replace(sID.ToString, "'", "''") & "')"
-                    bSuccess = dbExecuteQuery(sSQL_DELETE, 0, "", "", False)
+                    bSuccess = GetDataAndUpdate(sSQL_DELETE, 0, "", "", False)
 
                     MessageBox.Show("Successfully deleted Quote # " & sID.ToString & ".", "Quote deleted", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Me.lblQuoteId.Text = "0"
@@ -328,7 +328,7 @@ Partial Public Class frmQuote
                     Me.lblInvoiced.Text = "REVERSED"
 
                     If IsNumeric(sINV_ID) Then
-                        bSuccess = dbExecuteQuery("SELECT t1.inv_id, t1.quote_id, t1.[nquantity], t2.id AS invoice_id FROM tbQuotes t1 INNER JOIN tbInvoices t2 ON (t1.quote_id = t2.quote_id) WHERE t2.id = " & sINV_ID, "tbQuote_Invoice", ret, True)
+                        bSuccess = GetDataIntoDataSet("SELECT t1.inv_id, t1.quote_id, t1.[nquantity], t2.id AS invoice_id FROM tbQuotes t1 INNER JOIN tbInvoices t2 ON (t1.quote_id = t2.quote_id) WHERE t2.id = " & sINV_ID, "tbQuote_Invoice", ret, True)
                     Else
                         bSuccess = False
                     End If
@@ -361,13 +361,13 @@ Partial Public Class frmQuote
 
                                 If bOK Then
                                     sCOUNT1 = CStr(CInt(sQUANTITY_COUNT) + CInt(sCOUNT2))
-                                    bSuccess = dbExecuteQuery("UPDATE tbInventory SET [quantity] = " & CStr(CInt(sCOUNT1)) & " WHERE id = " & CStr(lQUOTE_ID), 0, "", "", False)
+                                    bSuccess = GetDataAndUpdate("UPDATE tbInventory SET [quantity] = " & CStr(CInt(sCOUNT1)) & " WHERE id = " & CStr(lQUOTE_ID), 0, "", "", False)
                                 End If
                             End If
                         Next
 
                         'UPDATE SETTING INVOICE STATUS TO REVERSED
-                        bSuccess = dbExecuteQuery("UPDATE tbInvoices SET bReversed = '1' WHERE id = " & sINV_ID, 0, "", "", False)
+                        bSuccess = GetDataAndUpdate("UPDATE tbInvoices SET bReversed = '1' WHERE id = " & sINV_ID, 0, "", "", False)
                         If bSuccess Then
                             MessageBox.Show("Successfully reversed Invoice # " & sINV_ID.ToString & " and replenished the Inventory." & vbCrLf & vbCrLf & "You may use the {Copy} feature to create a new transaction with the correct detail.", "Invoice reversed", MessageBoxButtons.OK, MessageBoxIcon.Information)
                         Else
