@@ -21,10 +21,10 @@ Public Class frmBrowser
 
     End Sub
 
-    Private Sub frmBrowser_GotFocus()
+    Private Sub frmBrowser_GotFocus() Handles MyBase.GotFocus
     End Sub
 
-    Private Sub frmBrowser_LostFocus()
+    Private Sub frmBrowser_LostFocus() Handles MyBase.LostFocus
     End Sub
 
     Private Sub frmBrowser_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing

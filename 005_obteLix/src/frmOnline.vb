@@ -318,6 +318,7 @@ Public Class frmOnline
                         tablename = "tbRefOfflineCategories"
 
                         bErrFlag = globalClass.GetDataIntoDataSet(tsql, tablename, ds2, True)
+                        AddHandler ds2.Tables(0).ColumnChanging, AddressOf ds2_ColumnChanging
 
                         For rcount = 0 To ds2.Tables(0).Rows.Count - 1
 

@@ -286,7 +286,7 @@ Public Class frmWebBrowser
 
     End Sub
 
-    Private Sub browserWeb_ReadyStateComplete(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub browserWeb_ReadyStateComplete(ByVal sender As Object, ByVal e As System.EventArgs) Handles browserWeb.ReadyStateComplete
 
         Try
 
@@ -298,7 +298,7 @@ Public Class frmWebBrowser
 
     End Sub
 
-    Private Sub browserWeb_NavigateComplete2(ByVal sender As System.Object, ByVal e As AxSHDocVw.DWebBrowserEvents2_NavigateComplete2Event)
+    Private Sub browserWeb_NavigateComplete2(ByVal sender As System.Object, ByVal e As AxSHDocVw.DWebBrowserEvents2_NavigateComplete2Event) Handles browserWeb.NavigateComplete2
 
         Try
 
