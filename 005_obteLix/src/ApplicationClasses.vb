@@ -118,7 +118,11 @@ Public Class TApp
 
 #Region " Constructors "
     Public Sub New()
-        mWinVer = GetVersion()
+        Try
+            mWinVer = GetVersion()
+        Catch ex As Exception
+            ' No Kernel32 (Mono on Linux): not Win9x, so mWinVer stays 0.
+        End Try
         ' GetVersion sets the high bit (bit 31) on Win9x. The Integer is widened to Long with
         ' its sign kept, so a negative result such as -2147483648 still has bit 31 set and
         ' matches &H80000000L.
@@ -128,9 +132,9 @@ Public Class TApp
         mSupportedSites.Add(eBay.SDK.Model.SiteIdEnum.eBayMotors)
         mSupportedSites.Add(eBay.SDK.Model.SiteIdEnum.eBayUK)
         ' The application folder is the assembly path up to, but not including, the last
-        ' backslash, e.g. "C:\App\x.exe" gives "C:\App".
+        ' directory separator, e.g. "C:\App\x.exe" gives "C:\App".
         mAppDir = System.Reflection.Assembly.GetExecutingAssembly.Location. _
-                Substring(0, System.Reflection.Assembly.GetExecutingAssembly.Location.LastIndexOf("\"))
+                Substring(0, System.Reflection.Assembly.GetExecutingAssembly.Location.LastIndexOf(System.IO.Path.DirectorySeparatorChar))
     End Sub
 #End Region
 

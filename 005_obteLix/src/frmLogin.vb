@@ -185,7 +185,7 @@ Public Class frmLogin
                 Try
                     bACTIVATED = False
                     Me.ShowInTaskbar = False
-                    Me.Dispose(False)
+                    Me.Dispose(True)
                     Me.Close()
                 Catch ex0 As Exception
                     MessageBox.Show(ex0.Message.ToString(), "Login Exception (9001)", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -319,9 +319,9 @@ Public Class frmLogin
             End If
 
             sValue = INIFileInteropVB.INIWrapper.GetINIValue(globalClass.gINI_FILE, "WindowState", "Cust")
-            globalClass.gWINDOWSTATE_CUST = CInt(sValue)
+            If Len(sValue) > 0 Then globalClass.gWINDOWSTATE_CUST = CInt(sValue)
             sValue = INIFileInteropVB.INIWrapper.GetINIValue(globalClass.gINI_FILE, "WindowState", "Inv")
-            globalClass.gWINDOWSTATE_INV = CInt(sValue)
+            If Len(sValue) > 0 Then globalClass.gWINDOWSTATE_INV = CInt(sValue)
             sValue = INIFileInteropVB.INIWrapper.GetINIValue(globalClass.gINI_FILE, "WindowState", "InvStatus")
             globalClass.gLoadInventoryStatusForMenu = Trim(sValue)
 

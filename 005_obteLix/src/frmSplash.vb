@@ -41,7 +41,7 @@ Friend Class frmSplash
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
 
             Try
-                Dispose(False)
+                Dispose(True)
             Catch ex As System.Exception
             End Try
 
