@@ -1427,7 +1427,7 @@ namespace eBay.SDK.Integration
 		{
 			bool bSuccess = false;
 			DBKit dbk=mDBKit;
-			OleDbConnection conn=dbk.GetConnection();
+			System.Data.Common.DbConnection conn=dbk.GetConnection();
 			
 			try
 			{
@@ -1490,7 +1490,7 @@ namespace eBay.SDK.Integration
 		{
 			int count=0;
 			DBKit dbk=mDBKit;
-			OleDbConnection conn=dbk.GetConnection();
+			System.Data.Common.DbConnection conn=dbk.GetConnection();
 			
 			try
 			{
@@ -1565,7 +1565,7 @@ namespace eBay.SDK.Integration
 		{
 			int buyerId = 0;
 			DBKit dbk=mDBKit;
-			OleDbConnection conn=dbk.GetConnection();
+			System.Data.Common.DbConnection conn=dbk.GetConnection();
 			
 			try
 			{
@@ -1852,14 +1852,14 @@ namespace eBay.SDK.Integration
 
 		void UpdateItemStatusFromDS(DataSet ds)
 		{
-			OleDbConnection conn = null;
+			System.Data.Common.DbConnection conn = null;
 
 			try
 			{
 				conn = mDBKit.GetConnection();
 				conn.Open();
 
-				OleDbDataAdapter adapter = new OleDbDataAdapter();
+				System.Data.Common.DbDataAdapter adapter = mDBKit.CreateDataAdapter();
 				adapter.UpdateCommand = mDBKit.GetOleDbCommand(
 					"UPDATE Items SET AppStatus=? WHERE AppItemId=?",
 					conn);
@@ -2743,14 +2743,14 @@ namespace eBay.SDK.Integration
 
 		private void UpdateItemAttributesFromDS(DataSet ds)
 		{
-			OleDbConnection conn = null;
+			System.Data.Common.DbConnection conn = null;
 
 			try
 			{
 				conn = mDBKit.GetConnection();
 				conn.Open();
 
-				OleDbDataAdapter adapter = new OleDbDataAdapter();
+				System.Data.Common.DbDataAdapter adapter = mDBKit.CreateDataAdapter();
 				adapter.UpdateCommand = mDBKit.GetOleDbCommand(
 					@"UPDATE Items SET 
   Attributes=?, AppError=?, ProductId=?, IncludeStockPhotoURL=?, 
