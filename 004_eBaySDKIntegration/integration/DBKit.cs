@@ -5,6 +5,7 @@ using System;
 using System.Data;
 using System.Data.Common;
 using System.Data.OleDb;
+using System.Globalization;
 using System.Runtime.CompilerServices;
 
 namespace eBay.SDK.Integration
@@ -66,7 +67,7 @@ namespace eBay.SDK.Integration
 		/// </summary>
 		public IDataReader RunSelect(DbConnection conn, string sql, params object[] args)
 		{
-			return Command(conn, sql, args).ExecuteReader();
+			return new StoreDataReader(Command(conn, sql, args).ExecuteReader());
 		}
 
 		/// <summary>
@@ -189,6 +190,65 @@ namespace eBay.SDK.Integration
 			}
 			return command;
 		}
+	}
+
+	/// <summary>
+	/// The provider's reader, but that a time stored as text in the current culture's format (as
+	/// DateTime.Now.ToString() writes it) reads as a time.
+	/// </summary>
+	class StoreDataReader : DbDataReader
+	{
+		private DbDataReader mReader;
+
+		public StoreDataReader(DbDataReader reader)
+		{
+			mReader = reader;
+		}
+
+		public override DateTime GetDateTime(int i)
+		{
+			try
+			{
+				return mReader.GetDateTime(i);
+			}
+			catch (FormatException)
+			{
+				return DateTime.Parse(mReader.GetString(i), CultureInfo.CurrentCulture);
+			}
+		}
+
+		public override int Depth { get { return mReader.Depth; } }
+		public override int FieldCount { get { return mReader.FieldCount; } }
+		public override bool HasRows { get { return mReader.HasRows; } }
+		public override bool IsClosed { get { return mReader.IsClosed; } }
+		public override int RecordsAffected { get { return mReader.RecordsAffected; } }
+		public override object this[int i] { get { return mReader[i]; } }
+		public override object this[string name] { get { return mReader[name]; } }
+		public override bool GetBoolean(int i) { return mReader.GetBoolean(i); }
+		public override byte GetByte(int i) { return mReader.GetByte(i); }
+		public override long GetBytes(int i, long offset, byte[] buffer, int bufferOffset, int length) { return mReader.GetBytes(i, offset, buffer, bufferOffset, length); }
+		public override char GetChar(int i) { return mReader.GetChar(i); }
+		public override long GetChars(int i, long offset, char[] buffer, int bufferOffset, int length) { return mReader.GetChars(i, offset, buffer, bufferOffset, length); }
+		public override string GetDataTypeName(int i) { return mReader.GetDataTypeName(i); }
+		public override decimal GetDecimal(int i) { return mReader.GetDecimal(i); }
+		public override double GetDouble(int i) { return mReader.GetDouble(i); }
+		public override System.Collections.IEnumerator GetEnumerator() { return mReader.GetEnumerator(); }
+		public override Type GetFieldType(int i) { return mReader.GetFieldType(i); }
+		public override float GetFloat(int i) { return mReader.GetFloat(i); }
+		public override Guid GetGuid(int i) { return mReader.GetGuid(i); }
+		public override short GetInt16(int i) { return mReader.GetInt16(i); }
+		public override int GetInt32(int i) { return mReader.GetInt32(i); }
+		public override long GetInt64(int i) { return mReader.GetInt64(i); }
+		public override string GetName(int i) { return mReader.GetName(i); }
+		public override int GetOrdinal(string name) { return mReader.GetOrdinal(name); }
+		public override DataTable GetSchemaTable() { return mReader.GetSchemaTable(); }
+		public override string GetString(int i) { return mReader.GetString(i); }
+		public override object GetValue(int i) { return mReader.GetValue(i); }
+		public override int GetValues(object[] values) { return mReader.GetValues(values); }
+		public override bool IsDBNull(int i) { return mReader.IsDBNull(i); }
+		public override bool NextResult() { return mReader.NextResult(); }
+		public override bool Read() { return mReader.Read(); }
+		public override void Close() { mReader.Close(); }
 	}
 
 	public static class DbParameterCollectionExtensions

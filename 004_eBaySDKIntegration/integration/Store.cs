@@ -48,7 +48,7 @@ namespace eBay.SDK.Integration
 			{
 				return (DateTime)value;
 			}
-			return DateTime.Parse((string)value, CultureInfo.InvariantCulture);
+			return DateTime.Parse((string)value, CultureInfo.CurrentCulture);
 		}
 
 		/// <summary>
