@@ -159,13 +159,18 @@ namespace eBay.SDK.Integration
 		}
 
 		/// <summary>
-		/// Enums go to the store as their number, booleans as 1 and 0, null as DBNull.
+		/// Enums go to the store as their number, booleans as 1 and 0, times as
+		/// "yyyy-MM-dd HH:mm:ss" texts (what the provider reads back as a time), null as DBNull.
 		/// </summary>
 		static object ToDbValue(object value)
 		{
 			if (value == null)
 			{
 				return DBNull.Value;
+			}
+			if (value is DateTime)
+			{
+				return ((DateTime)value).ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture);
 			}
 			if (value is Enum)
 			{

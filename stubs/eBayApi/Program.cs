@@ -6,7 +6,7 @@
 // feedback.xml). The file datasource-down in the folder makes GetSellerTransactions report
 // eBay's transaction data as out of reach (warning 16100).
 //
-//     mono eBayApi.exe <port> [data folder]        (the folder defaults to data/ beside the exe)
+//     mono eBayApi.exe <port> [data folder]   (default: eBayApi-data beside the exe, a copy of data/)
 using System;
 using System.IO;
 using System.Net;
@@ -25,7 +25,7 @@ namespace eBayApi
 				return 2;
 			}
 			string baseUrl = string.Format("http://127.0.0.1:{0}/", int.Parse(args[0]));
-			string folder = Path.GetFullPath(args.Length > 1 ? args[1] : Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data"));
+			string folder = Path.GetFullPath(args.Length > 1 ? args[1] : Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "eBayApi-data"));
 			ApiServer server = new ApiServer(folder, baseUrl);
 
 			HttpListener listener = new HttpListener();

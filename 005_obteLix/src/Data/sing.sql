@@ -849,3 +849,186 @@ INSERT INTO tbClientInfo (id, nActive, client_isactive, orig_client_id, client_n
 -- Not registered: no serial, no trial uses, no bulk e-mail licence.
 INSERT INTO tbRegister (sName, sSerial, nDays, sEndDate, sBulk, nBulkTrialAttempts) VALUES ('', '', 0, '', '', 0);
 INSERT INTO refIP (id, sWin_UserName, sWin_DataFolder, sWin_DataDescription, sINTERNET_IP, sINTERNET_FOLDER, sINTERNET_PORT) VALUES (1, '', '', '', '', '', '');
+
+-- The eBay integration store (004_eBaySDKIntegration: DataStore, EBaySession and the managers):
+-- API environments with their users and settings, the sites' categories and attributes, and the
+-- items, buyers, sales, feedback and orders that EBaySynchronizerImpl keeps in step with eBay.
+-- INT columns read as Int32 and DECIMAL as Decimal, as the synchronizer's casts want them; DATETIME
+-- columns hold "yyyy-MM-dd HH:mm:ss" texts (DBKit writes times so); AppModDate keeps the text
+-- EBaySynchronizerImpl writes.
+CREATE TABLE Environments (
+  AppEnvId INTEGER PRIMARY KEY,
+  Application VARCHAR(100) NOT NULL DEFAULT '',
+  Developer VARCHAR(100) NOT NULL DEFAULT '',
+  Certificate VARCHAR(100) NOT NULL DEFAULT '',
+  ApiServerUrl VARCHAR(255) NOT NULL DEFAULT ''
+);
+CREATE TABLE AppUsers (
+  AppUserId INTEGER PRIMARY KEY,
+  AppEnvId INT NOT NULL,
+  EBayUserId VARCHAR(64) NOT NULL DEFAULT '',
+  Email VARCHAR(128) NOT NULL DEFAULT '',
+  Token TEXT NOT NULL DEFAULT ''
+);
+CREATE TABLE AppSettings (
+  AppEnvId INT NOT NULL,
+  AppUserId INT NOT NULL,
+  SiteId INT NOT NULL,
+  SettingKey VARCHAR(64) NOT NULL,
+  SettingValue TEXT
+);
+CREATE TABLE Categories (
+  AppEnvId INT NOT NULL,
+  AppSiteId INT NOT NULL,
+  CategoryId INT NOT NULL,
+  CategoryName VARCHAR(100) NOT NULL DEFAULT '',
+  CategoryLevel INT NOT NULL DEFAULT 0,
+  CategoryParentId INT NOT NULL DEFAULT 0,
+  CSId INT NOT NULL DEFAULT 0,
+  CSName VARCHAR(100) NOT NULL DEFAULT '',
+  CSVersion INT NOT NULL DEFAULT 0,
+  CatalogEnabled INT NOT NULL DEFAULT 0,
+  FinanceOfferIds VARCHAR(255) NOT NULL DEFAULT ''
+);
+CREATE TABLE AttributesCS (
+  AppEnvId INT NOT NULL,
+  AppSiteId INT NOT NULL,
+  CSId INT NOT NULL,
+  CSXml TEXT
+);
+CREATE TABLE AttributesXSL (
+  AppEnvId INT NOT NULL,
+  AppSiteId INT NOT NULL,
+  XslText TEXT
+);
+CREATE TABLE FinanceOffers (
+  AppEnvId INT NOT NULL,
+  AppSiteId INT NOT NULL,
+  FinanceOfferId INT NOT NULL,
+  Priority INT,
+  RateFactor DECIMAL(10,4),
+  MinimumAmount DECIMAL(10,2),
+  StartDate DATETIME,
+  LastModifiedDate DATETIME,
+  SellerTerms TEXT,
+  BuyerTerms TEXT,
+  GlobalOffer INT NOT NULL DEFAULT 0
+);
+CREATE TABLE Items (
+  AppItemId INTEGER PRIMARY KEY,
+  AppEnvId INT NOT NULL,
+  AppUserId INT NOT NULL,
+  ItemId VARCHAR(20) NOT NULL DEFAULT '',
+  RelistId VARCHAR(20) NOT NULL DEFAULT '',
+  AppSku VARCHAR(50) NOT NULL DEFAULT '',
+  AppNotes TEXT NOT NULL DEFAULT '',
+  ItemType INT NOT NULL DEFAULT 1,
+  Title VARCHAR(80) NOT NULL DEFAULT '',
+  SubTitle VARCHAR(80) NOT NULL DEFAULT '',
+  Description TEXT NOT NULL DEFAULT '',
+  SiteId INT NOT NULL DEFAULT 0,
+  ItemCurrency INT NOT NULL DEFAULT 1,
+  CategoryId INT NOT NULL DEFAULT 0,
+  Category2Id INT NOT NULL DEFAULT 0,
+  Quantity INT NOT NULL DEFAULT 1,
+  QuantitySold INT NOT NULL DEFAULT 0,
+  Duration INT NOT NULL DEFAULT 7,
+  StartPrice DECIMAL(12,2) NOT NULL DEFAULT 0,
+  CurrentPrice DECIMAL(12,2) NOT NULL DEFAULT 0,
+  BuyItNowPrice DECIMAL(12,2) NOT NULL DEFAULT 0,
+  ReservePrice DECIMAL(12,2) NOT NULL DEFAULT 0,
+  MinimumToBid DECIMAL(12,2) NOT NULL DEFAULT 0,
+  BidCount INT NOT NULL DEFAULT 0,
+  StartTime DATETIME,
+  EndTime DATETIME,
+  ScheduleTime DATETIME,
+  Region VARCHAR(50) NOT NULL DEFAULT '',
+  RegionId INT NOT NULL DEFAULT 0,
+  HighBidderUserId VARCHAR(64) NOT NULL DEFAULT '',
+  OriginalItemId VARCHAR(20) NOT NULL DEFAULT '',
+  RecipientUserId VARCHAR(64) NOT NULL DEFAULT '',
+  CopyEmailToSeller INT NOT NULL DEFAULT 0,
+  PaymentTerms TEXT NOT NULL DEFAULT '',
+  Attributes TEXT NOT NULL DEFAULT '',
+  ProductId VARCHAR(50) NOT NULL DEFAULT '',
+  IncludeStockPhotoURL INT NOT NULL DEFAULT 0,
+  IncludePrefilledItemInformation INT NOT NULL DEFAULT 0,
+  UseStockPhotoURLAsGallery INT NOT NULL DEFAULT 0,
+  EstimatedFees DECIMAL(12,2) NOT NULL DEFAULT 0,
+  AppStatus INT NOT NULL DEFAULT 1,
+  AppModDate VARCHAR(30),
+  AppCheckoutDetailsId INT NOT NULL DEFAULT 0,
+  AppError TEXT NOT NULL DEFAULT ''
+);
+CREATE TABLE ItemImages (
+  AppImageId INTEGER PRIMARY KEY,
+  AppItemId INT NOT NULL,
+  ImageData BLOB
+);
+CREATE TABLE Users (
+  eBayUserAppId INTEGER PRIMARY KEY,
+  AppEnvId INT NOT NULL,
+  AppUserId INT NOT NULL,
+  AppUserType INT NOT NULL DEFAULT 0,
+  UserId VARCHAR(64) NOT NULL,
+  Email VARCHAR(128) NOT NULL DEFAULT '',
+  FeedbackScore INT NOT NULL DEFAULT 0
+);
+CREATE TABLE Sales (
+  AppSaleId INTEGER PRIMARY KEY,
+  AppEnvId INT NOT NULL,
+  AppUserId INT NOT NULL,
+  AppOrderId INT NOT NULL DEFAULT 0,
+  ItemId VARCHAR(20) NOT NULL,
+  TransactionId VARCHAR(20) NOT NULL DEFAULT '',
+  AppItemId INT NOT NULL DEFAULT 0,
+  AppItemType INT NOT NULL DEFAULT 0,
+  AppBuyerId INT NOT NULL DEFAULT 0,
+  BuyerUserId VARCHAR(64) NOT NULL DEFAULT '',
+  Title VARCHAR(80) NOT NULL DEFAULT '',
+  AppSiteId INT NOT NULL DEFAULT 0,
+  AppCurrencyId INT NOT NULL DEFAULT 0,
+  QuantityPurchased INT NOT NULL DEFAULT 1,
+  Price DECIMAL(12,2) NOT NULL DEFAULT 0,
+  AmountPaid DECIMAL(12,2) NOT NULL DEFAULT 0,
+  SaleDate DATETIME,
+  CreatedTime DATETIME,
+  AppCheckoutDetailsId INT NOT NULL DEFAULT 0,
+  ShippingFee DECIMAL(12,2) NOT NULL DEFAULT 0,
+  InsuranceTotal DECIMAL(12,2) NOT NULL DEFAULT 0,
+  ShipToZip VARCHAR(20) NOT NULL DEFAULT ''
+);
+CREATE TABLE Feedbacks (
+  AppFeedbackId INTEGER PRIMARY KEY,
+  AppEnvId INT NOT NULL,
+  AppUserId INT NOT NULL,
+  AppSaleId INT NOT NULL DEFAULT 0,
+  ItemId VARCHAR(20) NOT NULL DEFAULT '',
+  TransactionId VARCHAR(20) NOT NULL DEFAULT '',
+  FeedbackRole INT NOT NULL,
+  CommentingUserId VARCHAR(64) NOT NULL DEFAULT '',
+  CommentingUserScore INT NOT NULL DEFAULT 0,
+  CommentType VARCHAR(10) NOT NULL DEFAULT '',
+  CommentText VARCHAR(80) NOT NULL DEFAULT '',
+  TimeOfComment DATETIME,
+  Response TEXT NOT NULL DEFAULT '',
+  Followup TEXT NOT NULL DEFAULT '',
+  AppPending INT NOT NULL DEFAULT 0,
+  AppError TEXT NOT NULL DEFAULT ''
+);
+CREATE TABLE Orders (
+  AppOrderId INTEGER PRIMARY KEY,
+  AppEnvId INT NOT NULL,
+  AppUserId INT NOT NULL,
+  OrderId VARCHAR(20) NOT NULL DEFAULT '',
+  Status INT NOT NULL,
+  AppBuyerId INT NOT NULL DEFAULT 0,
+  BuyerUserId VARCHAR(64) NOT NULL DEFAULT '',
+  AppError TEXT NOT NULL DEFAULT ''
+);
+CREATE TABLE ProductSellingPages (
+  AppId INTEGER PRIMARY KEY,
+  AppEnvId INT NOT NULL,
+  ProductId VARCHAR(50) NOT NULL,
+  PageXml TEXT
+);
