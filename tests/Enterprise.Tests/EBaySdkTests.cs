@@ -531,6 +531,21 @@ namespace Enterprise.Tests
         }
 
         [Fact]
+        public void UpdateSalesFromEBay_ExpiresActiveItemsOnlyPastTheBuffer()
+        {
+            using (EBayRun run = new EBayRun())
+            {
+                ItemAppData ended = run.SaveItem("110000000065", "Ended", 377, 5m, AppStatusEnum.Active, delegate(Item item) { item.EndTime = DateTime.UtcNow.AddHours(-3); });
+                ItemAppData ending = run.SaveItem("110000000066", "Just ended", 377, 5m, AppStatusEnum.Active, delegate(Item item) { item.EndTime = DateTime.UtcNow.AddHours(-1); });
+
+                run.Sync.UpdateSalesFromEBay();
+
+                Assert.Equal((int)AppStatusEnum.Unsold, (int)run.Rows("SELECT AppStatus FROM Items WHERE AppItemId=?", ended.AppItemId).Rows[0][0]);
+                Assert.Equal((int)AppStatusEnum.Active, (int)run.Rows("SELECT AppStatus FROM Items WHERE AppItemId=?", ending.AppItemId).Rows[0][0]);
+            }
+        }
+
+        [Fact]
         public void UpdatePricesFromEBay_MergesEventsIntoStoredItems()
         {
             using (EBayRun run = new EBayRun())
