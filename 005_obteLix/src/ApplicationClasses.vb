@@ -338,7 +338,7 @@ Public Class TApp
         ' Only tasks the scheduler still finds by name are removed; names with no matching
         ' task are skipped.
         For Each node As TaskInfoNode In mTaskInfo
-            task = mScheduler.GetTask(node.Name)
+            task = mScheduler.GetTaskByName(node.Name)
             If task IsNot Nothing Then
                 SchedulerConfig.RemoveTask(task)
             End If

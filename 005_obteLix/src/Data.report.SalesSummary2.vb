@@ -172,6 +172,26 @@ Public Class Data_report_SalesSummary2
             Me.InitClass
         End Sub
         
+        ''' <summary>
+        ''' Takes the name and the settings of a table read from a schema; the columns come with
+        ''' the Merge that follows.
+        ''' </summary>
+        Friend Sub New(ByVal table As Global.System.Data.DataTable)
+            MyBase.New(table.TableName)
+            If (table.CaseSensitive <> table.DataSet.CaseSensitive) Then
+                Me.CaseSensitive = table.CaseSensitive
+            End If
+            If (table.Locale.ToString <> table.DataSet.Locale.ToString) Then
+                Me.Locale = table.Locale
+            End If
+            If (table.Namespace <> table.DataSet.Namespace) Then
+                Me.Namespace = table.Namespace
+            End If
+            Me.Prefix = table.Prefix
+            Me.MinimumCapacity = table.MinimumCapacity
+            Me.DisplayExpression = table.DisplayExpression
+        End Sub
+        
         <Global.System.ComponentModel.Browsable(false)>  _
         Public ReadOnly Property Count() As Integer
             Get

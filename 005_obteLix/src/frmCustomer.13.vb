@@ -94,7 +94,7 @@ Partial Public Class frmCustomer
             End If
             If Not bUseOrig Then
                 objFrmStatus = New frmStatus
-                objFrmStatus.UpdateStatus("Loading Customer Data." & vbNewLine & "Please wait...", False)
+                objFrmStatus.ShowMessage("Loading Customer Data." & vbNewLine & "Please wait...", False)
                 objFrmStatus.BringToFront()
             End If
             If Not DataSet_Cust461 Is Nothing Then

@@ -337,8 +337,8 @@ Partial Public Class frmCustomer
                 Dim oquote As New frmQuote()
                 Try
 
-                    oquote = frm_Main.CreateControl("Quotes", "OPEN...", sLetterId.ToString, txtClientId.Text.ToString)
-                    frm_Main.bailout_check("frmQuote", True)
+                    oquote = frm_Main.OpenChildForm("Quotes", "OPEN...", sLetterId.ToString, txtClientId.Text.ToString)
+                    frm_Main.ShowChildForm("frmQuote", True)
                     Call frmMain.Check_BackOrder_SO_Status()
 
                 Catch ex As Exception

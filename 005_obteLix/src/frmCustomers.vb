@@ -614,11 +614,11 @@ Partial Public Class frmCustomer
                 ' An existing inventory child is reused when one is active. The collection is
                 ' keyed by the child number as a string.
                 If frmMain.nActiveInvChild = 0 Then
-                    frmViewWantedInv = CType(globalClass.frm_Main.OpenNewForm("Inventory", "OPEN", "", ""), frmInventory)
+                    frmViewWantedInv = CType(globalClass.frm_Main.OpenChildForm("Inventory", "OPEN", "", ""), frmInventory)
                 Else
                     frmViewWantedInv = frmMain.InvWinCollection.Item(frmMain.nActiveInvChild.ToString)
                 End If
-                globalClass.frm_Main.ActivateNewForm("frmInventory", True)
+                globalClass.frm_Main.ShowChildForm("frmInventory", True)
 
                 Call frmMain.SetInputBoxFocus()
                 frmViewWantedInv.BringToFront()
@@ -800,12 +800,12 @@ Partial Public Class frmCustomer
             ' An existing browser child is reused when one is active, keyed by its number as a
             ' string.
             If frmMain.nActiveBrowserChild = 0 Then
-                oBrowser = CType(globalClass.frm_Main.OpenNewForm("WEB BROWSER", "OPEN BROWSER", "", ""), frmWebBrowser)
+                oBrowser = CType(globalClass.frm_Main.OpenChildForm("WEB BROWSER", "OPEN BROWSER", "", ""), frmWebBrowser)
             Else
                 oBrowser = frmMain.BrowserWinCollection.Item(frmMain.nActiveBrowserChild.ToString)
             End If
 
-            globalClass.frm_Main.ActivateNewForm("frmBrowser", True)
+            globalClass.frm_Main.ShowChildForm("frmBrowser", True)
 
             Call frmMain.SetInputBoxFocus()
             oBrowser.BringToFront()

@@ -75,7 +75,7 @@ Partial Public Class frmInbox
             If Me.lstViewInbox.Items.Count > 0 Then Me.lstViewInbox.Items.Clear()
 
             frmB = New frmStatus
-            frmB.ShowMe("Downloading e-mail messages." & Chr(13) & Chr(10) & "Please wait...", False)
+            frmB.ShowMessage("Downloading e-mail messages." & Chr(13) & Chr(10) & "Please wait...", False)
 
             sPath = Application.StartupPath.ToString & "\Email\" & defaultMailbox.ToString & "\"
             e = globalClass.checkForDirectory(sPath.ToString)

@@ -123,7 +123,7 @@ Partial Public Class frmInventory
             With frmLoading
                 sNewMessage = "Loading Inventory-Price Book Data." & vbCrLf & _
                               "Please wait..."
-                .subInitializeDisplay(sNewMessage, False)
+                .ShowMessage(sNewMessage, False)
             End With
             frmLoading.BringToFront()
             dataInvHasChanges = False

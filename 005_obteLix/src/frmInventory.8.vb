@@ -55,8 +55,8 @@ Partial Public Class frmInventory
                         Try
 
 
-                            vQuote = CType(globalClass.frm_Main.OpenModuleRecord("Quotes", "OPEN...", nByValue.ToString, ""), frmQuote)
-                            globalClass.frm_Main.ShowModuleForm("frmQuote", True)
+                            vQuote = CType(globalClass.frm_Main.OpenChildForm("Quotes", "OPEN...", nByValue.ToString, ""), frmQuote)
+                            globalClass.frm_Main.ShowChildForm("frmQuote", True)
 
                             frmMain.RefreshModuleGrid()
 

@@ -530,7 +530,7 @@ Public Class frmLogin
 
             If bShutdown Then
                 frmSTAT = New frmStatus
-                frmSTAT.LoadText("Unable to connect to data." & vbCrLf & "Please contact your system administrator." & vbCrLf & vbCrLf & "Shutting down in 10 seconds...", False)
+                frmSTAT.ShowMessage("Unable to connect to data." & vbCrLf & "Please contact your system administrator." & vbCrLf & vbCrLf & "Shutting down in 10 seconds...", False)
                 globalClass.gCHECK_ONLINE = False
                 Thread.Sleep(15000)
                 If Not frmSTAT Is Nothing Then
@@ -802,7 +802,7 @@ Public Class frmLogin
                             frmSTAT.Size = New Size(632, 127)
                             frmSTAT.BackColor = Color.White
                             frmSTAT.cmdClose.Visible = True
-                            frmSTAT.LoadText("Note:  The 'Offline' folder path where your database resides cannot have a single quote within the folder name." & vbCrLf & vbCrLf & sOfflinePath.ToString() & vbCrLf & vbCrLf & "Please change the database location under the [Admin/Settings, Database tab] or contact Support.", True)
+                            frmSTAT.ShowMessage("Note:  The 'Offline' folder path where your database resides cannot have a single quote within the folder name." & vbCrLf & vbCrLf & sOfflinePath.ToString() & vbCrLf & vbCrLf & "Please change the database location under the [Admin/Settings, Database tab] or contact Support.", True)
                             frmSTAT.Cursor = Cursors.Default
                             frmSTAT.BringToFront()
                     End Select
@@ -813,7 +813,7 @@ Public Class frmLogin
                             frmSTAT.Size = New Size(632, 127)
                             frmSTAT.BackColor = Color.White
                             frmSTAT.cmdClose.Visible = True
-                            frmSTAT.LoadText("Note:  The 'Online' folder path where your database resides cannot have a single quote within the folder name." & vbCrLf & vbCrLf & sNetworkPath.ToString() & vbCrLf & vbCrLf & "Please change the database location under the [Admin/Settings, Database tab] or contact Support.", True)
+                            frmSTAT.ShowMessage("Note:  The 'Online' folder path where your database resides cannot have a single quote within the folder name." & vbCrLf & vbCrLf & sNetworkPath.ToString() & vbCrLf & vbCrLf & "Please change the database location under the [Admin/Settings, Database tab] or contact Support.", True)
                             frmSTAT.Cursor = Cursors.Default
                             frmSTAT.BringToFront()
                     End Select

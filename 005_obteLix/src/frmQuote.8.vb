@@ -48,7 +48,7 @@ Partial Public Class frmQuote
 
             System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
 
-            newfrmStatus.Update_Status("Generating...  Please wait...", False)
+            newfrmStatus.ShowMessage("Generating...  Please wait...", False)
 
             bQUOTE_OPEN_ID2 = lblQuoteId.Text
             globalClass.bQUOTE_OPEN_ID = bQUOTE_OPEN_ID2
@@ -655,7 +655,7 @@ Partial Public Class frmQuote
                                 If nAnswer = DialogResult.Yes Then
                                     Dim newfrmCalendar As frmCalendar1
                                     newfrmCalendar = New frmCalendar1()
-                                    newfrmCalendar = globalClass.frm_Main.OpenModule("Calendar", "Open", sAppointmentId, "")
+                                    newfrmCalendar = globalClass.frm_Main.OpenChildForm("Calendar", "Open", sAppointmentId, "")
                                 End If
                             Else
                                 sMsg = "Successfully saved document #" & bQUOTE_OPEN_ID2 & "." & vbCrLf & vbCrLf & sReminder.ToString()
@@ -1248,7 +1248,7 @@ Partial Public Class frmQuote
                                 If nAnswer = DialogResult.Yes Then
                                     Dim newfrmCalendar As frmCalendar1
                                     newfrmCalendar = New frmCalendar1()
-                                    newfrmCalendar = globalClass.frm_Main.OpenModule("Calendar", "Open", sAppointmentId, "")
+                                    newfrmCalendar = globalClass.frm_Main.OpenChildForm("Calendar", "Open", sAppointmentId, "")
                                 End If
                             Else
                                 notePopup = NotificationWindow1.Notify("Successfully updated document #" & bQUOTE_OPEN_ID2.ToString() & "." & vbCrLf & vbCrLf & sReminder.ToString())

@@ -7,7 +7,7 @@ Imports Advantage.Data.Provider
 Imports eBay.SDK.Integration
 Imports eBay.SDK.Model
 
-Public Class globalClass
+Partial Public Class globalClass
     Public Shared DATA_GLOBAL_CUST As New DataSet
     Public Shared DATA_GLOBAL_INV As New DataSet
 

@@ -176,7 +176,7 @@ Partial Module modQuickBooks
                         frm = Nothing
                     End If
                     frm = New frmStatus
-                    frm.UpdateStatus("Processing QuickBooks Inventory Item: " & vbCrLf & itemInventoryRet.Name.GetValue.ToString & vbCrLf & vbCrLf & "#" & count.ToString & " of " & lastRow.ToString, showSummary)
+                    frm.ShowMessage("Processing QuickBooks Inventory Item: " & vbCrLf & itemInventoryRet.Name.GetValue.ToString & vbCrLf & vbCrLf & "#" & count.ToString & " of " & lastRow.ToString, showSummary)
                     ErrMsg = create_NewInventory_For_QuickBooks1(itemInventoryRet, nUserId)
                     ' Any message containing "Error!", in any letter case, counts as a failure.
                     ' Its text is shown to the user.
@@ -420,7 +420,7 @@ Partial Module modQuickBooks
                         frm = Nothing
                     End If
                     frm = New frmStatus
-                    frm.UpdateStatus("Processing QuickBooks Inventory [Service] Item: " & vbCrLf & itemInventoryRet.Name.GetValue.ToString & vbCrLf & vbCrLf & "#" & count.ToString & " of " & lastRow.ToString, showSummary)
+                    frm.ShowMessage("Processing QuickBooks Inventory [Service] Item: " & vbCrLf & itemInventoryRet.Name.GetValue.ToString & vbCrLf & vbCrLf & "#" & count.ToString & " of " & lastRow.ToString, showSummary)
                     ErrMsg = create_NewInventory_For_QuickBooks2(itemInventoryRet, nUserId)
                     ' Only the exact text "Error!" stops this import. Unlike the part import, a
                     ' longer message that contains it is not treated as a failure, and no message
@@ -660,7 +660,7 @@ Partial Module modQuickBooks
                         frm = Nothing
                     End If
                     frm = New frmStatus
-                    frm.UpdateStatus("Processing QuickBooks Inventory [Non-part] Item: " & vbCrLf & itemInventoryRet.Name.GetValue.ToString & vbCrLf & vbCrLf & "#" & count.ToString & " of " & lastRow.ToString, showSummary)
+                    frm.ShowMessage("Processing QuickBooks Inventory [Non-part] Item: " & vbCrLf & itemInventoryRet.Name.GetValue.ToString & vbCrLf & vbCrLf & "#" & count.ToString & " of " & lastRow.ToString, showSummary)
                     ErrMsg = create_NewInventory_For_QuickBooks3(itemInventoryRet, nUserId)
                     ' Only the exact text "Error!" stops this import. A longer message containing
                     ' it is not treated as a failure.

@@ -208,7 +208,7 @@ Partial Module modQuickBooks
                     End If
                     f = New frmStatus
                     With f
-                        .Show("Processing QuickBooks Inventory [Assembly] Item: " & vbCrLf & invoiceRet.Name.GetValue.ToString & vbCrLf & vbCrLf & "#" & j.ToString & " of " & retCount.ToString, False)
+                        .ShowMessage("Processing QuickBooks Inventory [Assembly] Item: " & vbCrLf & invoiceRet.Name.GetValue.ToString & vbCrLf & vbCrLf & "#" & j.ToString & " of " & retCount.ToString, False)
                     End With
 
                     'go to insert into local table
@@ -480,7 +480,7 @@ gotDeposit2:
                     End If
                     f = New frmStatus
                     With f
-                        .Show("Processing QuickBooks Inventory [Other Charge] Item: " & vbCrLf & invoiceRet.Name.GetValue.ToString & vbCrLf & vbCrLf & "#" & j.ToString & " of " & retCount.ToString, False)
+                        .ShowMessage("Processing QuickBooks Inventory [Other Charge] Item: " & vbCrLf & invoiceRet.Name.GetValue.ToString & vbCrLf & vbCrLf & "#" & j.ToString & " of " & retCount.ToString, False)
                     End With
 
                     'go to insert into local table
@@ -753,7 +753,7 @@ gotDeposit2:
                 End If
                 f = New frmStatus
                 With f
-                    .Show("Processing QuickBooks Customer: " & vbCrLf & invoiceRet.Name.GetValue.ToString & vbCrLf & vbCrLf & "#" & j.ToString & " of " & retCount.ToString, False)
+                    .ShowMessage("Processing QuickBooks Customer: " & vbCrLf & invoiceRet.Name.GetValue.ToString & vbCrLf & vbCrLf & "#" & j.ToString & " of " & retCount.ToString, False)
                 End With
 
                 'go to insert into local table

@@ -140,7 +140,7 @@ Partial Module modQuickBooks
                         status_form = Nothing
                     End If
                     status_form = New frmStatus
-                    status_form.DisplayStatus("Processing Chart of Accounts: " & vbNewLine & acct.Name.GetValue.ToString & vbNewLine & vbNewLine & "#" & counter.ToString & " of " & cnt.ToString, False)
+                    status_form.ShowMessage("Processing Chart of Accounts: " & vbNewLine & acct.Name.GetValue.ToString & vbNewLine & vbNewLine & "#" & counter.ToString & " of " & cnt.ToString, False)
 
                     ' Both arguments are ByRef. sAcctType is swapped for the mapped ap_AccountType
                     ' and sAcctTypeId for the table id, so this must run before the SQL below is

@@ -1,0 +1,37 @@
+''' <summary>
+''' Receives the status messages of the eBay sessions and of the scheduled tasks (TApp passes it
+''' to each session's status publisher and calls Notify for task errors) and shows each one in the
+''' status window it was given.
+''' </summary>
+Public Class StatusListener
+    Private mStatusForm As frmStatus
+
+    Public Sub New(ByVal statusForm As frmStatus)
+        MyBase.New()
+
+        mStatusForm = statusForm
+    End Sub
+
+    ''' <summary>
+    ''' action is the progress in percent that the session reports with the message; 0 when there
+    ''' is none.
+    ''' </summary>
+    Public Sub Notify(ByVal msg As String, ByVal action As Integer)
+        Dim sText As String = msg
+
+        If action > 0 Then
+            sText = msg & vbCrLf & action.ToString() & "%"
+        End If
+
+        If mStatusForm Is Nothing OrElse mStatusForm.IsDisposed Then
+            Exit Sub
+        End If
+
+        ' Task messages come from the task's own thread; the window is updated on its own.
+        If mStatusForm.InvokeRequired Then
+            mStatusForm.BeginInvoke(New Action(Of String, Boolean)(AddressOf mStatusForm.ShowMessage), sText, False)
+        Else
+            mStatusForm.ShowMessage(sText, False)
+        End If
+    End Sub
+End Class
