@@ -218,7 +218,9 @@ Public Class frmMain
             Return frmChild
         End If
 
-        frmChild.MdiParent = Me
+        ' The page holds the form itself. It is not made an MDI child first: a form with an MDI
+        ' parent cannot be placed in another control, and under Mono one that had an MDI parent
+        ' cannot be placed in one either.
         Dim NewTabPage As New Crownwood.DotNetMagic.Controls.TabPage(sTitle, frmChild)
         NewTabPage.Tag = NewTabPage.Handle.ToString()
         NewTabPage.Selected = True
@@ -730,7 +732,11 @@ Public Class frmMain
             sQuoteId = Trim(frmQ.lblQuoteId.Text)
             If Len(sQuoteId) = 0 Or sQuoteId = "0" Then Exit Sub
 
-            ds = globalClass.FillParameterDataSet("SELECT t1.item_num FROM tbQuotes t1 INNER JOIN tbInventory t2 ON (t1.inv_id = t2.id) WHERE t1.quote_id = ? AND t1.nQuantity > t2.[quantity]", "tbBackOrder", sQuoteId)
+            ' Only the lines of the document shown: the quote itself, or its invoice or purchase
+            ' order copy.
+            ds = globalClass.FillParameterDataSet("SELECT t1.item_num FROM tbQuotes t1 INNER JOIN tbInventory t2 ON (t1.inv_id = t2.id) " & _
+                                                  "WHERE t1.quote_id = ? AND (t1.bINVOICE = ? OR t1.bINVOICE IS NULL) AND (t1.bPURCHORDER = ? OR t1.bPURCHORDER IS NULL) AND t1.nQuantity > t2.[quantity]", _
+                                                  "tbBackOrder", sQuoteId, frmQ.bQUOTE_OPEN_INVOICE, frmQ.bQUOTE_OPEN_PURCHORDER)
             If ds.Tables(0).Rows.Count > 0 Then
                 frmM.StatusBar1.Panels(0).Text = "Document #" & sQuoteId & ": " & ds.Tables(0).Rows.Count & " item(s) on back order"
             End If

@@ -45,7 +45,6 @@ Partial Class frmStatus
         '
         'frmStatus
         '
-        Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
         Me.BackColor = System.Drawing.Color.WhiteSmoke
         Me.ClientSize = New System.Drawing.Size(360, 108)
         Me.ControlBox = False
@@ -57,8 +56,7 @@ Partial Class frmStatus
         Me.Name = "frmStatus"
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
-        Me.Text = "Status"
-        Me.TopMost = True
+        Me.Text = ""
         Me.ResumeLayout(False)
 
     End Sub
