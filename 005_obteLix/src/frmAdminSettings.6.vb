@@ -106,7 +106,7 @@ Partial Public Class frmAdminSettings
             End If
 
             globalClass.gDISPLAYINVENTORY_ACTIVE = sDisplayInventoryActive
-            bSuccess = WriteINIValue(gINI_FILE, "General", "DisplayCustomerActive", sDisplayInventoryActive)
+            bSuccess = WriteINIValue(gINI_FILE, "General", "DisplayInventoryActive", sDisplayInventoryActive)
 
             '================================================================================================
             'sort settings

@@ -1,7 +1,7 @@
 ''' <summary>
 ''' The main window: an MDI frame whose modules each keep their open windows as tab pages of one
 ''' tab group (TabbedGroups1 customers, 2 inventory, 3 quotes, 4 web browser, 5 calendar, 6 eBay,
-''' 7 inbox). A page's Tag is its window handle as text; the form it holds is kept under that key
+''' 7 inbox); one group is shown at a time, and a form of no module opens as an MDI child. A page's Tag is its window handle as text; the form it holds is kept under that key
 ''' in the module's shared window collection, and the module forms read their nActive*Child
 ''' number back from the selected page's Tag. The module list on the left, the menus and the
 ''' customer search box open the modules; the status bar shows the active page's title (panel 0)
@@ -114,7 +114,8 @@ Public Class frmMain
     ''' "Inbox", "WEB BROWSER", "Calendar" or "eBay". A quote with a number in sRecordId opens
     ''' that document (or selects it when it is open already); without one a new document is
     ''' started from the quote basket. The calendar has one window; sRecordId then names the
-    ''' appointment to show (its guid, or the SELECT that finds it). Returns Nothing when the
+    ''' appointment to show (its guid, or the SELECT that finds it). sAction and sExtra are the
+    ''' callers' own labels ("OPEN...", a customer id) and change nothing. Returns Nothing when the
     ''' window cannot be opened.
     ''' </summary>
     Public Function OpenChildForm(ByVal sModule As String, ByVal sAction As String, ByVal sRecordId As String, ByVal sExtra As String) As Form
