@@ -748,11 +748,12 @@ Public Class frmMain
 
 #Region " Permissions "
     ''' <summary>
-    ''' True when the user's permission (globalClass._PERMISSIONS, loaded at login) is 1.
+    ''' True when the user's permission (globalClass._PERMISSIONS, loaded at login) is set (1, or
+    ''' True); a missing or empty one is False.
     ''' </summary>
     Private Shared Function HasPermission(ByVal sKey As String) As Boolean
         Try
-            Return CInt(globalClass._PERMISSIONS(sKey)) = 1
+            Return CInt(globalClass._PERMISSIONS(sKey)) <> 0
         Catch ex As Exception
             Return False
         End Try
