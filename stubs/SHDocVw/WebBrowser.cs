@@ -68,7 +68,7 @@ namespace AxSHDocVw
     public delegate void DWebBrowserEvents2_NavigateComplete2EventHandler(object sender, DWebBrowserEvents2_NavigateComplete2Event e);
 
     /// <summary>A browser control: it holds and shows the page at <see cref="LocationURL"/>.</summary>
-    public class AxWebBrowser : Control, ISupportInitialize
+    public class AxWebBrowser : UserControl, ISupportInitialize
     {
         private const string HomePage = "about:blank";
         private static readonly Regex Hidden = new Regex(@"<(script|style|head)\b.*?</\1\s*>", RegexOptions.IgnoreCase | RegexOptions.Singleline | RegexOptions.Compiled);
