@@ -59,7 +59,7 @@ Partial Public Class frmAdminSettings
     End Sub
 
 
-    Private Sub grdLookup_CurrentCellChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MyCombo_SelectedValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' Column 1 takes its value from MyCombo.
         Select Case Me.grdLookup.CurrentCell.ColumnNumber
             Case 1
@@ -83,7 +83,7 @@ Partial Public Class frmAdminSettings
     ''' <summary>
     ''' Column 2 follows the same rules, using MyCombo2.
     ''' </summary>
-    Private Sub grdLookup_CurrentCellChanged2(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MyCombo2_SelectedValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If Me.grdLookup.CurrentCell.ColumnNumber = 2 Then
             Me.MyCombo2.Visible = False
             If Me.grdLookup.Item(Me.grdLookup.CurrentCell) & "" = "" Then

@@ -612,12 +612,6 @@ Partial Public Class frmCustomer
         End If
     End Sub
 
-    Private Sub txtNotes_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
-        If bLOAD = True Then
-            dataSetHasChangesCust = True
-        End If
-    End Sub
-
     Private Sub txtUserDefined7_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtUserDefined7.TextChanged
         If bLOAD = True Then
             dataSetHasChangesCust = True
