@@ -92,7 +92,7 @@ Partial Public Class frmEmail
                         If Len(txtAttachment.Text) > 0 Then
                             ' The open-folder icon shows only when this check returns True for the
                             ' whole attachment text.
-                            If Check_AttachmentSize_Is_DirectoryPath(txtAttachment.Text) = True Then
+                            If LoadAttachment(txtAttachment.Text) = True Then
                                 pictAttach_OpenFolder.Visible = True
                             Else
                                 pictAttach_OpenFolder.Visible = False

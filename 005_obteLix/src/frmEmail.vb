@@ -50,15 +50,15 @@ Partial Public Class frmEmail
     End Sub
 
     Private Sub pictEmailTo_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles pictEmailTo.Click
-        Call LoadToEmail("EMAIL0")
+        Call CALL_srSearch_Customer("EMAIL0")
 
     End Sub
     Private Sub pictEmailCC_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles pictEmailCC.Click
-        Call LoadToEmail("EMAIL1")
+        Call CALL_srSearch_Customer("EMAIL1")
 
     End Sub
     Private Sub pictEmailBCC_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles pictEmailBCC.Click
-        Call LoadToEmail("EMAIL2")
+        Call CALL_srSearch_Customer("EMAIL2")
 
     End Sub
 
@@ -453,6 +453,7 @@ Partial Public Class frmEmail
             ' Attachments are staged in Temp\AttachmentDir under the startup folder chosen in
             ' Me_Load. That folder must be set before this runs.
             sPREV_EMAIL_ATTACH = sSTARTUP_PATH_FOLDER & "Temp\AttachmentDir\"
+            globalClass.CheckPathExists(sPREV_EMAIL_ATTACH)
 
             ' JUST NEED TO COUNT THE FILES AND RESET
             i2 = lstAttachFiles.Items.Count

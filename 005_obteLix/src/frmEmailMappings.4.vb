@@ -93,7 +93,7 @@ Partial Public Class frmEmailMappings
                         sTest = tmpDS.Tables(0).Rows(i).Item("free_form_text").ToString
                     End If
                 End If
-                Me.fieldLoad(CStr(tmpDS.Tables(0).Rows(i).Item("field_name")), sFieldDesc, sTest, iActive)
+                Me.SetMappingFields(CStr(tmpDS.Tables(0).Rows(i).Item("field_name")), sFieldDesc, sTest, iActive)
 
                 ' Cleared so no value carries over to the next row.
                 sFieldDesc = ""

@@ -144,7 +144,7 @@ Partial Public Class frmInbox
 
     Private Sub OpenItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem3.Click
         Try
-            OpenOutlookItem("")
+            LoadListView("")
         Catch ex As Exception
             ' do nothing
         End Try
@@ -152,7 +152,7 @@ Partial Public Class frmInbox
 
     Private Sub ViewOutlookItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem6.Click
         Try
-            OpenOutlookItem("")
+            LoadListView("")
         Catch ex As Exception
             MessageBox.Show("Problem opening item from Outlook - " & ex.Message.ToString & vbCrLf & vbCrLf & "Please try again or contact Support.", "Outlook - View item in SING", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
@@ -160,7 +160,7 @@ Partial Public Class frmInbox
 
     Private Sub ImportOutlook_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem8.Click
         Try
-            ImportFromOutlook()
+            fImportFromOutlook()
         Catch ex As Exception
             MessageBox.Show("Problem importing from Outlook into SING - " & ex.Message.ToString & vbCrLf & vbCrLf & "Please try again or contact Support.", "Outlook - Import into SING", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
@@ -197,8 +197,8 @@ Partial Public Class frmInbox
             ' With no selection, index 0 raises an error, which is swallowed, so no drag starts.
             ' Only the first selected item is dragged.
             Dim selectedFile As ListViewItem = strDragListViewName.SelectedItems(0)
-            ' The Copy effect leaves the source list unchanged when the message is dropped.
-            Me.DoDragDrop(CType(selectedFile, Object), DragDropEffects.Copy)
+            ' Move, the effect the folder tree's DragEnter gives a message (a drop takes only an allowed effect).
+            Me.DoDragDrop(CType(selectedFile, Object), DragDropEffects.Move)
         Catch ex As Exception
             ' do nothing
         End Try
@@ -284,6 +284,8 @@ Partial Public Class frmInbox
                         ' The writer opens without append, so it truncates flags.dat. The full
                         ' remaining flag text is rewritten after each deleted message.
                         swFlags = New StreamWriter(strPath.ToString & "flags.dat")
+                        ' flags.dat lines end in CR LF, which its readers look for (Mono's own line end is LF).
+                        swFlags.NewLine = vbCrLf
                         ' The count of 1 removes only the first matching entry, so another entry
                         ' with the same text is kept.
                         strFlags = Replace(strFlags, strFile.ToString & vbCrLf, "", 1, 1)

@@ -52,7 +52,7 @@ Partial Public Class frmInbox
 
                 Me.treeInbox.ContextMenu = ContextMenu1
                 Me.lstViewInbox.ContextMenu = ContextMenu2
-                fLoadFolder("Inbox", False, False)
+                Send_Receive_Email("Inbox", False, False)
                 C1Command13.Enabled = True
 
             Else
@@ -171,7 +171,8 @@ Partial Public Class frmInbox
                 sOLD_DIR = aList_Folders(ncounterlevel1).ToString
                 ' The last path segment is the node text, e.g. "C:\App\Email\Sent Items" gives
                 ' "Sent Items". The Tag keeps the full path.
-                arrDIR = sOLD_DIR.Split("\"c)
+                ' Mono joins a listed sub-folder to its folder with "/", so both separators split.
+                arrDIR = sOLD_DIR.Split("\"c, "/"c)
                 sINDIR = arrDIR(UBound(arrDIR)).ToString
                 Me.treeInbox.Nodes.Add(sINDIR.ToString)
                 ' Indexing by the loop counter assumes the root collection starts empty, so each
@@ -248,7 +249,7 @@ Partial Public Class frmInbox
             For counter = 0 To UBound(arrDIR)
 
                 _DIR = arrDIR(counter).ToString
-                arrNAME = _DIR.Split("\"c)
+                arrNAME = _DIR.Split("\"c, "/"c)
                 inString = arrNAME(UBound(arrNAME)).ToString
                 cDIR.Nodes.Add(inString.ToString)
                 ' Same rule as the root loop: cDIR must have no children before this call, so the
@@ -350,7 +351,7 @@ Partial Public Class frmInbox
     ''' <summary>
     ''' Opens the first selected list item. An empty sFLAG views it, "REPLY" answers it and
     ''' "FORWARD" forwards it. In local mode the item Tag is the .eml file path. In Outlook mode it
-    ''' is handed to fViewOutlookItem with the active tree path.
+    ''' is handed to OpenOutlookEmail with the active tree path.
     ''' </summary>
     Private Sub LoadListView(Optional ByVal sFLAG As String = "")
 
@@ -643,7 +644,7 @@ Partial Public Class frmInbox
 
                 End Try
 
-                fViewOutlookItem(sActiveFolder, sCurrFolder, True, "")
+                OpenOutlookEmail(sActiveFolder, sCurrFolder, True, "")
 
             End If
 

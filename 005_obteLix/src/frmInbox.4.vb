@@ -110,7 +110,7 @@ Partial Public Class frmInbox
             sUids = ""
 
             Me.lstViewInbox.BeginUpdate()
-            ClearOldEmailData(dt)
+            AddMailColumns(dt)
 
             ' e is checked further down only inside the Else branch, so with bInbox False the
             ' method goes straight to the local listing.
@@ -270,6 +270,8 @@ Partial Public Class frmInbox
                                 ' the listing further down reads only this file and no longer
                                 ' scans the folder for .eml files.
                                 flagWriter = New System.IO.StreamWriter(sPathF, True)
+                                ' flags.dat lines end in CR LF, which its readers look for (Mono's own line end is LF).
+                                flagWriter.NewLine = vbCrLf
                                 For nMsg = 0 To nCount - 1
                                     msgEmail = bundle.GetEmail(nMsg)
                                     ' nMsg is zero-based, so 5 messages show "0 of 5" through "4
@@ -287,7 +289,7 @@ Partial Public Class frmInbox
                                     dRow = dt.NewRow
                                     ' "1" marks the message as new; setTheData draws rows marked
                                     ' this way in bold.
-                                    dRow = Me.getEmailData(dRow, msgEmail, Application.StartupPath.ToString & "\Email\" & defaultMailbox.ToString & "\" & sV.ToString, "1")
+                                    dRow = Me.FillPopMailRow(dRow, msgEmail, Application.StartupPath.ToString & "\Email\" & defaultMailbox.ToString & "\" & sV.ToString, "1")
                                     sFlagLine = ""
                                     ' This is the record layout for flags.dat: seven tab-separated
                                     ' fields in this order. The reader below splits on tab and
@@ -333,6 +335,7 @@ Partial Public Class frmInbox
                 ok = UBound(files)
 
                 Dim objWriter As New System.IO.StreamWriter(sPathF, True)
+                objWriter.NewLine = vbCrLf
                 For or1 = 0 To ok
                     ' Any path containing ".eml", in any case, is treated as a message.
                     If InStr(files(or1).ToString, ".eml", CompareMethod.Text) > 0 Then
@@ -340,7 +343,7 @@ Partial Public Class frmInbox
                         email = mm.LoadEml(files(or1).ToString)
 
                         dRow = dt.NewRow
-                        dRow = Me.getEmailData(dRow, email, files(or1).ToString, "0")
+                        dRow = Me.FillPopMailRow(dRow, email, files(or1).ToString, "0")
                         sFileLine = ""
                         sFileLine = dRow("FileName") & vbTab & dRow("From") & vbTab & dRow("Subject") & vbTab & dRow("Received") & vbTab & dRow("Size") & vbTab & dRow("bATTACH") & vbTab & dRow("bNEW")
                         If System.IO.File.Exists(sPathF) Then
@@ -371,7 +374,7 @@ Partial Public Class frmInbox
                         filterSpliterArray = sX.Split(vbTab)
 
                         dRow = dt.NewRow
-                        dRow = getEmailData(dRow, filterSpliterArray, filterSpliterArray(0), "0")
+                        dRow = subAddItemToOutlookListArray(dRow, filterSpliterArray, filterSpliterArray(0), "0")
 
                         If dRow IsNot Nothing Then
                             dt.Rows.Add(dRow)

@@ -101,11 +101,11 @@ Partial Public Class frmInbox
             ' Only the exact string "0" selects the application's own store. Any other value,
             ' including an unset Nothing, takes the Outlook path.
             If bOUTLOOK = "0" Then
-                subRefreshInbox()
+                NewEmail()
                 Exit Sub
             End If
 
-            subRefreshOutlookInbox()
+            NewEmail()
 
         Catch ex As Exception
 
@@ -113,12 +113,12 @@ Partial Public Class frmInbox
 
     End Sub
 
-    Private Sub C1CommandMenu2_Click(ByVal sender As Object, ByVal e As ClickEventArgs) Handles C1CommandMenu2.Click
+    Private Sub C1CommandMenu2_Click(ByVal sender As Object, ByVal e As ClickEventArgs) Handles C1CommandMenu2.Click, C1Command2.Click
 
         Try
 
             If bOUTLOOK = "0" Then
-                subLoadInbox("Inbox", True, False)
+                Send_Receive_Email("Inbox", True, False)
                 Exit Sub
             End If
 
@@ -135,7 +135,7 @@ Partial Public Class frmInbox
         Try
 
             If bOUTLOOK = "0" Then
-                subLoadInbox("Inbox", True, False)
+                Send_Receive_Email("Inbox", True, False)
                 Exit Sub
             End If
 
@@ -153,7 +153,7 @@ Partial Public Class frmInbox
     ''' </summary>
     Private Sub C1Command13_Click(ByVal sender As Object, ByVal e As ClickEventArgs) Handles C1Command13.Click
 
-        subLoadInbox("Inbox", True, True)
+        Send_Receive_Email("Inbox", True, True)
 
     End Sub
 
@@ -169,7 +169,7 @@ Partial Public Class frmInbox
         Try
 
             If bOUTLOOK = "0" Then
-                subDeleteMessage()
+                DeleteEmail()
                 Exit Sub
             End If
 
@@ -292,7 +292,7 @@ Partial Public Class frmInbox
         Try
 
             If bOUTLOOK = "0" Then
-                subReplyForwardMessage("REPLY")
+                LoadListView("REPLY")
                 Exit Sub
             End If
 
@@ -345,7 +345,7 @@ Partial Public Class frmInbox
         Try
 
             If bOUTLOOK = "0" Then
-                Me.subReplyForwardMessage("FORWARD")
+                Me.LoadListView("FORWARD")
                 Exit Sub
             End If
 
@@ -390,11 +390,11 @@ Partial Public Class frmInbox
 
     End Sub
 
-    Private Sub C1CommandMenu1_Click(ByVal sender As Object, ByVal e As ClickEventArgs) Handles C1CommandMenu1.Click
+    Private Sub C1CommandMenu1_Click(ByVal sender As Object, ByVal e As ClickEventArgs) Handles C1CommandMenu1.Click, C1Command7.Click
 
         Try
 
-            subProcessMenuCommand()
+            goAttachTo_Customer()
 
         Catch ex As Exception
 

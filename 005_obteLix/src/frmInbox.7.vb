@@ -419,7 +419,7 @@ Partial Public Class frmInbox
 
   Private Sub btnInboxRefresh_Click(ByVal sender As Object, ByVal e As C1.Win.C1Command.ClickEventArgs) Handles C1Command9.Click
     Try
-      RefreshInbox()
+      goAttachTo_Customer()
     Catch ex As Exception
     End Try
 

@@ -5,7 +5,7 @@ Imports System.IO
 Partial Public Class frmInbox
     Inherits System.Windows.Forms.Form
 
-    Private Sub treeInbox_AfterSelect(ByVal sender As System.Object, ByVal evtArgs As System.Windows.Forms.TreeViewEventArgs)
+    Private Sub treeInbox_AfterSelect(ByVal sender As System.Object, ByVal evtArgs As System.Windows.Forms.TreeViewEventArgs) Handles treeInbox.AfterSelect
         Dim retain_selected_emails As Boolean = False
         Dim str_folder As String = ""
         Dim folder_name As String = ""
@@ -33,11 +33,11 @@ Partial Public Class frmInbox
 
                         End Try
                     End If
-                    Call ShowData(folder_name.ToString(), False, False)
+                    Call Send_Receive_Email(folder_name.ToString(), False, False)
 
                 Else
 
-                    OpenFolder(folder_name.ToString(), False)
+                    fLoadOutlookFolder(folder_name.ToString(), False)
 
                     Select Case folder_name
                         Case "INBOX", "INBOX\DRAFTS", "INBOX\SENT ITEMS", "INBOX\DELETED"
@@ -64,7 +64,7 @@ Partial Public Class frmInbox
 
     End Sub
 
-    Private Sub treeInbox_BeforeExpand(ByVal sender As Object, ByVal evtArgs As System.Windows.Forms.TreeViewCancelEventArgs)
+    Private Sub treeInbox_BeforeExpand(ByVal sender As Object, ByVal evtArgs As System.Windows.Forms.TreeViewCancelEventArgs) Handles treeInbox.BeforeExpand
         Try
             ExpandFolderTree(evtArgs.Node)
         Catch ex As Exception
@@ -72,7 +72,7 @@ Partial Public Class frmInbox
         End Try
     End Sub
 
-    Private Sub treeInbox_DragDrop(ByVal sender As Object, ByVal evtArgs As System.Windows.Forms.DragEventArgs)
+    Private Sub treeInbox_DragDrop(ByVal sender As Object, ByVal evtArgs As System.Windows.Forms.DragEventArgs) Handles treeInbox.DragDrop
 
         Dim firstStreamReader As StreamReader = Nothing
         Dim onStreamWriter As StreamWriter = Nothing
@@ -110,6 +110,8 @@ Partial Public Class frmInbox
                         Dim strFilePart As String = ""
                         Dim strMoveName As String = ""
                         onStreamWriter = New StreamWriter(strFlags, True)
+                        ' flags.dat lines end in CR LF, which its readers look for (Mono's own line end is LF).
+                        onStreamWriter.NewLine = vbCrLf
                         strNewPath = Application.StartupPath.ToString() & "\Email\" & nodeDest.FullPath.ToString() & Path.DirectorySeparatorChar & sFileName.ToString()
                         strFlagsLine = strNewPath.ToString() & vbTab & lvItem.SubItems(0).Text.ToString() & vbTab & lvItem.SubItems(1).Text.ToString() & vbTab & lvItem.SubItems(2).Text.ToString() & vbTab & lvItem.SubItems(3).Text.ToString() & vbTab & "0" & vbTab & "0"
                         onStreamWriter.WriteLine(strFlagsLine)
@@ -125,6 +127,7 @@ Partial Public Class frmInbox
                             nEnd = InStr(iFile, strFlagsLine, vbCrLf, CompareMethod.Text)
                             sFileName = Mid(strFlagsLine, iFile, nEnd - iFile)
                             onStreamWriter = New StreamWriter(strDelFlags.ToString())
+                            onStreamWriter.NewLine = vbCrLf
                             strFlagsLine = Replace(strFlagsLine, sFileName.ToString() & vbCrLf, "", 1, 1, vbTextCompare)
                             onStreamWriter.Flush()
                             onStreamWriter.WriteLine(strFlagsLine.ToString())
@@ -148,7 +151,7 @@ Partial Public Class frmInbox
                     End If
                 End If
 
-                ShowData(nodeDest.FullPath.ToString(), False, False)
+                Send_Receive_Email(nodeDest.FullPath.ToString(), False, False)
                 ExpandFolderTree(nodeDest)
                 treeInbox.SelectedNode = m_node
             End If
@@ -187,7 +190,7 @@ Partial Public Class frmInbox
         End Try
     End Sub
 
-    Private Sub treeInbox_DragEnter(ByVal sender As Object, ByVal evtArgs As System.Windows.Forms.DragEventArgs)
+    Private Sub treeInbox_DragEnter(ByVal sender As Object, ByVal evtArgs As System.Windows.Forms.DragEventArgs) Handles treeInbox.DragEnter
         Try
             If bOUTLOOK = "0" Then
                 ' Halt selection to avoid confusion when initiating drop.
@@ -215,7 +218,7 @@ Partial Public Class frmInbox
 
     End Sub
 
-    Private Sub treeInbox_DragLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub treeInbox_DragLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles treeInbox.DragLeave
         'To handle case when treeview loses focus when droptarget in another app is a treeview
         Try
             If bOUTLOOK = "0" Then
@@ -227,7 +230,7 @@ Partial Public Class frmInbox
         End Try
     End Sub
 
-    Private Sub treeInbox_DragOver(ByVal sender As Object, ByVal evtArgs As System.Windows.Forms.DragEventArgs)
+    Private Sub treeInbox_DragOver(ByVal sender As Object, ByVal evtArgs As System.Windows.Forms.DragEventArgs) Handles treeInbox.DragOver
         Dim nOffset As Integer
         Dim nodeAt As TreeNode
         Dim ptDrop, pt As Point
@@ -317,7 +320,7 @@ Partial Public Class frmInbox
 
     Private Sub lstViewInbox_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstViewInbox.DoubleClick
         Try
-            OpenSelectedEmail("")
+            LoadListView("")
         Catch ex As Exception
 
         End Try
@@ -407,6 +410,7 @@ Partial Public Class frmInbox
                 nLineEnd = InStr(nPos, strFlags, vbCrLf, CompareMethod.Text)
                 strFile = Mid(strFlags, nPos, nLineEnd - nPos - 1)
                 flagsWriter = New StreamWriter(strFolder.ToString() & "flags.dat")
+                flagsWriter.NewLine = vbCrLf
                 strFlags = Replace(strFlags, strFile.ToString() & "1", strFile.ToString() & "0", 1, 1, CompareMethod.Text)
                 flagsWriter.Flush()
                 flagsWriter.WriteLine(strFlags.ToString())
