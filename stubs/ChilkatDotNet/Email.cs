@@ -12,6 +12,10 @@ namespace Chilkat
     public class Email
     {
         int size;
+        // The parts a new message is built from (SetHtmlBody, AddFileAttachment...).
+        string plainText, htmlText;
+        readonly List<string> attachedFiles = new List<string>();
+        readonly List<KeyValuePair<string, string>> relatedFiles = new List<KeyValuePair<string, string>>();
 
         public Email()
         {
@@ -41,8 +45,70 @@ namespace Chilkat
         // makes the message a plain-text one.
         public string Body
         {
-            get { return Message.TextBody ?? Message.HtmlBody ?? ""; }
-            set { Message.Body = new TextPart("plain") { Text = value }; }
+            get { return CrLf(Message.TextBody ?? Message.HtmlBody ?? ""); }
+            set
+            {
+                plainText = value;
+                htmlText = null;
+                BuildBody();
+            }
+        }
+
+        // Makes the message an HTML one (without a plain-text alternative).
+        public void SetHtmlBody(string html)
+        {
+            htmlText = html;
+            plainText = null;
+            BuildBody();
+        }
+
+        public bool AddPlainTextAlternativeBody(string text)
+        {
+            plainText = text;
+            BuildBody();
+            return true;
+        }
+
+        // The content type of the attached file, or Nothing when the file cannot be read.
+        public string AddFileAttachment(string path)
+        {
+            if (!File.Exists(path))
+                return null;
+            attachedFiles.Add(path);
+            BuildBody();
+            return MimeTypes.GetMimeType(path);
+        }
+
+        // Adds the file as a part the HTML body shows by its Content-ID, which is returned (it is
+        // used as "cid:<id>"); Nothing when the file cannot be read.
+        public string AddRelatedFile(string path)
+        {
+            if (!File.Exists(path))
+                return null;
+            string contentId = "CHILKAT-CID-" + Guid.NewGuid().ToString("N");
+            relatedFiles.Add(new KeyValuePair<string, string>(path, contentId));
+            BuildBody();
+            return contentId;
+        }
+
+        public void AddHeaderField(string name, string value)
+        {
+            Message.Headers.Add(name, value);
+        }
+
+        void BuildBody()
+        {
+            var builder = new BodyBuilder { TextBody = plainText, HtmlBody = htmlText };
+            foreach (KeyValuePair<string, string> related in relatedFiles)
+            {
+                var part = (MimePart)builder.LinkedResources.Add(related.Key);
+                part.ContentId = related.Value;
+                part.FileName = FileName(related.Key);
+            }
+            foreach (string file in attachedFiles)
+                ((MimePart)builder.Attachments.Add(file)).FileName = FileName(file);
+            Message.Body = builder.ToMessageBody();
+            size = 0;
         }
 
         public string FromAddress
@@ -102,6 +168,12 @@ namespace Chilkat
             return true;
         }
 
+        public bool AddBcc(string name, string address)
+        {
+            Message.Bcc.Add(new MailboxAddress(name, address));
+            return true;
+        }
+
         public string GetToName(int index)
         {
             MailboxAddress to = Message.To.Mailboxes.ElementAtOrDefault(index);
@@ -132,12 +204,24 @@ namespace Chilkat
 
         public string GetHtmlBody()
         {
-            return Message.HtmlBody ?? "";
+            return CrLf(Message.HtmlBody ?? "");
         }
 
         public string GetPlainTextBody()
         {
-            return Message.TextBody ?? "";
+            return CrLf(Message.TextBody ?? "");
+        }
+
+        // The program writes its paths with "\\" (Mono maps them to "/").
+        static string FileName(string path)
+        {
+            return Path.GetFileName(path.Replace('\\', '/'));
+        }
+
+        // A body's lines end in CR LF, as they do in the message (MimeKit gives the system's).
+        static string CrLf(string text)
+        {
+            return text.Replace("\r\n", "\n").Replace("\n", "\r\n");
         }
 
         // Nothing when there is no attachment at that index.
@@ -169,11 +253,14 @@ namespace Chilkat
             return DateTime.Now.ToString("yyyyMMddHHmmss") + "_" + Guid.NewGuid().ToString("N") + ".eml";
         }
 
+        // Lines end in CR LF, as in a message on the wire (MimeKit's default is the system's).
         public bool SaveEml(string path)
         {
             try
             {
-                Message.WriteTo(path);
+                var options = FormatOptions.Default.Clone();
+                options.NewLineFormat = NewLineFormat.Dos;
+                Message.WriteTo(options, path);
                 return true;
             }
             catch (Exception)

@@ -152,6 +152,16 @@ namespace Microsoft.Office.Interop.Outlook
             X.Save(System.IO.Path.Combine(Folder, EntryID + ".xml"));
         }
 
+        // Moves the item to Deleted Items; an item already there is removed.
+        public void Delete()
+        {
+            string file = System.IO.Path.Combine(Folder, EntryID + ".xml");
+            if (Folder == new NameSpace().GetDefaultFolder(OlDefaultFolders.olFolderDeletedItems).Path)
+                File.Delete(file);
+            else
+                Move(OlDefaultFolders.olFolderDeletedItems);
+        }
+
         // Moves the item to another default folder.
         internal void Move(OlDefaultFolders folder)
         {
@@ -195,6 +205,8 @@ namespace Microsoft.Office.Interop.Outlook
     {
         public string Subject { get => Get<string>(); set => Set(value); }
         public string To { get => Get<string>(); set => Set(value); }
+        public string CC { get => Get<string>(); set => Set(value); }
+        public string BCC { get => Get<string>(); set => Set(value); }
         public string Body { get => Get<string>(); set => Set(value); }
         public string HTMLBody { get => Get<string>(); set => Set(value); }
         public OlBodyFormat BodyFormat { get => Get<OlBodyFormat>(); set => Set(value); }
@@ -202,6 +214,9 @@ namespace Microsoft.Office.Interop.Outlook
         public string SenderEmailAddress { get => Get<string>(); set => Set(value); }
         public DateTime ReceivedTime { get => Get<DateTime>(); set => Set(value); }
         public bool UnRead { get => Get<bool>(); set => Set(value); }
+
+        // The files attached to the message (their paths, kept with the item).
+        public Attachments Attachments => new Attachments(this);
 
         // Bytes of the stored item.
         public int Size => X.ToString().Length;
@@ -217,6 +232,22 @@ namespace Microsoft.Office.Interop.Outlook
         {
             ReceivedTime = DateTime.Now;
             Move(OlDefaultFolders.olFolderSentMail);
+        }
+    }
+
+    public class Attachments
+    {
+        readonly MailItem item;
+
+        internal Attachments(MailItem item)
+        {
+            this.item = item;
+        }
+
+        // Attaches the file at the path Source.
+        public void Add(object Source)
+        {
+            item.X.Add(new XElement("Attachment", Convert.ToString(Source, CultureInfo.InvariantCulture)));
         }
     }
 
