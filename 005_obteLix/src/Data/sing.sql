@@ -849,6 +849,36 @@ INSERT INTO tbClientInfo (id, nActive, client_isactive, orig_client_id, client_n
 -- Not registered: no serial, no trial uses, no bulk e-mail licence.
 INSERT INTO tbRegister (sName, sSerial, nDays, sEndDate, sBulk, nBulkTrialAttempts) VALUES ('', '', 0, '', '', 0);
 INSERT INTO refIP (id, sWin_UserName, sWin_DataFolder, sWin_DataDescription, sINTERNET_IP, sINTERNET_FOLDER, sINTERNET_PORT) VALUES (1, '', '', '', '', '', '');
+-- The fields an e-mail maps to a new customer (frmEmailMappings; field_name is the field's label).
+INSERT INTO refEmailMappings (id, field_name, field_desc, nActive, db_field) VALUES
+  (1, 'labelMap_ContactName', 'Contact Name', 1, 'contact_name'),
+  (2, 'labelMap_CompanyName', 'Company Name', 1, 'client_name'),
+  (3, 'labelMap_Address1', 'Address Line #1', 1, 'address_line_a'),
+  (4, 'labelMap_Address2', 'Address Line #2', 1, 'address_line_b'),
+  (5, 'labelMap_City', 'City', 1, 'address_city'),
+  (6, 'labelMap_State', 'State', 1, 'address_state'),
+  (7, 'labelMap_PostalCode', 'Postal Code', 1, 'address_postalcode'),
+  (8, 'labelMap_Country', 'Country', 1, 'address_country'),
+  (9, 'labelMap_Email', 'Email Address', 1, 'contact_email'),
+  (10, 'labelMap_Website', 'Website', 1, 'contact_website'),
+  (11, 'labelMap_Phone', 'Phone number', 1, 'contact_phoneNumber'),
+  (12, 'labelMap_Fax', 'Fax number', 1, 'contact_faxNumber'),
+  (13, 'labelMap_Mobile', 'Mobile number', 1, 'contact_phoneMobile'),
+  (14, 'labelMap_Pager', 'Pager number', 1, 'contact_phonePager'),
+  (15, 'labelMap_UD1', 'User Defined #1', 1, 'ud1'),
+  (16, 'labelMap_UD2', 'User Defined #2', 1, 'ud2'),
+  (17, 'labelMap_UD3', 'User Defined #3', 1, 'ud3'),
+  (18, 'labelMap_UD4', 'User Defined #4', 1, 'ud4'),
+  (19, 'labelMap_UD5', 'User Defined #5', 1, 'ud5'),
+  (20, 'labelMap_UD6', 'User Defined #6', 1, 'ud6'),
+  (21, 'labelMap_UD7', 'User Defined #7', 1, 'ud7'),
+  (22, 'labelMap_UD8', 'User Defined #8', 1, 'ud8'),
+  (23, 'labelMap_UD9', 'User Defined #9', 1, 'ud9'),
+  (24, 'labelMap_UD10', 'User Defined #10', 1, 'ud10'),
+  (25, 'labelMap_UD11', 'User Defined #11', 1, 'ud11'),
+  (26, 'labelMap_UD12', 'User Defined #12', 1, 'ud12'),
+  (27, 'labelMap_UD13', 'User Defined #13', 1, 'ud13'),
+  (28, 'labelMap_UD14', 'User Defined #14', 1, 'ud14');
 
 -- The eBay integration store (004_eBaySDKIntegration: DataStore, EBaySession and the managers):
 -- API environments with their users and settings, the sites' categories and attributes, and the
