@@ -475,4 +475,15 @@ Partial Public Class frmEbay
 
     End Sub
 
+    ''' <summary>
+    ''' Shows the values a new item (mItem) starts with: its title, subtitle and quantity.
+    ''' </summary>
+    Private Sub msLoadDefaults()
+
+        txtItemTitle.Text = mItem.Title
+        txtSubtitle.Text = mItem.SubTitle
+        txtQuantity.Text = mItem.Quantity.ToString
+
+    End Sub
+
 End Class

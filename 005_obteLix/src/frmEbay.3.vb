@@ -70,7 +70,7 @@ Partial Public Class frmEbay
             End If
 
             ' GET PART SEARCH OPTIONS
-            f_sel = jd(l_ship_cost, l_search_str, l_total)
+            f_sel = globalClass.GetUnitPrice(l_ship_cost, l_search_str, l_total)
 
             ' GET PART NUMBER & OTHER INFO
             gFRM_INVSEARCH_MODE = "SINGLE"
@@ -472,7 +472,7 @@ Partial Public Class frmEbay
             ' Only a nonzero existing id is passed to the dialog, so an item with no category
             ' opens it without a preselection.
             If existingCatId <> 0 Then
-                frmCatSelect.aid(existingCatId)
+                frmCatSelect.setSelectedCategory(existingCatId)
             End If
 
             If frmCatSelect.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
@@ -550,7 +550,7 @@ Partial Public Class frmEbay
     End Sub
 
     ''' <summary>
-    ''' Removes at most one attribute set, the one ahd returns for templateCategoryId. Returns True
+    ''' Removes at most one attribute set, the one GetAttributeSet returns for templateCategoryId. Returns True
     ''' only when one was removed.
     ''' </summary>
     Private Shared Function RemoveAttributeSet(ByVal attributeSets As IAttributeSetCollection, ByVal templateCategoryId As Integer) As Boolean
@@ -558,7 +558,7 @@ Partial Public Class frmEbay
         Dim found As Boolean = False
 
 
-        Dim attributeSet As IAttributeSet = ahd(attributeSets, templateCategoryId)
+        Dim attributeSet As IAttributeSet = GetAttributeSet(attributeSets, templateCategoryId)
 
         If attributeSet IsNot Nothing Then
             attributeSets.Remove(attributeSet)
@@ -567,6 +567,21 @@ Partial Public Class frmEbay
 
         Return found
 
+
+    End Function
+
+    ''' <summary>
+    ''' The attribute set given for the category categoryId, Nothing when there is none.
+    ''' </summary>
+    Private Shared Function GetAttributeSet(ByVal attributeSets As IAttributeSetCollection, ByVal categoryId As Integer) As IAttributeSet
+
+        For Each attributeSet As IAttributeSet In attributeSets
+            If attributeSet.CategoryId = categoryId Then
+                Return attributeSet
+            End If
+        Next
+
+        Return Nothing
 
     End Function
 
@@ -586,7 +601,7 @@ Partial Public Class frmEbay
             ' The primary category may not equal the secondary one. The check runs before anything
             ' is changed.
             If catId = Me.mItem.Category2Id Then
-                iz("Your primary category must be different than your second one.")
+                showMessage("Your primary category must be different than your second one.")
                 Exit Sub
             End If
 
@@ -605,7 +620,7 @@ Partial Public Class frmEbay
             RemoveAttributeSet(Me.mItem.Attributes.AttributeSets, Me.mItem.CategoryId)
 
         Catch ex As Exception
-            iz("Problem retrieving eBay category #1 - " & ex.Message.ToString & vbCrLf & vbCrLf & _
+            showMessage("Problem retrieving eBay category #1 - " & ex.Message.ToString & vbCrLf & vbCrLf & _
 "Please try again or contact Support.")
         Finally
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
@@ -623,7 +638,7 @@ Partial Public Class frmEbay
 
             ' A secondary category can only be chosen after a primary one is set.
             If categoryId1 = 0 Then
-                iz("Please select primary category first.")
+                showMessage("Please select primary category first.")
                 Exit Sub
             Else
 
@@ -635,7 +650,7 @@ Partial Public Class frmEbay
 
                 ' The secondary category may not equal the primary one.
                 If catId = Me.mItem.CategoryId Then
-                    iz("Your second category must be different than your primary one.")
+                    showMessage("Your second category must be different than your primary one.")
                     Exit Sub
                 End If
 
@@ -660,7 +675,7 @@ Partial Public Class frmEbay
             End If
 
         Catch ex As Exception
-            iz("Problem retrieving eBay category #2 - " & ex.Message.ToString & vbCrLf & vbCrLf & _
+            showMessage("Problem retrieving eBay category #2 - " & ex.Message.ToString & vbCrLf & vbCrLf & _
 "Please try again or contact Support.")
         Finally
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
@@ -769,7 +784,12 @@ Partial Public Class frmEbay
 
 #Region " Inventory Search "
 
+    ''' <summary>
+    ''' Searches the inventory for the item to list, as the add-inventory button does.
+    ''' </summary>
     Private Sub cmdSelect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSelect.Click
+
+        pictEbay_AddInventory_Click(sender, e)
 
     End Sub
 

@@ -361,6 +361,20 @@ Partial Public Class frmEbay
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Send/Receive: queues each send/receive task of the eBay module to run now. A task that is
+    ''' running or queued already is left as it is.
+    ''' </summary>
+    Private Sub C1Command4_Click(ByVal sender As System.Object, ByVal e As C1.Win.C1Command.ClickEventArgs) Handles C1Command4.Click
+        Try
+            For Each task As ScheduleTask In oTAPP.Scheduler.List.ToArray()
+                oTAPP.Scheduler.QueueFromList(task.Name, Nothing)
+            Next
+
+        Catch ex As Exception
+        End Try
+    End Sub
+
     Private Sub C1Command5_Click(ByVal sender As System.Object, ByVal e As C1.Win.C1Command.ClickEventArgs) Handles C1Command5.Click
         Try
             Call OpenItem(eBayType.Template)
@@ -370,10 +384,10 @@ Partial Public Class frmEbay
     End Sub
 
     ''' <summary>
-    ''' Returns at once unless bOPEN_ITEM holds text. Errors are reported to the user rather than
-    ''' thrown.
+    ''' Opens an item of the kind itemType (a listing, a pending item or a template). Returns at
+    ''' once unless bOPEN_ITEM holds text. Errors are reported to the user rather than thrown.
     ''' </summary>
-    Private Sub OpenItem()
+    Private Sub OpenItem(ByVal itemType As eBayType)
 
         Dim bEBAY_INFOGOT As Boolean = False
 

@@ -39,6 +39,112 @@ Public Class frmEbay_CategorySelect
 
 #End Region
 
+    ''' <summary>
+    ''' The category tree of siteId, from the categories stored for the eBay module's environment.
+    ''' bReload drops the site's cached tree first, so the stored categories are read again.
+    ''' </summary>
+    Public Sub New(ByVal siteId As SiteIdEnum, ByVal bReload As Boolean)
+        MyBase.New()
+
+        'This call is required by the Windows Form Designer.
+        InitializeComponent()
+
+        mSiteId = siteId
+        mEnv = TApp.IT.Environment
+        If bReload Then
+            ResetCategoriesCache(siteId)
+        End If
+        LoadCategories()
+    End Sub
+
+    ''' <summary>
+    ''' Fills the tree with the site's categories. A site's tree is built once and kept in
+    ''' mCatTreeCatch; each form shows its own copy of it.
+    ''' </summary>
+    Private Sub LoadCategories()
+        Dim cached As TreeNode()
+
+        SyncLock mCatTreeCatch
+            cached = CType(mCatTreeCatch(mSiteId), TreeNode())
+            If cached Is Nothing Then
+                cached = BuildCategoryTree(mEnv.LoadAllCategories(mSiteId))
+                mCatTreeCatch(mSiteId) = cached
+            End If
+        End SyncLock
+
+        categories.BeginUpdate()
+        categories.Nodes.Clear()
+        For Each node As TreeNode In ConvertNodeArray(cached)
+            categories.Nodes.Add(node)
+        Next
+        categories.EndUpdate()
+    End Sub
+
+    ''' <summary>
+    ''' The top categories with the categories below them. A top category (level 1) is its own
+    ''' parent; here the top categories hang under the key 0.
+    ''' </summary>
+    Private Shared Function BuildCategoryTree(ByVal coll As ICategoryCollection) As TreeNode()
+        Dim graphCat As New Hashtable()
+        Dim graphId As New Hashtable()
+
+        For i As Integer = 0 To coll.Count - 1
+            Dim cat As ICategory = coll(i)
+            Dim parentId As Integer = cat.CategoryParentId
+            If cat.CategoryLevel <= 1 OrElse parentId = cat.CategoryId Then
+                parentId = 0
+            End If
+            If Not graphCat.ContainsKey(parentId) Then
+                graphCat(parentId) = New ArrayList()
+            End If
+            CType(graphCat(parentId), ArrayList).Add(cat.CategoryId)
+            graphId(cat.CategoryId) = i
+        Next
+
+        Dim roots As TreeNode() = CreateTree(coll, graphCat, graphId, 0)
+        If roots Is Nothing Then
+            roots = New TreeNode() {}
+        End If
+        Return roots
+    End Function
+
+    ''' <summary>
+    ''' Prepares the nodes below node: each is prepared in turn, and those that are not valid are
+    ''' dropped.
+    ''' </summary>
+    Private Shared Sub PrepareTreeNode(ByVal node As TreeNode)
+        For Each child As TreeNode In New ArrayList(node.Nodes)
+            PrepareTreeNode(child)
+            If Not IsValidNode(child) Then
+                node.Nodes.Remove(child)
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' A node is shown when it carries its category, which SelectedCategory hands back.
+    ''' </summary>
+    Private Shared Function IsValidNode(ByVal node As TreeNode) As Boolean
+        Return TypeOf node.Tag Is ICategory
+    End Function
+
+    ''' <summary>
+    ''' The node of the category catId among nodes and the nodes below them; Nothing when there is
+    ''' none.
+    ''' </summary>
+    Private Shared Function findNodeById(ByVal nodes As TreeNodeCollection, ByVal catId As Integer) As TreeNode
+        For Each node As TreeNode In nodes
+            If IsValidNode(node) AndAlso DirectCast(node.Tag, ICategory).CategoryId = catId Then
+                Return node
+            End If
+            Dim found As TreeNode = findNodeById(node.Nodes, catId)
+            If found IsNot Nothing Then
+                Return found
+            End If
+        Next
+        Return Nothing
+    End Function
+
     Private Shared Function FilterNodeArray(ByVal cts As TreeNode()) As ArrayList
         Dim result As New ArrayList()
         For Each ct As TreeNode In cts
@@ -191,7 +297,7 @@ Public Class frmEbay_CategorySelect
         categories.SelectedNode = findNodeById(categories.Nodes, catId)
     End Sub
 
-    Private Sub txtCatId_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtCatId_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtCatId.TextChanged
         Try
             Dim nId As Integer = Integer.Parse(txtCatId.Text)
             Dim node As TreeNode = findNodeById(categories.Nodes, nId)
@@ -202,7 +308,7 @@ Public Class frmEbay_CategorySelect
         End Try
     End Sub
 
-    Private Sub categories_BeforeSelect(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub categories_BeforeSelect(ByVal sender As Object, ByVal e As System.EventArgs) Handles categories.BeforeSelect
         categories.HideSelection = False
     End Sub
 
