@@ -201,10 +201,9 @@ Public Class TApp
 
     Public Property DataStore() As IDataStore
         Get
-            ' The cast goes through Object, so Option Strict allows it. A connection that does
-            ' not implement IDataStore fails at run time with InvalidCastException, while
-            ' Nothing passes through as Nothing.
-            Return CType(CObj(mDS), IDataStore)
+            ' The SDK's store over the program's database connection; it keeps only the kind of
+            ' the connection and its connection string.
+            Return New eBay.SDK.Integration.DataStore(mDS)
         End Get
 
         Set(ByVal Value As IDataStore)
@@ -216,7 +215,8 @@ Public Class TApp
 
     Public ReadOnly Property AppSettings() As IAppSettings
         Get
-            Return Nothing
+            ' The SDK's settings, kept in the data store's database.
+            Return New AppSettingsImpl(New eBay.SDK.Integration.DataStore(mDS).DbHelper)
         End Get
     End Property
 
@@ -270,6 +270,78 @@ Public Class TApp
         ' Task errors go to the status listener with action 0.
         Dim msg As String = String.Format("[Task error]{0}: {1}", e.Task.Name, e.Task.LastError)
         WriteEventLogMessage(msg, 0)
+    End Sub
+#End Region
+
+#Region " Send/receive tasks "
+    ''' <summary>
+    ''' The task table: each send/receive task with the synchronizer's job that it runs. The
+    ''' scheduler gets an enabled task of each for the session ses, whose events report the
+    ''' tasks' state and errors, and runs them.
+    ''' </summary>
+    Private Sub InitializeTasks(ByVal ses As IEBaySession)
+        mTaskInfo = New TaskInfoNode() { _
+            New TaskInfoNode(TaskUpdateUserDetails, AddressOf UpdateUserDetailsTask), _
+            New TaskInfoNode(TaskGetCategories, AddressOf GetCategoriesTask), _
+            New TaskInfoNode(TaskListItems, AddressOf ListItemsTask), _
+            New TaskInfoNode(TaskUpdatePrices, AddressOf UpdatePricesTask), _
+            New TaskInfoNode(TaskUpdateSales, AddressOf UpdateSalesTask), _
+            New TaskInfoNode(TaskGetFeedback, AddressOf GetFeedbackTask), _
+            New TaskInfoNode(TaskLeaveFeedback, AddressOf LeaveFeedbackTask), _
+            New TaskInfoNode(TaskAddOrders, AddressOf AddOrdersTask), _
+            New TaskInfoNode(TaskUpdateOrders, AddressOf UpdateOrdersTask)}
+
+        mScheduler = New TScheduler
+        AddHandler mScheduler.OnTaskStart, AddressOf TaskStatusChanged
+        AddHandler mScheduler.OnTaskStop, AddressOf TaskStatusChanged
+        AddHandler mScheduler.OnTaskError, AddressOf TaskLastError
+
+        For Each node As TaskInfoNode In mTaskInfo
+            Dim task As New ScheduleTask(node.Name, node.Entry, ses)
+            task.Enabled = True
+            mScheduler.AddTask(task)
+        Next
+        mScheduler.Run()
+    End Sub
+
+    ' Each task runs on its own thread with the session (refConst) whose synchronizer does the job.
+    Private Sub UpdateUserDetailsTask(ByVal refConst As Object)
+        CType(refConst, IEBaySession).EBaySynchronizer.UpdateUserDetailsFromEBay()
+    End Sub
+
+    ' The category picker reads the site's categories again once they are synchronized.
+    Private Sub GetCategoriesTask(ByVal refConst As Object)
+        Synchronize(CType(refConst, IEBaySession), mSiteId)
+        frmEbay_CategorySelect.ResetCategoriesCache(mSiteId)
+    End Sub
+
+    Private Sub ListItemsTask(ByVal refConst As Object)
+        CType(refConst, IEBaySession).EBaySynchronizer.ListItemsToEBay()
+        CType(refConst, IEBaySession).EBaySynchronizer.RelistItemsToEBay()
+    End Sub
+
+    Private Sub UpdatePricesTask(ByVal refConst As Object)
+        CType(refConst, IEBaySession).EBaySynchronizer.UpdatePricesFromEBay()
+    End Sub
+
+    Private Sub UpdateSalesTask(ByVal refConst As Object)
+        CType(refConst, IEBaySession).EBaySynchronizer.UpdateSalesFromEBay()
+    End Sub
+
+    Private Sub GetFeedbackTask(ByVal refConst As Object)
+        CType(refConst, IEBaySession).EBaySynchronizer.GetFeedbacksFromEBay(mSiteId)
+    End Sub
+
+    Private Sub LeaveFeedbackTask(ByVal refConst As Object)
+        CType(refConst, IEBaySession).EBaySynchronizer.LeaveFeedbacksToEBay()
+    End Sub
+
+    Private Sub AddOrdersTask(ByVal refConst As Object)
+        CType(refConst, IEBaySession).EBaySynchronizer.AddOrdersToEBay()
+    End Sub
+
+    Private Sub UpdateOrdersTask(ByVal refConst As Object)
+        CType(refConst, IEBaySession).EBaySynchronizer.UpdateOrdersFromEBay()
     End Sub
 #End Region
 
@@ -451,6 +523,41 @@ Public Class TApp
             End If
         End Try
     End Sub
+#End Region
+
+#Region " Start in the program "
+    ''' <summary>
+    ''' Starts the eBay module inside the running program, as Main does for the module on its
+    ''' own: the log and the data store, then the configuration (the startup wizard when there is
+    ''' none). The user's session becomes globalClass.EBS, the status window shows its status and
+    ''' the scheduler runs its send/receive tasks. Returns False when the module cannot start; once
+    ''' it has started, later calls return True at once.
+    ''' </summary>
+    Public Shared Function StartInProgram() As Boolean
+        If globalClass.oTAPP IsNot Nothing Then
+            Return True
+        End If
+
+        Try
+            IT.InitializeEnvironment()
+
+            If Not LoadConfiguration() Then
+                Throw New eBay.SDK.SdkException("Problem loading configuration information [Load Config]")
+            End If
+
+            IT.statusForm = New frmStatus
+            IT.mListenerAgent = New StatusListener(IT.statusForm)
+            globalClass.mEBS = IT.GetEBaySession(IT.AppUser)
+            IT.InitializeTasks(globalClass.mEBS)
+            globalClass.oTAPP = IT
+            Return True
+        Catch exp As System.Exception
+            If (exp.Message <> "") Then
+                ShowError(exp.Message)
+            End If
+        End Try
+        Return False
+    End Function
 #End Region
 
 #Region "Configuration Serialization Methods"

@@ -1,22 +1,27 @@
 ''' <summary>
 ''' Receives the status messages of the eBay sessions and of the scheduled tasks (TApp passes it
-''' to each session's status publisher and calls Notify for task errors) and shows each one in the
-''' status window it was given.
+''' to each session's status publisher, which takes the eBay SDK's listener, and calls Notify for
+''' task errors) and shows each one in the status window it was given.
 ''' </summary>
 Public Class StatusListener
+    Inherits eBay.SDK.Integration.StatusListener
+
     Private mStatusForm As frmStatus
 
     Public Sub New(ByVal statusForm As frmStatus)
         MyBase.New()
 
         mStatusForm = statusForm
+        ' The window's handle is made now, on the thread that made the window, so that the
+        ' messages of the task threads reach it through BeginInvoke.
+        Dim hWnd As IntPtr = statusForm.Handle
     End Sub
 
     ''' <summary>
     ''' action is the progress in percent that the session reports with the message; 0 when there
     ''' is none.
     ''' </summary>
-    Public Sub Notify(ByVal msg As String, ByVal action As Integer)
+    Public Overrides Sub Notify(ByVal msg As String, ByVal action As Integer)
         Dim sText As String = msg
 
         If action > 0 Then

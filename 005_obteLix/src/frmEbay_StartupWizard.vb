@@ -1,15 +1,11 @@
 ''' <summary>
 ''' The eBay setup that TApp.LoadConfiguration opens when no eBay environment or user is stored:
 ''' step 1 asks for the environment (application, developer and certificate IDs and the API
-''' server URL), step 2 for the eBay user and its API token. Finish saves them in the eBay
-''' settings store (TApp.IT.AppSettings) of pool 0, the pool LoadConfiguration reads, and answers
-''' OK, after which LoadConfiguration loads them again.
+''' server URL), step 2 for the eBay user and its API token. Finish saves them in the eBay data
+''' store (TApp.IT.DataStore) as the environment of pool 0 and a user of it, sets the setting
+''' "Pool" (the pool LoadConfiguration reads) to 0 and answers OK, after which LoadConfiguration
+''' loads them again.
 ''' </summary>
-''' <remarks>
-''' Settings saved (key: value; pool 0, no user, no site): "Pool": "0", "Application",
-''' "Developer", "Certificate", "ApiServerUrl", "eBay User", "Token". The eBay data store builds the
-''' environment and the user from them.
-''' </remarks>
 Public Class frmEbay_StartupWizard
 
     Private Const POOL_ID As Integer = 0
@@ -75,20 +71,20 @@ Public Class frmEbay_StartupWizard
         Dim siteAll As eBay.SDK.Model.SiteIdEnum = CType(-1, eBay.SDK.Model.SiteIdEnum)
 
         Try
-            If TApp.IT.AppSettings Is Nothing Then
-                MessageBox.Show("The eBay settings store is not available." & vbCrLf & vbCrLf & "Please try again or contact Support.", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
-                Return False
-            End If
+            Dim store As eBay.SDK.Integration.DataStore = CType(TApp.IT.DataStore, eBay.SDK.Integration.DataStore)
+            Dim env As New eBay.SDK.Integration.EnvironmentImpl(store, POOL_ID)
+            env.Application = Trim(txtApplication.Text)
+            env.Developer = Trim(txtDeveloper.Text)
+            env.Certificate = Trim(txtCertificate.Text)
+            env.ApiServerUrl = Trim(txtApiServerUrl.Text)
+            store.SaveEnvironment(env)
 
-            With TApp.IT.AppSettings
-                .SetString("Pool", POOL_ID.ToString(), -1, -1, siteAll)
-                .SetString("Application", Trim(txtApplication.Text), POOL_ID, -1, siteAll)
-                .SetString("Developer", Trim(txtDeveloper.Text), POOL_ID, -1, siteAll)
-                .SetString("Certificate", Trim(txtCertificate.Text), POOL_ID, -1, siteAll)
-                .SetString("ApiServerUrl", Trim(txtApiServerUrl.Text), POOL_ID, -1, siteAll)
-                .SetString("eBay User", Trim(txtUserId.Text), POOL_ID, -1, siteAll)
-                .SetString("Token", Trim(txtToken.Text), POOL_ID, -1, siteAll)
-            End With
+            Dim user As New eBay.SDK.Integration.AppUser
+            user.EBayUserId = Trim(txtUserId.Text)
+            user.Token = Trim(txtToken.Text)
+            env.UserManager.SaveUser(user)
+
+            TApp.IT.AppSettings.SetString("Pool", POOL_ID.ToString(), -1, -1, siteAll)
             Return True
         Catch ex As Exception
             globalClass.LogError("Problem saving eBay configuration data - " & ex.Message.ToString())

@@ -99,6 +99,9 @@ Public Class frmMain
                 UpdateBeforeExit()
             Catch ex As Exception
             End Try
+            If globalClass.oTAPP IsNot Nothing Then
+                globalClass.oTAPP.CloseEnvironments()
+            End If
             Application.Exit()
         End If
     End Sub
@@ -162,7 +165,10 @@ Public Class frmMain
                         CType(frmChild, frmCalendar1).OpenAppointment(sRecordId)
                     End If
                 Case "EBAY"
-                    frmChild = OpenChildForm(New frmEbay(""))
+                    ' The eBay module starts with its first window (TApp: environment, user, tasks).
+                    If TApp.StartInProgram() Then
+                        frmChild = OpenChildForm(New frmEbay(""))
+                    End If
             End Select
         Catch ex As Exception
             MessageBox.Show("Problem opening the " & sModule & " window - " & ex.Message.ToString, globalClass.gAPPTITLE, MessageBoxButtons.OK, MessageBoxIcon.Information)
