@@ -529,7 +529,7 @@ Partial Class frmEbay
         Me.Label33.Location = New System.Drawing.Point(12, 127)
         Me.Label33.Name = "Label33"
         Me.Label33.Size = New System.Drawing.Size(110, 16)
-        Me.Label33.Text = "Inventory Category:"
+        Me.Label33.Text = "Item Category:"
         '
         'lbl_Sing_Category
         '
@@ -1371,7 +1371,7 @@ Partial Class frmEbay
         Me.chkPayment_MoneyOrder.Name = "chkPayment_MoneyOrder"
         Me.chkPayment_MoneyOrder.Size = New System.Drawing.Size(180, 20)
         Me.chkPayment_MoneyOrder.TabIndex = 4
-        Me.chkPayment_MoneyOrder.Text = "Money order/Cashier's check"
+        Me.chkPayment_MoneyOrder.Text = "Money order"
         '
         'chkPayment_PersonalCheck
         '
@@ -1455,7 +1455,7 @@ Partial Class frmEbay
         Me.Label32.Location = New System.Drawing.Point(12, 151)
         Me.Label32.Name = "Label32"
         Me.Label32.Size = New System.Drawing.Size(110, 16)
-        Me.Label32.Text = "Payment Instructions:"
+        Me.Label32.Text = "Instructions:"
         '
         'rtfPaymentInstructions
         '
@@ -1495,7 +1495,6 @@ Partial Class frmEbay
         '
         'frmEbay
         '
-        Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
         Me.ClientSize = New System.Drawing.Size(760, 540)
         Me.Controls.Add(Me.TabControl1)
         Me.Controls.Add(Me.C1ToolBar1)

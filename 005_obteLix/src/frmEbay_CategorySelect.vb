@@ -35,6 +35,9 @@ Public Class frmEbay_CategorySelect
     Private Shared mCatTreeCatch As New Hashtable()
     Private mSiteId As eBay.SDK.Model.SiteIdEnum
     Private mEnv As eBay.SDK.Integration.IEnvironment
+    ' The node confirmed with OK. Under Mono the tree of a closed dialog has lost its handle and
+    ' no longer reports its selected node.
+    Private mPickedNode As TreeNode
 
 
 #End Region
@@ -263,6 +266,7 @@ Public Class frmEbay_CategorySelect
                 End If
             Else
                 ' Set before Close so the caller sees OK.
+                mPickedNode = node
                 Me.DialogResult = Windows.Forms.DialogResult.OK
                 Try
                     If db_ADS_Connection IsNot Nothing Then
@@ -289,6 +293,9 @@ Public Class frmEbay_CategorySelect
     ''' </summary>
     Public ReadOnly Property SelectedCategory() As ICategory
         Get
+            If mPickedNode IsNot Nothing Then
+                Return DirectCast(mPickedNode.Tag, ICategory)
+            End If
             Return DirectCast(categories.SelectedNode.Tag, ICategory)
         End Get
     End Property
