@@ -257,7 +257,7 @@ Partial Public Class frmAdminSettings
                         txtquoteHeader.Text = ds.Tables(0).Rows(0).Item("sQuoteHeaderComment").ToString
                         txtquoteFooter.Text = ds.Tables(0).Rows(0).Item("sQuoteFooterComment").ToString
                         txtquoteSignature.Text = ds.Tables(0).Rows(0).Item("sQuoteSignature").ToString
-                        DisplayQuoteTemplate("", "DISPLAY")
+                        LoadLogo("", "DISPLAY")
                     Else
                         txtQuoteCompany.Text = ""
                         txtQuoteAddress.Text = ""

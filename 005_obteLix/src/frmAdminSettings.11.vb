@@ -366,13 +366,13 @@ Partial Public Class frmAdminSettings
             End If
 
             temp_string = Trim(txtPictureImageShared.Text)
-            temp_string = Replace_This_Apostrophe(temp_string)
+            temp_string = FilePathCheck(temp_string)
 
             UserForm.DriveListBox1.Drive = UserForm.DirListBox1.Path
             UserForm.ShowDialog()
 
             txtPictureImageShared.Text = UserForm.DirListBox1.Path   '5/14/2013
-            TEMP_PATH = Replace_This_Apostrophe(txtPictureImageShared.Text)
+            TEMP_PATH = FilePathCheck(txtPictureImageShared.Text)
 
             gIMAGE_SHARED_PATH = TEMP_PATH
 
@@ -406,13 +406,13 @@ Partial Public Class frmAdminSettings
             End If
 
             temp_string = Trim(txtPictureImageShared_Online.Text)
-            temp_string = Replace_This_Apostrophe(temp_string)
+            temp_string = FilePathCheck(temp_string)
 
             UserForm.DriveListBox1.Drive = UserForm.DirListBox1.Path
             UserForm.ShowDialog()
 
             txtPictureImageShared_Online.Text = UserForm.DirListBox1.Path
-            TEMP_PATH = Replace_This_Apostrophe(txtPictureImageShared_Online.Text)
+            TEMP_PATH = FilePathCheck(txtPictureImageShared_Online.Text)
 
             gIMAGE_SHARED_PATH_ONLINE = TEMP_PATH
 

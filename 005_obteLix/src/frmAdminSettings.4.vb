@@ -464,7 +464,7 @@ Partial Public Class frmAdminSettings
                 txtquoteFooter.Text = IIf(IsDBNull(MyDataSet.Tables(0).Rows(0)("sQuoteFooterComment")), "", MyDataSet.Tables(0).Rows(0)("sQuoteFooterComment").ToString)
                 txtquoteSignature.Text = IIf(IsDBNull(MyDataSet.Tables(0).Rows(0)("sQuoteSignature")), "", MyDataSet.Tables(0).Rows(0)("sQuoteSignature").ToString)
 
-                Me.an("", "DISPLAY")
+                Me.LoadLogo("", "DISPLAY")
 
                 ' bEMBED = 1 selects an embedded logo picked with Browse. Any other value switches
                 ' to a typed link, so the link box is enabled and Browse is disabled.
@@ -602,7 +602,7 @@ Partial Public Class frmAdminSettings
             ' sUserId must be numeric; otherwise CInt throws and the outer Catch ends the load.
             ' nUserId also filters the zOptions and refFTP queries below.
             nUserId = CInt(globalClass.sUserId)
-            Me.ar(nUserId, True)
+            Me.populateGridTableUsers(nUserId, True)
 
             ' ********************************************
             ' *** ZOPTIONS TABLE - POP/SMTP **************
@@ -701,8 +701,8 @@ Partial Public Class frmAdminSettings
 
             If Continue1 = True Then
                 txtFTPAddress.Text = MyDataSet.Tables(0).Rows(0).Item("sFTP").ToString
-                txtFTPPassword.Text = MyDataSet.Tables(0).Rows(0).Item("sUSER").ToString
-                txtFTPUser.Text = MyDataSet.Tables(0).Rows(0).Item("sPASS").ToString
+                txtFTPUser.Text = MyDataSet.Tables(0).Rows(0).Item("sUSER").ToString
+                txtFTPPassword.Text = MyDataSet.Tables(0).Rows(0).Item("sPASS").ToString
                 txtFTPFolder.Text = MyDataSet.Tables(0).Rows(0).Item("sFOLDER").ToString
             Else
                 txtFTPAddress.Text = ""
@@ -750,10 +750,10 @@ Partial Public Class frmAdminSettings
             MyCombo2.Visible = False
             MyCombo2.Items.Clear()
 
-            ' Errors from ae are swallowed, so they neither show the message below nor stop the
-            ' load. The Finally drops the local DataSet references.
+            ' Errors from PopulateCombo are swallowed, so they neither show the message below nor
+            ' stop the load. The Finally drops the local DataSet references.
             Try
-                ae()
+                PopulateCombo()
             Catch ex As Exception
             Finally
                 If Not MyDataSet Is Nothing Then

@@ -606,10 +606,10 @@ Partial Public Class frmAdminSettings
             '================================================================================================
             'LOGO
             '================================================================================================
-            strSQL = "UPDATE refQuoteTemplate SET bDEFAULT=0, bEMBED = " & bEMBEDLOGO.ToString & ", sEmbedLink = '" & Replace(Me.txtEmbedLogoImageLink.Text.ToString, "'", "''") & "'"
+            strSQL = "UPDATE refQuoteTemplate SET bDEFAULT=0"
             bSuccess = GetDataAndUpdate(strSQL, 0, "", "", False)
 
-            strSQL = "UPDATE refQuoteTemplate SET sQuoteCompany='" & sQuoteCompany & "',  sQuoteAddress='" & sQuoteAddress & "',  sQuoteCity='" & sQuoteCity & "',  sQuoteState='" & sQuoteState & "',  sQuoteZip='" & sQuoteZip & "',  sQuotePhone='" & sQuotePhone & "',  sQuoteFax='" & sQuoteFax & "',  sQuoteEmail='" & sQuoteEmail & "',  sQuoteWebsite='" & sQuoteWebsite & "',  sQuoteHeaderComment='" & sQuoteHeader & "',  sQuoteFooterComment='" & sQuoteFooter & "',  sQuoteSignature='" & sQuoteSignature & "', bDEFAULT=1"
+            strSQL = "UPDATE refQuoteTemplate SET sQuoteCompany='" & sQuoteCompany & "',  sQuoteAddress='" & sQuoteAddress & "',  sQuoteCity='" & sQuoteCity & "',  sQuoteState='" & sQuoteState & "',  sQuoteZip='" & sQuoteZip & "',  sQuotePhone='" & sQuotePhone & "',  sQuoteFax='" & sQuoteFax & "',  sQuoteEmail='" & sQuoteEmail & "',  sQuoteWebsite='" & sQuoteWebsite & "',  sQuoteHeaderComment='" & sQuoteHeader & "',  sQuoteFooterComment='" & sQuoteFooter & "',  sQuoteSignature='" & sQuoteSignature & "', bDEFAULT=1, bEMBED = " & bEMBEDLOGO.ToString & ", sEmbedLink = '" & Replace(Me.txtEmbedLogoImageLink.Text.ToString, "'", "''") & "'"
             ' SelectedValue must be set. ToString on Nothing throws, and the rest of Apply is
             ' skipped.
             strSQL = strSQL & " WHERE ID = " & Me.cboQuoteTemplate.SelectedValue.ToString
@@ -619,7 +619,7 @@ Partial Public Class frmAdminSettings
             ' The logo is saved only when the template update reports success, using the sizes
             ' resolved above.
             If bSuccess Then
-                Me.subSaveLogo(nLogoWidth, nLogoHeight)
+                Me.Save_LogoImage(nLogoWidth, nLogoHeight)
             End If
 
             '================================================================================================
@@ -774,7 +774,7 @@ LINE12:
                     strSQL = "INSERT INTO zOptions ( user_id )  " & _
                     "SELECT tbEmployees.employee_id  " & _
                     "FROM tbEmployees  " & _
-                    "WHERE tbEmployees.employee_id Not In (select id from zOptions)"
+                    "WHERE tbEmployees.employee_id Not In (select user_id from zOptions)"
 
                     bSuccess = GetDataAndUpdate(strSQL, 0, "", "", False)
 
@@ -788,7 +788,7 @@ LINE12:
                 Me.dsGrid.AcceptChanges()
 
                 ' Users are reloaded from the database after the grid is accepted.
-                Me.subLoadUsers(nUserID, False)
+                Me.populateGridTableUsers(nUserID, False)
                 grdUserAdmin.Refresh()
             End If
 

@@ -374,7 +374,7 @@ Partial Public Class frmAdminSettings
         If dsChanges Is Nothing = False Then
             Dim retval As Integer = MessageBox.Show("Would you like to apply changes made to the Lookup reference data?", "Admin - Lookup Data", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
             If retval = vbYes Then
-                Call Save_Lookup_Data()         'do the save
+                Call SaveGridTableLookup()         'do the save
             Else
                 bHasChanges = True
             End If
@@ -388,15 +388,15 @@ Partial Public Class frmAdminSettings
 
         bSuccess = Set_Dynamic_SQL(sLookup_itemValue, _sSQL, _sCommandText)
 
-        ' When the user declined to save, LoadData runs even if no table matched, and it then
+        ' When the user declined to save, populateGridTableLookup runs even if no table matched, and it then
         ' receives the empty SQL strings.
         If bSuccess = True Or bHasChanges = True Then
 
             'Open Sql Statement and load based on the selected index value in the lookup combobox object 
-            Call LoadData(_sSQL, _sCommandText)
+            Call populateGridTableLookup(_sSQL, _sCommandText)
 
             'Trigger the loading of the grid
-            Call Set_Page_Size(CInt(sLookup_itemValue))
+            Call setListColumnDisplay(CInt(sLookup_itemValue))
 
         Else
             Dim sErrorMessage As String = "Error retrieving data for reference table - "

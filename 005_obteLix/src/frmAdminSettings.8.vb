@@ -170,7 +170,7 @@ Partial Public Class frmAdminSettings
         da2.UpdateCommand = MyCmdBuilder.GetUpdateCommand
 
         If bLoadNewUserProfileData Then
-          loadNewUserProfileData()
+          DataGridTableStyle1()
         End If
 
         ' Hidden keeps the Id in the table for updates but out of the grid.
@@ -283,9 +283,9 @@ Partial Public Class frmAdminSettings
       strsql = ""
       RemoveHandler daLookup.RowUpdating, AddressOf adsDA2_RowUpdating
       dataset1 = Nothing
-      ' Runs even after a failed Update. Whenever getLookupSql returns True the grid is rebuilt
+      ' Runs even after a failed Update. Whenever Set_Dynamic_SQL returns True the grid is rebuilt
       ' from the database, so skipped deletes reappear and unsaved edits are discarded.
-      moveForward = getLookupSql(sLookup_itemValue, skeyid, strsql)
+      moveForward = Set_Dynamic_SQL(sLookup_itemValue, skeyid, strsql)
 
       If moveForward = True Then
         populateGridTableLookup(skeyid, strsql)
@@ -313,14 +313,14 @@ Partial Public Class frmAdminSettings
         idxsDisplay = New String() {"Id", "[Description]"}
         idxsColumn = New String() {"Id", "Description"}
 
-        Call createDGrid("Address Type Description", idxsDisplay, idxsColumn, dsLookup)
+        Call BuildTableStyle("Address Type Description", idxsDisplay, idxsColumn, dsLookup)
       Case 14
 
         idxsDisplay = New String() {"Id", "[Description]"}
         idxsColumn = New String() {"Id", "desc_location"}
 
 
-        Call createDGrid("Warehouses - Location Codes", idxsDisplay, idxsColumn, dsLookup)
+        Call BuildTableStyle("Warehouses - Location Codes", idxsDisplay, idxsColumn, dsLookup)
 
       Case 15 'quote status codes
 
@@ -329,22 +329,22 @@ Partial Public Class frmAdminSettings
         idxsColumn = New String() {"Id", "desc_Status"}
 
 
-        Call createDGrid("Quote Status Codes", idxsDisplay, idxsColumn, dsLookup)
+        Call BuildTableStyle("Quote Status Codes", idxsDisplay, idxsColumn, dsLookup)
 
       ' Lists 16 to 19 have no case in ApplyRowFilter, so their rows fall to Case Else and
       ' cannot be deleted.
       Case 16 'employees
         idxsDisplay = New String() {"Id", "[Initials]", "[First Name]", "[Last Name]", "[Active]"}
         idxsColumn = New String() {"Id", "sInitials", "sFirstName", "sLastName", "nActive"}
-        Call createDGrid("Sales Persons", idxsDisplay, idxsColumn, dsLookup)
+        Call BuildTableStyle("Sales Persons", idxsDisplay, idxsColumn, dsLookup)
       Case 17
         idxsDisplay = New String() {"Id", "[Description]", "[Active]"}
         idxsColumn = New String() {"id", "sDescription", "nActive"}
-        Call createDGrid("Lead Source", idxsDisplay, idxsColumn, dsLookup)
+        Call BuildTableStyle("Lead Source", idxsDisplay, idxsColumn, dsLookup)
       Case 18
         idxsDisplay = New String() {"Id", "[Description]", "[Active]"}
         idxsColumn = New String() {"id", "sDescription", "nActive"}
-        Call createDGrid("Customer - Stage field", idxsDisplay, idxsColumn, dsLookup)
+        Call BuildTableStyle("Customer - Stage field", idxsDisplay, idxsColumn, dsLookup)
 
       Case 19
         ReDim idxsDisplay(2)
@@ -352,35 +352,35 @@ Partial Public Class frmAdminSettings
         idxsDisplay(1) = "[Description]"
         idxsDisplay(2) = "[Active]"
         idxsColumn = New String() {"id", "sDescription", "nActive"}
-        Call createDGrid("Customer - Status field", idxsDisplay, idxsColumn, dsLookup)
+        Call BuildTableStyle("Customer - Status field", idxsDisplay, idxsColumn, dsLookup)
       Case 20
         ReDim idxsDisplay(2)
         idxsDisplay(0) = "Id"
         idxsDisplay(1) = "[Description]"
         idxsDisplay(2) = "[Active]"
         idxsColumn = New String() {"Id", "Description", "Active"}
-        Call createDGrid("Customer Screen - General Label Tags", idxsDisplay, idxsColumn, dsLookup)
+        Call BuildTableStyle("Customer Screen - General Label Tags", idxsDisplay, idxsColumn, dsLookup)
       Case 21
         ReDim idxsDisplay(2)
         idxsDisplay(0) = "Id"
         idxsDisplay(1) = "[Description]"
         idxsDisplay(2) = "[Active]"
         idxsColumn = New String() {"Id", "Description", "Active"}
-        Call createDGrid("Inventory Screen - General Label Tags", idxsDisplay, idxsColumn, dsLookup)
+        Call BuildTableStyle("Inventory Screen - General Label Tags", idxsDisplay, idxsColumn, dsLookup)
       Case 10
         idxsDisplay = New String() {"Id", "Single Letter Code", "[Description]"}
         idxsColumn = New String() {"Id", "sType", "sDescription"}
-        Call createDGrid("History Type Description", idxsDisplay, idxsColumn, dsLookup)
+        Call BuildTableStyle("History Type Description", idxsDisplay, idxsColumn, dsLookup)
       Case 8
 
         idxsDisplay = New String() {"Id", "Single Letter Code", "[Description]"}
         idxsColumn = New String() {"Id", "short_name", "desc_status"}
-        createDGrid("Inventory Status", idxsDisplay, idxsColumn, dsLookup)
+        BuildTableStyle("Inventory Status", idxsDisplay, idxsColumn, dsLookup)
       Case 7
 
         idxsDisplay = New String() {"Id", "Single Letter Code", "[Description]"}
         idxsColumn = New String() {"Id", "short_name", "desc_condition"}
-        Call createDGrid("Inventory Condition", idxsDisplay, idxsColumn, dsLookup)
+        Call BuildTableStyle("Inventory Condition", idxsDisplay, idxsColumn, dsLookup)
 
       Case 6
 
@@ -392,7 +392,7 @@ Partial Public Class frmAdminSettings
 
         idxsColumn = New String() {"Id", "invsubcat_name", "invcat_id", "nActive"}
 
-        Call createDGrid("Inventory Sub-Category", idxsDisplay, idxsColumn, dsLookup)
+        Call BuildTableStyle("Inventory Sub-Category", idxsDisplay, idxsColumn, dsLookup)
 
       Case 5
 
@@ -405,7 +405,7 @@ Partial Public Class frmAdminSettings
 
         idxsColumn = New String() {"Id", "cat_name", "nRank", "nTop", "nActive"}
 
-        Call createDGrid("Inventory Category", idxsDisplay, idxsColumn, dsLookup)
+        Call BuildTableStyle("Inventory Category", idxsDisplay, idxsColumn, dsLookup)
 
 
       Case 1
@@ -413,25 +413,25 @@ Partial Public Class frmAdminSettings
         idxsDisplay = New String() {"Id", "Cust Category", "Cust Sub-Category Description", "Active"}
         idxsColumn = New String() {"Id", "custcat_id", "custsubcat_name", "active"}
 
-        Call createDGrid("Customer Sub-Category", idxsDisplay, idxsColumn, dsLookup)
+        Call BuildTableStyle("Customer Sub-Category", idxsDisplay, idxsColumn, dsLookup)
 
       Case 0
         idxsDisplay = New String() {"Id", "Category Description", "Active"}
         idxsColumn = New String() {"Id", "custcat_name", "active"}
 
-        Call createDGrid("Customer Category", idxsDisplay, idxsColumn, dsLookup)
+        Call BuildTableStyle("Customer Category", idxsDisplay, idxsColumn, dsLookup)
 
       Case 3
 
         idxsDisplay = New String() {"Id", "[Description]"}
         idxsColumn = New String() {"Id", "Description"}
-        Call createDGrid("Customer - Preference", idxsDisplay, idxsColumn, dsLookup)
+        Call BuildTableStyle("Customer - Preference", idxsDisplay, idxsColumn, dsLookup)
 
       Case 11 'states
 
         idxsDisplay = New String() {"Id", "State Abbr", "Long Description"}
         idxsColumn = New String() {"Id", "address_state", "long_description"}
-        Call createDGrid("States", idxsDisplay, idxsColumn, dsLookup)
+        Call BuildTableStyle("States", idxsDisplay, idxsColumn, dsLookup)
 
 
       Case 12 'cust user defined types
@@ -440,7 +440,7 @@ Partial Public Class frmAdminSettings
         idxsDisplay(1) = "[Description]"
         idxsColumn = New String() {"Id", "Description"}
 
-        createDGrid("User Defined Fields - Customer", idxsDisplay, idxsColumn, dsLookup)
+        BuildTableStyle("User Defined Fields - Customer", idxsDisplay, idxsColumn, dsLookup)
 
       Case 13 'inv user defined types
 
@@ -448,18 +448,18 @@ Partial Public Class frmAdminSettings
         idxsDisplay(1) = "[Description]"
         idxsColumn = New String() {"Id", "Description"}
 
-        createDGrid("User Defined Fields - Inventory", idxsDisplay, idxsColumn, dsLookup)
+        BuildTableStyle("User Defined Fields - Inventory", idxsDisplay, idxsColumn, dsLookup)
 
 
       Case 4
         idxsDisplay = New String() {"Id", "[Description]"}
         idxsColumn = New String() {"Id", "Description"}
-        Call createDGrid("Customer - Type", idxsDisplay, idxsColumn, dsLookup)
+        Call BuildTableStyle("Customer - Type", idxsDisplay, idxsColumn, dsLookup)
       Case 2
         idxsDisplay = New String() {"Id", "[Description]"}
         idxsColumn = New String() {"Id", "Description"}
 
-        Call createDGrid("Customer Name Prefix", idxsDisplay, idxsColumn, dsLookup)
+        Call BuildTableStyle("Customer Name Prefix", idxsDisplay, idxsColumn, dsLookup)
 
 
     End Select

@@ -582,7 +582,7 @@ Partial Public Class frmAdminSettings
 
             ' The True argument is passed straight through; any exception from the save is
             ' swallowed here, so the user sees no message.
-            Call CacheShippingInfo(True)
+            Call _CAdminSetting_And_Options(True)
 
         Catch ex As Exception
 
