@@ -641,6 +641,7 @@ Public Class frmMain
     ''' sDocId ("" = the active quote window): a tbInvoices row (status 4 invoice, 5 purchase
     ''' order) and a copy of the document's lines that carries its number, which then opens.
     ''' Without bCREATE, sDocId is the number of an existing invoice or purchase order to open.
+    ''' An invoice that opens can then be sent to QuickBooks.
     ''' </summary>
     Public Sub AddInvoice(ByVal bINVOICE As Boolean, ByVal bCREATE As Boolean, ByVal sDocId As String)
         Dim sDocName As String
@@ -711,6 +712,14 @@ Public Class frmMain
                 frmDocument.bQUOTE_OPEN_PURCHORDER = nInvoiceId
             End If
             OpenChildForm(frmDocument)
+
+            ' An invoice goes to QuickBooks one at a time, from here (the QuickBooks Manager's
+            ' batch of invoices is not active).
+            If bINVOICE AndAlso HasPermission("can_quickbooks") Then
+                If MessageBox.Show("Send Invoice #" & nInvoiceId.ToString & " to QuickBooks?" & vbCrLf & vbCrLf & "Note:  Please make sure that QuickBooks is open with a company file selected.", sDocName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
+                    modQuickBooks.SendInvoiceToQuickBooks(nInvoiceId)
+                End If
+            End If
         Catch ex As Exception
             MessageBox.Show("Problem opening the " & sDocName & " - " & ex.Message.ToString & vbCrLf & vbCrLf & "Please try again or contact Support.", sDocName, MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try

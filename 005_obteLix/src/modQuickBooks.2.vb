@@ -230,10 +230,10 @@ Partial Module modQuickBooks
             bError = True
         Catch ex As Exception
             ' Inside a Catch, Err holds the number and description of the caught exception, so its
-            ' HRESULT can be reported. This is the only path that returns bDone and bError as
-            ' False.
+            ' HRESULT can be reported. This is the only path that returns bError as False; bDone
+            ' ends the import, so the failing page is not requested again.
             MsgBox("HRESULT = " & Err.Number & " (" & Hex(Err.Number) & ") " + vbCrLf + vbCrLf + Err.Description, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "Error in QuickBooks Get Inventory Data {1}")
-            bDone = False
+            bDone = True
             bError = False
         Finally
             ' Runs on every exit, including the early Returns. It closes the status window, the
@@ -472,9 +472,9 @@ Partial Module modQuickBooks
             bDone = True
             bError = True
         Catch ex As Exception
-            ' This is the only path that returns bDone and bError as False.
+            ' This is the only path that returns bError as False; bDone ends the import.
             MsgBox("HRESULT = " & Err.Number & " (" & Hex(Err.Number) & ") " + vbCrLf + vbCrLf + Err.Description, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "Error in QuickBooks Get Inventory Data {2}")
-            bDone = False
+            bDone = True
             bError = False
         Finally
             ' Runs on every exit, including the early Returns, and releases the window, reader and
@@ -709,9 +709,9 @@ Partial Module modQuickBooks
             bDone = True
             bError = True
         Catch ex As Exception
-            ' This is the only path that returns bDone and bError as False.
+            ' This is the only path that returns bError as False; bDone ends the import.
             MsgBox("HRESULT = " & Err.Number & " (" & Hex(Err.Number) & ") " & vbCrLf & vbCrLf & Err.Description, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "Error in QuickBooks Get Inventory Data {3}")
-            bDone = False
+            bDone = True
             bError = False
         Finally
             ' Runs on every exit, including the early Returns, and releases the window, reader and

@@ -271,9 +271,8 @@ gotDeposit2:
             ' Err is filled from the caught exception, so a COM failure raised through QBFC shows
             ' its HRESULT in both decimal and hex.
             MsgBox("HRESULT = " & Err.Number & " (" & Hex(Err.Number) & ") " & vbCrLf & vbCrLf & Err.Description, MsgBoxStyle.Critical, "Error in QuickBooks Get Inventory Data {4}")
-            'Reset Sync gearing system
-            bDone = False
-            ' After an exception both flags come back False.
+            ' After an exception bError comes back False, and bDone ends the import.
+            bDone = True
             bError = False
         Finally
             ' Finally also runs on every Exit Sub above, so the status window, reader and
@@ -539,8 +538,7 @@ gotDeposit2:
             ' Err carries the caught exception, so a QBFC COM failure shows its HRESULT in decimal
             ' and hex.
             MsgBox("HRESULT = " & Err.Number & " (" & Hex(Err.Number) & ") " & vbCrLf & vbCrLf & Err.Description, MsgBoxStyle.Critical, "Error in QuickBooks Get Inventory Data {5}")
-            'Reset Sync gearing system
-            bDone = False
+            bDone = True
             bError = False
         Finally
             ' Runs on every exit, including the early Exit Sub paths.
@@ -683,10 +681,10 @@ gotDeposit2:
                     Exit Sub
                 End If
 
-                ' Index 0 is left out of the count as well as the import, so "#j of retCount"
-                ' covers only top-level customers from index 1 on. For example, 5 returned with
-                ' one job at index 3 gives retCount 3.
-                If i <> 0 Then
+                ' A page's first record is left out of the count as well as the import when it is
+                ' the customer the page starts from (lastFullName), already imported with the page
+                ' before, so "#j of retCount" covers only the new top-level customers.
+                If i <> 0 Or invoiceRet.FullName.GetValue() <> lastFullName Then
                     myCustomer = New QB_CustomerClass
                     myCustomer.customerRet = invoiceRet
                     If invoiceRet.ParentRef Is Nothing Then
@@ -737,9 +735,9 @@ gotDeposit2:
                     End If
                 End If
 
-                ' Index 0 still goes through gotDeposit, so lastFullName and both counters advance
-                ' for it.
-                If i = 0 Then GoTo gotDeposit
+                ' That first record still goes through gotDeposit, so lastFullName and both
+                ' counters advance for it.
+                If i = 0 And invoiceRet.FullName.GetValue() = lastFullName Then GoTo gotDeposit
 
                 myCustomer = New QB_CustomerClass
                 myCustomer.customerRet = invoiceRet
@@ -767,7 +765,7 @@ gotDeposit2:
                 End If
                 j = j + 1
 
-' Skipped records (index 0 and jobs) land here too, so lastFullName always names the last record
+' Skipped records (the page's starting customer and jobs) land here too, so lastFullName always names the last record
 ' read, imported or not.
 gotDeposit:
                 lastFullName = invoiceRet.FullName.GetValue()
@@ -814,8 +812,7 @@ gotDeposit2:
             ' Err carries the caught exception, so a QBFC COM failure shows its HRESULT in decimal
             ' and hex.
             MsgBox("HRESULT = " & Err.Number & " (" & Hex(Err.Number) & ") " & vbCrLf & vbCrLf & Err.Description, MsgBoxStyle.Critical, "Error in QuickBooks Get Customer Data")
-            'Reset Sync gearing system
-            bDone = False
+            bDone = True
             bError = False
         Finally
             ' Runs on every exit, including the early Exit Sub paths, releasing the status window,

@@ -153,7 +153,7 @@ ErrorHandler:
                     ' The time is taken before the fetch, so records changed in QuickBooks during
                     ' the fetch are not hidden behind the stored sync time.
                     GetCustomers(SyncSuccessful, oMSR, globalClass.sUserId.ToString)
-                    If Not SyncSuccessful Then
+                    If SyncSuccessful Then
                         SetLastTimeSync(d)
                         Dim aDateFormats() As String = d.GetDateTimeFormats("G"c)
                     End If
@@ -243,7 +243,7 @@ ErrorHandler:
                     sQuery = "UPDATE tbInventory SET ap_Description = t2.[ap_Description] from tbInventory t1 Inner Join ap_ItemType t2 ON t1.ap_ChartOfAccountId = t2.id "
                     bErr = globalClass.GetDataAndUpdate(sQuery, Nothing, "", "", False)
 
-                    If Not SyncSuccessful Then
+                    If SyncSuccessful Then
                         SetLastTimeSync(d)
                         Dim aDateFormats() As String = d.GetDateTimeFormats("G"c)
                     End If

@@ -849,6 +849,18 @@ INSERT INTO tbClientInfo (id, nActive, client_isactive, orig_client_id, client_n
 -- Not registered: no serial, no trial uses, no bulk e-mail licence.
 INSERT INTO tbRegister (sName, sSerial, nDays, sEndDate, sBulk, nBulkTrialAttempts) VALUES ('', '', 0, '', '', 0);
 INSERT INTO refIP (id, sWin_UserName, sWin_DataFolder, sWin_DataDescription, sINTERNET_IP, sINTERNET_FOLDER, sINTERNET_PORT) VALUES (1, '', '', '', '', '', '');
+-- The quote template and the four price labels that Admin Settings edits; the item kinds of the
+-- QuickBooks link (ap_ItemType ids as QB_ItemExists reads them).
+INSERT INTO refQuoteTemplate (id, sDescription, sType, nActive, bDEFAULT, bLocked, bEMBED, sEmbedLink) VALUES (1, 'Default', 'Quote', 1, 1, 0, 1, '');
+INSERT INTO refQuotePriceLabels (id, sPriceDescription) VALUES (1, 'Price 1');
+INSERT INTO refQuotePriceLabels (id, sPriceDescription) VALUES (2, 'New');
+INSERT INTO refQuotePriceLabels (id, sPriceDescription) VALUES (3, 'GWC');
+INSERT INTO refQuotePriceLabels (id, sPriceDescription) VALUES (4, 'Reconditioned');
+INSERT INTO ap_ItemType (id, ap_Description) VALUES (1, 'Inventory Part');
+INSERT INTO ap_ItemType (id, ap_Description) VALUES (2, 'Non-inventory Part');
+INSERT INTO ap_ItemType (id, ap_Description) VALUES (3, 'Inventory Assembly');
+INSERT INTO ap_ItemType (id, ap_Description) VALUES (4, 'Service');
+INSERT INTO ap_ItemType (id, ap_Description) VALUES (5, 'Other Charge');
 
 -- The eBay integration store (004_eBaySDKIntegration: DataStore, EBaySession and the managers):
 -- API environments with their users and settings, the sites' categories and attributes, and the
