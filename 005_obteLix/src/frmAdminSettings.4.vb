@@ -295,9 +295,9 @@ Partial Public Class frmAdminSettings
             daTemplate = New AdsDataAdapter(sSQLTemplate, AdsConnection2)
             dsTemplate = New DataSet
             daTemplate.Fill(dsTemplate, "refQuoteTemplate")
-            cboQuoteTemplate.DataSource = dsTemplate
-            cboQuoteTemplate.DisplayMember = "refQuoteTemplate.sDescription"
-            cboQuoteTemplate.ValueMember = "refQuoteTemplate.id"
+            cboQuoteTemplate.DataSource = dsTemplate.Tables("refQuoteTemplate")
+            cboQuoteTemplate.DisplayMember = "sDescription"
+            cboQuoteTemplate.ValueMember = "id"
 
             ' ********************************************
             ' *** DATABASE CONNECTION ********************

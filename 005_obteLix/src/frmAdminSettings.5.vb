@@ -19,16 +19,16 @@ Partial Public Class frmAdminSettings
                 Me.ds_refCustCat.Clear()
             End If
 
-            ' The binding is set only on the first call. Later calls refill the same DataSet, so
-            ' the combo keeps its binding and shows the new rows. The member paths must match the
-            ' table name passed to Fill.
-            If Me.MyCombo.DataSource Is Nothing Then
-                Me.MyCombo.DataSource = Me.ds_refCustCat
-                Me.MyCombo.DisplayMember = "refCustomerCategory.custcat_name"
-                Me.MyCombo.ValueMember = "refCustomerCategory.id"
-            End If
-
             da.Fill(Me.ds_refCustCat, "refCustomerCategory")
+
+            ' The binding is set only on the first call. Later calls refill the same table, so
+            ' the combo keeps its binding and shows the new rows. The table is the one named in
+            ' Fill.
+            If Me.MyCombo.DataSource Is Nothing Then
+                Me.MyCombo.DataSource = Me.ds_refCustCat.Tables("refCustomerCategory")
+                Me.MyCombo.DisplayMember = "custcat_name"
+                Me.MyCombo.ValueMember = "id"
+            End If
 
             myQuery = "SELECT id, [cat_name] from refInventoryCategory order by cat_name"
             da2 = New AdsDataAdapter(myQuery, AdsConnection2)
@@ -37,15 +37,15 @@ Partial Public Class frmAdminSettings
                 Me.ds_refInvCat2.Clear()
             End If
 
-            ' These paths name the DataSet table "refInventorySubCategory" given to da2.Fill, not
-            ' the source table refInventoryCategory. Change both together.
-            If Me.MyCombo2.DataSource Is Nothing Then
-                Me.MyCombo2.DataSource = Me.ds_refInvCat2
-                Me.MyCombo2.DisplayMember = "refInventorySubCategory.cat_name"
-                Me.MyCombo2.ValueMember = "refInventorySubCategory.id"
-            End If
-
             da2.Fill(Me.ds_refInvCat2, "refInventorySubCategory")
+
+            ' The table is the DataSet table "refInventorySubCategory" given to da2.Fill, not the
+            ' source table refInventoryCategory. Change both together.
+            If Me.MyCombo2.DataSource Is Nothing Then
+                Me.MyCombo2.DataSource = Me.ds_refInvCat2.Tables("refInventorySubCategory")
+                Me.MyCombo2.DisplayMember = "cat_name"
+                Me.MyCombo2.ValueMember = "id"
+            End If
 
         Catch ex As Exception
         Finally
@@ -98,7 +98,7 @@ Partial Public Class frmAdminSettings
         End If
     End Sub
 
-    Private Sub grdLookup_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub grdLookup_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grdLookup.MouseDown
 
     End Sub
 

@@ -20,6 +20,8 @@ Partial Class frmQBManager
     Friend WithEvents C1Command1 As C1.Win.C1Command.C1Command
     Friend WithEvents C1CommandLink1 As C1.Win.C1Command.C1CommandLink
     Friend WithEvents C1Command2 As C1.Win.C1Command.C1Command
+    Friend WithEvents C1CommandLink2 As C1.Win.C1Command.C1CommandLink
+    Friend WithEvents C1Command3 As C1.Win.C1Command.C1Command
 
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
@@ -34,6 +36,8 @@ Partial Class frmQBManager
         Me.C1ToolBar1 = New C1.Win.C1Command.C1ToolBar
         Me.C1CommandLink1 = New C1.Win.C1Command.C1CommandLink
         Me.C1Command2 = New C1.Win.C1Command.C1Command
+        Me.C1CommandLink2 = New C1.Win.C1Command.C1CommandLink
+        Me.C1Command3 = New C1.Win.C1Command.C1Command
         Me.ImageButton4 = New VbPowerPack.ImageButton
         Me.ImageButton3 = New VbPowerPack.ImageButton
         Me.ImageButton2 = New VbPowerPack.ImageButton
@@ -64,7 +68,7 @@ Partial Class frmQBManager
         Me.C1ToolBar1.ButtonAlign = System.Drawing.StringAlignment.Near
         Me.C1ToolBar1.ButtonLookHorz = C1.Win.C1Command.ButtonLookFlags.TextAndImage
         Me.C1ToolBar1.CommandHolder = Nothing
-        Me.C1ToolBar1.CommandLinks.AddRange(New C1.Win.C1Command.C1CommandLink() {Me.C1CommandLink1})
+        Me.C1ToolBar1.CommandLinks.AddRange(New C1.Win.C1Command.C1CommandLink() {Me.C1CommandLink1, Me.C1CommandLink2})
         Me.C1ToolBar1.Dock = System.Windows.Forms.DockStyle.Top
         Me.C1ToolBar1.Location = New System.Drawing.Point(0, 0)
         Me.C1ToolBar1.Movable = False
@@ -81,6 +85,15 @@ Partial Class frmQBManager
         Me.C1Command2.Image = CType(resources.GetObject("C1Command2.Image"), System.Drawing.Image)
         Me.C1Command2.Name = "C1Command2"
         Me.C1Command2.Text = "Close Window"
+        '
+        'C1CommandLink2
+        '
+        Me.C1CommandLink2.Command = Me.C1Command3
+        '
+        'C1Command3
+        '
+        Me.C1Command3.Name = "C1Command3"
+        Me.C1Command3.Text = "Import Inventory Items"
         '
         'ImageButton4
         '
@@ -147,6 +160,7 @@ Partial Class frmQBManager
         '
         Me.C1CommandHolder1.Commands.Add(Me.C1Command1)
         Me.C1CommandHolder1.Commands.Add(Me.C1Command2)
+        Me.C1CommandHolder1.Commands.Add(Me.C1Command3)
         Me.C1CommandHolder1.Owner = Me
         '
         'C1Command1

@@ -87,6 +87,23 @@ Partial Public Class frmQBManager
 
     End Sub
 
+    ''' <summary>
+    ''' Imports the five kinds of items from QuickBooks (parts, services, non-parts, assemblies,
+    ''' other charges), one after the other; each kind asks first, so No skips it.
+    ''' </summary>
+    Private Sub C1Command3_Click(ByVal sender As Object, ByVal e As C1.Win.C1Command.ClickEventArgs) Handles C1Command3.Click
+        Dim nTYPE As Integer
+
+        Try
+            For nTYPE = 1 To 5
+                Import_InventoryFromQuickBooks(nTYPE)
+            Next
+        Catch ex As Exception
+            MessageBox.Show("There were problems retrieving Inventory Items from QuickBooks.  Please try again - " & ex.Message.ToString() & Constants.vbNewLine + Constants.vbNewLine + "If the problem persists, please contact Support.", "QB Manager - Import Inventory Items", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        End Try
+
+    End Sub
+
     Private Sub ImageButton3_Click() Handles ImageButton3.Click
 
         Try

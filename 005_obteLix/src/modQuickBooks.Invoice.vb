@@ -48,9 +48,13 @@ Partial Module modQuickBooks
 
             If Not OpenConnectionBeginSession(requestMsgSet) Then Exit Sub
 
+            ' Each check reads the first response of the request set, so each starts on an empty one.
             QB_CustomerExists(sCust_ListId, nCustId, requestMsgSet)
+            requestMsgSet.ClearRequests()
             QB_TermsExists(sTerms_ListId, nTermsId, requestMsgSet)
+            requestMsgSet.ClearRequests()
             QB_ShipExists(sShip_ListId, nShipId, requestMsgSet)
+            requestMsgSet.ClearRequests()
             QB_SalesRepExists(sSalesRep_ListId, sSalesRep_Name, CLng(Val(globalClass.sUserId)), requestMsgSet)
 
             requestMsgSet.ClearRequests()
