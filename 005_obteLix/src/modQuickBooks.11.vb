@@ -125,7 +125,7 @@ Partial Module modQuickBooks
                                 bQBItemModifyItemExists = QB_DefaultAccountExists(sMOD_DEFAULT_ListId, sMOD_DEFAULT_Account, 1)
                                 sINASSET_ListId = sMOD_DEFAULT_ListId
                                 sINASSET_Account = sMOD_DEFAULT_Account
-                                bMOD_DEFAULT_Error = bQBItemModifyItemExists
+                                bMOD_DEFAULT_Error = Not bQBItemModifyItemExists
                             End If
 
                             'GET COGS DEFAULTS
@@ -135,7 +135,7 @@ Partial Module modQuickBooks
                                 sCOGS_Account = sMOD_DEFAULT_Account
                                 ' Once the flag is True it stays True for the later lookups.
                                 If (bMOD_DEFAULT_Error = False) Then
-                                    bMOD_DEFAULT_Error = bQBItemModifyItemExists
+                                    bMOD_DEFAULT_Error = Not bQBItemModifyItemExists
                                 End If
                             End If
                         Else
@@ -284,7 +284,7 @@ Partial Module modQuickBooks
                             bQBItemModifyItemExists = QB_DefaultAccountExists(sADD_DEFAULT_ListId, sADD_DEFAULT_Account, 1)
                             sINASSET_ListId = sADD_DEFAULT_ListId
                             sINASSET_Account = sADD_DEFAULT_Account
-                            bADD_DEFAULT_Error = bQBItemModifyItemExists
+                            bADD_DEFAULT_Error = Not bQBItemModifyItemExists
                         End If
 
                         'GET COGS DEFAULTS
@@ -293,7 +293,7 @@ Partial Module modQuickBooks
                             sCOGS_ListId = sADD_DEFAULT_ListId
                             sCOGS_Account = sADD_DEFAULT_Account
                             If (bADD_DEFAULT_Error = False) Then
-                                bADD_DEFAULT_Error = bQBItemModifyItemExists
+                                bADD_DEFAULT_Error = Not bQBItemModifyItemExists
                             End If
                         End If
 
@@ -303,7 +303,7 @@ Partial Module modQuickBooks
                             sOTHERINCOME_ListId = sADD_DEFAULT_ListId
                             sOTHERINCOME_Account = sADD_DEFAULT_Account
                             If (bADD_DEFAULT_Error = False) Then
-                                bADD_DEFAULT_Error = bQBItemModifyItemExists
+                                bADD_DEFAULT_Error = Not bQBItemModifyItemExists
                             End If
                         End If
                     Else
