@@ -880,6 +880,19 @@ INSERT INTO refEmailMappings (id, field_name, field_desc, nActive, db_field) VAL
   (27, 'labelMap_UD13', 'User Defined #13', 1, 'ud13'),
   (28, 'labelMap_UD14', 'User Defined #14', 1, 'ud14');
 
+-- The quote template and the four price labels that Admin Settings edits; the item kinds of the
+-- QuickBooks link (ap_ItemType ids as QB_ItemExists reads them).
+INSERT INTO refQuoteTemplate (id, sDescription, sType, nActive, bDEFAULT, bLocked, bEMBED, sEmbedLink) VALUES (1, 'Default', 'Quote', 1, 1, 0, 1, '');
+INSERT INTO refQuotePriceLabels (id, sPriceDescription) VALUES (1, 'Price 1');
+INSERT INTO refQuotePriceLabels (id, sPriceDescription) VALUES (2, 'New');
+INSERT INTO refQuotePriceLabels (id, sPriceDescription) VALUES (3, 'GWC');
+INSERT INTO refQuotePriceLabels (id, sPriceDescription) VALUES (4, 'Reconditioned');
+INSERT INTO ap_ItemType (id, ap_Description) VALUES (1, 'Inventory Part');
+INSERT INTO ap_ItemType (id, ap_Description) VALUES (2, 'Non-inventory Part');
+INSERT INTO ap_ItemType (id, ap_Description) VALUES (3, 'Inventory Assembly');
+INSERT INTO ap_ItemType (id, ap_Description) VALUES (4, 'Service');
+INSERT INTO ap_ItemType (id, ap_Description) VALUES (5, 'Other Charge');
+
 -- The eBay integration store (004_eBaySDKIntegration: DataStore, EBaySession and the managers):
 -- API environments with their users and settings, the sites' categories and attributes, and the
 -- items, buyers, sales, feedback and orders that EBaySynchronizerImpl keeps in step with eBay.
