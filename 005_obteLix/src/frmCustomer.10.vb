@@ -418,7 +418,7 @@ Partial Public Class frmCustomer
 		If Not globalClass.gCHECK_ONLINE Then sMSG = globalClass.CheckOfflineRecordSpace("tbClientInfo")
 		' When online, sMSG stays empty, so a new record is always started.
 		If Len(sMSG) = 0 Then
-			Call New_Record()
+			Call subAddInit()
 		Else
 			MessageBox.Show(sMSG, "Customer: Adding data offline mode", MessageBoxButtons.OK, MessageBoxIcon.Error)
 			Cursor.Current = currentCursor

@@ -144,7 +144,7 @@ Partial Public Class frmCustomer
         Dim nClient_ID As Double
         bError = False
         Try
-            subFramework()
+            ClearCustomerFields()
             ' The current client is reset before the blank record is inserted.
             globalClass.sClientId = "0"
             globalClass.sClientName = ""
@@ -153,7 +153,7 @@ Partial Public Class frmCustomer
             bInsertError = GetDataAndUpdate(sSQL, nClient_ID, "INSERT", "tbClientInfo", False)
 
             'CUSTOMER SETUP SCREEN
-            Call custFrmLoadAdv(0, CStr(nClient_ID), "Advanced", True)
+            Call FillCustomerInfo(0, CStr(nClient_ID), "Advanced", True)
 
         Catch ex As Exception
             MessageBox.Show("Adding a new Customer encountered a problem - " & ControlChars.NewLine & ControlChars.NewLine & ex.Message.ToString, "Customer - Add New [Setup new record]", MessageBoxButtons.OK, MessageBoxIcon.Warning)

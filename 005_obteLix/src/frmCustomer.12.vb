@@ -397,7 +397,7 @@ Partial Public Class frmCustomer
 
             bCOPY = True
 
-            NewCustomerRecord()
+            ClearCustomerFields()
 
             globalClass.sClientId = "0"
             globalClass.sClientName = ""
@@ -531,7 +531,7 @@ Partial Public Class frmCustomer
             End If
 
             'done - must display new customer record 
-            LoadCustomerRecord(0, i, "Advanced", False)
+            FillCustomerInfo(0, i, "Advanced", False)
 
             bCOPY = False
 

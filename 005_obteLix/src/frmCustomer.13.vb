@@ -189,12 +189,12 @@ Partial Public Class frmCustomer
             End If
             If DataSet_Cust461.Tables(0).Rows.Count > 0 Then
                 DS_tmpCUST = DataSet_Cust461.Copy
-                ShowCustomerDetails()
-                LoadClientDetails(CLng(txtClientId.Text))
+                show_client_record()
+                AddToActivityGrid(CLng(txtClientId.Text))
             Else
                 ClearCustomerFields()
             End If
-            NavigateCustomer(1, "First")
+            Results_Numbering(1, "First")
             If Not txtCompany1.Text Is Nothing Then
                 cboCompany.Text = txtCompany1.Text
             Else
@@ -225,7 +225,7 @@ Partial Public Class frmCustomer
             panel_Cover.SendToBack()
 
             If Me.txtClientId.DataBindings.Count = 0 Then
-                BindCustomerData()
+                BindCustomerFields()
             End If
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
         End Try

@@ -55,7 +55,7 @@ Partial Public Class frmCustomer
     End Sub
 
     Private Sub ListView1_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListView1.DoubleClick
-        ProcessListViewDblClick()
+        Update_Wanted_Inventory_Item_Clicked()
     End Sub
 
     ''' <summary>
@@ -235,7 +235,7 @@ Partial Public Class frmCustomer
     ''' the name is blank, where N is the tab index plus one (index 2 gives "Customer - 3"). The
     ''' status bar shows the same title.
     ''' </summary>
-    Private Sub frmInfoClientAddress_Activated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmInfoClientAddress_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         If bLOAD = True Then
             Try
                 If Not frm_Main.TabbedGroups1.ActiveLeaf Is Nothing Then
@@ -265,16 +265,16 @@ Partial Public Class frmCustomer
     End Sub
 
 
-    Private Sub txtClientName_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtClientName_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtClientName.Enter
         txtClientName.SelectAll()
     End Sub
 
-    Private Sub txtClientName_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtClientName_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtClientName.KeyDown
         Try
             If e.KeyValue = Keys.Enter Then
 
                 ' Enter in the name box runs the same "Simple" search as the find picture.
-                ProcessFindFirst(0, txtClientName.Text, "Simple", False)
+                FillCustomerInfo(0, txtClientName.Text, "Simple", False)
 
             End If
         Catch ex As Exception
@@ -294,7 +294,7 @@ Partial Public Class frmCustomer
     Private Sub cboCompany_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cboCompany.KeyDown
         Try
             If e.KeyValue = Keys.Enter Then
-                ProcessFindFirst(1, cboCompany.Text, "", False)
+                FillCustomerInfo(1, cboCompany.Text, "", False)
 
             End If
         Catch ex As Exception
@@ -303,11 +303,11 @@ Partial Public Class frmCustomer
     End Sub
 
     Private Sub pictClientFind_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pictClientFind.Click
-        ProcessFindFirst(0, txtClientName.Text, "Simple", False)
+        FillCustomerInfo(0, txtClientName.Text, "Simple", False)
     End Sub
 
     Private Sub pictCompanyFind_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pictCompanyFind.Click
-        ProcessFindFirst(1, cboCompany.Text, "", False)
+        FillCustomerInfo(1, cboCompany.Text, "", False)
     End Sub
 
     Private Sub txtClientId_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtClientId.KeyDown
@@ -315,7 +315,7 @@ Partial Public Class frmCustomer
             If e.KeyValue = Keys.Enter Then
                 ' The customer number uses the "Advanced" search, and the filter command runs the
                 ' same search.
-                ProcessFindFirst(0, txtClientId.Text, "Advanced", False)
+                FillCustomerInfo(0, txtClientId.Text, "Advanced", False)
             End If
         Catch ex As Exception
 
@@ -328,7 +328,7 @@ Partial Public Class frmCustomer
 
     Private Sub C1Command1_Click(ByVal sender As System.Object, ByVal e As C1.Win.C1Command.ClickEventArgs) Handles C1Command1.Click
         Try
-            ProcessAddNew()
+            Add_Customer()
         Catch ex As Exception
 
         End Try
@@ -338,7 +338,7 @@ Partial Public Class frmCustomer
     Private Sub C1Command2_Click(ByVal sender As System.Object, ByVal e As C1.Win.C1Command.ClickEventArgs) Handles C1Command2.Click
         Try
             dataSetHasChangesCust = True
-            ProcessSave()
+            Save_Customer()
         Catch ex As Exception
 
         End Try
@@ -359,11 +359,11 @@ Partial Public Class frmCustomer
                 ' instead.
                 If DataSet_Cust461.Tables(0).Rows.Count = 0 Then
 
-                    ProcessAddNew()
+                    Add_Customer()
 
                 Else
 
-                    ProcessCopyRecord()
+                    CopyCustomerRecord()
 
                 End If
 
@@ -380,7 +380,7 @@ Partial Public Class frmCustomer
 
     Private Sub C1Command4_Click(ByVal sender As System.Object, ByVal e As C1.Win.C1Command.ClickEventArgs) Handles C1Command4.Click
         Try
-            ProcessCommand4()
+            Delete_Customer()
         Catch ex As Exception
 
         End Try
@@ -389,11 +389,11 @@ Partial Public Class frmCustomer
 
     Private Sub C1cmd_FilterCustomer_Click(ByVal sender As System.Object, ByVal e As C1.Win.C1Command.ClickEventArgs) Handles C1cmd_FilterCustomer.Click
         Try
-            Me.ProcessFindFirst(0, Me.txtClientId.Text, "Advanced", False)
+            Me.FillCustomerInfo(0, Me.txtClientId.Text, "Advanced", False)
             ' StrComp is given Binary here, so tab names must match in case even though the file
             ' uses Option Compare Text.
             If (StrComp(Me.tabCustMain2.SelectedTab.Name, "tabCustDash2", CompareMethod.Binary) <> 0 And StrComp(tabCustMain2.SelectedTab.Name, "tabInfo2", CompareMethod.Binary) <> 0) Then
-                AddCopyToStrip()
+                Load_Tab_Data_Fields()
             End If
 
         Catch ex As Exception
@@ -489,7 +489,7 @@ Partial Public Class frmCustomer
                     ' The text becomes part of a WHERE condition, so single quotes are doubled to
                     ' keep it inside the literal. For example, Bob's becomes parent_ref LIKE
                     ' '%Bob''s%', and the % on each side matches the text anywhere in the field.
-                    Me.ProcessFindFirst(99, " parent_ref LIKE '%" & Replace(C1cboCustGrouping.Text.ToString, "'", "''") & "%'", "", False)
+                    Me.FillCustomerInfo(99, " parent_ref LIKE '%" & Replace(C1cboCustGrouping.Text.ToString, "'", "''") & "%'", "", False)
                 End If
             End If
         Catch ex As Exception
@@ -498,12 +498,12 @@ Partial Public Class frmCustomer
     End Sub
 
 
-    Private Sub C1cboCustGrouping_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub C1cboCustGrouping_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles C1cboCustGrouping.KeyDown
         Try
             If e.KeyValue = Keys.Enter Then
                 If Not C1cboCustGrouping.Text Is Nothing Then
                     If Len(C1cboCustGrouping.Text.ToString) > 0 Then
-                        Me.ProcessFindFirst(99, " parent_ref LIKE '%" & Replace(C1cboCustGrouping.Text.ToString, "'", "''") & "%'", "", False)
+                        Me.FillCustomerInfo(99, " parent_ref LIKE '%" & Replace(C1cboCustGrouping.Text.ToString, "'", "''") & "%'", "", False)
                     End If
                 End If
             End If
@@ -512,11 +512,11 @@ Partial Public Class frmCustomer
         End Try
     End Sub
 
-    Private Sub txtUserDefined3_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtUserDefined3_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtUserDefined3.Enter
         txtUserDefined3.SelectAll()
     End Sub
 
-    Private Sub txtUserDefined3_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtUserDefined3_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtUserDefined3.KeyDown
         Try
             If e.KeyValue = Keys.Enter Then
                 If Not txtUserDefined3.Text Is Nothing Then
@@ -524,7 +524,7 @@ Partial Public Class frmCustomer
                         ' The filter is built the same way as the grouping search: quotes are
                         ' doubled and the match can fall anywhere in ud3. Blank or Nothing text
                         ' runs no search.
-                        Me.ProcessFindFirst(99, " ud3 LIKE '%" & Replace(txtUserDefined3.Text.ToString, "'", "''") & "%'", "", False)
+                        Me.FillCustomerInfo(99, " ud3 LIKE '%" & Replace(txtUserDefined3.Text.ToString, "'", "''") & "%'", "", False)
                     End If
                 End If
             End If
@@ -541,7 +541,7 @@ Partial Public Class frmCustomer
             If e.KeyValue = Keys.Enter Then
                 If Not txtUserDefined4.Text Is Nothing Then
                     If Len(txtUserDefined4.Text.ToString) > 0 Then
-                        Me.ProcessFindFirst(99, " ud4 LIKE '%" & Replace(txtUserDefined4.Text.ToString, "'", "''") & "%'", "", False)
+                        Me.FillCustomerInfo(99, " ud4 LIKE '%" & Replace(txtUserDefined4.Text.ToString, "'", "''") & "%'", "", False)
                     End If
                 End If
             End If
@@ -558,7 +558,7 @@ Partial Public Class frmCustomer
             If e.KeyValue = Keys.Enter Then
                 If Not txtUserDefined5.Text Is Nothing Then
                     If Len(txtUserDefined5.Text.ToString) > 0 Then
-                        Me.ProcessFindFirst(99, " ud5 LIKE '%" & Replace(txtUserDefined5.Text.ToString, "'", "''") & "%'", "", False)
+                        Me.FillCustomerInfo(99, " ud5 LIKE '%" & Replace(txtUserDefined5.Text.ToString, "'", "''") & "%'", "", False)
                     End If
                 End If
             End If
@@ -566,16 +566,16 @@ Partial Public Class frmCustomer
 
         End Try
     End Sub
-    Private Sub txtUserDefined6_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtUserDefined6_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtUserDefined6.Enter
         txtUserDefined6.SelectAll()
     End Sub
 
-    Private Sub txtUserDefined6_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtUserDefined6_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtUserDefined6.KeyDown
         Try
             If e.KeyValue = Keys.Enter Then
                 If Not txtUserDefined6.Text Is Nothing Then
                     If Len(txtUserDefined6.Text.ToString) > 0 Then
-                        Me.ProcessFindFirst(99, " ud6 LIKE '%" & Replace(txtUserDefined6.Text.ToString, "'", "''") & "%'", "", False)
+                        Me.FillCustomerInfo(99, " ud6 LIKE '%" & Replace(txtUserDefined6.Text.ToString, "'", "''") & "%'", "", False)
                     End If
                 End If
             End If
@@ -592,7 +592,7 @@ Partial Public Class frmCustomer
             If e.KeyValue = Keys.Enter Then
                 If Not txtUserDefined7.Text Is Nothing Then
                     If Len(txtUserDefined7.Text.ToString) > 0 Then
-                        Me.ProcessFindFirst(99, " ud7 LIKE '%" & Replace(txtUserDefined7.Text.ToString, "'", "''") & "%'", "", False)
+                        Me.FillCustomerInfo(99, " ud7 LIKE '%" & Replace(txtUserDefined7.Text.ToString, "'", "''") & "%'", "", False)
                     End If
                 End If
             End If
@@ -609,7 +609,7 @@ Partial Public Class frmCustomer
             If e.KeyValue = Keys.Enter Then
                 If Not txtUserDefined8.Text Is Nothing Then
                     If Len(txtUserDefined8.Text.ToString) > 0 Then
-                        Me.ProcessFindFirst(99, " ud8 LIKE '%" & Replace(txtUserDefined8.Text.ToString, "'", "''") & "%'", "", False)
+                        Me.FillCustomerInfo(99, " ud8 LIKE '%" & Replace(txtUserDefined8.Text.ToString, "'", "''") & "%'", "", False)
                     End If
                 End If
             End If
@@ -617,16 +617,16 @@ Partial Public Class frmCustomer
 
         End Try
     End Sub
-    Private Sub txtUserDefined9_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtUserDefined9_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtUserDefined9.Enter
         txtUserDefined9.SelectAll()
     End Sub
 
-    Private Sub txtUserDefined9_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtUserDefined9_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtUserDefined9.KeyDown
         Try
             If e.KeyValue = Keys.Enter Then
                 If Not txtUserDefined9.Text Is Nothing Then
                     If Len(txtUserDefined9.Text.ToString) > 0 Then
-                        Me.ProcessFindFirst(99, " ud9 LIKE '%" & Replace(txtUserDefined9.Text.ToString, "'", "''") & "%'", "", False)
+                        Me.FillCustomerInfo(99, " ud9 LIKE '%" & Replace(txtUserDefined9.Text.ToString, "'", "''") & "%'", "", False)
                     End If
                 End If
             End If

@@ -26,21 +26,21 @@ Partial Public Class frmCustomer
         Try : If e.KeyValue = Keys.Enter Then
                 If Not txtUserDefined10.Text Is Nothing Then
                     If Len(txtUserDefined10.Text.ToString) > 0 Then
-                        Call Advance_Filter(99, " ud10 LIKE '%" & Replace(txtUserDefined10.Text.ToString, "'", "''") & "%'", "", False)
+                        Call FillCustomerInfo(99, " ud10 LIKE '%" & Replace(txtUserDefined10.Text.ToString, "'", "''") & "%'", "", False)
                     End If
                 End If
             End If : Catch ex As Exception : End Try
 
     End Sub
 
-    Private Sub txtUserDefined11_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtUserDefined11_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtUserDefined11.Enter
         txtUserDefined11.SelectAll()
     End Sub
-    Private Sub txtUserDefined11_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtUserDefined11_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtUserDefined11.KeyDown
         Try : If e.KeyValue = Keys.Enter Then
                 If Not txtUserDefined11.Text Is Nothing Then
                     If Len(txtUserDefined11.Text.ToString) > 0 Then
-                        Call Advance_Filter(99, " ud11 LIKE '%" & Replace(txtUserDefined11.Text.ToString, "'", "''") & "%'", "", False)
+                        Call FillCustomerInfo(99, " ud11 LIKE '%" & Replace(txtUserDefined11.Text.ToString, "'", "''") & "%'", "", False)
                     End If
                 End If
             End If : Catch ex As Exception : End Try
@@ -58,33 +58,33 @@ Partial Public Class frmCustomer
         Try : If e.KeyValue = Keys.Enter Then
                 If Not txtUserDefined12.Text Is Nothing Then
                     If Len(txtUserDefined12.Text.ToString) > 0 Then
-                        Call Advance_Filter(99, " ud12 LIKE '%" & Replace(txtUserDefined12.Text.ToString, "'", "''") & "%'", "", False)
+                        Call FillCustomerInfo(99, " ud12 LIKE '%" & Replace(txtUserDefined12.Text.ToString, "'", "''") & "%'", "", False)
                     End If
                 End If
             End If : Catch ex As Exception : End Try
 
     End Sub
-    Private Sub txtUserDefined13_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtUserDefined13_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtUserDefined13.Enter
         txtUserDefined13.SelectAll()
     End Sub
-    Private Sub txtUserDefined13_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtUserDefined13_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtUserDefined13.KeyDown
         Try : If e.KeyValue = Keys.Enter Then
                 If Not txtUserDefined13.Text Is Nothing Then
                     If Len(txtUserDefined13.Text.ToString) > 0 Then
-                        Call Advance_Filter(99, " ud13 LIKE '%" & Replace(txtUserDefined13.Text.ToString, "'", "''") & "%'", "", False)
+                        Call FillCustomerInfo(99, " ud13 LIKE '%" & Replace(txtUserDefined13.Text.ToString, "'", "''") & "%'", "", False)
                     End If
                 End If
             End If : Catch ex As Exception : End Try
 
     End Sub
-    Private Sub txtUserDefined14_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtUserDefined14_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtUserDefined14.Enter
         txtUserDefined14.SelectAll()
     End Sub
-    Private Sub txtUserDefined14_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtUserDefined14_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtUserDefined14.KeyDown
         Try : If e.KeyValue = Keys.Enter Then
                 If Not txtUserDefined14.Text Is Nothing Then
                     If Len(txtUserDefined14.Text.ToString) > 0 Then
-                        Call Advance_Filter(99, " ud14 LIKE '%" & Replace(txtUserDefined14.Text.ToString, "'", "''") & "%'", "", False)
+                        Call FillCustomerInfo(99, " ud14 LIKE '%" & Replace(txtUserDefined14.Text.ToString, "'", "''") & "%'", "", False)
                     End If
                 End If
             End If : Catch ex As Exception : End Try
@@ -101,20 +101,20 @@ Partial Public Class frmCustomer
         Try : If e.KeyValue = Keys.Enter Then
                 If Not txtUserDefined15.Text Is Nothing Then
                     If Len(txtUserDefined15.Text.ToString) > 0 Then
-                        Call Advance_Filter(99, " ud15 LIKE '%" & Replace(txtUserDefined15.Text.ToString, "'", "''") & "%'", "", False)
+                        Call FillCustomerInfo(99, " ud15 LIKE '%" & Replace(txtUserDefined15.Text.ToString, "'", "''") & "%'", "", False)
                     End If
                 End If
             End If : Catch ex As Exception : End Try
 
     End Sub
-    Private Sub txtUserDefined16_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtUserDefined16_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtUserDefined16.Enter
         txtUserDefined16.SelectAll()
     End Sub
-    Private Sub txtUserDefined16_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtUserDefined16_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtUserDefined16.KeyDown
         Try : If e.KeyValue = Keys.Enter Then
                 If Not txtUserDefined16.Text Is Nothing Then
                     If Len(txtUserDefined16.Text.ToString) > 0 Then
-                        Call Advance_Filter(99, " ud16 LIKE '%" & Replace(txtUserDefined16.Text.ToString, "'", "''") & "%'", "", False)
+                        Call FillCustomerInfo(99, " ud16 LIKE '%" & Replace(txtUserDefined16.Text.ToString, "'", "''") & "%'", "", False)
                     End If
                 End If
             End If : Catch ex As Exception : End Try
@@ -132,7 +132,7 @@ Partial Public Class frmCustomer
         Try
             If Not pictUD3.Text Is Nothing Then
                 If Len(pictUD3.Text.ToString) > 0 Then
-                    Call Advance_Filter(99, " ud3 LIKE '%" & Replace(pictUD3.Text.ToString, "'", "''") & "%'", "", False)
+                    Call FillCustomerInfo(99, " ud3 LIKE '%" & Replace(pictUD3.Text.ToString, "'", "''") & "%'", "", False)
                 End If
             End If
         Catch ex As Exception
@@ -142,7 +142,7 @@ Partial Public Class frmCustomer
         Try
             If Not pictUD4.Text Is Nothing Then
                 If Len(pictUD4.Text.ToString) > 0 Then
-                    Call Advance_Filter(99, " ud4 LIKE '%" & Replace(pictUD4.Text.ToString, "'", "''") & "%'", "", False)
+                    Call FillCustomerInfo(99, " ud4 LIKE '%" & Replace(pictUD4.Text.ToString, "'", "''") & "%'", "", False)
                 End If
             End If
         Catch ex As Exception
@@ -152,7 +152,7 @@ Partial Public Class frmCustomer
         Try
             If Not pictUD5.Text Is Nothing Then
                 If Len(pictUD5.Text.ToString) > 0 Then
-                    Call Advance_Filter(99, " ud5 LIKE '%" & Replace(pictUD5.Text.ToString, "'", "''") & "%'", "", False)
+                    Call FillCustomerInfo(99, " ud5 LIKE '%" & Replace(pictUD5.Text.ToString, "'", "''") & "%'", "", False)
                 End If
             End If
         Catch ex As Exception
@@ -162,7 +162,7 @@ Partial Public Class frmCustomer
         Try
             If Not pictUD6.Text Is Nothing Then
                 If Len(pictUD6.Text.ToString) > 0 Then
-                    Call Advance_Filter(99, " ud6 LIKE '%" & Replace(pictUD6.Text.ToString, "'", "''") & "%'", "", False)
+                    Call FillCustomerInfo(99, " ud6 LIKE '%" & Replace(pictUD6.Text.ToString, "'", "''") & "%'", "", False)
                 End If
             End If
         Catch ex As Exception
@@ -172,7 +172,7 @@ Partial Public Class frmCustomer
         Try
             If Not pictUD7.Text Is Nothing Then
                 If Len(pictUD7.Text.ToString) > 0 Then
-                    Call Advance_Filter(99, " ud7 LIKE '%" & Replace(pictUD7.Text.ToString, "'", "''") & "%'", "", False)
+                    Call FillCustomerInfo(99, " ud7 LIKE '%" & Replace(pictUD7.Text.ToString, "'", "''") & "%'", "", False)
                 End If
             End If
         Catch ex As Exception
@@ -182,7 +182,7 @@ Partial Public Class frmCustomer
         Try
             If Not pictUD8.Text Is Nothing Then
                 If Len(pictUD8.Text.ToString) > 0 Then
-                    Call Advance_Filter(99, " ud8 LIKE '%" & Replace(pictUD8.Text.ToString, "'", "''") & "%'", "", False)
+                    Call FillCustomerInfo(99, " ud8 LIKE '%" & Replace(pictUD8.Text.ToString, "'", "''") & "%'", "", False)
                 End If
             End If
         Catch ex As Exception
@@ -192,7 +192,7 @@ Partial Public Class frmCustomer
         Try
             If Not pictUD9.Text Is Nothing Then
                 If Len(pictUD9.Text.ToString) > 0 Then
-                    Call Advance_Filter(99, " ud9 LIKE '%" & Replace(pictUD9.Text.ToString, "'", "''") & "%'", "", False)
+                    Call FillCustomerInfo(99, " ud9 LIKE '%" & Replace(pictUD9.Text.ToString, "'", "''") & "%'", "", False)
                 End If
             End If
         Catch ex As Exception
@@ -202,7 +202,7 @@ Partial Public Class frmCustomer
         Try
             If Not pictUD10.Text Is Nothing Then
                 If Len(pictUD10.Text.ToString) > 0 Then
-                    Call Advance_Filter(99, " ud10 LIKE '%" & Replace(pictUD10.Text.ToString, "'", "''") & "%'", "", False)
+                    Call FillCustomerInfo(99, " ud10 LIKE '%" & Replace(pictUD10.Text.ToString, "'", "''") & "%'", "", False)
                 End If
             End If
         Catch ex As Exception
@@ -216,7 +216,7 @@ Partial Public Class frmCustomer
         Try
             If Not txtUserDefined11.Text Is Nothing Then
                 If Len(txtUserDefined11.Text.ToString) > 0 Then
-                    Call Advance_Filter(99, " ud11 LIKE '%" & Replace(txtUserDefined11.Text.ToString, "'", "''") & "%'", "", False)
+                    Call FillCustomerInfo(99, " ud11 LIKE '%" & Replace(txtUserDefined11.Text.ToString, "'", "''") & "%'", "", False)
                 End If
             End If
         Catch ex As Exception
@@ -226,7 +226,7 @@ Partial Public Class frmCustomer
         Try
             If Not txtUserDefined12.Text Is Nothing Then
                 If Len(txtUserDefined12.Text.ToString) > 0 Then
-                    Call Advance_Filter(99, " ud12 LIKE '%" & Replace(txtUserDefined12.Text.ToString, "'", "''") & "%'", "", False)
+                    Call FillCustomerInfo(99, " ud12 LIKE '%" & Replace(txtUserDefined12.Text.ToString, "'", "''") & "%'", "", False)
                 End If
             End If
         Catch ex As Exception
@@ -236,7 +236,7 @@ Partial Public Class frmCustomer
         Try
             If Not txtUserDefined13.Text Is Nothing Then
                 If Len(txtUserDefined13.Text.ToString) > 0 Then
-                    Call Advance_Filter(99, " ud13 LIKE '%" & Replace(txtUserDefined13.Text.ToString, "'", "''") & "%'", "", False)
+                    Call FillCustomerInfo(99, " ud13 LIKE '%" & Replace(txtUserDefined13.Text.ToString, "'", "''") & "%'", "", False)
                 End If
             End If
         Catch ex As Exception
@@ -246,7 +246,7 @@ Partial Public Class frmCustomer
         Try
             If Not txtUserDefined14.Text Is Nothing Then
                 If Len(txtUserDefined14.Text.ToString) > 0 Then
-                    Call Advance_Filter(99, " ud14 LIKE '%" & Replace(txtUserDefined14.Text.ToString, "'", "''") & "%'", "", False)
+                    Call FillCustomerInfo(99, " ud14 LIKE '%" & Replace(txtUserDefined14.Text.ToString, "'", "''") & "%'", "", False)
                 End If
             End If
         Catch ex As Exception
@@ -256,7 +256,7 @@ Partial Public Class frmCustomer
         Try
             If Not txtUserDefined15.Text Is Nothing Then
                 If Len(txtUserDefined15.Text.ToString) > 0 Then
-                    Call Advance_Filter(99, " ud15 LIKE '%" & Replace(txtUserDefined15.Text.ToString, "'", "''") & "%'", "", False)
+                    Call FillCustomerInfo(99, " ud15 LIKE '%" & Replace(txtUserDefined15.Text.ToString, "'", "''") & "%'", "", False)
                 End If
             End If
         Catch ex As Exception
@@ -266,7 +266,7 @@ Partial Public Class frmCustomer
         Try
             If Not txtUserDefined16.Text Is Nothing Then
                 If Len(txtUserDefined16.Text.ToString) > 0 Then
-                    Call Advance_Filter(99, " ud16 LIKE '%" & Replace(txtUserDefined16.Text.ToString, "'", "''") & "%'", "", False)
+                    Call FillCustomerInfo(99, " ud16 LIKE '%" & Replace(txtUserDefined16.Text.ToString, "'", "''") & "%'", "", False)
                 End If
             End If
         Catch ex As Exception
@@ -276,10 +276,10 @@ Partial Public Class frmCustomer
 #End Region
 
 #Region " C1True_FlexActivityHistory "
-    Private Sub C1True_FlexActivity_ColResize(ByVal sender As Object, ByVal e As C1.Win.C1TrueDBGrid.ColEventArgs)
+    Private Sub C1True_FlexActivity_ColResize(ByVal sender As Object, ByVal e As C1.Win.C1TrueDBGrid.ColEventArgs) Handles C1True_FlexActivity.ColResize
         bFlexCustHistory_COLUMNHEADER = True
     End Sub
-    Private Sub C1True_FlexActivity_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub C1True_FlexActivity_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles C1True_FlexActivity.DoubleClick
         Dim oNS As Outlook.NameSpace
         Dim oApp As Outlook.Application
         Dim oMsg As Outlook._MailItem

@@ -158,7 +158,7 @@ Partial Public Class frmCustomer
             If bINSERT_Result = True Then
 
                 bActivityType = True
-                FillActivityGrid(iClientId)
+                AddToActivityGrid(iClientId)
 
                 Dim sSUCCESS As String = ""
 
@@ -174,7 +174,7 @@ Partial Public Class frmCustomer
                     Try
                         sApptDate = sRemindDate.ToString
                         sApptTime = sRemindTime.ToString
-                        sResultAdd = csCalendarAdd(sMsgReturn, iClientId, sApptDate & " " & sApptTime, sHistoryTitle, sHistoryDetails)
+                        sResultAdd = AddAppointmentReminder(sMsgReturn, iClientId, sApptDate & " " & sApptTime, sHistoryTitle, sHistoryDetails)
 
                         If Len(sResultAdd) > 0 Then
                             sSUCCESS = "Successfully added activity to calendar on " & sApptDate.ToString() & "."
@@ -212,7 +212,7 @@ Partial Public Class frmCustomer
 
     End Sub
 
-    Private Sub C1True_FlexActivity_RowColChange(ByVal sender As Object, ByVal e As C1.Win.C1TrueDBGrid.RowColChangeEventArgs)
+    Private Sub C1True_FlexActivity_RowColChange(ByVal sender As Object, ByVal e As C1.Win.C1TrueDBGrid.RowColChangeEventArgs) Handles C1True_FlexActivity.RowColChange
         Try
         Catch ex As Exception
 
@@ -292,7 +292,7 @@ Partial Public Class frmCustomer
                     sSQL = "UPDATE tbClientInfo SET parent_ref = '' WHERE parent_ref = '" & Replace(sGroupName.ToString, "'", "''") & "'"
                     bResult = globalClass.GetDataAndUpdate(sSQL, 0, "", "", False)
                 End If
-                ComboPopulateCustomerGroups()
+                Set_Combo_CustGrouping()
 
                 C1cboCustGrouping.Text = ""
 
@@ -364,7 +364,7 @@ Partial Public Class frmCustomer
                         bResult = globalClass.GetDataAndUpdate(sSQL, 0, "", "", False)
                     End If
 
-                    FilterCompanyName_Clear()
+                    Set_Combo_CustCompany()
                     Me.cboCompany.Text = ""
 
                     _sSEL_Value_CustGrouping = ""

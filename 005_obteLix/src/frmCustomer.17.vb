@@ -143,7 +143,7 @@ Partial Public Class frmCustomer
 
     End Sub
 
-    Private Sub add_items_changed(ByVal sender As System.Object, ByVal e As System.EventArgs)       '(CATEGORY GROUPINGS) CUSTOMER
+    Private Sub add_items_changed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles C1cboCustGrouping.TextChanged       '(CATEGORY GROUPINGS) CUSTOMER
         ' Changes raised while the form is still loading are not marked as user edits.
         If bLOAD = True Then
             bCHANGE_Value_CustGrouping = True          'Variable used to indicate which index value from dropdown combo ws changed
@@ -186,7 +186,7 @@ Partial Public Class frmCustomer
         End Try
     End Sub
 
-    Private Sub C1cboCustGrouping_SelectedValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub C1cboCustGrouping_SelectedValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles C1cboCustGrouping.SelectedValueChanged
         Try
             ' This contains the code that runs when the selected item in the combo
             ' box is changed.
@@ -338,7 +338,7 @@ Partial Public Class frmCustomer
 
                 'LOAD USER DEFINED VALUES TO THE PROPER FIELDS ON THE FORM
                 If bTABUSERDEFINED_CLICK = True Then             'load only once
-                    Call showUserDefinedText()
+                    Call select_custom_field_captions()
                     bTABUSERDEFINED_CLICK = False
                 End If
 
@@ -349,17 +349,17 @@ Partial Public Class frmCustomer
                     ' The category tree is built only once, but the customer's selections are
                     ' refreshed on every visit.
                     If treeCustomer.GetNodeCount(False) = 0 Then
-                        Call load_Customer_Category_Tree()
+                        Call Set_Tree()
                     End If
-                    Call select_Customer_Categories()
+                    Call treeview_SelectSubCatObjects()
 
                 ElseIf tabCustMain2.SelectedTab.Name = "tabUD2" Then
                     bTABUSERDEFINED_CLICK = True
-                    Call load_UserDefined_Values(CStr(CLng(txtClientId.Text)))
+                    Call PopulateUserDefined(CStr(CLng(txtClientId.Text)))
 
                 ElseIf tabCustMain2.SelectedTab.Name = "tabCustDash2" Then
                     'Select Customer Activities:
-                    Call load_Logged_Events_to_Dashboard(CLng(txtClientId.Text))
+                    Call AddToActivityGrid(CLng(txtClientId.Text))
 
                 ElseIf tabCustMain2.SelectedTab.Name = "tabListed2" Then        'NEW CODE ADDED 5/28/09
                     ds = New DataSet        'making sure dataset is destroyed before every recordset call "refresh" later
@@ -424,24 +424,24 @@ Partial Public Class frmCustomer
         ' before the call.
         bADD_EMAIL = "SELECT"
 
-        Call add_contact_email_address()
+        Call subAddEmail()
 
     End Sub
     Private Sub pictEmailAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pictEmailAdd.Click
         bADD_EMAIL = "ADD"
-        Call add_contact_email_address()
+        Call subAddEmail()
 
     End Sub
 
     Private Sub pictEmail_Delete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pictEmailDelete.Click
         bADD_EMAIL = "DELETE"
-        Call add_contact_email_address()
+        Call subAddEmail()
 
     End Sub
 
     Private Sub pictEmailMaintain_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pictEmailMaintain.Click
         bADD_EMAIL = "UPDATE"   'Button on form used to open email address table
-        Call add_contact_email_address()
+        Call subAddEmail()
 
     End Sub
 #End Region
@@ -449,28 +449,28 @@ Partial Public Class frmCustomer
         ' maintain_client_website reads bADD_WEBSITE to choose its action, so the mode must be set
         ' before the call.
         bADD_WEBSITE = "UPDATE"        'update information button
-        Call maintain_client_website()
+        Call subAddWebsite()
 
     End Sub
 
     Private Sub pictWebsiteSelect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pictWebsiteSelect.Click
         bADD_WEBSITE = "SELECT"
 
-        Call maintain_client_website()
+        Call subAddWebsite()
 
     End Sub
 
     Private Sub pictWebsiteAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pictWebsiteAdd.Click
         bADD_WEBSITE = "ADD"
 
-        Call maintain_client_website()
+        Call subAddWebsite()
 
     End Sub
 
     Private Sub pictWebsiteDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pictWebsiteDelete.Click
         bADD_WEBSITE = "DELETE"
 
-        Call maintain_client_website()
+        Call subAddWebsite()
 
     End Sub
 
@@ -492,7 +492,7 @@ Partial Public Class frmCustomer
             client_id = CLng(Me.txtClientId.Text)
             ' Date and time text are joined with one space, as "<date> <time>". The client name is
             ' passed empty.
-            sResult = create_NextContact_Calendar_Reminder(ClientName, client_id, sDate & " " & t, "", "")
+            sResult = AddAppointmentReminder(ClientName, client_id, sDate & " " & t, "", "")
 
             ' An empty result means no reminder was saved, and nothing is shown.
             If Microsoft.VisualBasic.Len(sResult) = 0 Then
@@ -518,7 +518,7 @@ Partial Public Class frmCustomer
             ' AB''12. The % on both sides matches the text anywhere in the reference.
             If Me.txtRefNum.Text Is Nothing = False AndAlso Len(Me.txtRefNum.Text.ToString) > 0 Then
                 'setup a criteria string to send to SQL statement - and then run search and load to data grid
-                Call select_client(99, " orig_client_id LIKE '%" & Replace(txtRefNum.Text.ToString, "'", "''") & "%'", "", False)
+                Call FillCustomerInfo(99, " orig_client_id LIKE '%" & Replace(txtRefNum.Text.ToString, "'", "''") & "%'", "", False)
             End If
 
         Catch ex As Exception
@@ -532,7 +532,7 @@ Partial Public Class frmCustomer
             ' Same substring search as the reference button, applied to ud1.
             If Me.txtUserDefined1.Text Is Nothing = False AndAlso Len(Me.txtUserDefined1.Text.ToString) > 0 Then
                 'setup a criteria string to send to SQL statement - and then run search and load to data grid
-                Call select_client(99, " ud1 LIKE '%" & Replace(Me.txtUserDefined1.Text.ToString, "'", "''") & "%'", "", False)
+                Call FillCustomerInfo(99, " ud1 LIKE '%" & Replace(Me.txtUserDefined1.Text.ToString, "'", "''") & "%'", "", False)
             End If
         Catch ex As Exception
         End Try
@@ -544,7 +544,7 @@ Partial Public Class frmCustomer
             ' Same substring search, applied to ud2.
             If Me.txtUserDefined2.Text Is Nothing = False AndAlso Len(Me.txtUserDefined2.Text.ToString) > 0 Then
                 'setup a criteria string to send to SQL statement - and then run search and load to data grid
-                Call select_client(99, " ud2 LIKE '%" & Replace(Me.txtUserDefined2.Text.ToString, "'", "''") & "%'", "", False)
+                Call FillCustomerInfo(99, " ud2 LIKE '%" & Replace(Me.txtUserDefined2.Text.ToString, "'", "''") & "%'", "", False)
             End If
         Catch ex As Exception
         End Try

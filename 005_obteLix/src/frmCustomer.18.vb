@@ -154,7 +154,7 @@ Partial Public Class frmCustomer
 
     End Sub
 
-    Private Sub txtRefNum_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtRefNum_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles txtRefNum.KeyDown
 
         Try
             ' KeyValue 13 is Enter. Searching runs only when the box holds text, so pressing
@@ -162,7 +162,7 @@ Partial Public Class frmCustomer
             If eventArgs.KeyValue = 13 AndAlso Me.txtRefNum.Text Is Nothing = False AndAlso Len(Me.txtRefNum.Text.ToString) > 0 Then
 
                 'filters only those records that are matched by the Customer Id given
-                Call frmCustomer_Inquiry(99, " orig_client_id LIKE '%" & Replace(Me.txtRefNum.Text.ToString, "'", "''") & "%'", "", False)
+                Call FillCustomerInfo(99, " orig_client_id LIKE '%" & Replace(Me.txtRefNum.Text.ToString, "'", "''") & "%'", "", False)
 
             End If
 
@@ -172,7 +172,7 @@ Partial Public Class frmCustomer
 
     End Sub
 
-    Private Sub txtRefNum_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub txtRefNum_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtRefNum.Enter
         ' Selecting all on entry means the next search typed replaces the previous one instead
         ' of adding to it.
         Me.txtRefNum.SelectAll()
@@ -185,7 +185,7 @@ Partial Public Class frmCustomer
 
                 ' Same as the reference search, but against ud1. Quotes are doubled so the
                 ' typed text stays inside the literal.
-                Call frmCustomer_Inquiry(99, " ud1 LIKE '%" & Replace(Me.txtUserDefined1.Text.ToString, "'", "''") & "%'", "", False)
+                Call FillCustomerInfo(99, " ud1 LIKE '%" & Replace(Me.txtUserDefined1.Text.ToString, "'", "''") & "%'", "", False)
 
             End If
 
@@ -199,13 +199,13 @@ Partial Public Class frmCustomer
         Me.txtUserDefined1.SelectAll()
     End Sub
 
-    Private Sub txtUserDefined2_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtUserDefined2_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles txtUserDefined2.KeyDown
 
         Try
             If eventArgs.KeyValue = 13 AndAlso Me.txtUserDefined2.Text Is Nothing = False AndAlso Len(Me.txtUserDefined2.Text.ToString) > 0 Then
 
                 ' Same as the reference search, but against ud2.
-                Call frmCustomer_Inquiry(99, " ud2 LIKE '%" & Replace(Me.txtUserDefined2.Text.ToString, "'", "''") & "%'", "", False)
+                Call FillCustomerInfo(99, " ud2 LIKE '%" & Replace(Me.txtUserDefined2.Text.ToString, "'", "''") & "%'", "", False)
 
             End If
 
@@ -215,7 +215,7 @@ Partial Public Class frmCustomer
 
     End Sub
 
-    Private Sub txtUserDefined2_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub txtUserDefined2_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtUserDefined2.Enter
         Me.txtUserDefined2.SelectAll()
     End Sub
 
@@ -555,7 +555,7 @@ Partial Public Class frmCustomer
         End If
     End Sub
 
-    Private Sub txtUserDefined11_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub txtUserDefined11_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtUserDefined11.TextChanged
         If bLOAD = True Then
             dataSetHasChangesCust = True
         End If
@@ -567,13 +567,13 @@ Partial Public Class frmCustomer
         End If
     End Sub
 
-    Private Sub txtUserDefined13_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub txtUserDefined13_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtUserDefined13.TextChanged
         If bLOAD = True Then
             dataSetHasChangesCust = True
         End If
     End Sub
 
-    Private Sub txtUserDefined14_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub txtUserDefined14_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtUserDefined14.TextChanged
     End Sub
 
     Private Sub txtUserDefined15_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtUserDefined15.TextChanged
@@ -582,19 +582,19 @@ Partial Public Class frmCustomer
         End If
     End Sub
 
-    Private Sub txtUserDefined6_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub txtUserDefined6_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtUserDefined6.TextChanged
         If bLOAD = True Then
             dataSetHasChangesCust = True
         End If
     End Sub
 
-    Private Sub txtUserDefined3_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub txtUserDefined3_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtUserDefined3.TextChanged
         If bLOAD = True Then
             dataSetHasChangesCust = True
         End If
     End Sub
 
-    Private Sub txtUserDefined2_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub txtUserDefined2_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtUserDefined2.TextChanged
         If bLOAD = True Then
             dataSetHasChangesCust = True
         End If
@@ -624,7 +624,7 @@ Partial Public Class frmCustomer
         End If
     End Sub
 
-    Private Sub txtUserDefined9_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub txtUserDefined9_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtUserDefined9.TextChanged
         If bLOAD = True Then
             dataSetHasChangesCust = True
         End If

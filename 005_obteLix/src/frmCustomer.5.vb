@@ -18,7 +18,7 @@ Partial Public Class frmCustomer
                     bActivateSearch = True
                     Dim bClearSearch As Boolean = True
                     bCLEAR = bClearSearch
-                    INITClear_S()
+                    btn_CustSEARCH_Click()
                 Case Else
                     bCLEAR = False
             End Select
@@ -29,11 +29,11 @@ Partial Public Class frmCustomer
                 If frmMain.bGLOBALSEARCH_CUST = "SEARCH_CUST" Then
                     bActivateSearch = True
                     bCLEAR = True
-                    INITClear_S()
+                    btn_CustSEARCH_Click()
                 ElseIf frmMain.bGLOBALSEARCH_CUST = "SEARCH_CUST_TYPE" Then
                     bActivateSearch = True
                     bCLEAR = True
-                    INITCleartbCustListType_S()
+                    btn_CustTypeSEARCH_Click()
                 End If
                 ' Cleared even when it matched neither value, so each request is acted on at most
                 ' once.

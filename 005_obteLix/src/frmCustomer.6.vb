@@ -398,6 +398,7 @@ Partial Public Class frmCustomer
                     ' rely on that table's own column order. Hiding column 3 needs at least four
                     ' columns.
                     OleDbDataAdapter_HistoryType.Fill(Ref_QuoteHistoryType1)
+                    C1TrueDBDropdown_CustHistory.DataSource = Ref_QuoteHistoryType1
 
                     ' With the dropdown bound and Translate on, the type_id cell keeps the id
                     ' while the grid shows sDescription.

@@ -235,22 +235,35 @@ Partial Public Class frmCustomer
 
 
         txtOfflineStatus.DataBindings.Clear()
+
+        ' The rest of the fields that BindCustomerFields binds, so that it can bind them again.
+        txtGrouping1.DataBindings.Clear()
+        txtRefNum.DataBindings.Clear()
+        txtTitle.DataBindings.Clear()
+        txtCompany1.DataBindings.Clear()
+        txtContactType2.DataBindings.Clear()
+        txtContactStage2.DataBindings.Clear()
+        txtContactStatus2.DataBindings.Clear()
+        txtContact_SalesPerson2.DataBindings.Clear()
+        txtContact_LeadSource2.DataBindings.Clear()
+        chkBilling.DataBindings.Clear()
+        chkShipping.DataBindings.Clear()
     End Sub
 
     Private Sub Button3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button3.Click
-        qu()
+        cmdNAV_Next_Click()
     End Sub
 
     Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
-        qt()
+        cmdNAV_First_Click()
     End Sub
 
     Private Sub Button4_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button4.Click
-        qs()
+        cmdNAV_Last_Click()
     End Sub
 
     Private Sub Button2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button2.Click
-        f0f4e2de7768adab()
+        cmdNAV_Previous_Click()
     End Sub
 
     ''' <summary>

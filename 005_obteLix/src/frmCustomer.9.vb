@@ -1,7 +1,7 @@
 Partial Public Class frmCustomer
 
     ' ** Type --VISIBLE Labels of Search Grid box
-    Private Sub frmCustomer_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub frmCustomer_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The tab is disabled and the cover panel brought to the front before anything loads; this
         ' method does not re-enable the tab or hide the cover itself.
         Dim ds As New DataSet
@@ -44,6 +44,7 @@ Partial Public Class frmCustomer
                 ' carried over.
                 DS_tmpCUST = New DataSet
                 DataSet_Cust461 = New DataSet
+                AddHandler DataSet_Cust461.Tables.CollectionChanged, AddressOf wmClientDataset_Tables_CollectionChanged
                 DataSet_CustActivity1 = New DataSet
                 Ref_QuoteHistoryType1 = New DataSet
 
@@ -54,6 +55,11 @@ Partial Public Class frmCustomer
                 lstHistory.ListViewItemSorter = lvwColumnSorter
 
                 AdsConnection2.ConnectionString = globalClass.gCONN
+
+                ' The adapters' designed queries are the bases that the customer searches and the
+                ' activity list add their conditions to.
+                globalClass.bSQLCust_ORIG = AdsDataAdapter1.SelectCommand.CommandText
+                tmpActivity_SQL_ORIG = OleDbDataAdapter_CustActivity.SelectCommand.CommandText
 
                 Dim iStartCol As Integer
 
@@ -310,9 +316,9 @@ Partial Public Class frmCustomer
                 Next
 
                 ' Reached only if every label row was read without an exception.
-                Me.LoadCategoryTree()
-                LoadLookupLists()
-                LoadCustomerGrid()
+                Me.Set_Tree()
+                LoadCustomerLists()
+                bCLEAR_S()
 
             End With
 

@@ -296,11 +296,11 @@ Partial Public Class frmCustomer
         Try
             ' The two tests are separate, but one key code can match at most one of them.
             If e.KeyValue = Keys.PageUp Then
-                get_client_search()
+                btn_CustSEARCH_Click()
             End If
 
             If e.KeyValue = Keys.PageDown Then
-                get_client_blank()
+                Add_Customer()
             End If
         Catch
         End Try

@@ -18,11 +18,11 @@ Partial Public Class frmCustomer
             'maintain variable to indicate tree should be updated
             If bUPDATE_TREE Then
                 'save tree check boxes prior to navigation trigger
-                Call Save_Parent_Child_AreaComments()
+                Call Save_Categories()
             End If
 
             'unbind screen to verify on Rollback Click where functions don't upset controls
-            Call UnBind_Controls_Custom()
+            Call ClearCustomerBindings()
 
             Try
                 ' An empty table gives -1. Any failure to set the position is swallowed so that
@@ -35,7 +35,7 @@ Partial Public Class frmCustomer
             If (Not bADD) And (Not bCOPY) Then
                 Call Display_Record(CLng(txtClientID.Text))
             End If
-            Call Set_Customer_Nav_Prefs_GlobalVars()
+            Call wmSetFormCaptionCount()
             ' With "Last", the current number is set to the total, and the nNextVal of 1 is
             ' ignored.
             Call Results_Numbering(1, "Last")
@@ -53,11 +53,11 @@ Partial Public Class frmCustomer
             'maintain variable to indicate tree should be updated
             If bUPDATE_TREE Then
                 'save tree check boxes prior to navigation trigger
-                Call Save_Parent_Child_AreaComments()
+                Call Save_Categories()
             End If
 
             'unbind screen to verify on Rollback Click where functions don't upset controls
-            Call UnBind_Controls_Custom()
+            Call ClearCustomerBindings()
 
             If Not Me.BindingContext(DataSet_Cust461, "tbClientInfo").Count = 0 AndAlso Not Me.BindingContext(DataSet_Cust461, "tbClientInfo") Is Nothing Then
                 Me.BindingContext(DataSet_Cust461, "tbClientInfo").Position = 0
@@ -66,7 +66,7 @@ Partial Public Class frmCustomer
             ' CLng fails on an empty or non-numeric client id. The outer Catch then skips the
             ' preference and numbering calls.
             Call Display_Record(CLng(txtClientID.Text))
-            Call Set_Customer_Nav_Prefs_GlobalVars()
+            Call wmSetFormCaptionCount()
             Call Results_Numbering(1, "First")
             Exit Sub
         Catch ex As System.Exception
@@ -83,11 +83,11 @@ Partial Public Class frmCustomer
             'maintain variable to indicate tree should be updated
             If bUPDATE_TREE Then
                 'save tree check boxes prior to navigation trigger
-                Call Save_Parent_Child_AreaComments()
+                Call Save_Categories()
             End If
 
             'unbind screen to verify on Rollback Click where functions don't upset controls
-            Call UnBind_Controls_Custom()
+            Call ClearCustomerBindings()
 
             bCODE = False
             If Not Me.BindingContext(DataSet_Cust461, "tbClientInfo").Count = 0 AndAlso Not Me.BindingContext(DataSet_Cust461, "tbClientInfo") Is Nothing Then
@@ -106,7 +106,7 @@ Partial Public Class frmCustomer
                 'start form level transaction 
                 Call Check_Transaction_Retain()
                 Call Display_Record(CLng(txtClientID.Text))
-                Call Set_Customer_Nav_Prefs_GlobalVars()
+                Call wmSetFormCaptionCount()
                 ' This advances the shown number by one, for example 4 of 10 becomes 5 of 10.
                 Results_Numbering(1)
             End If
@@ -125,11 +125,11 @@ Partial Public Class frmCustomer
             'maintain variable to indicate tree should be updated
             If bUPDATE_TREE Then
                 'save tree check boxes prior to navigation trigger
-                Call Save_Parent_Child_AreaComments()
+                Call Save_Categories()
             End If
 
             'unbind screen to verify on Rollback Click where functions don't upset controls
-            Call UnBind_Controls_Custom()
+            Call ClearCustomerBindings()
 
             bCODE = False
             If Not Me.BindingContext(DataSet_Cust461, "tbClientInfo").Count = 0 AndAlso Not Me.BindingContext(DataSet_Cust461, "tbClientInfo") Is Nothing Then
@@ -146,7 +146,7 @@ Partial Public Class frmCustomer
                 'start form level transaction 
                 Call Check_Transaction_Retain()
                 Call Display_Record(CLng(txtClientID.Text))
-                Call Set_Customer_Nav_Prefs_GlobalVars()
+                Call wmSetFormCaptionCount()
                 ' This steps the shown number back by one, for example 5 of 10 becomes 4 of 10.
                 Results_Numbering(-1)
             End If
@@ -487,7 +487,7 @@ Partial Public Class frmCustomer
     Private Sub PictureBox4_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox4.Click
         ' The mode is held globally so the shared add routine can tell ADD from UPDATE.
         globalClass.bADD_WANTED = "ADD"
-        Call Add_Wanted_Inventory_Item_Clicked()
+        Call subAddWanted()
     End Sub
 
     Private Sub PictureBox3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox3.Click
@@ -570,7 +570,7 @@ Partial Public Class frmCustomer
                 ' Only the first selected row is used, and its index is stored as text.
                 globalClass.sINV_WANTED_SELINDEX = CStr(nRow)
 
-                Call Add_Wanted_Inventory_Item_Clicked()
+                Call subAddWanted()
 
                 ' Leaving here means the prompt below appears only when nothing is selected.
                 Exit Sub

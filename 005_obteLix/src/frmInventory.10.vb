@@ -134,6 +134,30 @@ Partial Public Class frmInventory
         End Try
     End Sub
 
+    ''' <summary>
+    ''' A double-click on the owner picks it from the list of customer companies; the owner's
+    ''' customer number is the first customer of that company.
+    ''' </summary>
+    Private Sub txtOwner2_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtOwner2.DoubleClick
+        Dim frmOwner As New frmAddInvOwner_Popup
+        Dim ds As DataSet
+        Try
+            frmOwner.ShowDialog()
+            If Len(frmOwner.ListBox1.Text) > 0 Then
+                ds = globalClass.FillParameterDataSet("SELECT id, client_name FROM tbClientInfo WHERE client_name = ? ORDER BY id", "tbInvOwner", frmOwner.ListBox1.Text)
+                If ds.Tables(0).Rows.Count > 0 Then
+                    txtOwner2.Text = ds.Tables(0).Rows(0).Item("client_name").ToString
+                    txtOwnerId2.Text = ds.Tables(0).Rows(0).Item("id").ToString
+                    gOwner = txtOwner2.Text
+                    gOwnerId = txtOwnerId2.Text
+                End If
+            End If
+        Catch ex As Exception
+        Finally
+            frmOwner.Dispose()
+        End Try
+    End Sub
+
     Private Sub pictOwnerFetch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pictOwnerFetch.Click
         Try
             Dim s As String
@@ -220,7 +244,7 @@ Partial Public Class frmInventory
             End If
 
             ' The first argument is 0, and the customer is chosen by sCustId in "Advanced" mode.
-            frmC.LoadCustomer(0, sCustId, "Advanced", False)
+            frmC.FillCustomerInfo(0, sCustId, "Advanced", False)
             ' This blocks the UI thread for 100 ms before the window is shown.
             Thread.Sleep(100)
 

@@ -693,7 +693,7 @@ Partial Public Class globalClass
 
             'See if the customer has any linked info
             With frm
-                If .tabCustMain2.SelectedTab.Name = "tabCustDash2" Then .Check_Customer_Activity(nId)
+                If .tabCustMain2.SelectedTab.Name = "tabCustDash2" Then .AddToActivityGrid(nId)
             End With
             Exit Sub
         Catch ex As Exception
