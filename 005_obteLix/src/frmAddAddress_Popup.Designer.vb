@@ -315,6 +315,7 @@ Partial Class frmAddAddress_Popup
         '
         Me.AdsDataAdapter1.DeleteCommand = Me.adsDeleteCommand1
         Me.AdsDataAdapter1.InsertCommand = Me.adsInsertCommand1
+        Me.AdsDataAdapter1.MissingSchemaAction = System.Data.MissingSchemaAction.AddWithKey
         Me.AdsDataAdapter1.SelectCommand = Me.adsSelectCommand1
         Me.AdsDataAdapter1.TableMappings.AddRange(New System.Data.Common.DataTableMapping() {New System.Data.Common.DataTableMapping("Table", "tbClientAddresses2", New System.Data.Common.DataColumnMapping() {New System.Data.Common.DataColumnMapping("address_id", "address_id"), New System.Data.Common.DataColumnMapping("client_id", "client_id"), New System.Data.Common.DataColumnMapping("address_line_a", "address_line_a"), New System.Data.Common.DataColumnMapping("address_line_b", "address_line_b"), New System.Data.Common.DataColumnMapping("address_city", "address_city"), New System.Data.Common.DataColumnMapping("address_state", "address_state"), New System.Data.Common.DataColumnMapping("address_postalcode", "address_postalcode"), New System.Data.Common.DataColumnMapping("address_country", "address_country"), New System.Data.Common.DataColumnMapping("nType", "nType")})})
         Me.AdsDataAdapter1.UpdateCommand = Me.adsUpdateCommand1

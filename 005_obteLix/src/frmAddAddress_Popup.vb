@@ -108,12 +108,14 @@ Public Class frmAddAddress_Popup
             RemoveHandler Data_tbClientAddresses2.Tables(0).ColumnChanging, _
                 New DataColumnChangeEventHandler(AddressOf tbClientAddresses2_ColumnChanging)
 
-            cboState.DataSource = Data_refAddress_States1
-            cboState.DisplayMember = "refStates.address_state"
-            cboState.ValueMember = "refStates.address_state"
-            cboType.DataSource = Data_refAddress_Type1
-            cboType.DisplayMember = "ref_AddressType.description"
-            cboType.ValueMember = "ref_AddressType.id"
+            ' The lists take the tables themselves: Mono's combo box does not follow a
+            ' "table.column" member into a data set.
+            cboState.DataSource = Data_refAddress_States1.Tables("refStates")
+            cboState.DisplayMember = "address_state"
+            cboState.ValueMember = "address_state"
+            cboType.DataSource = Data_refAddress_Type1.Tables("ref_AddressType")
+            cboType.DisplayMember = "description"
+            cboType.ValueMember = "id"
 
             txtAddId.DataBindings.Add("Text", Data_tbClientAddresses2, "tbClientAddresses2.address_id")
             txtClientId.DataBindings.Add("Text", Data_tbClientAddresses2, "tbClientAddresses2.client_id")

@@ -31,7 +31,7 @@ Public Class frmAddInvOwner_Popup
         ListBox1.Items.Clear()
         ' This width applies because ListBox1 is MultiColumn; entries wrap into 100-pixel columns.
         ListBox1.ColumnWidth = 100
-        For i = 0 To 5
+        For i = 0 To ds.Tables(0).Rows.Count - 1
             ListBox1.Items.Add(ds.Tables(0).Rows(i).Item("client_name").ToString & ds.Tables(0).Rows(i).Item("client_id").ToString)
         Next
 

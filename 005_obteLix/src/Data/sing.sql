@@ -410,11 +410,11 @@ CREATE TABLE tbClientInfo (
   parent_ref TEXT,
   client_name TEXT,
   contact_name TEXT,
-  contact_prefix INTEGER,
+  contact_prefix TEXT,
   contact_title TEXT,
   contact_email TEXT,
   contact_website TEXT,
-  contact_prefermethod INTEGER,
+  contact_prefermethod TEXT,
   address_line_a TEXT,
   address_line_b TEXT,
   address_city TEXT,
@@ -846,6 +846,65 @@ INSERT INTO tbPermissions (employee_id, can_export, can_quickbooks, can_taskbar_
 INSERT INTO zOptions (id, user_id, nActive, profile_desc, email_POP, email_SMTP, email_Username, email_Password, email_POP_User, email_POP_Pass, email_From, email_Signature, email_Secure, email_LeavePOP, offlineTableNumber, offlineMaxInvId, offlineMaxCustId, sStatus) VALUES (1, 1, 1, 'Default', '', '', '', '', '', '', '', '', 0, 0, 0, 0, 0, 0);
 -- The login's connection check reads one customer.
 INSERT INTO tbClientInfo (id, nActive, client_isactive, orig_client_id, client_name, contact_name, billto_active, shipto_active) VALUES (1, 1, 1, '0', 'Sample Company', 'Sample Contact', 1, 0);
+-- Activity types: the program writes 4 (quote), 6 (e-mail) and 7 (bulk e-mail); 1 is for entries made by hand.
+INSERT INTO refHistory (active, id, sDescription, sType) VALUES (1, 1, 'Phone call', 'C');
+INSERT INTO refHistory (active, id, sDescription, sType) VALUES (1, 4, 'Quote', 'Q');
+INSERT INTO refHistory (active, id, sDescription, sType) VALUES (1, 6, 'E-mail', 'E');
+INSERT INTO refHistory (active, id, sDescription, sType) VALUES (1, 7, 'Bulk e-mail', 'B');
+-- The address types (the customer window writes 1 for billing and 2 for shipping) and the states the addresses pick from.
+INSERT INTO ref_AddressType (id, description) VALUES (1, 'Billing'), (2, 'Shipping');
+INSERT INTO refStates (id, address_state, long_description) VALUES
+  (1, 'AL', 'Alabama'),
+  (2, 'AK', 'Alaska'),
+  (3, 'AZ', 'Arizona'),
+  (4, 'AR', 'Arkansas'),
+  (5, 'CA', 'California'),
+  (6, 'CO', 'Colorado'),
+  (7, 'CT', 'Connecticut'),
+  (8, 'DE', 'Delaware'),
+  (9, 'DC', 'District of Columbia'),
+  (10, 'FL', 'Florida'),
+  (11, 'GA', 'Georgia'),
+  (12, 'HI', 'Hawaii'),
+  (13, 'ID', 'Idaho'),
+  (14, 'IL', 'Illinois'),
+  (15, 'IN', 'Indiana'),
+  (16, 'IA', 'Iowa'),
+  (17, 'KS', 'Kansas'),
+  (18, 'KY', 'Kentucky'),
+  (19, 'LA', 'Louisiana'),
+  (20, 'ME', 'Maine'),
+  (21, 'MD', 'Maryland'),
+  (22, 'MA', 'Massachusetts'),
+  (23, 'MI', 'Michigan'),
+  (24, 'MN', 'Minnesota'),
+  (25, 'MS', 'Mississippi'),
+  (26, 'MO', 'Missouri'),
+  (27, 'MT', 'Montana'),
+  (28, 'NE', 'Nebraska'),
+  (29, 'NV', 'Nevada'),
+  (30, 'NH', 'New Hampshire'),
+  (31, 'NJ', 'New Jersey'),
+  (32, 'NM', 'New Mexico'),
+  (33, 'NY', 'New York'),
+  (34, 'NC', 'North Carolina'),
+  (35, 'ND', 'North Dakota'),
+  (36, 'OH', 'Ohio'),
+  (37, 'OK', 'Oklahoma'),
+  (38, 'OR', 'Oregon'),
+  (39, 'PA', 'Pennsylvania'),
+  (40, 'RI', 'Rhode Island'),
+  (41, 'SC', 'South Carolina'),
+  (42, 'SD', 'South Dakota'),
+  (43, 'TN', 'Tennessee'),
+  (44, 'TX', 'Texas'),
+  (45, 'UT', 'Utah'),
+  (46, 'VT', 'Vermont'),
+  (47, 'VA', 'Virginia'),
+  (48, 'WA', 'Washington'),
+  (49, 'WV', 'West Virginia'),
+  (50, 'WI', 'Wisconsin'),
+  (51, 'WY', 'Wyoming');
 -- Not registered: no serial, no trial uses, no bulk e-mail licence.
 INSERT INTO tbRegister (sName, sSerial, nDays, sEndDate, sBulk, nBulkTrialAttempts) VALUES ('', '', 0, '', '', 0);
 INSERT INTO refIP (id, sWin_UserName, sWin_DataFolder, sWin_DataDescription, sINTERNET_IP, sINTERNET_FOLDER, sINTERNET_PORT) VALUES (1, '', '', '', '', '', '');
