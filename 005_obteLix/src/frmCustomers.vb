@@ -513,9 +513,9 @@ Partial Public Class frmCustomer
 
             objLVitem = iItemsSelected1(0)
             sInv_Desc = iItemsSelected1(0).Text
-            ' The fourth column must hold the numeric wanted-item id. It is converted with CInt
-            ' before it is placed in the SQL text.
-            nWantCode = CInt(iItemsSelected1(0).SubItems(3).Text)
+            ' The fifth column holds the numeric wanted-item id (as the update reads it). It is
+            ' converted with CInt before it is placed in the SQL text.
+            nWantCode = CInt(iItemsSelected1(0).SubItems(4).Text)
 
             ' The row is marked inactive, not deleted. The list item is removed only when the
             ' command reports success.
