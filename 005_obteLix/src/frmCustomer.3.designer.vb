@@ -1132,187 +1132,187 @@ Partial Class frmCustomer
         '
         'label_Phone
         '
-        Me.label_Phone.Location = New System.Drawing.Point(400, 34)
+        Me.label_Phone.Location = New System.Drawing.Point(396, 34)
         Me.label_Phone.Name = "label_Phone"
-        Me.label_Phone.Size = New System.Drawing.Size(90, 20)
+        Me.label_Phone.Size = New System.Drawing.Size(104, 20)
         Me.label_Phone.Text = "Phone #"
         Me.label_Phone.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'txtPhone
         '
-        Me.txtPhone.Location = New System.Drawing.Point(492, 34)
+        Me.txtPhone.Location = New System.Drawing.Point(502, 34)
         Me.txtPhone.Name = "txtPhone"
-        Me.txtPhone.Size = New System.Drawing.Size(170, 20)
+        Me.txtPhone.Size = New System.Drawing.Size(160, 20)
         Me.txtPhone.TabIndex = 17
         '
         'label_Fax
         '
-        Me.label_Fax.Location = New System.Drawing.Point(400, 60)
+        Me.label_Fax.Location = New System.Drawing.Point(396, 60)
         Me.label_Fax.Name = "label_Fax"
-        Me.label_Fax.Size = New System.Drawing.Size(90, 20)
+        Me.label_Fax.Size = New System.Drawing.Size(104, 20)
         Me.label_Fax.Text = "Fax #"
         Me.label_Fax.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'txtFax
         '
-        Me.txtFax.Location = New System.Drawing.Point(492, 60)
+        Me.txtFax.Location = New System.Drawing.Point(502, 60)
         Me.txtFax.Name = "txtFax"
-        Me.txtFax.Size = New System.Drawing.Size(170, 20)
+        Me.txtFax.Size = New System.Drawing.Size(160, 20)
         Me.txtFax.TabIndex = 18
         '
         'label_PhoneMobile
         '
-        Me.label_PhoneMobile.Location = New System.Drawing.Point(400, 86)
+        Me.label_PhoneMobile.Location = New System.Drawing.Point(396, 86)
         Me.label_PhoneMobile.Name = "label_PhoneMobile"
-        Me.label_PhoneMobile.Size = New System.Drawing.Size(90, 20)
+        Me.label_PhoneMobile.Size = New System.Drawing.Size(104, 20)
         Me.label_PhoneMobile.Text = "Mobile #"
         Me.label_PhoneMobile.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'txtPhoneMobile
         '
-        Me.txtPhoneMobile.Location = New System.Drawing.Point(492, 86)
+        Me.txtPhoneMobile.Location = New System.Drawing.Point(502, 86)
         Me.txtPhoneMobile.Name = "txtPhoneMobile"
-        Me.txtPhoneMobile.Size = New System.Drawing.Size(170, 20)
+        Me.txtPhoneMobile.Size = New System.Drawing.Size(160, 20)
         Me.txtPhoneMobile.TabIndex = 19
         '
         'label_Pager
         '
-        Me.label_Pager.Location = New System.Drawing.Point(400, 112)
+        Me.label_Pager.Location = New System.Drawing.Point(396, 112)
         Me.label_Pager.Name = "label_Pager"
-        Me.label_Pager.Size = New System.Drawing.Size(90, 20)
+        Me.label_Pager.Size = New System.Drawing.Size(104, 20)
         Me.label_Pager.Text = "Pager #"
         Me.label_Pager.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'txtPager
         '
-        Me.txtPager.Location = New System.Drawing.Point(492, 112)
+        Me.txtPager.Location = New System.Drawing.Point(502, 112)
         Me.txtPager.Name = "txtPager"
-        Me.txtPager.Size = New System.Drawing.Size(170, 20)
+        Me.txtPager.Size = New System.Drawing.Size(160, 20)
         Me.txtPager.TabIndex = 20
         '
         'label_PhoneOther
         '
-        Me.label_PhoneOther.Location = New System.Drawing.Point(400, 138)
+        Me.label_PhoneOther.Location = New System.Drawing.Point(396, 138)
         Me.label_PhoneOther.Name = "label_PhoneOther"
-        Me.label_PhoneOther.Size = New System.Drawing.Size(90, 20)
+        Me.label_PhoneOther.Size = New System.Drawing.Size(104, 20)
         Me.label_PhoneOther.Text = "Other #"
         Me.label_PhoneOther.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'txtPhoneOther
         '
-        Me.txtPhoneOther.Location = New System.Drawing.Point(492, 138)
+        Me.txtPhoneOther.Location = New System.Drawing.Point(502, 138)
         Me.txtPhoneOther.Name = "txtPhoneOther"
-        Me.txtPhoneOther.Size = New System.Drawing.Size(170, 20)
+        Me.txtPhoneOther.Size = New System.Drawing.Size(160, 20)
         Me.txtPhoneOther.TabIndex = 21
         '
         'label_ContactType
         '
-        Me.label_ContactType.Location = New System.Drawing.Point(400, 164)
+        Me.label_ContactType.Location = New System.Drawing.Point(396, 164)
         Me.label_ContactType.Name = "label_ContactType"
-        Me.label_ContactType.Size = New System.Drawing.Size(90, 20)
+        Me.label_ContactType.Size = New System.Drawing.Size(104, 20)
         Me.label_ContactType.Text = "Customer Type"
         Me.label_ContactType.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'cboContactType
         '
-        Me.cboContactType.Location = New System.Drawing.Point(492, 164)
+        Me.cboContactType.Location = New System.Drawing.Point(502, 164)
         Me.cboContactType.Name = "cboContactType"
-        Me.cboContactType.Size = New System.Drawing.Size(170, 21)
+        Me.cboContactType.Size = New System.Drawing.Size(160, 21)
         Me.cboContactType.TabIndex = 22
         '
         'txtContactType2
         '
-        Me.txtContactType2.Location = New System.Drawing.Point(492, 164)
+        Me.txtContactType2.Location = New System.Drawing.Point(502, 164)
         Me.txtContactType2.Name = "txtContactType2"
-        Me.txtContactType2.Size = New System.Drawing.Size(170, 20)
+        Me.txtContactType2.Size = New System.Drawing.Size(160, 20)
         Me.txtContactType2.TabStop = False
         '
         'label_Stage
         '
-        Me.label_Stage.Location = New System.Drawing.Point(400, 190)
+        Me.label_Stage.Location = New System.Drawing.Point(396, 190)
         Me.label_Stage.Name = "label_Stage"
-        Me.label_Stage.Size = New System.Drawing.Size(90, 20)
+        Me.label_Stage.Size = New System.Drawing.Size(104, 20)
         Me.label_Stage.Text = "Stage"
         Me.label_Stage.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'cboContactStage
         '
-        Me.cboContactStage.Location = New System.Drawing.Point(492, 190)
+        Me.cboContactStage.Location = New System.Drawing.Point(502, 190)
         Me.cboContactStage.Name = "cboContactStage"
-        Me.cboContactStage.Size = New System.Drawing.Size(170, 21)
+        Me.cboContactStage.Size = New System.Drawing.Size(160, 21)
         Me.cboContactStage.TabIndex = 23
         '
         'txtContactStage2
         '
-        Me.txtContactStage2.Location = New System.Drawing.Point(492, 190)
+        Me.txtContactStage2.Location = New System.Drawing.Point(502, 190)
         Me.txtContactStage2.Name = "txtContactStage2"
-        Me.txtContactStage2.Size = New System.Drawing.Size(170, 20)
+        Me.txtContactStage2.Size = New System.Drawing.Size(160, 20)
         Me.txtContactStage2.TabStop = False
         '
         'label_Status
         '
-        Me.label_Status.Location = New System.Drawing.Point(400, 216)
+        Me.label_Status.Location = New System.Drawing.Point(396, 216)
         Me.label_Status.Name = "label_Status"
-        Me.label_Status.Size = New System.Drawing.Size(90, 20)
+        Me.label_Status.Size = New System.Drawing.Size(104, 20)
         Me.label_Status.Text = "Customer Status"
         Me.label_Status.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'cboContactStatus
         '
-        Me.cboContactStatus.Location = New System.Drawing.Point(492, 216)
+        Me.cboContactStatus.Location = New System.Drawing.Point(502, 216)
         Me.cboContactStatus.Name = "cboContactStatus"
-        Me.cboContactStatus.Size = New System.Drawing.Size(170, 21)
+        Me.cboContactStatus.Size = New System.Drawing.Size(160, 21)
         Me.cboContactStatus.TabIndex = 24
         '
         'txtContactStatus2
         '
-        Me.txtContactStatus2.Location = New System.Drawing.Point(492, 216)
+        Me.txtContactStatus2.Location = New System.Drawing.Point(502, 216)
         Me.txtContactStatus2.Name = "txtContactStatus2"
-        Me.txtContactStatus2.Size = New System.Drawing.Size(170, 20)
+        Me.txtContactStatus2.Size = New System.Drawing.Size(160, 20)
         Me.txtContactStatus2.TabStop = False
         '
         'label_SalesPerson
         '
-        Me.label_SalesPerson.Location = New System.Drawing.Point(400, 242)
+        Me.label_SalesPerson.Location = New System.Drawing.Point(396, 242)
         Me.label_SalesPerson.Name = "label_SalesPerson"
-        Me.label_SalesPerson.Size = New System.Drawing.Size(90, 20)
+        Me.label_SalesPerson.Size = New System.Drawing.Size(104, 20)
         Me.label_SalesPerson.Text = "Sales person"
         Me.label_SalesPerson.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'cboContact_SalesPerson
         '
-        Me.cboContact_SalesPerson.Location = New System.Drawing.Point(492, 242)
+        Me.cboContact_SalesPerson.Location = New System.Drawing.Point(502, 242)
         Me.cboContact_SalesPerson.Name = "cboContact_SalesPerson"
-        Me.cboContact_SalesPerson.Size = New System.Drawing.Size(170, 21)
+        Me.cboContact_SalesPerson.Size = New System.Drawing.Size(160, 21)
         Me.cboContact_SalesPerson.TabIndex = 25
         '
         'txtContact_SalesPerson2
         '
-        Me.txtContact_SalesPerson2.Location = New System.Drawing.Point(492, 242)
+        Me.txtContact_SalesPerson2.Location = New System.Drawing.Point(502, 242)
         Me.txtContact_SalesPerson2.Name = "txtContact_SalesPerson2"
-        Me.txtContact_SalesPerson2.Size = New System.Drawing.Size(170, 20)
+        Me.txtContact_SalesPerson2.Size = New System.Drawing.Size(160, 20)
         Me.txtContact_SalesPerson2.TabStop = False
         '
         'label_LeadSource
         '
-        Me.label_LeadSource.Location = New System.Drawing.Point(400, 268)
+        Me.label_LeadSource.Location = New System.Drawing.Point(396, 268)
         Me.label_LeadSource.Name = "label_LeadSource"
-        Me.label_LeadSource.Size = New System.Drawing.Size(90, 20)
+        Me.label_LeadSource.Size = New System.Drawing.Size(104, 20)
         Me.label_LeadSource.Text = "Lead source"
         Me.label_LeadSource.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'cboContact_LeadSource
         '
-        Me.cboContact_LeadSource.Location = New System.Drawing.Point(492, 268)
+        Me.cboContact_LeadSource.Location = New System.Drawing.Point(502, 268)
         Me.cboContact_LeadSource.Name = "cboContact_LeadSource"
-        Me.cboContact_LeadSource.Size = New System.Drawing.Size(170, 21)
+        Me.cboContact_LeadSource.Size = New System.Drawing.Size(160, 21)
         Me.cboContact_LeadSource.TabIndex = 26
         '
         'txtContact_LeadSource2
         '
-        Me.txtContact_LeadSource2.Location = New System.Drawing.Point(492, 268)
+        Me.txtContact_LeadSource2.Location = New System.Drawing.Point(502, 268)
         Me.txtContact_LeadSource2.Name = "txtContact_LeadSource2"
-        Me.txtContact_LeadSource2.Size = New System.Drawing.Size(170, 20)
+        Me.txtContact_LeadSource2.Size = New System.Drawing.Size(160, 20)
         Me.txtContact_LeadSource2.TabStop = False
         '
         'label_LastContact
@@ -1444,6 +1444,7 @@ Partial Class frmCustomer
         '
         Me.tabCustDash2.Location = New System.Drawing.Point(4, 22)
         Me.tabCustDash2.Name = "tabCustDash2"
+        Me.tabCustDash2.Padding = New System.Windows.Forms.Padding(8, 28, 8, 4)
         Me.tabCustDash2.Size = New System.Drawing.Size(992, 369)
         Me.tabCustDash2.Title = "Dashboard"
         Me.tabCustDash2.Controls.Add(Me.chk_HideActivityArea)
@@ -1704,8 +1705,8 @@ Partial Class frmCustomer
         End With
         Me.C1True_FlexActivity.AllowUserToAddRows = False
         Me.C1True_FlexActivity.AllowUserToDeleteRows = False
-        Me.C1True_FlexActivity.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.C1True_FlexActivity.ContextMenu = Me.ContextMenu1
+        Me.C1True_FlexActivity.Dock = System.Windows.Forms.DockStyle.Fill
         Me.C1True_FlexActivity.Location = New System.Drawing.Point(8, 28)
         Me.C1True_FlexActivity.MarqueeStyle = C1.Win.C1TrueDBGrid.MarqueeEnum.HighlightRow
         Me.C1True_FlexActivity.Name = "C1True_FlexActivity"
@@ -1730,7 +1731,7 @@ Partial Class frmCustomer
         'C1DockingTab1
         '
         Me.C1DockingTab1.Controls.Add(Me.C1DockingTabPage1)
-        Me.C1DockingTab1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.C1DockingTab1.Dock = System.Windows.Forms.DockStyle.Bottom
         Me.C1DockingTab1.Location = New System.Drawing.Point(8, 233)
         Me.C1DockingTab1.Name = "C1DockingTab1"
         Me.C1DockingTab1.Size = New System.Drawing.Size(976, 132)
@@ -1827,12 +1828,11 @@ Partial Class frmCustomer
         '
         'txt_QuickAdd_Details
         '
-        Me.txt_QuickAdd_Details.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.txt_QuickAdd_Details.Location = New System.Drawing.Point(446, 8)
         Me.txt_QuickAdd_Details.Multiline = True
         Me.txt_QuickAdd_Details.Name = "txt_QuickAdd_Details"
         Me.txt_QuickAdd_Details.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
-        Me.txt_QuickAdd_Details.Size = New System.Drawing.Size(514, 92)
+        Me.txt_QuickAdd_Details.Size = New System.Drawing.Size(420, 92)
         Me.txt_QuickAdd_Details.TabIndex = 39
         '
         'cmdQuickAdd
@@ -2067,10 +2067,9 @@ Partial Class frmCustomer
         '
         'lstOwnedInventory
         '
-        Me.lstOwnedInventory.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.lstOwnedInventory.Location = New System.Drawing.Point(8, 28)
         Me.lstOwnedInventory.Name = "lstOwnedInventory"
-        Me.lstOwnedInventory.Size = New System.Drawing.Size(300, 333)
+        Me.lstOwnedInventory.Size = New System.Drawing.Size(300, 330)
         Me.lstOwnedInventory.TabIndex = 55
         '
         'pictListInventory
@@ -2119,13 +2118,12 @@ Partial Class frmCustomer
         '
         'ListView1
         '
-        Me.ListView1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.ListView1.FullRowSelect = True
         Me.ListView1.HideSelection = False
         Me.ListView1.Location = New System.Drawing.Point(362, 28)
         Me.ListView1.MultiSelect = False
         Me.ListView1.Name = "ListView1"
-        Me.ListView1.Size = New System.Drawing.Size(622, 333)
+        Me.ListView1.Size = New System.Drawing.Size(620, 330)
         Me.ListView1.TabIndex = 56
         Me.ListView1.View = System.Windows.Forms.View.Details
         '
@@ -2157,12 +2155,11 @@ Partial Class frmCustomer
         '
         'lstCustFiles
         '
-        Me.lstCustFiles.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.lstCustFiles.HideSelection = False
         Me.lstCustFiles.Location = New System.Drawing.Point(30, 28)
         Me.lstCustFiles.MultiSelect = False
         Me.lstCustFiles.Name = "lstCustFiles"
-        Me.lstCustFiles.Size = New System.Drawing.Size(954, 333)
+        Me.lstCustFiles.Size = New System.Drawing.Size(900, 330)
         Me.lstCustFiles.SmallImageList = Me.ImageList2
         Me.lstCustFiles.TabIndex = 57
         Me.lstCustFiles.View = System.Windows.Forms.View.List
@@ -2560,7 +2557,6 @@ Partial Class frmCustomer
         '
         'frmCustomer
         '
-        Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
         Me.ClientSize = New System.Drawing.Size(1000, 720)
         Me.Controls.Add(Me.panel_Cover)
         Me.Controls.Add(Me.tabCustMain2)
