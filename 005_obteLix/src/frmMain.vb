@@ -237,6 +237,9 @@ Public Class frmMain
         mWindows.Add(oWindow)
         AddHandler frmChild.Disposed, AddressOf ChildForm_Disposed
 
+        ' The group is shown before the page goes in: under Mono a form put into a hidden group's
+        ' page is never drawn.
+        ShowModuleGroup(tgGroup)
         tgGroup.ActiveLeaf.TabPages.Add(NewTabPage)
         SelectChildWindow(oWindow)
 
