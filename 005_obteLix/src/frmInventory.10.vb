@@ -162,23 +162,23 @@ Partial Public Class frmInventory
     End Sub
 
     Private Sub txtPurchase_HowMuch_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtPurchase_HowMuch.TextChanged
-        ' FetchInfluence runs on every keystroke, and also during load. Only the change flag is
+        ' Expense_NetProfit runs on every keystroke, and also during load. Only the change flag is
         ' held back by bLOAD.
-        Call FetchInfluence()
+        Call Expense_NetProfit()
         If Not bLOAD = True Then
             dataInvHasChanges = True
         End If
     End Sub
 
     Private Sub txtExpenseTotal_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtExpenseTotal.TextChanged
-        Call FetchInfluence()
+        Call Expense_NetProfit()
         If Not bLOAD = True Then
             dataInvHasChanges = True
         End If
     End Sub
 
     Private Sub txtSoldTo_HowMuch_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtSoldTo_HowMuch.TextChanged
-        Call FetchInfluence()
+        Call Expense_NetProfit()
         If Not bLOAD = True Then
             dataInvHasChanges = True
         End If
@@ -199,7 +199,7 @@ Partial Public Class frmInventory
 
     Private Sub grdExpense_CurrentCellChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles grdExpense.CurrentCellChanged
         ' This recalculates whenever the current cell moves, not when an edit is committed.
-        Call CalcExpenseTotal()
+        Call Expense_Total()
     End Sub
 
     Private Sub refreshCustomerOwnerSold(ByVal sCustId As String)
@@ -220,7 +220,7 @@ Partial Public Class frmInventory
             End If
 
             ' The first argument is 0, and the customer is chosen by sCustId in "Advanced" mode.
-            frmC.LoadCustomer(0, sCustId, "Advanced", False)
+            frmC.FillCustomerInfo(0, sCustId, "Advanced", False)
             ' This blocks the UI thread for 100 ms before the window is shown.
             Thread.Sleep(100)
 
@@ -395,7 +395,7 @@ Partial Public Class frmInventory
 
                 bTABBOM_CLICK = True
                 ' The total is recomputed only when something was selected.
-                Call BOMTotal()
+                Call InvComponentsCalculateCosts()
             End If
 
 

@@ -9,7 +9,7 @@ Partial Public Class frmInventory
     ''' <summary>
     ''' Sums quantity times cost over every component row into the component cost, the purchase
     ''' price and the as-is price. Example: rows of 2 at 3.5 and 1 at 10 give 17. If any step
-    ''' throws, the outer catch swallows it and nothing is updated, not even InvCalculatePricing.
+    ''' throws, the outer catch swallows it and nothing is updated, not even Expense_NetProfit.
     ''' </summary>
     Private Sub InvComponentsCalculateCosts()
 
@@ -58,7 +58,7 @@ Partial Public Class frmInventory
             End If
             ' Runs even when no component cost was usable, so pricing is recalculated from
             ' whatever the fields already hold.
-            InvCalculatePricing()
+            Expense_NetProfit()
         Catch ex As Exception
         Finally
         End Try
@@ -442,7 +442,7 @@ Partial Public Class frmInventory
                     ' problem instead of deleting.
                     sSQL = "DELETE FROM refInventorySpecTemplates WHERE id = (" + CLng(sID).ToString + ")"
                     bRESULT = globalClass.GetDataAndUpdate(sSQL, 0, "", "", False)
-                    ' The list is reloaded whatever DeleteItemEx returned.
+                    ' The list is reloaded whatever GetDataAndUpdate returned.
                     PopulatecboInv_Templates()
                     Exit Sub
                 ElseIf nREPLY = vbNo Then

@@ -35,7 +35,7 @@ Partial Public Class frmInventory
                 lbl_TipChartOfAccounts.Visible = True
             Else
                 C1ap_cboChartOfAccounts.DataSource = ds.Tables(0)
-                ' The "refInventoryAccounts." prefix matches the table name given to gLoadDataSet
+                ' The "refInventoryAccounts." prefix matches the table name given to GetDataIntoDataSet
                 ' above. Change both together.
                 C1ap_cboChartOfAccounts.DisplayMember = "refInventoryAccounts.sDescription"
                 C1ap_cboChartOfAccounts.ValueMember = "refInventoryAccounts.id"
@@ -93,7 +93,7 @@ Partial Public Class frmInventory
         Try
             Try
 
-                sInvSpecs = Me.Template_Replace_BracketsIn(C1cboInvTemplates.SelectedValue.ToString)
+                sInvSpecs = Me.GetInventorySpecBase(C1cboInvTemplates.SelectedValue.ToString)
 
                 'if no text in backend clear out front end
                 If Len(Trim(Html_InvSpecs.InnerText)) = 0 Then
@@ -255,7 +255,7 @@ Partial Public Class frmInventory
 
     Private Sub C1Command1_Click(ByVal sender As Object, ByVal e As C1.Win.C1Command.ClickEventArgs) Handles C1Command1.Click
         Try
-            AddInventoryRecord()
+            AddInventory()
 
         Catch ex As Exception
 
@@ -268,7 +268,7 @@ Partial Public Class frmInventory
         Try
             ' Set before saving so that a save the user asked for is treated as having changes.
             dataInvHasChanges = True
-            SaveInventoryRecord()
+            SaveInventory()
 
         Catch
 
@@ -302,7 +302,7 @@ Partial Public Class frmInventory
                 ' An empty table has nothing to copy, so a new record is added instead.
                 If Data_tbInventory11.Tables(0).Rows.Count = 0 Then
                     'adding a record here
-                    AddInventoryRecord()
+                    AddInventory()
                     Exit Sub
                 End If
                 'load defaults or copy
@@ -321,7 +321,7 @@ Partial Public Class frmInventory
 
     Private Sub C1Command4_Click(ByVal sender As Object, ByVal e As C1.Win.C1Command.ClickEventArgs) Handles C1Command4.Click
         Try
-            DeleteInventoryRecord()
+            DeleteInventory()
 
         Catch
         End Try
@@ -331,9 +331,9 @@ Partial Public Class frmInventory
         'Move
         Try
 
-            ' Runs first. The two assignments below copy whatever LocateInventory leaves in
+            ' Runs first. The two assignments below copy whatever Inventory_Search_Procedure leaves in
             ' txtInvId and txtId_Old.
-            LocateInventory(0, txtItemNum.Text)
+            Inventory_Search_Procedure(0, txtItemNum.Text)
 
             txtItemNum.Text = txtInvId.Text
             txtOldItemNum.Text = txtId_Old.Text
@@ -424,7 +424,7 @@ Partial Public Class frmInventory
     ''' <summary>
     ''' Selects the whole field so that typing replaces the previous search text.
     ''' </summary>
-    Private Sub NumericBox8_SelectAll(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub NumericBox8_SelectAll(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined1.Enter
         txtInvDefined1.SelectAll()
     End Sub
 
@@ -434,7 +434,7 @@ Partial Public Class frmInventory
     ''' Mode 99 passes a WHERE fragment in place of an item number. The ud2 to ud14 handlers below
     ''' follow the same pattern.
     ''' </summary>
-    Private Sub NumericBox8_SelectAll_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub NumericBox8_SelectAll_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtInvDefined1.KeyDown
 
         Try
 
@@ -442,7 +442,7 @@ Partial Public Class frmInventory
                 If Not txtInvDefined1.Text Is Nothing Then
                     If Len(txtInvDefined1.Text.ToString) > 0 Then
 
-                        LocateInventory(99, " ud1" & " LIKE " & "'%" & Replace(txtInvDefined1.Text.ToString, "'", "''") & "%'")
+                        Inventory_Search_Procedure(99, " ud1" & " LIKE " & "'%" & Replace(txtInvDefined1.Text.ToString, "'", "''") & "%'")
 
                         Exit Sub
 
@@ -455,11 +455,11 @@ Partial Public Class frmInventory
 
         Exit Sub
     End Sub
-    Private Sub NumericBox8_SelectAll_2(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub NumericBox8_SelectAll_2(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined2.Enter
         txtInvDefined2.SelectAll()
     End Sub
 
-    Private Sub NumericBox8_SelectAll_2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub NumericBox8_SelectAll_2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtInvDefined2.KeyDown
 
         Try
 
@@ -467,7 +467,7 @@ Partial Public Class frmInventory
                 If Not txtInvDefined2.Text Is Nothing Then
                     If Len(txtInvDefined2.Text.ToString) > 0 Then
 
-                        LocateInventory(99, " ud2" & " LIKE " & "'%" & Replace(txtInvDefined2.Text.ToString, "'", "''") & "%'")
+                        Inventory_Search_Procedure(99, " ud2" & " LIKE " & "'%" & Replace(txtInvDefined2.Text.ToString, "'", "''") & "%'")
 
 
                         Exit Sub
@@ -481,10 +481,10 @@ Partial Public Class frmInventory
 
         Exit Sub
     End Sub
-    Private Sub NumericBox8_SelectAll_3(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub NumericBox8_SelectAll_3(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined3.Enter
         txtInvDefined3.SelectAll()
     End Sub
-    Private Sub NumericBox8_SelectAll_3_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub NumericBox8_SelectAll_3_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtInvDefined3.KeyDown
 
         Try
 
@@ -492,7 +492,7 @@ Partial Public Class frmInventory
                 If Not txtInvDefined3.Text Is Nothing Then
                     If Len(txtInvDefined3.Text.ToString) > 0 Then
 
-                        LocateInventory(99, " ud3" & " LIKE " & "'%" & Replace(txtInvDefined3.Text.ToString, "'", "''") & "%'")
+                        Inventory_Search_Procedure(99, " ud3" & " LIKE " & "'%" & Replace(txtInvDefined3.Text.ToString, "'", "''") & "%'")
 
                         Exit Sub
 
@@ -505,10 +505,10 @@ Partial Public Class frmInventory
 
         Exit Sub
     End Sub
-    Private Sub NumericBox8_SelectAll_4(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub NumericBox8_SelectAll_4(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined4.Enter
         txtInvDefined4.SelectAll()
     End Sub
-    Private Sub NumericBox8_SelectAll_4_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub NumericBox8_SelectAll_4_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtInvDefined4.KeyDown
 
         Try
 
@@ -516,7 +516,7 @@ Partial Public Class frmInventory
                 If Not txtInvDefined4.Text Is Nothing Then
                     If Len(txtInvDefined4.Text.ToString) > 0 Then
 
-                        LocateInventory(99, " ud4" & " LIKE " & "'%" & Replace(txtInvDefined4.Text.ToString, "'", "''") & "%'")
+                        Inventory_Search_Procedure(99, " ud4" & " LIKE " & "'%" & Replace(txtInvDefined4.Text.ToString, "'", "''") & "%'")
 
                         Exit Sub
 
@@ -529,10 +529,10 @@ Partial Public Class frmInventory
 
         Exit Sub
     End Sub
-    Private Sub NumericBox8_SelectAll_5(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub NumericBox8_SelectAll_5(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined5.Enter
         txtInvDefined5.SelectAll()
     End Sub
-    Private Sub NumericBox8_SelectAll_5_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub NumericBox8_SelectAll_5_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtInvDefined5.KeyDown
 
         Try
 
@@ -540,7 +540,7 @@ Partial Public Class frmInventory
                 If Not txtInvDefined5.Text Is Nothing Then
                     If Len(txtInvDefined5.Text.ToString) > 0 Then
 
-                        LocateInventory(99, " ud5" & " LIKE " & "'%" & Replace(txtInvDefined5.Text.ToString, "'", "''") & "%'")
+                        Inventory_Search_Procedure(99, " ud5" & " LIKE " & "'%" & Replace(txtInvDefined5.Text.ToString, "'", "''") & "%'")
 
                         Exit Sub
 
@@ -553,10 +553,10 @@ Partial Public Class frmInventory
 
         Exit Sub
     End Sub
-    Private Sub NumericBox8_SelectAll_6(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub NumericBox8_SelectAll_6(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined6.Enter
         txtInvDefined6.SelectAll()
     End Sub
-    Private Sub NumericBox8_SelectAll_6_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub NumericBox8_SelectAll_6_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtInvDefined6.KeyDown
 
         Try
 
@@ -564,7 +564,7 @@ Partial Public Class frmInventory
                 If Not txtInvDefined6.Text Is Nothing Then
                     If Len(txtInvDefined6.Text.ToString) > 0 Then
 
-                        LocateInventory(99, " ud6" & " LIKE " & "'%" & Replace(txtInvDefined6.Text.ToString, "'", "''") & "%'")
+                        Inventory_Search_Procedure(99, " ud6" & " LIKE " & "'%" & Replace(txtInvDefined6.Text.ToString, "'", "''") & "%'")
                         Exit Sub
                     End If
                 End If
@@ -578,7 +578,7 @@ Partial Public Class frmInventory
     Private Sub NumericBox8_SelectAll_7(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined7.Enter
         txtInvDefined7.SelectAll()
     End Sub
-    Private Sub NumericBox8_SelectAll_7_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub NumericBox8_SelectAll_7_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtInvDefined7.KeyDown
 
         Try
 
@@ -586,7 +586,7 @@ Partial Public Class frmInventory
                 If Not txtInvDefined7.Text Is Nothing Then
                     If Len(txtInvDefined7.Text.ToString) > 0 Then
 
-                        LocateInventory(99, " ud7" & " LIKE " & "'%" & Replace(txtInvDefined7.Text.ToString, "'", "''") & "%'")
+                        Inventory_Search_Procedure(99, " ud7" & " LIKE " & "'%" & Replace(txtInvDefined7.Text.ToString, "'", "''") & "%'")
 
                         Exit Sub
 
@@ -599,10 +599,10 @@ Partial Public Class frmInventory
 
         Exit Sub
     End Sub
-    Private Sub NumericBox8_SelectAll_8(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub NumericBox8_SelectAll_8(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined8.Enter
         txtInvDefined8.SelectAll()
     End Sub
-    Private Sub NumericBox8_SelectAll_8_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub NumericBox8_SelectAll_8_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtInvDefined8.KeyDown
 
         Try
 
@@ -610,7 +610,7 @@ Partial Public Class frmInventory
                 If Not txtInvDefined8.Text Is Nothing Then
                     If Len(txtInvDefined8.Text.ToString) > 0 Then
 
-                        LocateInventory(99, " ud8" & " LIKE " & "'%" & Replace(txtInvDefined8.Text.ToString, "'", "''") & "%'")
+                        Inventory_Search_Procedure(99, " ud8" & " LIKE " & "'%" & Replace(txtInvDefined8.Text.ToString, "'", "''") & "%'")
 
                         Exit Sub
 
@@ -623,10 +623,10 @@ Partial Public Class frmInventory
 
         Exit Sub
     End Sub
-    Private Sub NumericBox8_SelectAll_9(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub NumericBox8_SelectAll_9(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined9.Enter
         txtInvDefined9.SelectAll()
     End Sub
-    Private Sub NumericBox8_SelectAll_9_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub NumericBox8_SelectAll_9_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtInvDefined9.KeyDown
 
         Try
 
@@ -635,7 +635,7 @@ Partial Public Class frmInventory
                     If Len(txtInvDefined9.Text.ToString) > 0 Then
 
 
-                        LocateInventory(99, " ud9" & " LIKE " & "'%" & Replace(txtInvDefined9.Text.ToString, "'", "''") & "%'")
+                        Inventory_Search_Procedure(99, " ud9" & " LIKE " & "'%" & Replace(txtInvDefined9.Text.ToString, "'", "''") & "%'")
 
                         Exit Sub
 
@@ -663,7 +663,7 @@ Partial Public Class frmInventory
                 If Not txtInvDefined10.Text Is Nothing Then
                     If Len(txtInvDefined10.Text.ToString) > 0 Then
 
-                        LocateInventory(99, " ud10" & " LIKE " & "'%" & Replace(txtInvDefined10.Text.ToString, "'", "''") & "%'")
+                        Inventory_Search_Procedure(99, " ud10" & " LIKE " & "'%" & Replace(txtInvDefined10.Text.ToString, "'", "''") & "%'")
 
                         Exit Sub
 
@@ -691,7 +691,7 @@ Partial Public Class frmInventory
                 If Not txtInvDefined11.Text Is Nothing Then
                     If Len(txtInvDefined11.Text.ToString) > 0 Then
 
-                        LocateInventory(99, " ud11" & " LIKE " & "'%" & Replace(txtInvDefined11.Text.ToString, "'", "''") & "%'")
+                        Inventory_Search_Procedure(99, " ud11" & " LIKE " & "'%" & Replace(txtInvDefined11.Text.ToString, "'", "''") & "%'")
 
                         Exit Sub
 
@@ -720,7 +720,7 @@ Partial Public Class frmInventory
                 If Not txtInvDefined12.Text Is Nothing Then
                     If Len(txtInvDefined12.Text.ToString) > 0 Then
 
-                        LocateInventory(99, " ud12" & " LIKE " & "'%" & Replace(txtInvDefined12.Text.ToString, "'", "''") & "%'")
+                        Inventory_Search_Procedure(99, " ud12" & " LIKE " & "'%" & Replace(txtInvDefined12.Text.ToString, "'", "''") & "%'")
 
                         Exit Sub
 
@@ -736,12 +736,12 @@ Partial Public Class frmInventory
     End Sub
 
 
-    Private Sub NumericBox8_SelectAll_13(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub NumericBox8_SelectAll_13(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined13.Enter
         txtInvDefined13.SelectAll()
     End Sub
 
 
-    Private Sub NumericBox8_SelectAll_13_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub NumericBox8_SelectAll_13_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtInvDefined13.KeyDown
 
         Try
 
@@ -749,7 +749,7 @@ Partial Public Class frmInventory
                 If Not txtInvDefined13.Text Is Nothing Then
                     If Len(txtInvDefined13.Text.ToString) > 0 Then
 
-                        LocateInventory(99, " ud13" & " LIKE " & "'%" & Replace(txtInvDefined13.Text.ToString, "'", "''") & "%'")
+                        Inventory_Search_Procedure(99, " ud13" & " LIKE " & "'%" & Replace(txtInvDefined13.Text.ToString, "'", "''") & "%'")
 
                         Exit Sub
 
@@ -778,7 +778,7 @@ Partial Public Class frmInventory
                 If Not txtInvDefined14.Text Is Nothing Then
                     If Len(txtInvDefined14.Text.ToString) > 0 Then
 
-                        LocateInventory(99, " ud14" & " LIKE " & "'%" & Replace(txtInvDefined14.Text.ToString, "'", "''") & "%'")
+                        Inventory_Search_Procedure(99, " ud14" & " LIKE " & "'%" & Replace(txtInvDefined14.Text.ToString, "'", "''") & "%'")
 
                         Exit Sub
 

@@ -21,7 +21,7 @@ Partial Public Class frmInventory
                         ' Single quotes are doubled so the text stays one SQL literal, and % on
                         ' both sides matches it anywhere in ud15. For example, O'Neil becomes "
                         ' ud15 LIKE '%O''Neil%'".
-                        wsUDPickerFilter(99, " ud15 LIKE '%" & Replace(txtInvDefined15.Text.ToString, "'", "''") & "%'")
+                        Inventory_Search_Procedure(99, " ud15 LIKE '%" & Replace(txtInvDefined15.Text.ToString, "'", "''") & "%'")
                     End If
                 End If
             End If
@@ -48,7 +48,7 @@ Partial Public Class frmInventory
                     If Len(txtInvDefined16.Text.ToString) > 0 Then
                         ' Quotes are doubled and the text is wrapped in % as in the field 15
                         ' search.
-                        wsUDPickerFilter(99, " ud16 LIKE '%" & Replace(txtInvDefined16.Text.ToString, "'", "''") & "%'")
+                        Inventory_Search_Procedure(99, " ud16 LIKE '%" & Replace(txtInvDefined16.Text.ToString, "'", "''") & "%'")
                     End If
                 End If
             End If
@@ -67,7 +67,7 @@ Partial Public Class frmInventory
                 If Len(txtInvDefined1.Text.ToString) > 0 Then
                     ' Any error while building or applying the filter is caught and ignored, so a
                     ' click never raises an error.
-                    wsUDPickerFilter(99, " ud1 LIKE '%" & Replace(txtInvDefined1.Text.ToString, "'", "''") & "%'")
+                    Inventory_Search_Procedure(99, " ud1 LIKE '%" & Replace(txtInvDefined1.Text.ToString, "'", "''") & "%'")
                 End If
             End If
         Catch ex As Exception
@@ -79,7 +79,7 @@ Partial Public Class frmInventory
         Try
             If Not txtInvDefined2.Text Is Nothing Then
                 If Len(txtInvDefined2.Text.ToString) > 0 Then
-                    wsUDPickerFilter(99, " ud2 LIKE '%" & Replace(txtInvDefined2.Text.ToString, "'", "''") & "%'")
+                    Inventory_Search_Procedure(99, " ud2 LIKE '%" & Replace(txtInvDefined2.Text.ToString, "'", "''") & "%'")
                 End If
             End If
         Catch ex As Exception
@@ -91,7 +91,7 @@ Partial Public Class frmInventory
         Try
             If Not txtInvDefined3.Text Is Nothing Then
                 If Len(txtInvDefined3.Text.ToString) > 0 Then
-                    wsUDPickerFilter(99, " ud3 LIKE '%" & Replace(txtInvDefined3.Text.ToString, "'", "''") & "%'")
+                    Inventory_Search_Procedure(99, " ud3 LIKE '%" & Replace(txtInvDefined3.Text.ToString, "'", "''") & "%'")
                 End If
             End If
         Catch ex As Exception
@@ -103,7 +103,7 @@ Partial Public Class frmInventory
         Try
             If Not txtInvDefined4.Text Is Nothing Then
                 If Len(txtInvDefined4.Text.ToString) > 0 Then
-                    wsUDPickerFilter(99, " ud4 LIKE '%" & Replace(txtInvDefined4.Text.ToString, "'", "''") & "%'")
+                    Inventory_Search_Procedure(99, " ud4 LIKE '%" & Replace(txtInvDefined4.Text.ToString, "'", "''") & "%'")
                 End If
             End If
         Catch ex As Exception
@@ -115,7 +115,7 @@ Partial Public Class frmInventory
         Try
             If Not txtInvDefined5.Text Is Nothing Then
                 If Len(txtInvDefined5.Text.ToString) > 0 Then
-                    wsUDPickerFilter(99, " ud5 LIKE '%" & Replace(txtInvDefined5.Text.ToString, "'", "''") & "%'")
+                    Inventory_Search_Procedure(99, " ud5 LIKE '%" & Replace(txtInvDefined5.Text.ToString, "'", "''") & "%'")
                 End If
             End If
         Catch ex As Exception
@@ -127,7 +127,7 @@ Partial Public Class frmInventory
         Try
             If Not txtInvDefined6.Text Is Nothing Then
                 If Len(txtInvDefined6.Text.ToString) > 0 Then
-                    wsUDPickerFilter(99, " ud6 LIKE '%" & Replace(txtInvDefined6.Text.ToString, "'", "''") & "%'")
+                    Inventory_Search_Procedure(99, " ud6 LIKE '%" & Replace(txtInvDefined6.Text.ToString, "'", "''") & "%'")
                 End If
             End If
         Catch ex As Exception
@@ -139,7 +139,7 @@ Partial Public Class frmInventory
         Try
             If Not txtInvDefined7.Text Is Nothing Then
                 If Len(txtInvDefined7.Text.ToString) > 0 Then
-                    wsUDPickerFilter(99, " ud7 LIKE '%" & Replace(txtInvDefined7.Text.ToString, "'", "''") & "%'")
+                    Inventory_Search_Procedure(99, " ud7 LIKE '%" & Replace(txtInvDefined7.Text.ToString, "'", "''") & "%'")
                 End If
             End If
         Catch ex As Exception
@@ -151,7 +151,7 @@ Partial Public Class frmInventory
         Try
             If Not txtInvDefined8.Text Is Nothing Then
                 If Len(txtInvDefined8.Text.ToString) > 0 Then
-                    wsUDPickerFilter(99, " ud8 LIKE '%" & Replace(txtInvDefined8.Text.ToString, "'", "''") & "%'")
+                    Inventory_Search_Procedure(99, " ud8 LIKE '%" & Replace(txtInvDefined8.Text.ToString, "'", "''") & "%'")
                 End If
             End If
         Catch ex As Exception
@@ -163,7 +163,7 @@ Partial Public Class frmInventory
         Try
             If Not txtInvDefined9.Text Is Nothing Then
                 If Len(txtInvDefined9.Text.ToString) > 0 Then
-                    wsUDPickerFilter(99, " ud9 LIKE '%" & Replace(txtInvDefined9.Text.ToString, "'", "''") & "%'")
+                    Inventory_Search_Procedure(99, " ud9 LIKE '%" & Replace(txtInvDefined9.Text.ToString, "'", "''") & "%'")
                 End If
             End If
         Catch ex As Exception
@@ -175,7 +175,7 @@ Partial Public Class frmInventory
         Try
             If Not txtInvDefined10.Text Is Nothing Then
                 If Len(txtInvDefined10.Text.ToString) > 0 Then
-                    wsUDPickerFilter(99, " ud10 LIKE '%" & Replace(txtInvDefined10.Text.ToString, "'", "''") & "%'")
+                    Inventory_Search_Procedure(99, " ud10 LIKE '%" & Replace(txtInvDefined10.Text.ToString, "'", "''") & "%'")
                 End If
             End If
         Catch ex As Exception
@@ -187,7 +187,7 @@ Partial Public Class frmInventory
         Try
             If Not txtInvDefined11.Text Is Nothing Then
                 If Len(txtInvDefined11.Text.ToString) > 0 Then
-                    wsUDPickerFilter(99, " ud11 LIKE '%" & Replace(txtInvDefined11.Text.ToString, "'", "''") & "%'")
+                    Inventory_Search_Procedure(99, " ud11 LIKE '%" & Replace(txtInvDefined11.Text.ToString, "'", "''") & "%'")
                 End If
             End If
         Catch ex As Exception
@@ -199,7 +199,7 @@ Partial Public Class frmInventory
         Try
             If Not txtInvDefined12.Text Is Nothing Then
                 If Len(txtInvDefined12.Text.ToString) > 0 Then
-                    wsUDPickerFilter(99, " ud12 LIKE '%" & Replace(txtInvDefined12.Text.ToString, "'", "''") & "%'")
+                    Inventory_Search_Procedure(99, " ud12 LIKE '%" & Replace(txtInvDefined12.Text.ToString, "'", "''") & "%'")
                 End If
             End If
         Catch ex As Exception
@@ -211,7 +211,7 @@ Partial Public Class frmInventory
         Try
             If Not txtInvDefined13.Text Is Nothing Then
                 If Len(txtInvDefined13.Text.ToString) > 0 Then
-                    wsUDPickerFilter(99, " ud13 LIKE '%" & Replace(txtInvDefined13.Text.ToString, "'", "''") & "%'")
+                    Inventory_Search_Procedure(99, " ud13 LIKE '%" & Replace(txtInvDefined13.Text.ToString, "'", "''") & "%'")
                 End If
             End If
         Catch ex As Exception
@@ -223,7 +223,7 @@ Partial Public Class frmInventory
         Try
             If Not txtInvDefined14.Text Is Nothing Then
                 If Len(txtInvDefined14.Text.ToString) > 0 Then
-                    wsUDPickerFilter(99, " ud14 LIKE '%" & Replace(txtInvDefined14.Text.ToString, "'", "''") & "%'")
+                    Inventory_Search_Procedure(99, " ud14 LIKE '%" & Replace(txtInvDefined14.Text.ToString, "'", "''") & "%'")
                 End If
             End If
         Catch ex As Exception
@@ -235,7 +235,7 @@ Partial Public Class frmInventory
         Try
             If Not txtInvDefined15.Text Is Nothing Then
                 If Len(txtInvDefined15.Text.ToString) > 0 Then
-                    wsUDPickerFilter(99, " ud15 LIKE '%" & Replace(txtInvDefined15.Text.ToString, "'", "''") & "%'")
+                    Inventory_Search_Procedure(99, " ud15 LIKE '%" & Replace(txtInvDefined15.Text.ToString, "'", "''") & "%'")
                 End If
             End If
         Catch ex As Exception
@@ -247,7 +247,7 @@ Partial Public Class frmInventory
         Try
             If Not txtInvDefined16.Text Is Nothing Then
                 If Len(txtInvDefined16.Text.ToString) > 0 Then
-                    wsUDPickerFilter(99, " ud16 LIKE '%" & Replace(txtInvDefined16.Text.ToString, "'", "''") & "%'")
+                    Inventory_Search_Procedure(99, " ud16 LIKE '%" & Replace(txtInvDefined16.Text.ToString, "'", "''") & "%'")
                 End If
             End If
         Catch ex As Exception
@@ -485,7 +485,7 @@ Partial Public Class frmInventory
         If Not bLOAD Then dataInvHasChanges = True
     End Sub
 
-    Private Sub txtInvDefined13_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtInvDefined13_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined13.TextChanged
         If Not bLOAD Then dataInvHasChanges = True
     End Sub
 
@@ -501,35 +501,35 @@ Partial Public Class frmInventory
         If Not bLOAD Then dataInvHasChanges = True
     End Sub
 
-    Private Sub txtInvDefined1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtInvDefined1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined1.TextChanged
         If Not bLOAD Then dataInvHasChanges = True
     End Sub
 
-    Private Sub txtInvDefined2_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtInvDefined2_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined2.TextChanged
         If Not bLOAD Then dataInvHasChanges = True
     End Sub
 
-    Private Sub txtInvDefined3_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtInvDefined3_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined3.TextChanged
         If Not bLOAD Then dataInvHasChanges = True
     End Sub
 
-    Private Sub txtInvDefined4_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtInvDefined4_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined4.TextChanged
         If Not bLOAD Then dataInvHasChanges = True
     End Sub
 
-    Private Sub txtInvDefined5_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtInvDefined5_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined5.TextChanged
         If Not bLOAD Then dataInvHasChanges = True
     End Sub
 
-    Private Sub txtInvDefined6_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtInvDefined6_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined6.TextChanged
         If Not bLOAD Then dataInvHasChanges = True
     End Sub
 
-    Private Sub txtInvDefined7_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtInvDefined7_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined7.TextChanged
         If Not bLOAD Then dataInvHasChanges = True
     End Sub
 
-    Private Sub txtInvDefined8_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtInvDefined8_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined8.TextChanged
         If Not bLOAD Then dataInvHasChanges = True
     End Sub
 

@@ -205,7 +205,7 @@ Partial Public Class frmInventory
                     sPictDescription = Replace(pictureInvDescription.Text, "'", "''", 1, -1, CompareMethod.Text)
                     ' The image saved below is whatever pictureInventory holds after this call, so
                     ' it must stay ahead of the Save.
-                    ShowInvPicture(False, nPict)
+                    sbGetInvPicture(False, nPict)
                     Try
                         ms = New MemoryStream
                         If Not pictureInventory.Image Is Nothing Then

@@ -156,7 +156,7 @@ Partial Public Class frmInventory
 
             ' The picture list is reloaded even when nothing was changed or the save found row
             ' errors.
-            LoadPictureList()
+            LoadInventoryPictures()
 
             ' return the user to the first picture of the item
             If pictureInvList.Items.Count > 0 Then
@@ -264,7 +264,7 @@ Partial Public Class frmInventory
 
     End Sub
 
-    Private Sub InvDetail_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub InvDetail_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles HtmlEditorControl_InvDetail.KeyDown
 
         InvDetailKeyTrigger(e.KeyValue)
 
@@ -297,9 +297,9 @@ Partial Public Class frmInventory
 
                 'save inventory changes back to database
                 rInventoryModule(True)
-                RefreshInventoryTabs()
+                loadDetailsByTab()
                 ' CLng throws on an empty or non-numeric item number. The outer Catch swallows it,
-                ' so UpdateRecordPosition, CmdStop_inv and MoveRecord are then skipped.
+                ' so UpdateRecordPosition, CmdStop_inv and NAVIGATION_SHOW_RECORD_NO are then skipped.
                 LoadHistoryLog(CStr(CLng(txtItemNum.Text)), 1, False)
                 LoadComponents(CLng(txtItemNum.Text))
                 UpdateRecordPosition()
@@ -308,7 +308,7 @@ Partial Public Class frmInventory
 
                 'move to a specified record number
 
-                MoveRecord(-1, "")
+                NAVIGATION_SHOW_RECORD_NO(-1, "")
 
             End If
 
@@ -345,7 +345,7 @@ Partial Public Class frmInventory
 
                 'save inventory changes back to database
                 rInventoryModule(True)
-                RefreshInventoryTabs()
+                loadDetailsByTab()
                 LoadHistoryLog(CStr(CLng(txtItemNum.Text)), 1, False)
                 LoadComponents(CLng(txtItemNum.Text))
                 UpdateRecordPosition()
@@ -353,7 +353,7 @@ Partial Public Class frmInventory
                 CmdStop_inv(False)
 
                 'move to a specified record number
-                MoveRecord(1, "")
+                NAVIGATION_SHOW_RECORD_NO(1, "")
 
             End If
 
@@ -388,14 +388,14 @@ Partial Public Class frmInventory
 
                 'save inventory changes back to database
                 rInventoryModule(True)
-                RefreshInventoryTabs()
+                loadDetailsByTab()
                 LoadHistoryLog(CStr(CLng(txtItemNum.Text)), 1, False)
                 LoadComponents(CLng(txtItemNum.Text))
                 UpdateRecordPosition()
 
                 CmdStop_inv(False)
                 'move to a specified record number
-                MoveRecord(1, "First")
+                NAVIGATION_SHOW_RECORD_NO(1, "First")
 
             End If
 
@@ -439,7 +439,7 @@ Partial Public Class frmInventory
 
                 'save inventory changes back to database
                 rInventoryModule(True)
-                RefreshInventoryTabs()
+                loadDetailsByTab()
                 LoadHistoryLog(CStr(CLng(txtItemNum.Text)), 1, False)
                 LoadComponents(CLng(txtItemNum.Text))
 
@@ -450,7 +450,7 @@ Partial Public Class frmInventory
             CmdStop_inv(False)
 
             'move to a specified record number
-            MoveRecord(1, "Last")
+            NAVIGATION_SHOW_RECORD_NO(1, "Last")
 
         Catch ex As Exception
 
@@ -560,7 +560,7 @@ Partial Public Class frmInventory
                             End If
 
                             If Len(sFileName) > 0 Then
-                                AddPictureItem(sFileName, "ADD", -1)
+                                sbDisplayInvPicture(sFileName, "ADD", -1)
                             Else
                                 MessageBox.Show("Problem selecting picture(s) to add for Item." & vbCrLf & vbCrLf & _
                                                 "Please try again or contact Support.", _

@@ -58,7 +58,8 @@ Partial Public Class frmInventory
                 bmpOld = Nothing
             End If
 
-            s3 = globalClass.FilePathCheck(globalClass.gIMAGE_PATH.ToString)
+            ' GDI+ takes "/" on every system, where Mono's file functions alone also take "\".
+            s3 = Replace(globalClass.FilePathCheck(globalClass.gIMAGE_PATH.ToString), "\", "/")
 
             '*******************Load Picture collection listbox
             sSql = "SELECT id, inventory_id, picture_name, picture_file, [description], pic_image " & _
@@ -262,7 +263,7 @@ Partial Public Class frmInventory
                     If Len(sPictureName) > 0 And File.Exists(sPictureName) Then
                         ' A Bitmap built from a file keeps that file open until the bitmap is
                         ' disposed, so the shown original stays locked while it is displayed.
-                        bmp = New Bitmap(sPictureName)
+                        bmp = New Bitmap(Replace(sPictureName, "\", "/"))
                         Me.pictureInventory.Image = bmp
                         If Not bmp Is Nothing Then
                             bmp = Nothing
@@ -314,7 +315,7 @@ Partial Public Class frmInventory
                         ' their earlier values.
                         If File.Exists(sPic) Then
                             pictureInventory.Image = bitmap_orig
-                            bitmap_orig = New Bitmap(sPic)
+                            bitmap_orig = New Bitmap(Replace(sPic, "\", "/"))
                             pictureInventory.Image = bitmap_orig
                             If Not bitmap_orig Is Nothing Then
                                 bitmap_orig = Nothing
@@ -335,12 +336,12 @@ Partial Public Class frmInventory
                             '****original image does not exist then save original image to permanent image store
                             If InStr(sPictureName.ToString, ".jpg", CompareMethod.Text) > 0 Then
                                 If Not File.Exists(globalClass.FilePathCheck(globalClass.gIMAGE_PATH.ToString) & Replace(sPictureName.ToString, ".jpg", "_ORIG.jpg", 1, -1, CompareMethod.Text)) Then
-                                    pictureInventory.Image.Save(globalClass.FilePathCheck(globalClass.gIMAGE_PATH.ToString) & Replace(sPictureName.ToString, ".jpg", "_ORIG.jpg", 1, -1, CompareMethod.Text), System.Drawing.Imaging.ImageFormat.Jpeg)
+                                    pictureInventory.Image.Save(Replace(globalClass.FilePathCheck(globalClass.gIMAGE_PATH.ToString), "\", "/") & Replace(sPictureName.ToString, ".jpg", "_ORIG.jpg", 1, -1, CompareMethod.Text), System.Drawing.Imaging.ImageFormat.Jpeg)
                                 End If
                             End If
                             If InStr(sPictureName.ToString, ".gif", CompareMethod.Text) > 0 Then
                                 If Not File.Exists(globalClass.FilePathCheck(globalClass.gIMAGE_PATH.ToString) & Replace(sPictureName.ToString, ".gif", "_ORIG.gif", 1, -1, CompareMethod.Text)) Then
-                                    pictureInventory.Image.Save(globalClass.FilePathCheck(globalClass.gIMAGE_PATH.ToString) & Replace(sPictureName.ToString, ".gif", "_ORIG.gif", 1, -1, CompareMethod.Text), System.Drawing.Imaging.ImageFormat.Gif)
+                                    pictureInventory.Image.Save(Replace(globalClass.FilePathCheck(globalClass.gIMAGE_PATH.ToString), "\", "/") & Replace(sPictureName.ToString, ".gif", "_ORIG.gif", 1, -1, CompareMethod.Text), System.Drawing.Imaging.ImageFormat.Gif)
                                 End If
                             End If
                             If Not origImage Is Nothing Then

@@ -1,7 +1,7 @@
 Partial Public Class frmInventory
     Inherits System.Windows.Forms.Form
 
-    Private Sub Form_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Form_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.GotFocus
         Dim sArray() As String
         Try
             If Not (DS_tmpINV Is Nothing) Then
@@ -29,7 +29,7 @@ Partial Public Class frmInventory
 
                 Finally
                     If Me.pictureInventory.Image Is Nothing Then
-                        Call subLoadDefaultImage()
+                        Call sbGetInvPicture(False)
                     End If
                 End Try
             End If
@@ -247,7 +247,7 @@ Partial Public Class frmInventory
                 If (.Data_tbInventory11.Tables(0).Rows.Count > 0) Then
                     .DS_tmpINV = .Data_tbInventory11.Copy
                     Call subDataBindings()
-                    Call subDataLoadImages()
+                    Call LoadInventoryPictures()
                     Call subDataLoadOwnerInfo()
                     Call subDataLoadPictureInfo()
                 Else
@@ -307,7 +307,7 @@ Partial Public Class frmInventory
         End Try
     End Sub
 
-    Private Sub search_nullString(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub search_nullString(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pictureInvDescription.Leave
         Try
             'Pictures
             globalClass.bPICTURE_CHANGES = True
@@ -327,7 +327,7 @@ Partial Public Class frmInventory
         End Try
     End Sub
 
-    Private Sub pictureInvDescription_Change(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub pictureInvDescription_Change(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pictureInvDescription.TextChanged
         'Need to assign the value of the Item's description to gPICTURE_SELECTED_TEXT
         gPICTURE_SELECTED_TEXT = Me.pictureInvDescription.Text
     End Sub

@@ -7,7 +7,7 @@ Partial Public Class frmInventory
     ''' the rest of the Try and shows a message. The Finally block always runs, capturing the HTML
     ''' originals and setting bINV_MODE to "LOAD".
     ''' </summary>
-    Private Sub bLOAD_Inventory(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub bLOAD_Inventory(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim bSuccess As Boolean
         Dim dsUD As DataSet  'Details: dsUD-data from table refInvDefined
         Dim dspb As DataSet = New DataSet
@@ -124,6 +124,21 @@ Partial Public Class frmInventory
                 End If
             Catch ex As System.Exception
             End Try
+
+            '------The item list's query: every tbInventory column with the user-defined fields of
+            'tbInventory_UD (the searches add " AND ..." to it), filtered like the categories above,
+            'and its order from the Admin Settings sort ("code,direction", code 1 item #, 2 manufacturer,
+            '3 model, 4 description).
+            sSQLInv_ORIG = "SELECT t1.*, t2.ud3, t2.ud4, t2.ud5, t2.ud6, t2.ud7, t2.ud8, t2.ud9, t2.ud10, t2.ud11, t2.ud12, t2.ud13, t2.ud14, t2.ud15, t2.ud16 " & _
+                           "FROM tbInventory t1 LEFT JOIN tbInventory_UD t2 ON (t1.id = t2.inv_id)" & Replace(sWHERE, "nActive", "t1.nActive")
+            Dim arrSort() As String = Split(globalClass.gINV_SORT & ",", ",")
+            Select Case arrSort(0)
+                Case "2" : sORDER_BY = " ORDER BY t1.manufacturer"
+                Case "3" : sORDER_BY = " ORDER BY t1.model"
+                Case "4" : sORDER_BY = " ORDER BY t1.[description]"
+                Case Else : sORDER_BY = " ORDER BY t1.id"
+            End Select
+            If UCase(Trim(arrSort(1))) = "DESC" Then sORDER_BY = sORDER_BY & " DESC"
 
             ' The current preference is saved first. In "LISTED" mode it is forced to "2" so the
             ' full list loads, then restored below. The restore must stay after the Select, or the

@@ -403,7 +403,7 @@ Partial Public Class frmInventory
 
             If btnResize.Checked = True Then
                 pictureInventory.SizeMode = PictureBoxSizeMode.Normal
-                INVIMG_PROCESS(False, 0)
+                sbGetInvPicture(False, 0)
                 ' These full-size dimensions are the base for the 75%, 50% and 25% buttons. Being
                 ' Shared, they are common to every open frmInventory.
                 imgWidth = CInt(pictureInventory.Image.Width)

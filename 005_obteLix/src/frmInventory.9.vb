@@ -253,7 +253,7 @@ Partial Public Class frmInventory
 
             Me.pictureInventory.SizeMode = PictureBoxSizeMode.Normal
 
-            Call recallDefaultPictureSize(False, 0)
+            Call sbGetInvPicture(False, 0)
 
 
         Catch ex As Exception
@@ -365,14 +365,14 @@ Partial Public Class frmInventory
             End If
 
             If bTABBOM_CLICK Then
-                Call resetComponentsTab()
+                Call SaveInvComponents()
                 bTABBOM_CLICK = False
             End If
 
             If bTABCOSTS_CLICK Then
                 ' A failed costs reset is ignored, so the selected tab still loads.
                 Try
-                    Call resetCostsTab()
+                    Call Expense_Commit_Data()
                 Catch ex As Exception
 
                 End Try
@@ -383,12 +383,12 @@ Partial Public Class frmInventory
             ' matter.
             If UCase(tabInvMain2.SelectedTab.Name) = "TABCOSTS2" Then
 
-                Call loadCostsHeader()
+                Call vbpp_Load()
                 Call loadCostsDetails()
-                Call loadCostsTotals()
+                Call Expense_Total()
                 ' CLng then CStr normalises the item number, for example " 0042" becomes "42".
                 ' Text that is not a number throws and ends the load.
-                Call loadUserDefinedFields(CStr(CLng(txtItemNum.Text)), True)
+                Call LoadInventoryUDFHash(CStr(CLng(txtItemNum.Text)), True)
                 bTABCOSTS_CLICK = True
 
                 If Len(gOwnerId) > 0 Then
@@ -409,7 +409,7 @@ Partial Public Class frmInventory
 
             ElseIf UCase(tabInvMain2.SelectedTab.Name) = "TABSPECS2" Then
 
-                Call loadSpecsDetails(CLng(txtItemNum.Text))
+                Call LoadHtmlSpecification(CLng(txtItemNum.Text))
                 bTABSPECS_CLICK = True
 
             ElseIf UCase(tabInvMain2.SelectedTab.Name) = "TABCOMPONENTS2" Then
@@ -419,7 +419,7 @@ Partial Public Class frmInventory
                     _dtInvComponents.Rows.Clear()
                 End If
 
-                Call Me.loadComponentsList(CStr(CLng(txtItemNum.Text)), 1, True)
+                Call Me.addInventoryComponents(CStr(CLng(txtItemNum.Text)), 1, True)
                 bTABBOM_CLICK = True
 
             ElseIf UCase(tabInvMain2.SelectedTab.Name) = "TABHISTORY2" Then
@@ -464,7 +464,7 @@ Partial Public Class frmInventory
                 'User defined
 
                 bTABUSERDEFINED_CLICK = True
-                Call loadUserDefinedFields(CStr(CLng(txtItemNum.Text)), False)
+                Call LoadInventoryUDFHash(CStr(CLng(txtItemNum.Text)), False)
 
             ElseIf UCase(tabInvMain2.SelectedTab.Name) = "TABGENERAL2" Then
                 'do nothing
@@ -518,7 +518,7 @@ Partial Public Class frmInventory
         ' The first argument picks the field that is searched. 0 goes with the item number, 1 with
         ' the description, 2 with the manufacturer, 3 with the model and 5 with the old item
         ' number.
-        Call findDatabaseToCurrentInvDetails(0, txtItemNum.Text)
+        Call Inventory_Search_Procedure(0, txtItemNum.Text)
 
         ' The search boxes are refreshed from the found record. Setting txtItemNum also retitles
         ' the tab through its TextChanged handler.
@@ -530,7 +530,7 @@ Partial Public Class frmInventory
 
     Private Sub pictOldItemFind_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pictOldItemFind.Click
 
-        Call findDatabaseToCurrentInvDetails(5, txtOldItemNum.Text)
+        Call Inventory_Search_Procedure(5, txtOldItemNum.Text)
 
         txtItemNum.Text = txtInvId.Text
 
@@ -542,19 +542,19 @@ Partial Public Class frmInventory
 
     Private Sub pictModelFind_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pictModelFind.Click
 
-        Call findDatabaseToCurrentInvDetails(3, txtModel.Text)
+        Call Inventory_Search_Procedure(3, txtModel.Text)
 
     End Sub
 
     Private Sub pictDescripFind_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pictDescripFind.Click
 
-        Call findDatabaseToCurrentInvDetails(1, txtDescription.Text)
+        Call Inventory_Search_Procedure(1, txtDescription.Text)
 
     End Sub
 
     Private Sub pictManufacturerFind_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pictManufacturerFind.Click
 
-        Call findDatabaseToCurrentInvDetails(2, txtManufacturer.Text)
+        Call Inventory_Search_Procedure(2, txtManufacturer.Text)
 
     End Sub
 
@@ -563,7 +563,7 @@ Partial Public Class frmInventory
 
         If e.KeyValue = Keys.Enter Then
 
-            Call findDatabaseToCurrentInvDetails(3, txtModel.Text)
+            Call Inventory_Search_Procedure(3, txtModel.Text)
 
         End If
 
@@ -574,7 +574,7 @@ Partial Public Class frmInventory
 
         If e.KeyValue = Keys.Enter Then
 
-            Call findDatabaseToCurrentInvDetails(2, txtManufacturer.Text)
+            Call Inventory_Search_Procedure(2, txtManufacturer.Text)
 
         End If
 
@@ -584,7 +584,7 @@ Partial Public Class frmInventory
 
         If e.KeyValue = Keys.Enter Then
 
-            Call findDatabaseToCurrentInvDetails(1, txtDescription.Text)
+            Call Inventory_Search_Procedure(1, txtDescription.Text)
 
         End If
 
@@ -594,7 +594,7 @@ Partial Public Class frmInventory
 
         If e.KeyValue = Keys.Enter Then
 
-            Call findDatabaseToCurrentInvDetails(0, txtItemNum.Text)
+            Call Inventory_Search_Procedure(0, txtItemNum.Text)
 
             txtItemNum.Text = txtInvId.Text
 
@@ -608,7 +608,7 @@ Partial Public Class frmInventory
 
         If e.KeyValue = Keys.Enter Then
 
-            Call findDatabaseToCurrentInvDetails(5, txtOldItemNum.Text)
+            Call Inventory_Search_Procedure(5, txtOldItemNum.Text)
 
             txtItemNum.Text = txtInvId.Text
 

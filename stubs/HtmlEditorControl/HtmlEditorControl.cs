@@ -34,6 +34,8 @@ namespace Microsoft.ConsultingServices.HtmlEditor
                 AcceptsReturn = true,
                 Dock = DockStyle.Fill
             };
+            // The keys typed in the editor are the control's own (its KeyDown), as the program handles them there.
+            source.KeyDown += (sender, e) => OnKeyDown(e);
             toolbar = new ToolStrip { Dock = DockStyle.Top, GripStyle = ToolStripGripStyle.Hidden };
             AddTagButton("B", "b", FontStyle.Bold);
             AddTagButton("I", "i", FontStyle.Italic);
