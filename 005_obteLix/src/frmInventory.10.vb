@@ -186,23 +186,23 @@ Partial Public Class frmInventory
     End Sub
 
     Private Sub txtPurchase_HowMuch_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtPurchase_HowMuch.TextChanged
-        ' FetchInfluence runs on every keystroke, and also during load. Only the change flag is
+        ' Expense_NetProfit runs on every keystroke, and also during load. Only the change flag is
         ' held back by bLOAD.
-        Call FetchInfluence()
+        Call Expense_NetProfit()
         If Not bLOAD = True Then
             dataInvHasChanges = True
         End If
     End Sub
 
     Private Sub txtExpenseTotal_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtExpenseTotal.TextChanged
-        Call FetchInfluence()
+        Call Expense_NetProfit()
         If Not bLOAD = True Then
             dataInvHasChanges = True
         End If
     End Sub
 
     Private Sub txtSoldTo_HowMuch_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtSoldTo_HowMuch.TextChanged
-        Call FetchInfluence()
+        Call Expense_NetProfit()
         If Not bLOAD = True Then
             dataInvHasChanges = True
         End If
@@ -223,7 +223,7 @@ Partial Public Class frmInventory
 
     Private Sub grdExpense_CurrentCellChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles grdExpense.CurrentCellChanged
         ' This recalculates whenever the current cell moves, not when an edit is committed.
-        Call CalcExpenseTotal()
+        Call Expense_Total()
     End Sub
 
     Private Sub refreshCustomerOwnerSold(ByVal sCustId As String)
@@ -419,7 +419,7 @@ Partial Public Class frmInventory
 
                 bTABBOM_CLICK = True
                 ' The total is recomputed only when something was selected.
-                Call BOMTotal()
+                Call InvComponentsCalculateCosts()
             End If
 
 
