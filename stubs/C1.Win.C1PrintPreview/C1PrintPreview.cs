@@ -1,7 +1,8 @@
 // Stand-in for the C1PrintPreview control (C1.Win.C1PrintPreview), a licensed control that cannot be
 // had here. frmReportPreview shows reports in it and handles its toolbar's button clicks (the save
-// button writes the chosen report to a file); it reflows the preview after a save. Built on
-// Windows Forms: a ToolBar of PreviewToolBarButtons over the pages of the PrintDocument it is given
+// button writes the chosen report to a file, a FilePrint button prints the document); it reflows
+// the preview after a save. Built on Windows Forms: a ToolBar of PreviewToolBarButtons over the
+// pages of the PrintDocument it is given
 // (a report's Document). Mono's own print preview works only with an installed printer, so the
 // pages are drawn here: the document's print events (OnBeginPrint, OnPrintPage, OnEndPrint) are
 // run onto page bitmaps of its paper size (US Letter when no printer tells one).
@@ -17,7 +18,8 @@ namespace C1.Win.C1PrintPreview
 {
 	public enum ToolBarButtonActionEnum
 	{
-		FileSave
+		FileSave,
+		FilePrint
 	}
 
 	public class PreviewToolBarButton : ToolBarButton
@@ -153,9 +155,29 @@ namespace C1.Win.C1PrintPreview
 			}
 		}
 
+		/// <summary>Prints the document on the printer the user picks.</summary>
+		private void Print()
+		{
+			using (PrintDialog dialog = new PrintDialog())
+			{
+				dialog.Document = document;
+				try
+				{
+					if (dialog.ShowDialog(this) == DialogResult.OK)
+						document.Print();
+				}
+				catch (Exception ex)
+				{
+					MessageBox.Show(this, ex.Message, "Print", MessageBoxButtons.OK, MessageBoxIcon.Information);
+				}
+			}
+		}
+
 		private void ToolBar_ButtonClick(object sender, ToolBarButtonClickEventArgs e)
 		{
 			PreviewToolBarButton button = e.Button as PreviewToolBarButton;
+			if (button != null && button.Action == ToolBarButtonActionEnum.FilePrint && document != null)
+				Print();
 			if (button != null && PreviewButtonClick != null)
 				PreviewButtonClick(this, new PreviewToolBarButtonClickEventArgs(button));
 		}
