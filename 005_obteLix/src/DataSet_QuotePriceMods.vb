@@ -1,7 +1,8 @@
 ''' <summary>
-''' The quote window's price modifiers. Its adapter fills it without a table name, so the filled
-''' table is Tables(0) with the query's columns (id, sPriceDescription, nPriceDiscount, nCalc);
-''' the window then makes id its primary key.
+''' The quote window's price modifiers: one table, refQuotePriceMods (Tables(0)), with the columns
+''' of its adapter's query (id, sPriceDescription, nPriceDiscount, nCalc). The adapter maps its
+''' fill onto this table, and the window's modifier drop-down shows it from the start; the window
+''' then makes id its primary key.
 ''' </summary>
 <Global.System.ComponentModel.DesignerCategoryAttribute("code")> _
 Public Class DataSet_QuotePriceMods
@@ -10,5 +11,11 @@ Public Class DataSet_QuotePriceMods
     Public Sub New()
         MyBase.New()
         Me.DataSetName = "DataSet_QuotePriceMods"
+        With Me.Tables.Add("refQuotePriceMods")
+            .Columns.Add("id", GetType(Integer))
+            .Columns.Add("sPriceDescription", GetType(String))
+            .Columns.Add("nPriceDiscount", GetType(Double))
+            .Columns.Add("nCalc", GetType(Integer))
+        End With
     End Sub
 End Class

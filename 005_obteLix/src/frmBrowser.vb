@@ -77,7 +77,7 @@ Public Class frmBrowser
             End If
 
             oFORM4 = frmMain.QuotesWinCollection(frmMain.nActiveQuoteChild.ToString)
-            oFORM4.gbPROC_PRINT_PDF_CHILD(sNEW_PDF.ToString)
+            oFORM4.ViewPdf(sNEW_PDF.ToString)
 
             If Not oFORM4 Is Nothing Then oFORM4 = Nothing
 

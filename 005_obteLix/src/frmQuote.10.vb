@@ -1687,8 +1687,8 @@ Partial Public Class frmQuote
             End If
 
             ' Both outputs receive the same total texts.
-            sHtmlPreview = Me.adm(sHtmlPreview, sValue, sTaxText, sSubTotalText, sDiscountText, sShipText)
-            sHtmlOutput = Me.adm(sHtmlOutput, sValue, sTaxText, sSubTotalText, sDiscountText, sShipText)
+            sHtmlPreview = Me.ReplaceQuoteTemplateTokens(sHtmlPreview, sValue, sTaxText, sSubTotalText, sDiscountText, sShipText)
+            sHtmlOutput = Me.ReplaceQuoteTemplateTokens(sHtmlOutput, sValue, sTaxText, sSubTotalText, sDiscountText, sShipText)
             iSrcPos = 1
 
             ' For locked templates, the fixed installation folder path written in the template is

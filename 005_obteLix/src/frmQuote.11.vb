@@ -34,11 +34,11 @@ Partial Public Class frmQuote
                 Case 3
                     ' Exit Sub still passes through Finally, so the wait cursor is restored on
                     ' every path.
-                    Call DeleteQuote()
+                    Call gridQUOTE_delete()
                     'delete quote
                     Exit Sub
                 Case 4
-                    Call SendQuoteDocument("")
+                    Call send_quote_email("")
                     Exit Sub
                 Case 5
                     'copy quote
@@ -577,7 +577,7 @@ Partial Public Class frmQuote
                     nRowSel = C1QuoteView2.Splits(0).Rows.Count - 1
                 End If
                 If nRowSel >= 0 Then
-                    Call SetupGridForm(nRowSel, True, strSortCol)
+                    Call Calculate_grid(nRowSel, True, strSortCol)
                 End If
             Catch ex As Exception
             Finally

@@ -14,7 +14,7 @@ Partial Public Class frmQuote
                 ' like No, sends nothing.
                 If nResponse = vbYes Then
                     ' save doc
-                    Call save_quote(True, True)
+                    Call pub_SaveQuote(True, True)
                     ' Sending comes after the save so the emailed quote reflects the saved
                     ' changes.
                     Call send_quote_email()
@@ -253,13 +253,13 @@ Partial Public Class frmQuote
                             ' Finally block resets neither, so an exception between here and the
                             ' reset leaves them True.
                             bEDIT = True
-                            bVendor = update_quote_item(oItem, False, CStr(nQuoteIdx), False, -1, "")
+                            bVendor = AddItemToQuoteGrid(oItem, False, CStr(nQuoteIdx), False, -1, "")
                             nQuoteIdx = 0
                             bSUCCESS = False
                             bLOAD = True
                             ' The reload is given the row index that was edited. nQuoteIdx is
                             ' already 0 at this point.
-                            load_quote_items(nSelected, False, "")
+                            Calculate_grid(nSelected, False, "")
                             Me.C1QuoteView2.Refresh()
                             bLOAD = False
                             bEDIT = False
@@ -281,7 +281,7 @@ Partial Public Class frmQuote
 #End Region
 #Region "methods"
     Private Sub pictQuoteCustSelect_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pictQuoteCustSelect.Click
-        select_customer("")
+        SelectCustomer("")
     End Sub
 #End Region
 End Class

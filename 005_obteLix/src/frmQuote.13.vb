@@ -505,7 +505,7 @@ Partial Public Class frmQuote
                 oItm.SubItems.Add("0")
 
                 bEDIT = False
-                bRESPONSE = AddItemToQuote(oItm, False, "", False, -1, "")
+                bRESPONSE = AddItemToQuoteGrid(oItm, False, "", False, -1, "")
                 bSUCCESS = False
                 ' Set to True whatever AddItemToQuote returns. The toolbar is not refreshed here.
                 bSAVE_inv = True
@@ -520,10 +520,10 @@ Partial Public Class frmQuote
     End Sub
 
     Private Sub pictQuoteMaintain_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pictQuoteMaintain.Click
-        MaintainQuote()
+        edit_quote_item()
     End Sub
     Private Sub pictQuoteDelete_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pictQuoteDelete.Click
-        DeleteQuote()
+        gridQUOTE_delete()
     End Sub
 
     Private Function FindQuoteRow(ByVal nId As Integer, ByRef nRow As Integer) As DataRow

@@ -15,7 +15,7 @@ Partial Public Class frmQuote
                     Dim SaveChanges As Integer = MessageBox.Show("You must update document for this change to take effect since last previewing.  Would you like to Save now?", "Save? Preview", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Information)
                     If SaveChanges = DialogResult.Yes Then
                         Cursor.Current = Cursors.WaitCursor
-                        DBSave(True, True)
+                        pub_SaveQuote(True, True)
                         Cursor.Current = Cursors.WaitCursor
                         createPDF(False)
                     ElseIf SaveChanges = DialogResult.No Then
@@ -34,11 +34,11 @@ Partial Public Class frmQuote
     End Sub
 
     Private Sub PictureBox2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles PictureBox2.Click
-        EmailQuote("EMAIL1")
+        SelectCustomer("EMAIL1")
     End Sub
 
     Private Sub PictureBox3_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles PictureBox3.Click
-        EmailQuote("EMAIL2")
+        SelectCustomer("EMAIL2")
     End Sub
 
     Private Sub OpenQuotePDF()
@@ -62,14 +62,14 @@ Partial Public Class frmQuote
             If Not InStr(sOPEN, "_PRINT", CompareMethod.Text) <= 0 Then sOPEN = Replace(sOPEN, "_PRINT", "_PDF", 1, 1, CompareMethod.Text)
 
             If System.IO.File.Exists(sOPEN) = True Then
-                ShowPDF(sOPEN)
+                ViewPdf(sOPEN)
             Else
                 Dim SaveChanges As DialogResult = MessageBox.Show("The PDF file has not been created for this quotation.  Would you like to Save now?", "Save? Create PDF", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Information)
                 If SaveChanges = DialogResult.Yes Then
                     Cursor.Current = Cursors.WaitCursor
                     ' After saving, the path is derived again and checked. If the PDF still does
                     ' not exist, nothing is shown.
-                    DBSave(False, False)
+                    pub_SaveQuote(False, False)
                     Cursor.Current = Cursors.WaitCursor
 
                     sOPEN = tmpPATH & "q-" & lblQuoteId.Text.ToString & "_Print.HTM"
@@ -79,7 +79,7 @@ Partial Public Class frmQuote
                     If Not InStr(sOPEN, "_PRINT", CompareMethod.Text) <= 0 Then sOPEN = Replace(sOPEN, "_PRINT", "_PDF", 1, 1, CompareMethod.Text)
 
                     If System.IO.File.Exists(sOPEN) = True Then
-                        ShowPDF(sOPEN)
+                        ViewPdf(sOPEN)
                     End If
                 ElseIf SaveChanges = DialogResult.No Then
                     Exit Sub
@@ -100,7 +100,7 @@ Partial Public Class frmQuote
             ' checked.
             If checkbox_PDF.Checked = False Then checkbox_PDF.Checked = True
 
-            printxmlMain2(1)
+            QuotePreview_Pdf2(1)
 
         Catch ex As Exception
         End Try
@@ -423,7 +423,7 @@ Partial Public Class frmQuote
         End Try
     End Sub
 
-    Private Sub C1TrueDBGrid1_AfterColUpdate(ByVal eventSender As System.Object, ByVal eventArgs As C1.Win.C1TrueDBGrid.ColEventArgs)
+    Private Sub C1TrueDBGrid1_AfterColUpdate(ByVal eventSender As System.Object, ByVal eventArgs As C1.Win.C1TrueDBGrid.ColEventArgs) Handles C1QuoteView2.AfterColUpdate
         ' Column updates made while loading do not trigger a recalculation.
         If bLOAD = True Then Exit Sub
         'CALCULATES TOTAL
@@ -431,18 +431,18 @@ Partial Public Class frmQuote
     End Sub
 
     Private Sub MenuItem4_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MenuItem4.Click
-        deletePart()
+        gridQUOTE_delete()
     End Sub
 
     Private Sub MenuItem2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MenuItem2.Click
-        addPart()
+        gridQUOTE_addBLANKitem()
     End Sub
 
     Private Sub MenuItem1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MenuItem1.Click
-        formpurge("", "", "", -1)
+        gridQUOTE_additem("", "", "", -1)
     End Sub
 
-    Private Sub C1TrueDBGrid1_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub C1TrueDBGrid1_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles C1QuoteView2.KeyDown
         Try
             Dim b As Boolean
             b = (eventArgs.KeyCode = Keys.Space)
@@ -457,7 +457,7 @@ Partial Public Class frmQuote
                     Exit Sub
                 End If
             ElseIf eventArgs.KeyCode = Keys.Delete Then
-                deletePart()
+                gridQUOTE_delete()
                 bTAB_KEY = False
                 bENTER_KEY = False
             ElseIf eventArgs.KeyCode = Keys.Enter Then

@@ -9,7 +9,7 @@ Partial Public Class frmQuote
 
     Private Sub MenuItem8_Click(ByVal e As Object, _
                     ByVal ee As System.EventArgs) Handles MenuItem8.Click
-        Call SaveQuoteMenu(True)
+        Call pub_SaveQuote(True)
     End Sub
 
     Private Sub Tab_Enter_and_Exit(ByVal ee As C1.Win.C1TrueDBGrid.ColEventArgs)
@@ -47,7 +47,7 @@ Partial Public Class frmQuote
                 End Select
 
                 If Len(sCOL_NAME) > 0 Then
-                    Call tbQuotesPics_Update_to_Match_Quote_Detailed(bookmark, sDIRECTION, sCOL_NAME, C1QuoteView2.Row)
+                    Call gridQUOTE_additem(bookmark, sDIRECTION, sCOL_NAME, C1QuoteView2.Row)
                 End If
             End If
 
@@ -129,7 +129,7 @@ Partial Public Class frmQuote
         End Try
     End Sub
 
-    Private Sub C1QuoteView2_FetchCellTips(ByVal sender As System.Object, ByVal e As C1.Win.C1TrueDBGrid.FetchCellTipsEventArgs)
+    Private Sub C1QuoteView2_FetchCellTips(ByVal sender As System.Object, ByVal e As C1.Win.C1TrueDBGrid.FetchCellTipsEventArgs) Handles C1QuoteView2.FetchCellTips
         Dim bm As C1.Win.C1TrueDBGrid.BaseGrid.ViewRow
         Try
             If e.Row < 0 Then
@@ -153,7 +153,7 @@ Partial Public Class frmQuote
         Try
             Cursor.Current = Cursors.WaitCursor
 
-            Call SaveQuote(True, True)
+            Call pub_SaveQuote(True, True)
             sFILE_NAME = "q-" & bQUOTE_OPEN_ID2.ToString & "_Print.HTM"
 
         Catch ex As Exception
@@ -166,7 +166,7 @@ Partial Public Class frmQuote
         Try
             Cursor.Current = Cursors.WaitCursor
 
-            Call CustomQuote(1)
+            Call QuotePreview_Pdf2(1)
 
         Catch ex As Exception
         Finally
@@ -178,7 +178,7 @@ Partial Public Class frmQuote
         Try
             Cursor.Current = Cursors.WaitCursor
 
-            Call CustomQuote(2)
+            Call QuotePreview_Pdf2(2)
 
         Catch ex As Exception
         Finally
@@ -190,7 +190,7 @@ Partial Public Class frmQuote
         Try
             Cursor.Current = Cursors.WaitCursor
 
-            Call EmailManualCustomQuote()
+            Call email_quote()
 
         Catch ex As Exception
         Finally
@@ -224,7 +224,7 @@ Partial Public Class frmQuote
             Else
                 iRESPONSE = MessageBox.Show("You need to save a Quote in order to copy." & vbCrLf & vbCrLf & "Would you like to save now?", "Copy Quote", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                 If iRESPONSE = Windows.Forms.DialogResult.Yes Then
-                    Call SaveQuote(True, True)
+                    Call pub_SaveQuote(True, True)
                     bValid = True
                 Else
                     bValid = False
@@ -232,7 +232,7 @@ Partial Public Class frmQuote
             End If
 
             If bValid Then
-                Call CopyQuote()
+                Call COPY_QUOTE_Macro()
             End If
 
         Catch ex As Exception

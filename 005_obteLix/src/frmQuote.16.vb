@@ -20,12 +20,12 @@ Partial Public Class frmQuote
                 Select Case MessageBox.Show("You must save quote prior to previewing.  Would you like to Save Quote now?", "Save? Preview Quote", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Information)
                     Case DialogResult.Yes
                         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
-                        Call QuoteGeneration(True, True)
+                        Call pub_SaveQuote(True, True)
                         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
 
                         sPDF_2 = "q-" & bQUOTE_OPEN_ID2.ToString & "_Print.HTM"
                         If bACTION = "VIEW" Then
-                            Call ShowQuotePreview(False)
+                            Call viewQUOTE(False)
                         End If
                     Case DialogResult.No
                         System.Windows.Forms.Cursor.Current = Cursors.Default
@@ -37,12 +37,12 @@ Partial Public Class frmQuote
             Else
                 System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
                 If bACTION = "VIEW" Then
-                    Call ShowQuotePreview(False)
+                    Call viewQUOTE(False)
                 End If
             End If
 
             If bACTION = "EMAIL" Then
-                Call SendPDF()
+                Call send_quote_email()
             End If
 
             If (bACTION = "PRINT") Then
@@ -57,10 +57,10 @@ Partial Public Class frmQuote
 
                 If File.Exists(strTmpPDF) Then
                 Else
-                    Call OpenLocalFileAfterDL(tmpPATH & sPDF_2)
+                    Call PDF_Quote_2_or_QuoteSheet(tmpPATH & sPDF_2)
                 End If
 
-                Call ShowPdfProjInvoiceView(strTmpPDF)
+                Call ViewPdf(strTmpPDF)
             End If
 
         Catch ex As Exception
@@ -235,7 +235,7 @@ Partial Public Class frmQuote
         LoadQuoteData()
     End Sub
 
-    Private Sub cboQuoteTemplate_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cboQuoteTemplate_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboQuoteTemplate.Leave
         If bLOAD Then
             Exit Sub
         End If
@@ -243,13 +243,13 @@ Partial Public Class frmQuote
         If bTEMPLATE_CHANGE = True Then
             If bSAVE_cust And bSAVE_inv Then
                 'if we have saved both cust and inventory ok..
-                QuoteGeneration(False, False)
+                pub_SaveQuote(False, False)
                 bTEMPLATE_CHANGE = False
             End If
         End If
     End Sub
 
-    Private Sub cboQuoteTemplate_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub cboQuoteTemplate_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cboQuoteTemplate.MouseClick
         bTEMPLATE_CHANGE = True
     End Sub
 
@@ -371,7 +371,7 @@ Partial Public Class frmQuote
                 Exit Sub
             End If
 
-            Call ResetCostCalcOfAllItems(rtnCurrItemId)
+            Call uSub_Quote_QuickAdd_Picture_Save(rtnCurrItemId)
 
             Dim za As Integer = 0
             Dim tmpList3 As New ListViewItem(CStr(rtnCurrItemId), 0)
@@ -388,11 +388,11 @@ Partial Public Class frmQuote
             tmpList3.SubItems.Add(Replace(_manufacturer, "''", "'", 1, -1, CompareMethod.Text))
 
             bEDIT = False
-            bInsertOk = AddItem(tmpList3, False, "", False, -1, "")
+            bInsertOk = AddItemToQuoteGrid(tmpList3, False, "", False, -1, "")
             bSUCCESS = False
 
             za = DataSet_tbQuoteGrid21.Tables(0).Rows.Count - 1
-            Me.SetItemCellValue(za, False, "")
+            Me.Calculate_grid(za, False, "")
             Me.C1QuoteView2.Refresh()
 
             bSAVE_inv = True

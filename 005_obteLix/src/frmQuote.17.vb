@@ -155,7 +155,7 @@ Partial Public Class frmQuote
         End Try
     End Sub
 
-    Private Sub C1QuoteView2_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub C1QuoteView2_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles C1QuoteView2.MouseDown
         Dim bVal As Boolean = False
         Dim nRow, nCurrentCol As Integer
         Try
@@ -198,14 +198,14 @@ Partial Public Class frmQuote
 
         End Try
     End Sub
-    Private Sub C1QuoteView2_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub C1QuoteView2_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles C1QuoteView2.MouseUp
         Try
             _ptStartDrag = Point.Empty
         Catch ex As Exception
 
         End Try
     End Sub
-    Private Sub C1QuoteView2_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub C1QuoteView2_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles C1QuoteView2.MouseMove
         Try
 
             If Not _ptStartDrag.IsEmpty Then
@@ -229,7 +229,7 @@ Partial Public Class frmQuote
 
         End Try
     End Sub
-    Private Sub C1QuoteView2_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs)
+    Private Sub C1QuoteView2_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles C1QuoteView2.DragEnter
         Try
             e.Effect = DragDropEffects.Move
         Catch ex As Exception
@@ -237,7 +237,7 @@ Partial Public Class frmQuote
         End Try
     End Sub
 
-    Private Sub C1QuoteView2_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs)
+    Private Sub C1QuoteView2_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles C1QuoteView2.DragDrop
         Dim i_ As Integer = 0
         Dim nRow As Integer = 0
         Dim N As Integer = 0
@@ -441,10 +441,10 @@ Partial Public Class frmQuote
 
     End Sub
 
-    Private Sub C1QuoteView2_AfterColUpdate(ByVal sender As Object, ByVal e As C1.Win.C1TrueDBGrid.ColEventArgs)
+    Private Sub C1QuoteView2_AfterColUpdate(ByVal sender As Object, ByVal e As C1.Win.C1TrueDBGrid.ColEventArgs) Handles C1QuoteView2.AfterColUpdate
         ' The item search runs only after Enter or Tab, and never while the form is loading.
         If Not bLOAD And (bENTER_KEY Or bTAB_KEY) Then
-            Call uSub_QuoteItem_AutoSearch_List(e)
+            Call Tab_Enter_and_Exit(e)
         End If
     End Sub
 
@@ -506,7 +506,7 @@ Partial Public Class frmQuote
         Dim sRevQuoteID As String = ""
         Try
 
-            sRevQuoteID = fGetSourceInv_Rev(bREV_NUMBER, iQuote_id)
+            sRevQuoteID = GetNextQuoteRevision(bREV_NUMBER, iQuote_id)
 
             'add string to show 00.01, 00.19 or 10.35
             '-single digit (9 or less) values will need to show the leading 0

@@ -329,7 +329,7 @@ Partial Public Class frmQuote
             C1QuoteView2.Columns("bShipEdit").Value = 1
             bEDIT = False
 
-            acf(iRow, False, "")
+            Calculate_grid(iRow, False, "")
 
 
         Catch ex As Exception
@@ -351,7 +351,7 @@ Partial Public Class frmQuote
             C1QuoteView2.Columns("bShipEdit").Value = 0
             bEDIT = False
 
-            acf(iRow, False, "")
+            Calculate_grid(iRow, False, "")
 
 
         Catch ex As Exception

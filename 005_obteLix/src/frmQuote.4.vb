@@ -73,7 +73,7 @@ Partial Public Class frmQuote
 
                     ' The retry below always previews the HTML version, whatever PDF_ was. If
                     ' the save leaves bSUCCESS false, the retry prompts again.
-                    quoteSAVEclick(True, True)
+                    pub_SaveQuote(True, True)
 
                     'NEW 12/19/2006
                     'SHOW HOURGLASS

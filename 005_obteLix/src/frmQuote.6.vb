@@ -69,7 +69,7 @@ Partial Public Class frmQuote
 				sAPP_USER_PATH = globalClass.FilePathCheck(Application.StartupPath)
 				gPATH = Application.StartupPath.ToString & "\Quotes\"
 			End If
-			InitQuoteSettings()
+			LoadPriceLabels()
 			oCONN = globalClass.gCONN
 
 			oGLOBAL_QUOTE = frmMain.oGLOBAL_CLASS
@@ -381,7 +381,7 @@ Partial Public Class frmQuote
 					' Revision number falls back to "01" when the lookup returns zero or throws.
 					bREV_NUMBER = "01"
 					Try
-						bREV_NUMBER = GetRevisionNumber(bREV_NUMBER, bQUOTE_OPEN_ID2)
+						bREV_NUMBER = GetNextQuoteRevision(bREV_NUMBER, bQUOTE_OPEN_ID2)
 						If CDbl(bREV_NUMBER) = 0 Then
 							bREV_NUMBER = "01"
 						End If
@@ -877,9 +877,9 @@ Partial Public Class frmQuote
 							' arguments.
 							bEDIT = False
 							If UCase(sQuoteMode) = "OPEN" Or UCase(sQuoteMode) = "COPY" Then
-								bOk = Me.AddQuoteGridLine(lvItem, False, "", False, -1, sQuoteMode)
+								bOk = Me.AddItemToQuoteGrid(lvItem, False, "", False, -1, sQuoteMode)
 							Else
-								bOk = Me.AddQuoteGridLine(lvItem, True, 0, True, -1, "")
+								bOk = Me.AddItemToQuoteGrid(lvItem, True, 0, True, -1, "")
 							End If
 						Next
 
@@ -1063,7 +1063,7 @@ Partial Public Class frmQuote
 					' item lines loaded. Otherwise nothing is written during load.
 					If bSaveNewFile And bSAVE_cust And bSAVE_inv Then
 						Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
-						cmdSave(False, False)
+						pub_SaveQuote(False, False)
 						Me.Cursor = System.Windows.Forms.Cursors.Default
 					End If
 				Else
@@ -1175,12 +1175,12 @@ Partial Public Class frmQuote
 			' New quotes get default settings and editing turned on. Opened and copied quotes keep
 			' their loaded values.
 			If Not (UCase(sQuoteMode) = "OPEN" Or UCase(sQuoteMode) = "COPY") Then
-				SetNewQuoteDefaults(True)
+				LoadQuoteData(True)
 				EnableQuoteEditing(True)
 			End If
 			C1QuoteView2.Row = 0
 			C1QuoteView2.EditActive = True
-			RefreshQuoteDisplay()
+			UpdateQuoteState()
 			bLOAD = False
 		End Try
 	End Sub

@@ -4,7 +4,7 @@ Partial Public Class frmQuote
     Private Sub cmdSuggestedActions_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' The work runs on the UI thread, so show the wait cursor first.
         Cursor.Current = Cursors.WaitCursor
-        GenerateSuggestedActions(True, True)
+        pub_SaveQuote(True, True)
         Cursor.Current = Cursors.Default
     End Sub
 

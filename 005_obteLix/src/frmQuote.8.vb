@@ -610,11 +610,11 @@ Partial Public Class frmQuote
                         sPrintFile = "q-" & nQuoteId.ToString() & "_Print.HTM"
                         sEmailFile = "q-" & nQuoteId.ToString() & "_Email.HTM"
 
-                        bPrintOK = Me.Create_PrintFiles(tmpPATH & sPrintFile, tmpPATH & sEmailFile, nQuoteId.ToString(), 0, nTemplateId)
+                        bPrintOK = Me.CreateQuoteDocument(tmpPATH & sPrintFile, tmpPATH & sEmailFile, nQuoteId.ToString(), 0, nTemplateId)
                         globalClass.sQuotePath = tmpPATH & sPrintFile
                         If Not bPrintOK Then
                             bUSETEMPLATE = True
-                            bPrintOK = Create_PrintFiles(tmpPATH & sPrintFile, tmpPATH & sEmailFile, nQuoteId.ToString(), 0, nTemplateId)
+                            bPrintOK = CreateQuoteDocument(tmpPATH & sPrintFile, tmpPATH & sEmailFile, nQuoteId.ToString(), 0, nTemplateId)
                             bUSETEMPLATE = False
                             If Not bPrintOK Then
                                 MessageBox.Show("Problem with the template selected for creating document #" & nQuoteId.ToString() & " in order to print.  Please select the Default Template and try again.", "Quote - Error creating print file", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -627,7 +627,7 @@ Partial Public Class frmQuote
                         End If
 
                         If checkbox_PDF.Checked Then
-                            bPrintOK = Create_PDF(tmpPATH & sPrintFile)
+                            bPrintOK = gbPROC_CREATE_PDF_CHILD(tmpPATH & sPrintFile)
                             If Not bPrintOK Then
                                 MessageBox.Show("Problem generating PDF attachment for #" & nQuoteId.ToString() & ".  The document will still preview and print.  Please continue., PDF file did not generate.", "Quote - Error creating PDF file", MessageBoxButtons.OK, MessageBoxIcon.Information)
                                 checkbox_PDF.Checked = False
@@ -645,7 +645,7 @@ Partial Public Class frmQuote
                         Dim sAppointmentId As String = ""
                         Dim notePopup As Form
                         If chkReminder.Checked Then
-                            sReminder = Me.addCalendar_Quote(sAppointmentId, nCUST_ID)
+                            sReminder = Me.AddAppointment(sAppointmentId, nCUST_ID)
                         End If
 
                         If Len(sReminder) > 0 Then
@@ -745,7 +745,7 @@ Partial Public Class frmQuote
                         Else
                             bSUCCESS = False
                         End If
-                        Me.Get_New_RevNum(bREV, nQuoteId)
+                        Me.up_GetQuoteRev(bREV, nQuoteId)
                     Else
                         bSUCCESS = False
                     End If
@@ -1211,7 +1211,7 @@ Partial Public Class frmQuote
                         Application.DoEvents()
                     End If
 
-                    bPrintOK = Create_PrintFiles(tmpPATH & sPrintFile, tmpPATH & sEmailFile, bQUOTE_OPEN_ID2.ToString(), 0, nTemplateId)
+                    bPrintOK = CreateQuoteDocument(tmpPATH & sPrintFile, tmpPATH & sEmailFile, bQUOTE_OPEN_ID2.ToString(), 0, nTemplateId)
                     globalClass.sQuotePath = tmpPATH & sPrintFile
 
                     If bPrintOK Then
@@ -1223,7 +1223,7 @@ Partial Public Class frmQuote
                         End If
 
                         If checkbox_PDF.Checked Then
-                            bPrintOK = Create_PDF(tmpPATH & sPrintFile)
+                            bPrintOK = gbPROC_CREATE_PDF_CHILD(tmpPATH & sPrintFile)
                             If Not bPrintOK Then
                                 MessageBox.Show("Error creating document #" & bQUOTE_OPEN_ID2.ToString() & ", PDF file did not generate.", "Quote - Error creating PDF file", MessageBoxButtons.OK, MessageBoxIcon.Information)
                                 If newfrmStatus IsNot Nothing Then
@@ -1238,7 +1238,7 @@ Partial Public Class frmQuote
                         Dim sAppointmentId As String = ""
                         Dim notePopup As Form
                         If chkReminder.Checked Then
-                            sReminder = addCalendar_Quote(sAppointmentId, nCUST_ID)
+                            sReminder = AddAppointment(sAppointmentId, nCUST_ID)
                         End If
 
                         If Len(sReminder) > 0 Then

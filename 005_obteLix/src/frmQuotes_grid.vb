@@ -113,7 +113,7 @@ Partial Public Class frmQuote
         Finally
             If Not oRows Is Nothing Then oRows = Nothing
             ' Totals are recalculated whether the delete worked, failed or was called off.
-            gridQUOTE_refreshTotals()
+            CalculateTotals()
         End Try
     End Sub
     ''' <summary>
@@ -412,7 +412,7 @@ Partial Public Class frmQuote
 
                     If Len(sID) > 0 Then
                         bEDIT = True
-                        bRES = Me.gridQUOTE_edititem(oListItem, False, sINV_ID, True, iIMG, "")
+                        bRES = Me.AddItemToQuoteGrid(oListItem, False, sINV_ID, True, iIMG, "")
                         bEDIT = False
 
                         ' ENTER adds a fresh blank row and opens it for editing, so keyboard entry
@@ -429,7 +429,7 @@ Partial Public Class frmQuote
                     Else
                         bEDIT = False
                         Me.C1QuoteView2.ResumeBinding()
-                        bRES = Me.gridQUOTE_edititem(oListItem, False, CStr(0), True, iIMG, "")
+                        bRES = Me.AddItemToQuoteGrid(oListItem, False, CStr(0), True, iIMG, "")
                     End If
                 Next
 
