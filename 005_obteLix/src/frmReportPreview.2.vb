@@ -154,6 +154,11 @@ Partial Public Class frmReportPreview
             ' compacted.
             fn_COMPACT_AND_REPAIR_DATABASE()
 
+            ' A report the caller named (the customer window's reports) shows at once.
+            If Len(sReportName) > 0 Then
+                fnCREATE_REPORTS(fnREPORT_CONTROL(sReportName))
+            End If
+
         Catch ex As Exception
         Finally
             ' Placed in Finally so the window comes forward even if loading fails.
@@ -349,8 +354,42 @@ Partial Public Class frmReportPreview
         PaintChart(C, i, ds, field, Nothing)
     End Sub
 
+    ''' <summary>
+    ''' Shows the report sReportName in c1rptMAIN: its definition from Reports.xml (beside the
+    ''' program), its rows from the definition's query and its pages in the preview. The customer
+    ''' history (C1REPORT3) keeps the rows of the customer sCustViewHistory when one is named; the
+    ''' sales summary (C1REPORT21) fills the typed summary table and draws the sales chart from it.
+    ''' </summary>
     Private Sub fnCREATE_REPORTS(ByVal c1rptMAIN As C1.Win.C1Report.C1Report)
+        Dim dsReport As DataSet = Nothing
+        Dim dvReport As DataView
+        Dim adpSummary As Advantage.Data.Provider.AdsDataAdapter
 
+        Try
+            If c1rptMAIN Is Nothing Then Exit Sub
+            c1rptMAIN.Load(Application.StartupPath & "\Reports.xml", sReportName)
+
+            If UCase(sReportName) = "C1REPORT21" Then
+                Data_report_SalesSummary11.tbClientInfo.Clear()
+                adpSummary = New Advantage.Data.Provider.AdsDataAdapter(c1rptMAIN.DataSource.RecordSource, New Advantage.Data.Provider.AdsConnection(globalClass.gCONN))
+                adpSummary.Fill(Data_report_SalesSummary11.tbClientInfo)
+                dvReport = Data_report_SalesSummary11.tbClientInfo.DefaultView
+                PaintChart(C1Chart1, 0, dvReport, "Sum_Status", "ContactStatus")
+                C1Chart1.Visible = True
+            Else
+                globalClass.GetDataIntoDataSet(c1rptMAIN.DataSource.RecordSource, "tbReport", dsReport, True)
+                dvReport = dsReport.Tables(0).DefaultView
+                If UCase(sReportName) = "C1REPORT3" AndAlso Len(sCustViewHistory) > 0 Then
+                    dvReport.RowFilter = "client_name = '" & Replace(sCustViewHistory, "'", "''") & "'"
+                End If
+                C1Chart1.Visible = False
+            End If
+
+            c1rptMAIN.DataSource.Recordset = dvReport
+            C1PrintPreview1.Document = c1rptMAIN.Document
+        Catch ex As Exception
+            MessageBox.Show("Problem showing the report [" & sReportName & "] - " & ex.Message.ToString, "SING: Report", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        End Try
     End Sub
 
     Private Function c1510_ReplaceApostrophe2(ByVal sTEXT As String) As String
@@ -380,7 +419,7 @@ Partial Public Class frmReportPreview
 
     End Function
 
-    Private Sub C1Report5_RDS(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub C1Report5_RDS(ByVal sender As Object, ByVal e As System.EventArgs) Handles C1Report5.NoData
         Try
 
             ' bONCLOSE is Shared and only set True here. After the first empty report, later
@@ -442,6 +481,7 @@ Partial Public Class frmReportPreview
             ' tree.
             frmQuote.bQUOTE_OPEN_ID2 = 0
             fn_COMPACT_AND_REPAIR_DATABASE()
+            fnCREATE_REPORTS(fnREPORT_CONTROL(sReportName))
 
 
         Catch ex As Exception

@@ -10,7 +10,7 @@ Partial Class frmReportPreview
     Friend WithEvents C1Report22 As C1.Win.C1Report.C1Report
     Friend WithEvents C1Report23 As C1.Win.C1Report.C1Report
     Friend WithEvents C1Chart1 As C1.Win.C1Chart.C1Chart
-    Friend WithEvents Data_report_SalesSummary11 As Data_report_SalesSummary1
+    Friend WithEvents Data_report_SalesSummary11 As Data_report_SalesSummary2
     Friend WithEvents DataView1 As System.Data.DataView
 
     Friend WithEvents cmdPrintChart As System.Windows.Forms.Button
