@@ -849,6 +849,64 @@ INSERT INTO tbClientInfo (id, nActive, client_isactive, orig_client_id, client_n
 -- Not registered: no serial, no trial uses, no bulk e-mail licence.
 INSERT INTO tbRegister (sName, sSerial, nDays, sEndDate, sBulk, nBulkTrialAttempts) VALUES ('', '', 0, '', '', 0);
 INSERT INTO refIP (id, sWin_UserName, sWin_DataFolder, sWin_DataDescription, sINTERNET_IP, sINTERNET_FOLDER, sINTERNET_PORT) VALUES (1, '', '', '', '', '', '');
+-- The quote window: its default (locked) document template, the placeholders a template's text is
+-- filled through, and a discount and a markup for the lines.
+INSERT INTO refQuoteTemplate (id, sDescription, sType, nActive, bDEFAULT, bLocked, bEMBED, sEmbedLink, sHTML, sQuoteCompany, sQuoteAddress, sQuoteCity, sQuoteState, sQuoteZip, sQuotePhone, sQuoteFax, sQuoteEmail, sQuoteWebsite, sQuoteHeaderComment, sQuoteFooterComment, sQuoteSignature) VALUES (1, 'Default Quote', 'QUOTE', 1, 1, 1, 1, '', '<html><body style="font-family: Arial; font-size: 10pt"><table width="100%"><tr><td valign="top"><b>[COMPANY_NAME]</b><br>[ADDRESS1]<br>[CITY], [STATE] [ZIP]<br>Phone: [PHONE] Fax: [FAX]<br>[EMAIL]<br>[WEBSITE]</td><td valign="top" align="right"><h2>[QUOTE_TITLE]</h2>Document # [QUOTE_ID]<br>Date: [DATE]</td></tr></table><p><b>To:</b> [CUST_CONTACT]<br>[CUST_COMPANY]<br>[CUST_ADDRESS1] [CUST_ADDRESS2]<br>[CUST_CITY], [CUST_STATE] [CUST_ZIP]</p><p>[QUOTE_HEADER]</p><table width="100%" border="1" cellspacing="0" cellpadding="4"><tr><th>Item #</th><th>Description</th><th>Qty</th><th>Price</th><th>Ext. Price</th></tr>[BEGIN_PRODUCTS]<tr><td valign="top">[QUOTE_INV_REF_NUM]</td><td valign="top"><b>[QUOTE_INV_DESCRIPTION]</b><br>[QUOTE_INV_MODEL] [QUOTE_INV_SERIALNUMBER]<br>[QUOTE_INV_DETAIL]<br>[QUOTE_INV_PICTURES]</td><td valign="top" align="right">[QUOTE_QUANTITY]</td><td valign="top" align="right">[QUOTE_INV_PRICE]</td><td valign="top" align="right">[QUOTE_EXT_PRICE]</td></tr>[END_PRODUCTS]</table><p align="right">[QUOTE_SUBTOTAL]<br>[QUOTE_DISCOUNT]<br>[QUOTE_TAX]<br>[QUOTE_FREIGHT]<br><b>[QUOTE_TOTAL]</b></p><p>[QUOTE_FOOTER]</p><p>[QUOTE_SIGNATURE][USER_NAME]</p></body></html>', '', '', '', '', '', '', '', '', '', 'In reference to our phone conversation, we are pleased to supply the following description and price quotation on the equipment we discussed.', 'Please note that all quotations are valid for (30) days.  Equipment is subject to prior sale.  If there is any additional information you require, please do not hesitate to contact us.  We will be glad to send more information for your review or set up an inspection at your convenience.  Thank you for your consideration.  We look forward to hearing from you soon.', 'Sincerely,');
+INSERT INTO refQuote (id, sDescription, sTag, sType, sTable, sField, nActive) VALUES (1, 'Company name', '[COMPANY_NAME]', 'Both', '', '', 1);
+INSERT INTO refQuote (id, sDescription, sTag, sType, sTable, sField, nActive) VALUES (2, 'Company address', '[ADDRESS1]', 'Both', '', '', 1);
+INSERT INTO refQuote (id, sDescription, sTag, sType, sTable, sField, nActive) VALUES (3, 'Company city', '[CITY]', 'Both', '', '', 1);
+INSERT INTO refQuote (id, sDescription, sTag, sType, sTable, sField, nActive) VALUES (4, 'Company state', '[STATE]', 'Both', '', '', 1);
+INSERT INTO refQuote (id, sDescription, sTag, sType, sTable, sField, nActive) VALUES (5, 'Company zip', '[ZIP]', 'Both', '', '', 1);
+INSERT INTO refQuote (id, sDescription, sTag, sType, sTable, sField, nActive) VALUES (6, 'Company phone', '[PHONE]', 'Both', '', '', 1);
+INSERT INTO refQuote (id, sDescription, sTag, sType, sTable, sField, nActive) VALUES (7, 'Company fax', '[FAX]', 'Both', '', '', 1);
+INSERT INTO refQuote (id, sDescription, sTag, sType, sTable, sField, nActive) VALUES (8, 'Company e-mail', '[EMAIL]', 'Both', '', '', 1);
+INSERT INTO refQuote (id, sDescription, sTag, sType, sTable, sField, nActive) VALUES (9, 'Company website', '[WEBSITE]', 'Both', '', '', 1);
+INSERT INTO refQuote (id, sDescription, sTag, sType, sTable, sField, nActive) VALUES (10, 'Document title', '[QUOTE_TITLE]', 'Both', '', '', 1);
+INSERT INTO refQuote (id, sDescription, sTag, sType, sTable, sField, nActive) VALUES (11, 'Document number', '[QUOTE_ID]', 'Both', '', '', 1);
+INSERT INTO refQuote (id, sDescription, sTag, sType, sTable, sField, nActive) VALUES (12, 'Date', '[DATE]', 'Both', '', '', 1);
+INSERT INTO refQuote (id, sDescription, sTag, sType, sTable, sField, nActive) VALUES (13, 'Customer contact', '[CUST_CONTACT]', 'Both', '', '', 1);
+INSERT INTO refQuote (id, sDescription, sTag, sType, sTable, sField, nActive) VALUES (14, 'Customer company', '[CUST_COMPANY]', 'Both', '', '', 1);
+INSERT INTO refQuote (id, sDescription, sTag, sType, sTable, sField, nActive) VALUES (15, 'Customer address', '[CUST_ADDRESS1]', 'Both', '', '', 1);
+INSERT INTO refQuote (id, sDescription, sTag, sType, sTable, sField, nActive) VALUES (16, 'Customer address 2', '[CUST_ADDRESS2]', 'Both', '', '', 1);
+INSERT INTO refQuote (id, sDescription, sTag, sType, sTable, sField, nActive) VALUES (17, 'Customer city', '[CUST_CITY]', 'Both', '', '', 1);
+INSERT INTO refQuote (id, sDescription, sTag, sType, sTable, sField, nActive) VALUES (18, 'Customer state', '[CUST_STATE]', 'Both', '', '', 1);
+INSERT INTO refQuote (id, sDescription, sTag, sType, sTable, sField, nActive) VALUES (19, 'Customer zip', '[CUST_ZIP]', 'Both', '', '', 1);
+INSERT INTO refQuote (id, sDescription, sTag, sType, sTable, sField, nActive) VALUES (20, 'Header comment', '[QUOTE_HEADER]', 'Both', '', '', 1);
+INSERT INTO refQuote (id, sDescription, sTag, sType, sTable, sField, nActive) VALUES (21, 'Begin of the products', '[BEGIN_PRODUCTS]', 'Both', '', '', 1);
+INSERT INTO refQuote (id, sDescription, sTag, sType, sTable, sField, nActive) VALUES (22, 'End of the products', '[END_PRODUCTS]', 'Both', '', '', 1);
+INSERT INTO refQuote (id, sDescription, sTag, sType, sTable, sField, nActive) VALUES (23, 'Footer comment', '[QUOTE_FOOTER]', 'Both', '', '', 1);
+INSERT INTO refQuote (id, sDescription, sTag, sType, sTable, sField, nActive) VALUES (24, 'Signature', '[QUOTE_SIGNATURE]', 'Both', '', '', 1);
+INSERT INTO refQuote (id, sDescription, sTag, sType, sTable, sField, nActive) VALUES (25, 'User name', '[USER_NAME]', 'Both', '', '', 1);
+INSERT INTO refQuotePriceMods (id, sPriceDescription, nPriceDiscount, nCalc) VALUES (1, '10% Discount', 0.10, 0);
+INSERT INTO refQuotePriceMods (id, sPriceDescription, nPriceDiscount, nCalc) VALUES (2, '10% Markup', 0.10, 1);
+-- The report window's tree: its groups and their reports (sC1REPORT names a report of Reports.xml).
+INSERT INTO refREPORT_GROUPS (id, sDescription, nOrder) VALUES (1, 'Customers', 1);
+INSERT INTO refREPORT_GROUPS (id, sDescription, nOrder) VALUES (2, 'Inventory', 2);
+INSERT INTO refREPORT_GROUPS (id, sDescription, nOrder) VALUES (3, 'Quotes and Sales', 3);
+INSERT INTO refREPORT_GROUPS (id, sDescription, nOrder) VALUES (4, 'Invoices and Purchase Orders', 4);
+INSERT INTO refREPORTS (id, sREPORTDESCRIPTION, sC1REPORT, sREPORTNAME, nGROUP) VALUES (1, 'Customer Mailing Labels', 'C1REPORT1', 'Customer Mailing Labels', 1);
+INSERT INTO refREPORTS (id, sREPORTDESCRIPTION, sC1REPORT, sREPORTNAME, nGROUP) VALUES (2, 'Customer Contact List', 'C1REPORT2', 'Customer Contact List', 1);
+INSERT INTO refREPORTS (id, sREPORTDESCRIPTION, sC1REPORT, sREPORTNAME, nGROUP) VALUES (3, 'Customer History', 'C1REPORT3', 'Customer History', 1);
+INSERT INTO refREPORTS (id, sREPORTDESCRIPTION, sC1REPORT, sREPORTNAME, nGROUP) VALUES (4, 'Customers by City', 'C1REPORT4', 'Customers by City', 1);
+INSERT INTO refREPORTS (id, sREPORTDESCRIPTION, sC1REPORT, sREPORTNAME, nGROUP) VALUES (5, 'Customers by Contact Type', 'C1REPORT5', 'Customers by Contact Type', 1);
+INSERT INTO refREPORTS (id, sREPORTDESCRIPTION, sC1REPORT, sREPORTNAME, nGROUP) VALUES (6, 'Wanted Items', 'C1REPORT6', 'Wanted Items', 1);
+INSERT INTO refREPORTS (id, sREPORTDESCRIPTION, sC1REPORT, sREPORTNAME, nGROUP) VALUES (9, 'Inventory by Category', 'C1REPORT9', 'Inventory by Category', 2);
+INSERT INTO refREPORTS (id, sREPORTDESCRIPTION, sC1REPORT, sREPORTNAME, nGROUP) VALUES (11, 'Inventory Costs', 'C1REPORT11', 'Inventory Costs', 2);
+INSERT INTO refREPORTS (id, sREPORTDESCRIPTION, sC1REPORT, sREPORTNAME, nGROUP) VALUES (12, 'Inventory Categories', 'C1REPORT12', 'Inventory Categories', 2);
+INSERT INTO refREPORTS (id, sREPORTDESCRIPTION, sC1REPORT, sREPORTNAME, nGROUP) VALUES (14, 'User-Defined Fields', 'C1REPORT14', 'User-Defined Fields', 2);
+INSERT INTO refREPORTS (id, sREPORTDESCRIPTION, sC1REPORT, sREPORTNAME, nGROUP) VALUES (7, 'Sales Leads', 'C1REPORT7', 'Sales Leads', 3);
+INSERT INTO refREPORTS (id, sREPORTDESCRIPTION, sC1REPORT, sREPORTNAME, nGROUP) VALUES (8, 'Sales Leads by Source', 'C1REPORT8', 'Sales Leads by Source', 3);
+INSERT INTO refREPORTS (id, sREPORTDESCRIPTION, sC1REPORT, sREPORTNAME, nGROUP) VALUES (18, 'Sales Leads by Stage', 'C1REPORT18', 'Sales Leads by Stage', 3);
+INSERT INTO refREPORTS (id, sREPORTDESCRIPTION, sC1REPORT, sREPORTNAME, nGROUP) VALUES (15, 'Recent Quote Activity', 'C1REPORT15', 'Recent Quote Activity', 3);
+INSERT INTO refREPORTS (id, sREPORTDESCRIPTION, sC1REPORT, sREPORTNAME, nGROUP) VALUES (16, 'Recent Quote Activity by Item', 'C1REPORT16', 'Recent Quote Activity by Item', 3);
+INSERT INTO refREPORTS (id, sREPORTDESCRIPTION, sC1REPORT, sREPORTNAME, nGROUP) VALUES (17, 'Document Templates', 'C1REPORT17', 'Document Templates', 3);
+INSERT INTO refREPORTS (id, sREPORTDESCRIPTION, sC1REPORT, sREPORTNAME, nGROUP) VALUES (19, 'Sales Forecast', 'C1REPORT19', 'Sales Forecast', 3);
+INSERT INTO refREPORTS (id, sREPORTDESCRIPTION, sC1REPORT, sREPORTNAME, nGROUP) VALUES (20, 'Sales Activity', 'C1REPORT20', 'Sales Activity', 3);
+INSERT INTO refREPORTS (id, sREPORTDESCRIPTION, sC1REPORT, sREPORTNAME, nGROUP) VALUES (21, 'Sales Summary', 'C1REPORT21', 'Sales Summary', 3);
+INSERT INTO refREPORTS (id, sREPORTDESCRIPTION, sC1REPORT, sREPORTNAME, nGROUP) VALUES (22, 'Quote Detail', 'C1REPORT22', 'Quote Detail', 3);
+INSERT INTO refREPORTS (id, sREPORTDESCRIPTION, sC1REPORT, sREPORTNAME, nGROUP) VALUES (23, 'Invoices', 'C1REPORT23', 'Invoices', 4);
+INSERT INTO refREPORTS (id, sREPORTDESCRIPTION, sC1REPORT, sREPORTNAME, nGROUP) VALUES (24, 'Purchase Orders', 'C1REPORT24', 'Purchase Orders', 4);
+INSERT INTO refREPORTS (id, sREPORTDESCRIPTION, sC1REPORT, sREPORTNAME, nGROUP) VALUES (25, 'Unpaid Invoices', 'C1REPORT25', 'Unpaid Invoices', 4);
 
 -- The eBay integration store (004_eBaySDKIntegration: DataStore, EBaySession and the managers):
 -- API environments with their users and settings, the sites' categories and attributes, and the
