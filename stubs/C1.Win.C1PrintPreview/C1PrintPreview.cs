@@ -86,13 +86,18 @@ namespace C1.Win.C1PrintPreview
 		/// <summary>Draws the document's pages anew.</summary>
 		public void Reflow()
 		{
+			// The old pages' boxes go before their images: Mono may still paint a box taken out of the panel.
+			List<PictureBox> oldPages = new List<PictureBox>();
 			foreach (Control page in pagePanel.Controls)
+				oldPages.Add((PictureBox)page);
+			pagePanel.Controls.Clear();
+			foreach (PictureBox page in oldPages)
 			{
-				Image image = ((PictureBox)page).Image;
+				Image image = page.Image;
+				page.Dispose();
 				if (image != null)
 					image.Dispose();
 			}
-			pagePanel.Controls.Clear();
 			if (document == null)
 				return;
 			foreach (Bitmap page in DrawPages(document))

@@ -143,11 +143,23 @@ namespace C1.Win.C1TrueDBGrid
             return Convert.ToString(Grid.Rows[row].Cells[GridColumn.Index].FormattedValue, CultureInfo.CurrentCulture);
         }
 
-        /// <summary>The value in the current row.</summary>
+        /// <summary>The value in the current row. Text given to a numeric column is read as a number the way
+        /// it is shown ("$1,080.00", "(3.50)"); empty text clears the value.</summary>
         public object Value
         {
             get { return CurrentCell().Value; }
-            set { CurrentCell().Value = value; }
+            set { CurrentCell().Value = ValueOf(value); }
+        }
+
+        private object ValueOf(object value)
+        {
+            var text = value as string;
+            var type = Nullable.GetUnderlyingType(GridColumn.ValueType ?? typeof(object)) ?? GridColumn.ValueType;
+            if (text == null || type == null || !(type.IsPrimitive || type == typeof(decimal)) || type == typeof(bool) || type == typeof(char))
+                return value;
+            if (text.Trim().Length == 0)
+                return DBNull.Value;
+            return Convert.ChangeType(decimal.Parse(text, NumberStyles.Any, CultureInfo.CurrentCulture), type, CultureInfo.CurrentCulture);
         }
 
         /// <summary>The text shown in the current row.</summary>
