@@ -87,11 +87,11 @@ Public Class frmEditQuote_Popup
             oAdapt = New AdsDataAdapter(strsql, oCn)
             tDS2 = New DataSet
             oAdapt.Fill(tDS2, "refPriceMods")
-            Me.cboPriceMods.DataSource = tDS2
-            Me.cboPriceMods.DisplayMember = "refPriceMods.sPriceDescription"
+            Me.cboPriceMods.DataSource = tDS2.Tables("refPriceMods")
+            Me.cboPriceMods.DisplayMember = "sPriceDescription"
             ' nPriceDiscount is a fraction. For example, 0.1 becomes a factor of 0.9 in
             ' Calculate_Extended.
-            Me.cboPriceMods.ValueMember = "refPriceMods.nPriceDiscount"
+            Me.cboPriceMods.ValueMember = "nPriceDiscount"
 
             Me.txtItemNum.Text = frmQuote.sInvQuote_ItemNum.ToString
 

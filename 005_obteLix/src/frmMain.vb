@@ -112,11 +112,11 @@ Public Class frmMain
     ''' <summary>
     ''' Opens a window of a module and returns it: sModule "Customer", "Inventory", "Quotes",
     ''' "Inbox", "WEB BROWSER", "Calendar" or "eBay". A quote with a number in sRecordId opens
-    ''' that document (or selects it when it is open already); without one a new document is
-    ''' started from the quote basket. The calendar has one window; sRecordId then names the
-    ''' appointment to show (its guid, or the SELECT that finds it). sAction and sExtra are the
-    ''' callers' own labels ("OPEN...", a customer id) and change nothing. Returns Nothing when the
-    ''' window cannot be opened.
+    ''' that document (or selects it when it is open already); without one a new document (number
+    ''' 0) starts, blank, or with sAction "BASKET" from the quote basket. The calendar has one
+    ''' window; sRecordId then names the appointment to show (its guid, or the SELECT that finds
+    ''' it). Otherwise sAction and sExtra are the callers' own labels ("OPEN...", a customer id) and
+    ''' change nothing. Returns Nothing when the window cannot be opened.
     ''' </summary>
     Public Function OpenChildForm(ByVal sModule As String, ByVal sAction As String, ByVal sRecordId As String, ByVal sExtra As String) As Form
         Dim frmChild As Form = Nothing
@@ -143,7 +143,10 @@ Public Class frmMain
                             SelectChildWindow(FindChildWindow(frmChild))
                         End If
                     Else
-                        globalClass.bQUOTE_MODE = "NEW"
+                        ' The document window reads any mode but OPEN, COPY and NEW as "from the
+                        ' basket" (globalClass.arrCustQuote and arrInvQuote).
+                        globalClass.bQUOTE_MODE = IIf(UCase(Trim(sAction)) = "BASKET", "BASKET", "NEW")
+                        frmQuote.bQUOTE_OPEN_ID2 = "0"
                         frmChild = OpenChildForm(New frmQuote)
                     End If
                 Case "INBOX"
@@ -630,7 +633,7 @@ Public Class frmMain
     ''' </summary>
     Public Sub PutCustomerWithInvItemToLine()
         Try
-            OpenChildForm("Quotes", "NEW", "", "")
+            OpenChildForm("Quotes", "BASKET", "", "")
             StatusBar1.Panels(1).Text = "Added Inventory to Quote: {EMPTY}"
         Catch ex As Exception
         End Try

@@ -69,7 +69,7 @@ Partial Public Class frmQuote
 				sAPP_USER_PATH = globalClass.FilePathCheck(Application.StartupPath)
 				gPATH = Application.StartupPath.ToString & "\Quotes\"
 			End If
-			LoadPriceLabels()
+			InitQuoteSettings()
 			oCONN = globalClass.gCONN
 
 			oGLOBAL_QUOTE = frmMain.oGLOBAL_CLASS
@@ -200,9 +200,9 @@ Partial Public Class frmQuote
 			adpTemplate = New Advantage.Data.Provider.AdsDataAdapter(sSQLTemplate, conn)
 			dsTemplates = New DataSet
 			adpTemplate.Fill(dsTemplates, "refQuoteTemplate")
-			cboQuoteTemplate.DataSource = dsTemplates
-			Me.cboQuoteTemplate.DisplayMember = "refQuoteTemplate.sDescription"
-			Me.cboQuoteTemplate.ValueMember = "refQuoteTemplate.id"
+			cboQuoteTemplate.DataSource = dsTemplates.Tables("refQuoteTemplate")
+			Me.cboQuoteTemplate.DisplayMember = "sDescription"
+			Me.cboQuoteTemplate.ValueMember = "id"
 
 			' The price-modifier column stores the id and shows the description through value
 			' translation.

@@ -10,6 +10,24 @@ Partial Public Class frmQuote
     Private Shared MasterIEEmailPlain As String = ""
 
     ''' <summary>
+    ''' The window's settings kept in the database: the captions of the price points, and the
+    ''' document numbering (refQuoteMax_Mask: the last number given and the mask of the numbers).
+    ''' </summary>
+    Private Sub InitQuoteSettings()
+        Dim dsNumbering As DataSet
+
+        LoadPriceLabels()
+        Try
+            dsNumbering = globalClass.FillParameterDataSet("SELECT TOP 1 nMax, sMask FROM refQuoteMax_Mask", "refQuoteMax_Mask")
+            If dsNumbering.Tables(0).Rows.Count > 0 Then
+                globalClass.gQUOTE_MAX_ID = dsNumbering.Tables(0).Rows(0)("nMax").ToString
+                globalClass.gQUOTE_MASK = dsNumbering.Tables(0).Rows(0)("sMask").ToString
+            End If
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Turns the editing of the document's lines on or off: the buttons and menu entries that
     ''' add, edit and delete lines, and the quick-add button.
     ''' </summary>

@@ -1456,7 +1456,7 @@ Partial Public Class frmQuote
         '
         'frmQuote
         '
-        Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
+        Me.AutoScale = False
         Me.ClientSize = New System.Drawing.Size(1000, 720)
         Me.Controls.Add(Me.TabControl2)
         Me.Controls.Add(Me.GroupBox7)

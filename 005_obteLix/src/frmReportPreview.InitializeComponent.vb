@@ -204,7 +204,7 @@ Partial Public Class frmReportPreview
         '
         'frmReportPreview
         '
-        Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
+        Me.AutoScale = False
         Me.ClientSize = New System.Drawing.Size(1000, 700)
         Me.Controls.Add(Me.C1PrintPreview1)
         Me.Controls.Add(Me.C1Chart1)

@@ -238,7 +238,8 @@ CREATE TABLE refQuoteForecastPercent (
   desc_percent TEXT
 );
 CREATE TABLE refQuoteMax_Mask (
-  nMax INTEGER
+  nMax INTEGER,
+  sMask TEXT
 );
 CREATE TABLE refQuotePriceLabels (
   id INTEGER PRIMARY KEY,
@@ -850,7 +851,8 @@ INSERT INTO tbClientInfo (id, nActive, client_isactive, orig_client_id, client_n
 INSERT INTO tbRegister (sName, sSerial, nDays, sEndDate, sBulk, nBulkTrialAttempts) VALUES ('', '', 0, '', '', 0);
 INSERT INTO refIP (id, sWin_UserName, sWin_DataFolder, sWin_DataDescription, sINTERNET_IP, sINTERNET_FOLDER, sINTERNET_PORT) VALUES (1, '', '', '', '', '', '');
 -- The quote window: its default (locked) document template, the placeholders a template's text is
--- filled through, and a discount and a markup for the lines.
+-- filled through, the numbering of new documents (the last number given, the mask) and a discount
+-- and a markup for the lines.
 INSERT INTO refQuoteTemplate (id, sDescription, sType, nActive, bDEFAULT, bLocked, bEMBED, sEmbedLink, sHTML, sQuoteCompany, sQuoteAddress, sQuoteCity, sQuoteState, sQuoteZip, sQuotePhone, sQuoteFax, sQuoteEmail, sQuoteWebsite, sQuoteHeaderComment, sQuoteFooterComment, sQuoteSignature) VALUES (1, 'Default Quote', 'QUOTE', 1, 1, 1, 1, '', '<html><body style="font-family: Arial; font-size: 10pt"><table width="100%"><tr><td valign="top"><b>[COMPANY_NAME]</b><br>[ADDRESS1]<br>[CITY], [STATE] [ZIP]<br>Phone: [PHONE] Fax: [FAX]<br>[EMAIL]<br>[WEBSITE]</td><td valign="top" align="right"><h2>[QUOTE_TITLE]</h2>Document # [QUOTE_ID]<br>Date: [DATE]</td></tr></table><p><b>To:</b> [CUST_CONTACT]<br>[CUST_COMPANY]<br>[CUST_ADDRESS1] [CUST_ADDRESS2]<br>[CUST_CITY], [CUST_STATE] [CUST_ZIP]</p><p>[QUOTE_HEADER]</p><table width="100%" border="1" cellspacing="0" cellpadding="4"><tr><th>Item #</th><th>Description</th><th>Qty</th><th>Price</th><th>Ext. Price</th></tr>[BEGIN_PRODUCTS]<tr><td valign="top">[QUOTE_INV_REF_NUM]</td><td valign="top"><b>[QUOTE_INV_DESCRIPTION]</b><br>[QUOTE_INV_MODEL] [QUOTE_INV_SERIALNUMBER]<br>[QUOTE_INV_DETAIL]<br>[QUOTE_INV_PICTURES]</td><td valign="top" align="right">[QUOTE_QUANTITY]</td><td valign="top" align="right">[QUOTE_INV_PRICE]</td><td valign="top" align="right">[QUOTE_EXT_PRICE]</td></tr>[END_PRODUCTS]</table><p align="right">[QUOTE_SUBTOTAL]<br>[QUOTE_DISCOUNT]<br>[QUOTE_TAX]<br>[QUOTE_FREIGHT]<br><b>[QUOTE_TOTAL]</b></p><p>[QUOTE_FOOTER]</p><p>[QUOTE_SIGNATURE][USER_NAME]</p></body></html>', '', '', '', '', '', '', '', '', '', 'In reference to our phone conversation, we are pleased to supply the following description and price quotation on the equipment we discussed.', 'Please note that all quotations are valid for (30) days.  Equipment is subject to prior sale.  If there is any additional information you require, please do not hesitate to contact us.  We will be glad to send more information for your review or set up an inspection at your convenience.  Thank you for your consideration.  We look forward to hearing from you soon.', 'Sincerely,');
 INSERT INTO refQuote (id, sDescription, sTag, sType, sTable, sField, nActive) VALUES (1, 'Company name', '[COMPANY_NAME]', 'Both', '', '', 1);
 INSERT INTO refQuote (id, sDescription, sTag, sType, sTable, sField, nActive) VALUES (2, 'Company address', '[ADDRESS1]', 'Both', '', '', 1);
@@ -877,6 +879,7 @@ INSERT INTO refQuote (id, sDescription, sTag, sType, sTable, sField, nActive) VA
 INSERT INTO refQuote (id, sDescription, sTag, sType, sTable, sField, nActive) VALUES (23, 'Footer comment', '[QUOTE_FOOTER]', 'Both', '', '', 1);
 INSERT INTO refQuote (id, sDescription, sTag, sType, sTable, sField, nActive) VALUES (24, 'Signature', '[QUOTE_SIGNATURE]', 'Both', '', '', 1);
 INSERT INTO refQuote (id, sDescription, sTag, sType, sTable, sField, nActive) VALUES (25, 'User name', '[USER_NAME]', 'Both', '', '', 1);
+INSERT INTO refQuoteMax_Mask (nMax, sMask) VALUES (10000, 'NNNNN-UU-RR');
 INSERT INTO refQuotePriceMods (id, sPriceDescription, nPriceDiscount, nCalc) VALUES (1, '10% Discount', 0.10, 0);
 INSERT INTO refQuotePriceMods (id, sPriceDescription, nPriceDiscount, nCalc) VALUES (2, '10% Markup', 0.10, 1);
 -- The report window's tree: its groups and their reports (sC1REPORT names a report of Reports.xml).
