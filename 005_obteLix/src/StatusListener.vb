@@ -19,7 +19,7 @@ Public Class StatusListener
 
     ''' <summary>
     ''' action is the progress in percent that the session reports with the message; 0 when there
-    ''' is none.
+    ''' is none. A job that reaches 100% gives the window its Close button.
     ''' </summary>
     Public Overrides Sub Notify(ByVal msg As String, ByVal action As Integer)
         Dim sText As String = msg
@@ -34,9 +34,9 @@ Public Class StatusListener
 
         ' Task messages come from the task's own thread; the window is updated on its own.
         If mStatusForm.InvokeRequired Then
-            mStatusForm.BeginInvoke(New Action(Of String, Boolean)(AddressOf mStatusForm.ShowMessage), sText, False)
+            mStatusForm.BeginInvoke(New Action(Of String, Boolean)(AddressOf mStatusForm.ShowMessage), sText, action >= 100)
         Else
-            mStatusForm.ShowMessage(sText, False)
+            mStatusForm.ShowMessage(sText, action >= 100)
         End If
     End Sub
 End Class

@@ -100,6 +100,7 @@ Partial Public Class frmCustomer
             DateTimePicker3.DataBindings.Add("Text", DataSet_Cust461, "tbClientInfo.nextContactTime")
 
             Dim txtTaxBind As System.Windows.Forms.Binding = Me.txtTax.DataBindings.Add("Text", DataSet_Cust461, "tbClientInfo.nTaxRate")
+            AddHandler txtTaxBind.Parse, AddressOf txtTax_Parse
 
             txtShipAddress1.DataBindings.Add("Text", DataSet_Cust461, "tbClientInfo.ship_line_a")
             txtShipAddress2.DataBindings.Add("Text", DataSet_Cust461, "tbClientInfo.ship_line_b")
@@ -289,5 +290,13 @@ Partial Public Class frmCustomer
             End If
         End If
 
+    End Sub
+
+    ' Mono writes each bound box back at every validation, edited or not: an empty tax box is no
+    ' tax rate, which a number column takes as DBNull.
+    Private Sub txtTax_Parse(ByVal sender As Object, ByVal e As ConvertEventArgs)
+        If e.Value Is Nothing OrElse e.Value.ToString = "" Then
+            e.Value = DBNull.Value
+        End If
     End Sub
 End Class
