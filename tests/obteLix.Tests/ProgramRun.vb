@@ -33,6 +33,13 @@ Public Module ProgramRun
     ''' <summary>The texts of the message boxes shown so far, oldest first.</summary>
     Public ReadOnly Messages As New List(Of String)
 
+    ''' <summary>The test's own temporary folder (its database and settings).</summary>
+    Public ReadOnly Property Folder As String
+        Get
+            Return mFolder
+        End Get
+    End Property
+
     ''' <summary>
     ''' The program process of one test: args are the test ("Class.Method") and its folder.
     ''' </summary>
@@ -75,15 +82,15 @@ Public Module ProgramRun
             oStart.RedirectStandardOutput = True
             oStart.RedirectStandardError = True
             oStart.EnvironmentVariables("MONO_IOMAP") = "all"
-            oStart.EnvironmentVariables("OUTLOOK_STORE") = Path.Combine(sFolder, "Outlook")
+            oStart.EnvironmentVariables("HOME") = sFolder
             Using oProgram As Process = Process.Start(oStart)
                 Dim tOut = oProgram.StandardOutput.ReadToEndAsync()
                 Dim tErr = oProgram.StandardError.ReadToEndAsync()
-                Dim bEnded As Boolean = oProgram.WaitForExit(180000)
+                Dim bEnded As Boolean = oProgram.WaitForExit(120000)
                 If Not bEnded Then oProgram.Kill()
                 oProgram.WaitForExit()
                 Dim sOutput As String = tOut.Result & tErr.Result
-                Assert.True(bEnded AndAlso sOutput.Contains(PassMark), If(bEnded, "", "The program did not end in 3 minutes. ") & sOutput)
+                Assert.True(bEnded AndAlso sOutput.Contains(PassMark), If(bEnded, "", "The program did not end in 2 minutes. ") & sOutput)
             End Using
         Finally
             Try
@@ -128,11 +135,19 @@ Public Module ProgramRun
         If mBusy Then Return
         mBusy = True
         Try
+            Dim bAnswered As Boolean = False
             For Each frm As Form In OpenForms()
                 If frm.GetType().FullName = "System.Windows.Forms.MessageBox+MessageBoxForm" AndAlso frm.Visible Then
                     Messages.Add(CStr(frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm)))
                     CType(frm.GetType().GetField("buttons", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm), Button())(0).PerformClick()
-                ElseIf mDialog IsNot Nothing AndAlso Not mDialogSeen AndAlso frm.GetType().Name = mDialog AndAlso frm.Visible AndAlso frm.Modal Then
+                    bAnswered = True
+                End If
+            Next
+            If bAnswered OrElse mDialog Is Nothing OrElse mDialogSeen Then Return
+
+            ' The dialog once it waits for the user (no message of its own open over it).
+            For Each frm As Form In OpenForms()
+                If frm.GetType().Name = mDialog AndAlso frm.Visible AndAlso frm.Modal AndAlso frm.Enabled Then
                     mDialogSeen = True
                     Try
                         mDialogCheck(frm)
@@ -262,20 +277,16 @@ Public Module ProgramRun
         Pump(100)
     End Sub
 
-    ''' <summary>Clicks a menu item of the main window: its menu's text, then the item's (no "&amp;").</summary>
-    Public Sub ClickMenu(ByVal frm As Form, ByVal sMenu As String, ByVal sItem As String)
-        For Each mnu As MenuItem In frm.Menu.MenuItems
-            If mnu.Text.Replace("&", "") = sMenu Then
-                For Each mnuItem As MenuItem In mnu.MenuItems
-                    If mnuItem.Text.Replace("&", "") = sItem Then
-                        Assert.True(mnu.Enabled AndAlso mnuItem.Enabled, sItem & " is not enabled")
-                        mnuItem.PerformClick()
-                        Pump(100)
-                        Return
-                    End If
-                Next
-            End If
+    ''' <summary>Clicks a menu item of the window, given by the texts of its menus (no "&amp;").</summary>
+    Public Sub ClickMenu(ByVal frm As Form, ByVal ParamArray arrPath() As String)
+        Dim colItems As Menu.MenuItemCollection = frm.Menu.MenuItems
+        Dim mnuItem As MenuItem = Nothing
+        For Each sText As String In arrPath
+            mnuItem = colItems.Cast(Of MenuItem)().FirstOrDefault(Function(m) m.Text.Replace("&", "") = sText)
+            Assert.True(mnuItem IsNot Nothing AndAlso mnuItem.Enabled, "No enabled menu item " & String.Join(" > ", arrPath))
+            colItems = mnuItem.MenuItems
         Next
-        Assert.True(False, "No menu item " & sMenu & " > " & sItem)
+        mnuItem.PerformClick()
+        Pump(100)
     End Sub
 End Module

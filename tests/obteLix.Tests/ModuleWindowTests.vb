@@ -1,0 +1,158 @@
+Imports System.IO
+Imports obteLix
+Imports Xunit
+
+''' <summary>
+''' The main window's modules, opened as the user opens them (module list, menus), each with its
+''' first data from the new database.
+''' </summary>
+Public Class ModuleWindowTests
+    ''' <summary>The page of the main window that holds the module window, and its title.</summary>
+    Private Shared Function PageTitle(ByVal frm As Form) As String
+        Return frm.Parent.Text
+    End Function
+
+    <Fact>
+    Public Sub Customers_OpensWithTheSeededCustomer()
+        InProgram(Sub()
+                      ClickModule(MainWindow(), "Customers")
+                      Dim frm As Form = ShownForm("frmCustomer")
+                      Assert.Equal(" Customer - 1 ", PageTitle(frm))
+                      Assert.Equal("1", Find(frm, "txtClientId").Text)
+                      Assert.Equal("Sample Company", Find(frm, "txtCompany1").Text)
+                      Assert.Equal("Sample Contact", Find(frm, "txtClientName").Text)
+                      Assert.Equal("Results: 1 of 1", Find(frm, "txtResults").Text)
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Inventory_OpensWithThePriceLabelsAndItemTypes()
+        InProgram(Sub()
+                      ClickModule(MainWindow(), "Inventory")
+                      Dim frm As Form = ShownForm("frmInventory")
+                      Assert.Equal(" Item # - 1 ", PageTitle(frm))
+                      Assert.Equal(New String() {"Price 1", "New", "GWC", "Reconditioned"}, {Find(frm, "lblPrice1").Text, Find(frm, "lblPrice2").Text, Find(frm, "lblPrice3").Text, Find(frm, "lblPrice4").Text})
+                      Assert.Equal(5, CType(Find(frm, "cboItemType"), ComboBox).Items.Count)
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Quotes_OpensANewDocumentWithTheDefaultTemplate()
+        InProgram(Sub()
+                      ClickModule(MainWindow(), "Quotes")
+                      Dim frm As Form = ShownForm("frmQuote")
+                      Assert.Equal(" Document # - 1 ", PageTitle(frm))
+                      Assert.Equal("0", Find(frm, "lblQuoteId").Text)
+                      Assert.Equal("Default Quote", Find(frm, "cboQuoteTemplate").Text)
+                      Assert.Equal(FormatDateTime(Today, DateFormat.ShortDate), Find(frm, "lblDateCreated").Text)
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Calendar_OpensOnToday()
+        InProgram(Sub()
+                      ClickModule(MainWindow(), "Calendar")
+                      Dim frm As Form = ShownForm("frmCalendar1")
+                      Assert.Equal(" Calendar ", PageTitle(frm))
+                      Assert.Equal(Today, CType(Find(frm, "calMonth"), MonthCalendar).SelectionStart.Date)
+                      Assert.Equal(Today, CType(Find(frm, "dtpDate"), DateTimePicker).Value.Date)
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Inbox_OpensWithItsMailFolders()
+        InProgram(Sub()
+                      ClickModule(MainWindow(), "Inbox")
+                      Dim frm As Form = ShownForm("frmInbox")
+                      Assert.Equal(" Inbox - 1 ", PageTitle(frm))
+                      Dim tvw As TreeView = CType(Find(frm, "treeInbox"), TreeView)
+                      Assert.Equal("Inbox", tvw.Nodes(0).Text)
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub WebBrowser_OpensAndShowsTheTypedAddress()
+        InProgram(Sub()
+                      ClickModule(MainWindow(), "Web Browser")
+                      Dim frm As Form = ShownForm("frmWebBrowser")
+                      Assert.Equal(" Web Browser ", PageTitle(frm))
+                      Dim sPage As String = Path.Combine(Folder, "page.html")
+                      File.WriteAllText(sPage, "<html><body><p>Prices for today</p></body></html>")
+                      Find(frm, "txtAddress").Text = sPage
+                      CType(Find(frm, "Button1"), Button).PerformClick()
+                      Assert.Equal(New Uri(sPage).AbsoluteUri, Find(frm, "txtAddress").Text)
+                      Dim ctlBrowser As Control = frm.Controls.OfType(Of AxSHDocVw.AxWebBrowser)().Single()
+                      Assert.Equal("Prices for today", ctlBrowser.Controls(0).Text)
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AdminSettings_OpensWithTheProgramsSettings()
+        InProgram(Sub()
+                      Dim frmM As frmMain = MainWindow()
+                      WhileShown("frmAdminSettings", Sub() ClickMenu(frmM, "Admin", "Settings..."),
+                                 Sub(frm)
+                                     Assert.Equal(Folder, Find(frm, "txtLocalPath").Text)
+                                     Assert.Equal("Default Quote", Find(frm, "cboQuoteTemplate").Text)
+                                     Assert.Equal("Sincerely,", Find(frm, "txtquoteSignature").Text)
+                                     Assert.Equal("Reconditioned", Find(frm, "txtPrice4").Text)
+                                 End Sub)
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub QuickBooksManager_OpensWithItsJobs()
+        InProgram(Sub()
+                      Dim frmM As frmMain = MainWindow()
+                      WhileShown("frmQBManager", Sub() ClickMenu(frmM, "Admin", "QuickBooks", "QuickBooks Manager..."),
+                                 Sub(frm)
+                                     Assert.True(Find(frm, "ImageButton1").Enabled)
+                                     Assert.Equal("Import Chart of Accounts", Find(frm, "ImageButton1").Text)
+                                     Assert.Equal("Import Customers", Find(frm, "ImageButton3").Text)
+                                 End Sub)
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Reports_OpensWithTheReportGroups()
+        InProgram(Sub()
+                      Dim frmM As frmMain = MainWindow()
+                      WhileShown("frmReportPreview", Sub() ClickMenu(frmM, "Modules", "Reports"),
+                                 Sub(frm)
+                                     Dim tvw As TreeView = CType(Find(frm, "treeReportViewer"), TreeView)
+                                     Assert.Equal(New String() {"Customers", "Inventory", "Quotes and Sales", "Invoices and Purchase Orders"}, tvw.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+                                     Assert.Contains("Customer Mailing Labels", tvw.Nodes(0).Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+                                 End Sub)
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub About_ShowsVersionAndDemoMode()
+        InProgram(Sub()
+                      Dim frmM As frmMain = MainWindow()
+                      WhileShown("frmAbout", Sub() ClickMenu(frmM, "Help", "About..."),
+                                 Sub(frm)
+                                     Assert.Equal("Version: " & globalClass.gAPPVERSION, Find(frm, "lblVersion").Text)
+                                     Assert.True(Find(frm, "lblDemo").Visible)
+                                     Assert.Equal("DEMO Mode", Find(frm, "lblDemo").Text)
+                                 End Sub)
+                  End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' The licence library refuses every licence here (its stand-in), so the evaluation dialog's
+    ''' check reports the invalid registration and ends the program, as a refused licence does.
+    ''' </summary>
+    <Fact>
+    Public Sub Register_RefusedLicenceEndsTheProgram()
+        InProgram(Sub()
+                      Dim frmM As frmMain = MainWindow()
+                      ' The program's windows are closed under the dialog that is being shown, so
+                      ' Mono's ShowDialog throws as it returns; the program's loop ends there.
+                      Record.Exception(Sub() ClickMenu(frmM, "Help", "Register..."))
+                      Assert.StartsWith("Invalid serial registration information.", Messages.Single())
+                      Messages.Clear()
+                      Assert.True(frmM.IsDisposed)
+                  End Sub)
+    End Sub
+End Class
