@@ -328,7 +328,8 @@ Partial Public Class frmQuote
                     Me.lblInvoiced.Text = "REVERSED"
 
                     If IsNumeric(sINV_ID) Then
-                        bSuccess = GetDataIntoDataSet("SELECT t1.inv_id, t1.quote_id, t1.[nquantity], t2.id AS invoice_id FROM tbQuotes t1 INNER JOIN tbInvoices t2 ON (t1.quote_id = t2.quote_id) WHERE t2.id = " & sINV_ID, "tbQuote_Invoice", ret, True)
+                        ' Only the invoice's own lines: the quote's lines (and other invoices of it) share its quote_id.
+                        bSuccess = GetDataIntoDataSet("SELECT t1.inv_id, t1.quote_id, t1.[nquantity], t2.id AS invoice_id FROM tbQuotes t1 INNER JOIN tbInvoices t2 ON (t1.quote_id = t2.quote_id AND t1.bINVOICE = t2.id) WHERE t2.id = " & sINV_ID, "tbQuote_Invoice", ret, True)
                     Else
                         bSuccess = False
                     End If

@@ -290,7 +290,8 @@ Partial Public Class frmQuote
                     End If
 
                     sInvQuote_bTax = IIf(Not IsDBNull(DataSet_tbQuoteGrid21.Tables(0).Rows(nRow)("bTax")), DataSet_tbQuoteGrid21.Tables(0).Rows(nRow)("bTax").ToString(), "0")
-                    If sInvQuote_bTax = "True" Then
+                    ' The database keeps the logical bTax as 0/1, so "1" is taxable as "True" is.
+                    If sInvQuote_bTax = "True" Or sInvQuote_bTax = "1" Then
                         sInvQuote_bTax = 1
                     Else
                         sInvQuote_bTax = 0
@@ -891,7 +892,8 @@ Partial Public Class frmQuote
                         End If
 
                         sInvQuote_bTax = IIf(Not IsDBNull(DataSet_tbQuoteGrid21.Tables(0).Rows(nRow)("bTax")), DataSet_tbQuoteGrid21.Tables(0).Rows(nRow)("bTax").ToString(), "0")
-                        If sInvQuote_bTax = "True" Then
+                        ' The database keeps the logical bTax as 0/1, so "1" is taxable as "True" is.
+                        If sInvQuote_bTax = "True" Or sInvQuote_bTax = "1" Then
                             sInvQuote_bTax = 1
                         Else
                             sInvQuote_bTax = 0

@@ -131,8 +131,10 @@ namespace Crownwood.DotNetMagic.Controls
         /// <summary>Adds the page at the end (selecting it when it is marked Selected) and returns it.</summary>
         public TabPage Add(TabPage page)
         {
+            // Read before the page has its tab control, which then answers for it.
+            bool selected = page.Selected;
             Pages.Add(page);
-            if (page.Selected || Pages.Count == 1)
+            if (selected || Pages.Count == 1)
                 owner.SelectedTab = page;
             return page;
         }

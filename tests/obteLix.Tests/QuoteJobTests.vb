@@ -1,0 +1,490 @@
+Imports System.Globalization
+Imports System.IO
+Imports System.Reflection
+Imports System.Threading
+Imports obteLix
+Imports Xunit
+
+''' <summary>
+''' The quote window's jobs, as the user does them: a document for a customer, its lines and their
+''' totals, its save (number, revision, audit, history), its documents (print file, preview, PDF),
+''' copy, delete, the invoice made from it and the invoice's reversal.
+''' Each test numbers its documents from a number of its own (refQuoteMax_Mask), so the documents'
+''' files, which the program writes beside itself (Quotes\), stay apart.
+''' </summary>
+Public Class QuoteJobTests
+
+#Region " Helpers "
+    ''' <summary>
+    ''' Logs in on a US-English machine whose quote settings (torderex.ini, [Quotes]) are
+    ''' arrSettings ("Key=Value"); returns the main window.
+    ''' </summary>
+    Private Shared Function Begin(ByVal ParamArray arrSettings() As String) As frmMain
+        Thread.CurrentThread.CurrentCulture = New CultureInfo("en-US")
+        If arrSettings.Length > 0 Then
+            File.AppendAllText(globalClass.gINI_FILE, vbCrLf & "[Quotes]" & vbCrLf & String.Join(vbCrLf, arrSettings) & vbCrLf)
+        End If
+        Return MainWindow()
+    End Function
+
+    ''' <summary>Runs SQL on the test's database before the login (the start's settings).</summary>
+    Private Shared Sub BeforeLogin(ByVal sSQL As String)
+        Using oConnection As New Advantage.Data.Provider.AdsConnection("Data Source=" & Path.Combine(Folder, "sing.add"))
+            oConnection.Open()
+            Using oCommand As New Advantage.Data.Provider.AdsCommand(sSQL, oConnection)
+                oCommand.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
+    ''' <summary>A click on a control that is no button (picture boxes, labels).</summary>
+    Private Shared Sub Click(ByVal ctl As Control)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, New Object() {EventArgs.Empty})
+        Pump(50)
+    End Sub
+
+    ''' <summary>A click on the button of the quote window's toolbar with that text.</summary>
+    Private Shared Sub ClickTool(ByVal frm As Form, ByVal sText As String)
+        Dim tbr As ToolStrip = CType(Find(frm, "C1ToolBar1"), ToolStrip)
+        Dim oItem As ToolStripItem = tbr.Items.Cast(Of ToolStripItem)().Single(Function(i) i.Text = sText)
+        Assert.True(oItem.Enabled, "The toolbar button " & sText & " is disabled")
+        oItem.PerformClick()
+        Pump(50)
+    End Sub
+
+    ''' <summary>Picks the row of a search dialog's result list that shows sText and presses OK.</summary>
+    Private Shared Sub Pick(ByVal frm As Form, ByVal sText As String)
+        Dim lvw As ListView = CType(Find(frm, "lvwResults"), ListView)
+        lvw.Items.Cast(Of ListViewItem)().First(Function(i) i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Any(Function(s) s.Text = sText)).Selected = True
+        CType(Find(frm, "cmdOK"), Button).PerformClick()
+    End Sub
+
+    ''' <summary>The rows of a query on the program's database.</summary>
+    Private Shared Function Rows(ByVal sSQL As String, ByVal ParamArray arrValues() As Object) As DataRow()
+        Return globalClass.FillParameterDataSet(sSQL, "t", arrValues).Tables(0).Rows.Cast(Of DataRow)().ToArray()
+    End Function
+
+    ''' <summary>An inventory item with its price, stock and cost.</summary>
+    Private Shared Sub AddItem(ByVal nId As Integer, ByVal sItemNum As String, ByVal sDescription As String, ByVal nPrice As Double, ByVal nStock As Integer, ByVal nCost As Double)
+        globalClass.ExecuteParameterSQL("INSERT INTO tbInventory (id, item_num, [description], [model], [detail], ser_num, price_as_is, [quantity], purchase_cost, nActive, cat_id) VALUES (?, ?, ?, ?, '', '', ?, ?, ?, 1, 1)", nId, sItemNum, sDescription, "M-" & sItemNum, nPrice, nStock, nCost)
+    End Sub
+
+    ''' <summary>
+    ''' Opens the quote window (module list) for a new document numbered after nLastNumber, picks
+    ''' the seeded customer and adds the inventory items of those item numbers from the search.
+    ''' </summary>
+    Private Shared Function NewQuote(ByVal frmM As frmMain, ByVal nLastNumber As Integer, ByVal ParamArray arrItems() As String) As Form
+        globalClass.ExecuteParameterSQL("UPDATE refQuoteMax_Mask SET nMax = ?", nLastNumber)
+        ClickModule(frmM, "Quotes")
+        Dim frm As Form = ShownForm("frmQuote")
+        WhileShown("frmSearch_Customer", Sub() Click(Find(frm, "pictQuoteCustSelect")), Sub(dlg) Pick(dlg, "Sample Company"))
+        For Each sItem As String In arrItems
+            WhileShown("frmSearch_InvCategory", Sub() Click(Find(frm, "pictQuoteAdd")), Sub(dlg) Pick(dlg, sItem))
+        Next
+        Return frm
+    End Function
+
+    ''' <summary>The quote window's line grid and its rows (the lines as the user sees them).</summary>
+    Private Shared Function Grid(ByVal frm As Form) As C1.Win.C1TrueDBGrid.C1TrueDBGrid
+        Return CType(Find(frm, "C1QuoteView2"), C1.Win.C1TrueDBGrid.C1TrueDBGrid)
+    End Function
+
+    ''' <summary>Types sText into the cell of the line grid (row, field) and leaves the cell.</summary>
+    Private Shared Sub TypeInCell(ByVal frm As Form, ByVal nRow As Integer, ByVal sField As String, ByVal sText As String)
+        Dim grd As C1.Win.C1TrueDBGrid.C1TrueDBGrid = Grid(frm)
+        grd.CurrentCell = grd.Rows(nRow).Cells(CType(grd, DataGridView).Columns.Cast(Of DataGridViewColumn)().First(Function(c) c.DataPropertyName = sField).Index)
+        Assert.True(grd.BeginEdit(True), "The cell " & sField & " cannot be edited")
+        grd.EditingControl.Text = sText
+        grd.EndEdit()
+        Pump(50)
+    End Sub
+
+    ''' <summary>The text a cell of the line grid shows.</summary>
+    Private Shared Function Cell(ByVal frm As Form, ByVal nRow As Integer, ByVal sField As String) As String
+        Return Grid(frm).Columns(sField).CellText(nRow)
+    End Function
+
+    ''' <summary>The amount a cell of the line grid shows, to the cent.</summary>
+    Private Shared Function Amount(ByVal frm As Form, ByVal nRow As Integer, ByVal sField As String) As Double
+        Return Math.Round(CDbl(Cell(frm, nRow, sField)), 2)
+    End Function
+
+    ''' <summary>The path of a document file the program wrote (Quotes\ beside it).</summary>
+    Private Shared Function QuoteFile(ByVal sName As String) As String
+        Return Path.Combine(Application.StartupPath, "Quotes", sName)
+    End Function
+
+    ''' <summary>
+    ''' Clicks the line grid's cell (row, field) that opens a drop-down and picks the entry with
+    ''' that text, as the user picks a discount or markup.
+    ''' </summary>
+    Private Shared Sub PickInCell(ByVal frm As Form, ByVal nRow As Integer, ByVal sField As String, ByVal sText As String)
+        Dim grd As C1.Win.C1TrueDBGrid.C1TrueDBGrid = Grid(frm)
+        grd.CurrentCell = grd.Rows(nRow).Cells(CType(grd, DataGridView).Columns.Cast(Of DataGridViewColumn)().First(Function(c) c.DataPropertyName = sField).Index)
+        grd.BeginEdit(True)
+        Pump(50)
+        Dim ddn As DataGridView = CType(frm.GetType().GetProperty("C1TrueDBDropdown_Discount", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm), DataGridView)
+        Assert.True(ddn.Visible, "The drop-down of " & sField & " is not shown")
+        Dim nPick As Integer = ddn.Rows.Cast(Of DataGridViewRow)().First(Function(r) r.Cells.Cast(Of DataGridViewCell)().Any(Function(c) Convert.ToString(c.Value) = sText)).Index
+        GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ddn, New Object() {New DataGridViewCellEventArgs(0, nPick)})
+        Pump(50)
+    End Sub
+
+    ''' <summary>Clicks an entry of the line grid's context menu (right click).</summary>
+    Private Shared Sub ClickGridMenu(ByVal frm As Form, ByVal sText As String)
+        Grid(frm).ContextMenu.MenuItems.Cast(Of MenuItem)().Single(Function(m) m.Text = sText).PerformClick()
+        Pump(50)
+    End Sub
+
+    ''' <summary>The text of a PDF file, page after page.</summary>
+    Private Shared Function PdfText(ByVal sFile As String) As String
+        Dim oStart As New Diagnostics.ProcessStartInfo("pdftotext", "-layout """ & sFile & """ -")
+        oStart.UseShellExecute = False
+        oStart.RedirectStandardOutput = True
+        Using oRun As Diagnostics.Process = Diagnostics.Process.Start(oStart)
+            Dim sText As String = oRun.StandardOutput.ReadToEnd()
+            oRun.WaitForExit()
+            Return sText
+        End Using
+    End Function
+#End Region
+
+    ''' <summary>
+    ''' A new document for a customer with a line from the inventory search: Save gives it the next
+    ''' number of the mask (last number + 1, user, revision 01), stores its line with the customer,
+    ''' the history entry and the last number, and writes its print file.
+    ''' </summary>
+    <Fact>
+    Public Sub Save_NewDocumentGetsNumberLineHistoryAndPrintFile()
+        InProgram(Sub()
+                      Dim frmM As frmMain = Begin()
+                      AddItem(1, "W-100", "Widget", 100, 5, 60)
+                      Dim frm As Form = NewQuote(frmM, 41000, "W-100")
+                      Assert.Equal("Sample Company", Find(frm, "lblCompany").Text)
+                      Assert.Equal("Total: $100.00", Find(frm, "lblQuoteTotal").Text)
+
+                      ClickTool(frm, "Save")
+
+                      Assert.Equal("41001.1.01", Find(frm, "lblQuoteId").Text)
+                      Assert.Equal(" Quote # - 41001.1.01 ", frm.Parent.Text)
+                      Dim rowLine As DataRow = Rows("SELECT client_id, inv_id, item_num, [description], price_as_is, nQuantity, nExtendPrice FROM tbQuotes WHERE quote_id = '41001.1.01'").Single()
+                      Assert.Equal(New Object() {1L, 1L, "W-100", "Widget", 100.0, 1.0, 100.0}, rowLine.ItemArray)
+                      Dim rowHistory As DataRow = Rows("SELECT client_id, type_id, history_title, nExtendPrice FROM tbClientHistory WHERE quote_id = '41001.1.01'").Single()
+                      Assert.Equal(New Object() {1L, 4L, "Generated document # 41001.1.01", 100.0}, rowHistory.ItemArray)
+                      Assert.Equal(41001L, Rows("SELECT nMax FROM refQuoteMax_Mask").Single()(0))
+                      Dim sPrint As String = File.ReadAllText(QuoteFile("q-41001.1.01_Print.HTM"))
+                      Assert.Contains("Document # 41001.1.01", sPrint)
+                      Assert.Contains("<b>Widget</b>", sPrint)
+                      Assert.True(File.Exists(QuoteFile("q-41001.1.01_Email.HTM")))
+                  End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Saving a saved document again keeps its former lines in the audit table and stores the
+    ''' lines under the next revision of its number, with an "Updated" history entry.
+    ''' </summary>
+    <Fact>
+    Public Sub Save_SavedDocumentGetsNextRevisionAndAudit()
+        InProgram(Sub()
+                      Dim frmM As frmMain = Begin("EmailReminder=0")
+                      AddItem(1, "W-100", "Widget", 100, 5, 60)
+                      AddItem(2, "G-200", "Gadget", 50, 5, 20)
+                      Dim frm As Form = NewQuote(frmM, 42000, "W-100")
+                      ClickTool(frm, "Save")
+                      WhileShown("frmSearch_InvCategory", Sub() Click(Find(frm, "pictQuoteAdd")), Sub(dlg) Pick(dlg, "G-200"))
+
+                      ClickTool(frm, "Save")
+
+                      Assert.Equal("42001.1.02", Find(frm, "lblQuoteId").Text)
+                      Assert.Equal(New String() {"Widget", "Gadget"}, Rows("SELECT [description] FROM tbQuotes WHERE quote_id = '42001.1.02' ORDER BY id").Select(Function(r) r(0).ToString()))
+                      Assert.Empty(Rows("SELECT id FROM tbQuotes WHERE quote_id = '42001.1.01'"))
+                      Assert.Equal(New String() {"Widget"}, Rows("SELECT [description] FROM tbQuotes_Audit WHERE quote_id = '42001.1.01'").Select(Function(r) r(0).ToString()))
+                      Assert.Equal(New String() {"Generated document # 42001.1.01", "Updated document # 42001.1.02"}, Rows("SELECT history_title FROM tbClientHistory").Select(Function(r) r(0).ToString()).OrderBy(Function(s) s))
+                      Assert.Contains("<b>Gadget</b>", File.ReadAllText(QuoteFile("q-42001.1.02_Print.HTM")))
+                  End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' A document whose lines were all deleted cannot be saved: its toolbar is disabled, and the
+    ''' grid menu's save says that it needs a product and stores nothing.
+    ''' </summary>
+    <Fact>
+    Public Sub Save_WithoutLinesIsRefused()
+        InProgram(Sub()
+                      Dim frmM As frmMain = Begin()
+                      AddItem(1, "W-100", "Widget", 100, 5, 60)
+                      Dim frm As Form = NewQuote(frmM, 43000, "W-100")
+                      Grid(frm).Rows(0).Selected = True
+                      ClickGridMenu(frm, "Delete Line(s)")
+                      Assert.Equal("You are about to delete the selected row(s).  Please confirm.", Messages.Single())
+                      Messages.Clear()
+                      Assert.Equal(0, Grid(frm).Splits(0).Rows.Count)
+                      Assert.False(CType(Find(frm, "C1ToolBar1"), ToolStrip).Items(0).Enabled)
+
+                      ClickGridMenu(frm, "Save Document")
+                      Assert.Equal("You must select one or more product(s) in order to save a document.  Please try again.", Messages.Single())
+                      Messages.Clear()
+                      Assert.Equal("0", Find(frm, "lblQuoteId").Text)
+                      Assert.Empty(Rows("SELECT id FROM tbQuotes"))
+                      Assert.Empty(Rows("SELECT client_id FROM tbClientHistory"))
+                  End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Lines that are no inventory search result: a blank line (grid menu), a miscellaneous line
+    ''' (its popup) and a quick-add item, which also goes into the inventory; Delete removes the
+    ''' selected line after the confirmation.
+    ''' </summary>
+    <Fact>
+    Public Sub Lines_BlankMiscQuickAddAndDelete()
+        InProgram(Sub()
+                      Dim frmM As frmMain = Begin()
+                      globalClass.ExecuteParameterSQL("INSERT INTO refInventoryCategory (id, cat_name) VALUES (1, 'Tools')")
+                      Dim frm As Form = NewQuote(frmM, 44000)
+
+                      ClickGridMenu(frm, "Add Blank Line")
+                      WhileShown("frmEditQuoteMisc_Popup", Sub() Click(Find(frm, "PictureBox1")),
+                                 Sub(dlg)
+                                     Find(dlg, "txtDescription").Text = "Installation"
+                                     Find(dlg, "txtPrice").Text = "75"
+                                     CType(Find(dlg, "cmdOK"), Button).PerformClick()
+                                 End Sub)
+                      Find(frm, "txt_QuickAdd_Desc").Text = "Drill"
+                      Find(frm, "txt_QuickAdd_Model").Text = "D-9"
+                      Find(frm, "txt_QuickAdd_BasePrice").Text = "40"
+                      CType(Find(frm, "C1cboQuickAdd_InvCat"), ComboBox).Text = "Tools"
+                      CType(Find(frm, "cmdQuickAdd"), Button).PerformClick()
+
+                      Assert.Equal(3, Grid(frm).Splits(0).Rows.Count)
+                      Assert.Equal(New String() {"", "Installation", "Drill"}, {Cell(frm, 0, "description"), Cell(frm, 1, "description"), Cell(frm, 2, "description")})
+                      Assert.Equal("9999", Cell(frm, 1, "inv_id"))
+                      Dim rowItem As DataRow = Rows("SELECT id, [model], price_as_is, cat_id, [quantity] FROM tbInventory WHERE [description] = 'Drill'").Single()
+                      Assert.Equal(New Object() {"D-9", 40.0, 1L, 0.0}, rowItem.ItemArray.Skip(1).ToArray())
+                      Assert.Equal(rowItem(0).ToString(), Cell(frm, 2, "inv_id"))
+                      Assert.Equal("Total: $115.00", Find(frm, "lblQuoteTotal").Text)
+
+                      Grid(frm).CurrentCell = Grid(frm).Rows(1).Cells(0)
+                      Grid(frm).Rows(1).Selected = True
+                      Click(Find(frm, "pictQuoteDelete"))
+                      Assert.Equal("You are about to delete the selected row(s).  Please confirm.", Messages.Single())
+                      Messages.Clear()
+                      Assert.Equal(New String() {"", "Drill"}, {Cell(frm, 0, "description"), Cell(frm, 1, "description")})
+                      Assert.Equal("Total: $40.00", Find(frm, "lblQuoteTotal").Text)
+                  End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' The line popup shows the line and works out its extended price as the price, quantity and
+    ''' modifier change; OK writes them into the line, whose total follows. A line without a
+    ''' modifier keeps none.
+    ''' </summary>
+    <Fact>
+    Public Sub Line_EditInPopupChangesPriceQuantityAndDiscount()
+        InProgram(Sub()
+                      Dim frmM As frmMain = Begin()
+                      AddItem(1, "W-100", "Widget", 100, 5, 60)
+                      AddItem(2, "G-200", "Gadget", 50, 5, 20)
+                      Dim frm As Form = NewQuote(frmM, 45000, "W-100", "G-200")
+
+                      Grid(frm).CurrentCell = Grid(frm).Rows(0).Cells(0)
+                      WhileShown("frmEditQuote_Popup", Sub() Click(Find(frm, "pictQuoteMaintain")),
+                                 Sub(dlg)
+                                     Assert.Equal({"Widget", "100", "1", "", "$100.00"}, {Find(dlg, "txtDescription").Text, Find(dlg, "txtPrice").Text, Find(dlg, "C1Quantity").Text, Find(dlg, "cboPriceMods").Text, Find(dlg, "txtExtendPrice").Text})
+                                     Find(dlg, "txtPrice").Text = "80"
+                                     Find(dlg, "C1Quantity").Text = "3"
+                                     Assert.Equal("$240.00", Find(dlg, "txtExtendPrice").Text)
+                                     CType(Find(dlg, "cmdOK"), Button).PerformClick()
+                                 End Sub)
+                      Assert.Equal({"80", "3", "", "240"}, {Cell(frm, 0, "price_as_is"), Cell(frm, 0, "quantity_quote"), Cell(frm, 0, "nPriceModifier"), Cell(frm, 0, "nExtendPrice")})
+
+                      Grid(frm).CurrentCell = Grid(frm).Rows(1).Cells(0)
+                      WhileShown("frmEditQuote_Popup", Sub() Click(Find(frm, "pictQuoteMaintain")),
+                                 Sub(dlg)
+                                     Find(dlg, "C1Quantity").Text = "2"
+                                     CType(Find(dlg, "cboPriceMods"), ComboBox).Text = "10% Discount"
+                                     Assert.Equal("$90.00", Find(dlg, "txtExtendPrice").Text)
+                                     CType(Find(dlg, "cmdOK"), Button).PerformClick()
+                                 End Sub)
+                      Assert.Equal({"50", "2", "10% Discount", "90"}, {Cell(frm, 1, "price_as_is"), Cell(frm, 1, "quantity_quote"), Cell(frm, 1, "nPriceModifier"), Cell(frm, 1, "nExtendPrice")})
+                      Assert.Equal("Total: $330.00", Find(frm, "lblQuoteTotal").Text)
+                  End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' The totals rules (quotes.md §6) in the grid and in the saved documents: a discount lowers a
+    ''' line's price, a markup raises it; tax is taken on the modified price; automatic S&amp;H is the
+    ''' freight percent of the modified line and is not taxed; manual S&amp;H keeps what is typed; the
+    ''' margin is the cost against the total less tax and S&amp;H. The print file and the PDF show
+    ''' the lines and the sub-total, discount, tax, S&amp;H and total.
+    ''' </summary>
+    <Fact>
+    Public Sub Totals_ModifiersTaxAndShippingInGridAndDocuments()
+        InProgram(Sub()
+                      Dim frmM As frmMain = Begin("Freight=1,10", "EmailTax=1", "ShowTotal=1", "AttachPDF=1")
+                      globalClass.ExecuteParameterSQL("UPDATE tbClientInfo SET nTaxRate = 8")
+                      AddItem(1, "W-100", "Widget", 100, 5, 60)
+                      AddItem(2, "G-200", "Gadget", 50, 5, 20)
+                      AddItem(3, "S-300", "Sprocket", 10, 5, 4)
+                      Dim frm As Form = NewQuote(frmM, 46000, "W-100", "G-200", "S-300")
+                      ' 100 + 8% tax + 10% S&H = 118.
+                      Assert.Equal({10.0, 118.0}, {Amount(frm, 0, "nShipCost"), Amount(frm, 0, "nExtendPrice")})
+
+                      ' Discount: 90 + 7.20 tax + 9 S&H.
+                      PickInCell(frm, 0, "nPriceModifier", "10% Discount")
+                      ' Markup on 2 x 50: 111.11 + 8.89 tax + 11.11 S&H.
+                      TypeInCell(frm, 1, "quantity_quote", "2")
+                      PickInCell(frm, 1, "nPriceModifier", "10% Markup")
+                      ' Manual S&H: 10 + 0.80 tax + 3 typed.
+                      Grid(frm).CurrentCell = Grid(frm).Rows(2).Cells(0)
+                      ClickGridMenu(frm, "Manual Edit Mode for [S&H Cost]")
+                      TypeInCell(frm, 2, "nShipCost", "3")
+
+                      Assert.Equal({9.0, 106.2}, {Amount(frm, 0, "nShipCost"), Amount(frm, 0, "nExtendPrice")})
+                      Assert.Equal({11.11, 131.11}, {Amount(frm, 1, "nShipCost"), Amount(frm, 1, "nExtendPrice")})
+                      Assert.Equal({3.0, 13.8}, {Amount(frm, 2, "nShipCost"), Amount(frm, 2, "nExtendPrice")})
+                      Assert.Equal("Total: $251.11", Find(frm, "lblQuoteTotal").Text)
+                      ' Cost 104 against 251.11 - (23.11 S&H + 16.80 tax on the unmodified prices).
+                      Assert.Equal("Margin: $107.20", Find(frm, "lblNetProfit").Text)
+
+                      ClickTool(frm, "Save")
+                      Dim sId As String = Find(frm, "lblQuoteId").Text
+                      Dim sPrint As String = File.ReadAllText(QuoteFile("q-" & sId & "_Print.HTM"))
+                      For Each sText As String In {"$90.00* <br> <font size='-2'>10% discount </font>", "$55.56", "Sub-Total: $211.11", "10 % Discount applied", "Tax Amount: $16.89", "S&H: $23.11", "Total: $251.11"}
+                          Assert.Contains(sText, sPrint)
+                      Next
+                      Dim sPdf As String = PdfText(QuoteFile("q-" & sId & "_PDF.pdf"))
+                      For Each sText As String In {"Document # " & sId, "Widget", "Gadget", "Sprocket", "Sub-Total: $211.11", "Total: $251.11"}
+                          Assert.Contains(sText, sPdf)
+                      Next
+                  End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' The preview button of a saved document shows its print file in the preview window.
+    ''' </summary>
+    <Fact>
+    Public Sub Preview_ShowsThePrintFile()
+        InProgram(Sub()
+                      Dim frmM As frmMain = Begin()
+                      AddItem(1, "W-100", "Widget", 100, 5, 60)
+                      Dim frm As Form = NewQuote(frmM, 47000, "W-100")
+                      ClickTool(frm, "Save")
+                      WhileShown("frmBrowser", Sub() ClickTool(frm, "Preview"),
+                                 Sub(dlg)
+                                     Dim sShown As String = CType(Find(dlg, "HtmlEditorControl1"), Microsoft.ConsultingServices.HtmlEditor.HtmlEditorControl).InnerText
+                                     Assert.Contains("Document # 47001.1.01", sShown)
+                                     Assert.Contains("Widget", sShown)
+                                 End Sub)
+                  End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Copy opens a new, unsaved document with the customer and lines of the saved one; its save
+    ''' gives it a number of its own and leaves the first document as it was.
+    ''' </summary>
+    <Fact>
+    Public Sub Copy_OpensAnUnsavedCopyThatSavesUnderANewNumber()
+        InProgram(Sub()
+                      Dim frmM As frmMain = Begin("EmailReminder=0")
+                      AddItem(1, "W-100", "Widget", 100, 5, 60)
+                      Dim frm As Form = NewQuote(frmM, 48000, "W-100")
+                      TypeInCell(frm, 0, "quantity_quote", "2")
+                      ClickTool(frm, "Save")
+
+                      ClickTool(frm, "Copy")
+                      Dim frmCopy As Form = ShownForm("frmQuote")
+                      Assert.NotSame(frm, frmCopy)
+                      Assert.Equal("0", Find(frmCopy, "lblQuoteId").Text)
+                      Assert.Equal("Sample Company", Find(frmCopy, "lblCompany").Text)
+                      Assert.Equal({"Widget", "2"}, {Cell(frmCopy, 0, "description"), Cell(frmCopy, 0, "quantity_quote")})
+                      Assert.Equal("Total: $200.00", Find(frmCopy, "lblQuoteTotal").Text)
+
+                      ClickTool(frmCopy, "Save")
+                      Assert.Equal("48002.1.01", Find(frmCopy, "lblQuoteId").Text)
+                      Assert.Equal(New String() {"48001.1.01", "48002.1.01"}, Rows("SELECT quote_id FROM tbQuotes WHERE [description] = 'Widget' AND nQuantity = 2 ORDER BY quote_id").Select(Function(r) r(0).ToString()))
+                  End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Delete, confirmed, removes the saved document with its audit rows and its reminder; an
+    ''' unsaved document cannot be deleted.
+    ''' </summary>
+    <Fact>
+    Public Sub Delete_RemovesTheSavedDocument()
+        InProgram(Sub()
+                      Dim frmM As frmMain = Begin()
+                      AddItem(1, "W-100", "Widget", 100, 5, 60)
+                      Dim frm As Form = NewQuote(frmM, 49000, "W-100")
+                      ClickTool(frm, "Delete / Reverse")
+                      Assert.Equal("The current  has not been saved.  Please try again.", Messages.Single())
+                      Messages.Clear()
+                      ClickTool(frm, "Save")
+                      Assert.Single(Rows("SELECT quote_id FROM Appointment WHERE quote_id = '49001.1.01'"))
+
+                      ClickTool(frm, "Delete / Reverse")
+
+                      Assert.Equal({"Would you like to Delete Quote # 49001.1.01?", "Successfully deleted Quote # 49001.1.01."}, Messages)
+                      Messages.Clear()
+                      Assert.Equal("0", Find(frm, "lblQuoteId").Text)
+                      Assert.Empty(Rows("SELECT id FROM tbQuotes"))
+                      Assert.Empty(Rows("SELECT quote_id FROM Appointment"))
+                  End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Modules &gt; Create Invoice... makes an invoice of the active saved document: an invoice row
+    ''' for its customer and a copy of its lines under the invoice, which opens labelled as the
+    ''' invoice; the document itself keeps its lines.
+    ''' </summary>
+    <Fact>
+    Public Sub Invoice_CreatedFromTheActiveDocument()
+        InProgram(Sub()
+                      BeforeLogin("UPDATE tbPermissions SET can_quickbooks = 0")
+                      Dim frmM As frmMain = Begin("EmailReminder=0")
+                      AddItem(1, "W-100", "Widget", 100, 5, 60)
+                      Dim frm As Form = NewQuote(frmM, 50000, "W-100")
+                      ClickTool(frm, "Save")
+
+                      WhileShown("frmInvPOSelect", Sub() ClickMenu(frmM, "Modules", "Create Invoice..."),
+                                 Sub(dlg)
+                                     Assert.Equal("Create New Invoice", Find(dlg, "RadioButton1").Text)
+                                     CType(Find(dlg, "RadioButton1"), RadioButton).Checked = True
+                                     CType(Find(dlg, "cmdSend"), Button).PerformClick()
+                                 End Sub)
+
+                      Dim rowInvoice As DataRow = Rows("SELECT id, quote_id, cust_id, nRefQuoteStatus_Id, nPaid FROM tbInvoices").Single()
+                      Assert.Equal(New Object() {1L, "50001.1.01", 1L, 4L, 0L}, rowInvoice.ItemArray)
+                      Assert.Equal(New String() {"0", "1"}, Rows("SELECT bInvoice FROM tbQuotes WHERE quote_id = '50001.1.01' ORDER BY bInvoice").Select(Function(r) r(0).ToString()))
+                      Dim frmInvoice As Form = ShownForm("frmQuote")
+                      Assert.NotSame(frm, frmInvoice)
+                      Assert.Equal({"50001.1.01", "Invoice #", "1", "Invoiced"}, {Find(frmInvoice, "lblQuoteId").Text, Find(frmInvoice, "lblInvoiceNumber").Text, Find(frmInvoice, "txtInvoiceNumber").Text, Find(frmInvoice, "lblInvoiced").Text})
+                      Assert.Equal("Widget", Cell(frmInvoice, 0, "description"))
+                  End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Reversing an invoice (its Delete / Reverse button) puts its lines' quantities back into the
+    ''' stock once and marks the invoice reversed.
+    ''' </summary>
+    <Fact>
+    Public Sub Invoice_ReverseRestocksItsLines()
+        InProgram(Sub()
+                      BeforeLogin("UPDATE tbPermissions SET can_quickbooks = 0")
+                      Dim frmM As frmMain = Begin("EmailReminder=0")
+                      AddItem(1, "W-100", "Widget", 100, 5, 60)
+                      Dim frm As Form = NewQuote(frmM, 51000, "W-100")
+                      TypeInCell(frm, 0, "quantity_quote", "3")
+                      ClickTool(frm, "Save")
+                      frmM.AddInvoice(True, True, "")
+                      Dim frmInvoice As Form = ShownForm("frmQuote")
+
+                      ClickTool(frmInvoice, "Delete / Reverse")
+
+                      Assert.Equal({"Would you like to Reverse Invoice # 1?", "Successfully reversed Invoice # 1 and replenished the Inventory." & vbCrLf & vbCrLf & "You may use the {Copy} feature to create a new transaction with the correct detail."}, Messages)
+                      Messages.Clear()
+                      Assert.Equal("REVERSED", Find(frmInvoice, "lblInvoiced").Text)
+                      Assert.Equal(8.0, CDbl(Rows("SELECT [quantity] FROM tbInventory WHERE id = 1").Single()(0)))
+                      Assert.Equal("1", Rows("SELECT bReversed FROM tbInvoices WHERE id = 1").Single()(0).ToString())
+                  End Sub)
+    End Sub
+End Class
