@@ -136,8 +136,8 @@ Public Class QuoteJobTests
         Pump(50)
     End Sub
 
-    ''' <summary>The text of a PDF file, page after page.</summary>
-    Private Shared Function PdfText(ByVal sFile As String) As String
+    ''' <summary>The text of a PDF file, page after page (poppler's pdftotext).</summary>
+    Friend Shared Function PdfText(ByVal sFile As String) As String
         Dim oStart As New Diagnostics.ProcessStartInfo("pdftotext", "-layout """ & sFile & """ -")
         oStart.UseShellExecute = False
         oStart.RedirectStandardOutput = True
