@@ -70,11 +70,24 @@ Public Class QuoteJobTests
     End Sub
 
     ''' <summary>
+    ''' Numbers the next documents after nLastNumber, and removes the files of such documents that
+    ''' an earlier run left beside the program.
+    ''' </summary>
+    Private Shared Sub SetNumbering(ByVal nLastNumber As Integer)
+        globalClass.ExecuteParameterSQL("UPDATE refQuoteMax_Mask SET nMax = ?", nLastNumber)
+        If Directory.Exists(QuoteFile("")) Then
+            For Each sFile As String In Directory.GetFiles(QuoteFile(""), "q-" & (nLastNumber \ 1000) & "*")
+                File.Delete(sFile)
+            Next
+        End If
+    End Sub
+
+    ''' <summary>
     ''' Opens the quote window (module list) for a new document numbered after nLastNumber, picks
     ''' the seeded customer and adds the inventory items of those item numbers from the search.
     ''' </summary>
     Private Shared Function NewQuote(ByVal frmM As frmMain, ByVal nLastNumber As Integer, ByVal ParamArray arrItems() As String) As Form
-        globalClass.ExecuteParameterSQL("UPDATE refQuoteMax_Mask SET nMax = ?", nLastNumber)
+        SetNumbering(nLastNumber)
         ClickModule(frmM, "Quotes")
         Dim frm As Form = ShownForm("frmQuote")
         WhileShown("frmSearch_Customer", Sub() Click(Find(frm, "pictQuoteCustSelect")), Sub(dlg) Pick(dlg, "Sample Company"))
@@ -485,6 +498,34 @@ Public Class QuoteJobTests
                       Assert.Equal("REVERSED", Find(frmInvoice, "lblInvoiced").Text)
                       Assert.Equal(8.0, CDbl(Rows("SELECT [quantity] FROM tbInventory WHERE id = 1").Single()(0)))
                       Assert.Equal("1", Rows("SELECT bReversed FROM tbInvoices WHERE id = 1").Single()(0).ToString())
+                  End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' The quote basket: an inventory item added to it (Inventory menu) and the customer's Start
+    ''' Quote (Customer menu) open a new document for that customer with the basket's item,
+    ''' which then saves as any document.
+    ''' </summary>
+    <Fact>
+    Public Sub Basket_StartsADocumentForTheCustomerWithTheBasketItems()
+        InProgram(Sub()
+                      Dim frmM As frmMain = Begin()
+                      AddItem(1, "W-100", "Widget", 100, 5, 60)
+                      SetNumbering(52000)
+                      ClickModule(frmM, "Inventory")
+                      ' The user clicks into the item's window, which gives the Inventory menu its commands.
+                      GetType(Control).GetMethod("OnGotFocus", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ShownForm("frmInventory"), New Object() {EventArgs.Empty})
+                      ClickMenu(frmM, "Inventory", "Add Item to Quote Basket")
+                      ClickModule(frmM, "Customers")
+                      ShownForm("frmCustomer")
+                      ClickMenu(frmM, "Customer", "Start Quote for Customer")
+
+                      Dim frm As Form = ShownForm("frmQuote")
+                      Assert.Equal("Sample Company", Find(frm, "lblCompany").Text)
+                      Assert.Equal({"1", "Widget", "100"}, {Cell(frm, 0, "inv_id"), Cell(frm, 0, "description"), Cell(frm, 0, "price_as_is")})
+                      Assert.Equal("Total: $100.00", Find(frm, "lblQuoteTotal").Text)
+                      ClickTool(frm, "Save")
+                      Assert.Equal(New Object() {1L, 1L}, Rows("SELECT client_id, inv_id FROM tbQuotes WHERE quote_id = '52001.1.01'").Single().ItemArray)
                   End Sub)
     End Sub
 End Class
