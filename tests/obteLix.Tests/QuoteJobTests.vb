@@ -6,9 +6,10 @@ Imports obteLix
 Imports Xunit
 
 ''' <summary>
-''' The quote window's jobs, as the user does them: a document for a customer, its lines and their
-''' totals, its save (number, revision, audit, history), its documents (print file, preview, PDF),
-''' copy, delete, the invoice made from it and the invoice's reversal.
+''' The quote window's jobs, as the user does them: a document for a customer (or from the quote
+''' basket), its lines and their totals, its save (number, revision, audit, history), its documents
+''' (print file, preview, PDF), copy, delete, the invoice or purchase order made from it and the
+''' invoice's reversal.
 ''' Each test numbers its documents from a number of its own (refQuoteMax_Mask), so the documents'
 ''' files, which the program writes beside itself (Quotes\), stay apart.
 ''' </summary>
