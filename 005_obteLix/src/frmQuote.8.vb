@@ -290,8 +290,7 @@ Partial Public Class frmQuote
                     End If
 
                     sInvQuote_bTax = IIf(Not IsDBNull(DataSet_tbQuoteGrid21.Tables(0).Rows(nRow)("bTax")), DataSet_tbQuoteGrid21.Tables(0).Rows(nRow)("bTax").ToString(), "0")
-                    ' The database keeps the logical bTax as 0/1, so "1" is taxable as "True" is.
-                    If sInvQuote_bTax = "True" Or sInvQuote_bTax = "1" Then
+                    If sInvQuote_bTax = "True" Then
                         sInvQuote_bTax = 1
                     Else
                         sInvQuote_bTax = 0
@@ -892,8 +891,7 @@ Partial Public Class frmQuote
                         End If
 
                         sInvQuote_bTax = IIf(Not IsDBNull(DataSet_tbQuoteGrid21.Tables(0).Rows(nRow)("bTax")), DataSet_tbQuoteGrid21.Tables(0).Rows(nRow)("bTax").ToString(), "0")
-                        ' The database keeps the logical bTax as 0/1, so "1" is taxable as "True" is.
-                        If sInvQuote_bTax = "True" Or sInvQuote_bTax = "1" Then
+                        If sInvQuote_bTax = "True" Then
                             sInvQuote_bTax = 1
                         Else
                             sInvQuote_bTax = 0

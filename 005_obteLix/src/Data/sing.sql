@@ -1,7 +1,8 @@
 -- The program's database (Data\sing.add), as a SQLite script: the Advantage provider's stand-in
 -- (stubs/Advantage.Data.Provider) creates a missing sing.add from this file. Every table and
 -- column that the program's SQL, data rows and bindings use; then the rows that the start needs.
--- Dates and times are kept as the program's texts, logical fields as 0/1, amounts as DOUBLE
+-- Dates and times are kept as the program's texts, logical fields as 0/1 (BOOLEAN where the code reads
+-- the value back as True/False), amounts as DOUBLE
 -- (Mono.Data.Sqlite reads a column declared REAL as Single).
 
 CREATE TABLE ap_ChartOfAccounts (
@@ -663,7 +664,7 @@ CREATE TABLE tbQuotes (
   active INTEGER,
   nQuantity DOUBLE,
   nPriceModifier INTEGER,
-  bTax INTEGER,
+  bTax BOOLEAN,
   nTax DOUBLE,
   nExtendPrice DOUBLE,
   sVendorPartNo TEXT,
@@ -725,7 +726,7 @@ CREATE TABLE tbQuotes_Audit (
   active INTEGER,
   nQuantity DOUBLE,
   nPriceModifier INTEGER,
-  bTax INTEGER,
+  bTax BOOLEAN,
   nTax DOUBLE,
   nExtendPrice DOUBLE,
   sVendorPartNo TEXT,
