@@ -127,12 +127,10 @@ Partial Public Class frmCustomer
                 ' ***************************************
                 ' *** Form Entry - CUSTOMER TAB
                 ' ***************************************
-                For iCnt = 1 To (globalClass._CUST_LABELS.Rows.Count - 1)
+                For iCnt = 0 To (globalClass._CUST_LABELS.Rows.Count - 1)
 
-                    ' Row 0 is never applied: the loop runs from 1 to Count - 1, so with 30 rows
-                    ' it reads rows 1 to 29, and with one row or none it reads nothing. A null id
-                    ' or description makes CInt or CStr throw, which jumps to the empty Catch and
-                    ' skips the remaining labels and the three loads below.
+                    ' A null id or description makes CInt or CStr throw, which jumps to the empty
+                    ' Catch and skips the remaining labels and the three loads below.
                     lFldNum = CInt(globalClass._CUST_LABELS.Rows(iCnt)("id"))
 
                     sFieldName = CStr(globalClass._CUST_LABELS.Rows(iCnt)("description"))

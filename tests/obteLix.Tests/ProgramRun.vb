@@ -149,12 +149,17 @@ Public Module ProgramRun
             For Each frm As Form In OpenForms()
                 If frm.GetType().Name = mDialog AndAlso frm.Visible AndAlso frm.Modal AndAlso frm.Enabled Then
                     mDialogSeen = True
-                    Try
-                        mDialogCheck(frm)
-                    Catch ex As Exception
-                        mFaults.Add(ex)
-                    End Try
-                    frm.Close()
+                    ' The check runs from the dialog's message loop, not from this tick, so that
+                    ' the message boxes it brings up are answered while it runs.
+                    Dim frmDialog As Form = frm
+                    frm.BeginInvoke(New MethodInvoker(Sub()
+                                                          Try
+                                                              mDialogCheck(frmDialog)
+                                                          Catch ex As Exception
+                                                              mFaults.Add(ex)
+                                                          End Try
+                                                          frmDialog.Close()
+                                                      End Sub))
                 End If
             Next
         Finally
