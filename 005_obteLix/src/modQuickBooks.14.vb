@@ -179,9 +179,8 @@ Partial Module modQuickBooks
             End If
             invoiceAdd.TermsRef.ListID.SetValue(sTerms_ListId.ToString)
             invoiceAdd.TermsRef.FullName.SetValue(sTerms_Desc.ToString)
-            ' CDate throws on a DBNull due date. The failure is caught by the outer Catch, and the
-            ' invoice is not sent.
-            If rsInv.Tables(0).Rows(0).Item("dt_Due") Is Nothing = False Then
+            ' Without a due date, today's date (with no time part) is used instead.
+            If IsDBNull(rsInv.Tables(0).Rows(0).Item("dt_Due")) = False Then
                 invoiceAdd.DueDate.SetValue(CDate(rsInv.Tables(0).Rows(0).Item("dt_Due")))
             Else
                 invoiceAdd.DueDate.SetValue(CDate(FormatDateTime(Now, DateFormat.ShortDate)))

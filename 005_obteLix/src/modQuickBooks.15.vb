@@ -190,7 +190,7 @@ Partial Module modQuickBooks
             invoiceMod.TermsRef.ListID.SetValue(sTerms_ListId.ToString)
             invoiceMod.TermsRef.FullName.SetValue(sTermsDescription.ToString)
 
-            If Not oRst.Tables(0).Rows(0)("dt_Due") Is Nothing Then
+            If Not IsDBNull(oRst.Tables(0).Rows(0)("dt_Due")) Then
                 ' Without a due date, today's date (with no time part) is used instead.
                 invoiceMod.DueDate.SetValue(CDate(oRst.Tables(0).Rows(0)("dt_Due")))
             Else

@@ -1,0 +1,166 @@
+Imports System.IO
+Imports System.Xml.Linq
+Imports obteLix
+Imports Xunit
+
+''' <summary>
+''' The QuickBooks link's jobs (Admin > QuickBooks > QuickBooks Manager..., and the invoice sent
+''' when one is created), against a company file of the QuickBooks stand-in that the test writes
+''' and names in QBFC_COMPANY_FILE (the file QuickBooks has open).
+''' </summary>
+Public Class QuickBooksJobTests
+    Private Shared Function CompanyFile(ByVal sRecords As String) As String
+        Dim sFile As String = Path.Combine(Folder, "company.xml")
+        File.WriteAllText(sFile, "<QBCompany NextID=""100"">" & sRecords & "</QBCompany>")
+        Environment.SetEnvironmentVariable("QBFC_COMPANY_FILE", sFile)
+        Return sFile
+    End Function
+
+    Private Shared Function Rows(ByVal sSQL As String, ByVal ParamArray arrValues() As Object) As DataRow()
+        Return globalClass.FillParameterDataSet(sSQL, "t", arrValues).Tables(0).Rows.Cast(Of DataRow)().ToArray()
+    End Function
+
+    ''' <summary>Runs job in the QuickBooks Manager, opened from the main window's menu.</summary>
+    Private Shared Sub InManager(ByVal job As Action(Of Form))
+        Dim frmM As frmMain = MainWindow()
+        WhileShown("frmQBManager", Sub() ClickMenu(frmM, "Admin", "QuickBooks", "QuickBooks Manager..."), job)
+    End Sub
+
+    Private Shared Sub TakeQuestion(ByVal sStart As String)
+        Assert.StartsWith(sStart, Messages(0))
+        Messages.RemoveAt(0)
+    End Sub
+
+    ''' <summary>
+    ''' Import Customers brings every active top-level customer into the customer table, the
+    ''' first one listed too; jobs (sub-customers) and inactive customers stay out.
+    ''' </summary>
+    <Fact>
+    Public Sub ImportCustomers_BringsEveryActiveCustomer()
+        InProgram(Sub()
+                      CompanyFile(Customer("C1", "Abbott Supply", "Ann", "Abbott", "Austin", "TX") &
+                                  Customer("C2", "Baker Tools", "Bob", "Baker", "Boston", "MA") &
+                                  "<Customer><ListID>C3</ListID><Name>Job 1</Name><FullName>Baker Tools:Job 1</FullName><ParentRef><ListID>C2</ListID><FullName>Baker Tools</FullName></ParentRef></Customer>" &
+                                  "<Customer><ListID>C4</ListID><Name>Carter Co</Name><FullName>Carter Co</FullName><IsActive>false</IsActive></Customer>" &
+                                  Customer("C5", "Dunn Ltd", "Dora", "Dunn", "Denver", "CO") &
+                                  Customer("C6", "Evans Corp", "Eve", "Evans", "Eugene", "OR") &
+                                  Customer("C7", "Fox LLC", "Fred", "Fox", "Fresno", "CA"))
+                      InManager(Sub(frm)
+                                    CType(Find(frm, "ImageButton3"), Button).PerformClick()
+                                    TakeQuestion("Are you sure that you want to synchronize all Customer records from QuickBooks?")
+                                End Sub)
+                      Dim arrImported = Rows("SELECT quickbooks_id, client_name, contact_name, address_city, address_state, employee_id FROM tbClientInfo WHERE quickbooks_id IS NOT NULL ORDER BY quickbooks_id")
+                      Assert.Equal(New String() {"C1", "C2", "C5", "C6", "C7"}, arrImported.Select(Function(r) CStr(r(0))))
+                      Assert.Equal(New Object() {"C1", "Abbott Supply", "Ann Abbott", "Austin", "TX", 1L}, arrImported(0).ItemArray)
+                  End Sub)
+    End Sub
+
+    Private Shared Function Customer(ByVal sListId As String, ByVal sName As String, ByVal sFirst As String, ByVal sLast As String, ByVal sCity As String, ByVal sState As String) As String
+        Return String.Format("<Customer><ListID>{0}</ListID><EditSequence>1</EditSequence><Name>{1}</Name><FullName>{1}</FullName><CompanyName>{1}</CompanyName>" &
+                             "<FirstName>{2}</FirstName><LastName>{3}</LastName><BillAddress><City>{4}</City><State>{5}</State></BillAddress><IsActive>true</IsActive></Customer>",
+                             sListId, sName, sFirst, sLast, sCity, sState)
+    End Function
+
+    ''' <summary>
+    ''' Import Inventory Items asks for each of the five item kinds and brings their items into
+    ''' the inventory table with their kind.
+    ''' </summary>
+    <Fact>
+    Public Sub ImportItems_BringsTheFiveItemKinds()
+        InProgram(Sub()
+                      CompanyFile("<ItemInventory><ListID>I1</ListID><Name>Drill</Name><FullName>Drill</FullName></ItemInventory>" &
+                                  "<ItemService><ListID>I2</ListID><Name>Repair</Name><FullName>Repair</FullName></ItemService>" &
+                                  "<ItemNonInventory><ListID>I3</ListID><Name>Gloves</Name><FullName>Gloves</FullName></ItemNonInventory>" &
+                                  "<ItemInventoryAssembly><ListID>I4</ListID><Name>Tool Kit</Name><FullName>Tool Kit</FullName></ItemInventoryAssembly>" &
+                                  "<ItemOtherCharge><ListID>I5</ListID><Name>Freight</Name><FullName>Freight</FullName></ItemOtherCharge>")
+                      InManager(Sub(frm)
+                                    Dim oButton As ToolStripItem = CType(Find(frm, "C1ToolBar1"), ToolStrip).Items.Cast(Of ToolStripItem)().Single(Function(i) i.Text = "Import Inventory Items")
+                                    oButton.PerformClick()
+                                    For Each sKind As String In {"Parts", "Services", "Non-Part", "Assembly", "Other Charge"}
+                                        TakeQuestion("Are you sure that you want to synchronize all Inventory [" & sKind & "] Item List from QuickBooks?")
+                                    Next
+                                End Sub)
+                      Dim arrImported = Rows("SELECT quickbooks_id, [description], ap_Description FROM tbInventory WHERE quickbooks_id IS NOT NULL ORDER BY quickbooks_id")
+                      Assert.Equal(New String() {"I1 Drill Inventory Part", "I2 Repair Service", "I3 Gloves Non-inventory Part", "I4 Tool Kit Inventory Assembly", "I5 Freight Other Charge"},
+                                   arrImported.Select(Function(r) String.Join(" ", r.ItemArray)))
+                  End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Import Chart of Accounts brings each account with its type and balance into the chart of
+    ''' accounts.
+    ''' </summary>
+    <Fact>
+    Public Sub ImportChartOfAccounts_BringsEachAccount()
+        InProgram(Sub()
+                      CompanyFile("<Account><ListID>A1</ListID><Name>Sales</Name><FullName>Sales</FullName><AccountType>atIncome</AccountType><Balance>1250.5</Balance><Desc>Sales income</Desc></Account>" &
+                                  "<Account><ListID>A2</ListID><Name>Inventory Asset</Name><FullName>Inventory Asset</FullName><AccountType>atOtherCurrentAsset</AccountType><Balance>300</Balance></Account>")
+                      InManager(Sub(frm)
+                                    CType(Find(frm, "ImageButton1"), Button).PerformClick()
+                                    TakeQuestion("Are you sure that you want to Import Chart of Accounts list from QuickBooks?")
+                                End Sub)
+                      Dim arrImported = Rows("SELECT t1.quickbooks_id, t1.ap_AccountName, t1.ap_Description, t1.ap_Balance, t2.ap_AccountType FROM ap_ChartOfAccounts t1 INNER JOIN ap_ChartOfAccounts_Type t2 ON t1.ap_TypeId = t2.id ORDER BY t1.quickbooks_id")
+                      Assert.Equal(New String() {"A1 Sales Sales income 1250.5 Income", "A2 Inventory Asset  300 OtherCurrentAsset"},
+                                   arrImported.Select(Function(r) String.Join(" ", r.ItemArray)))
+                  End Sub)
+    End Sub
+    ''' <summary>
+    ''' Runs Modules > Create Invoice... on the quote document shown: Create New Invoice, or Edit
+    ''' Invoice (the document's invoice, picked in the list of invoices).
+    ''' </summary>
+    Private Shared Sub InvoiceChoice(ByVal frmM As frmMain, ByVal bCreate As Boolean)
+        WhileShown("frmInvPOSelect", Sub() ClickMenu(frmM, "Modules", "Create Invoice..."),
+                   Sub(frm)
+                       If bCreate Then
+                           CType(Find(frm, "RadioButton1"), RadioButton).Checked = True
+                           CType(Find(frm, "cmdSend"), Button).PerformClick()
+                       Else
+                           CType(Find(frm, "radioEdit"), RadioButton).Checked = True
+                           WhileShown("frmSearch_Invoices", Sub() CType(Find(frm, "cmdSend"), Button).PerformClick(),
+                                      Sub(frmSearch) CType(Find(frmSearch, "cmdOK"), Button).PerformClick())
+                       End If
+                   End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' An invoice created from a saved quote document (Modules > Create Invoice...) is offered
+    ''' to QuickBooks at once; with no terms and ship method (which no window of the program sets)
+    ''' the send is refused. Given them, Edit Invoice offers it again, and Yes adds it to
+    ''' QuickBooks with its customer, sales rep and item, and the invoice keeps its transaction id.
+    ''' </summary>
+    <Fact>
+    Public Sub SendInvoice_FromTheInvoicePromptAddsItToQuickBooks()
+        InProgram(Sub()
+                      Dim sCompany As String = CompanyFile("<Account><ListID>A1</ListID><Name>Inventory Asset</Name><FullName>Inventory Asset</FullName><AccountType>atOtherCurrentAsset</AccountType></Account>" &
+                                                           "<Account><ListID>A2</ListID><Name>Cost of Goods Sold</Name><FullName>Cost of Goods Sold</FullName><AccountType>atCostOfGoodsSold</AccountType></Account>" &
+                                                           "<Account><ListID>A3</ListID><Name>Sales</Name><FullName>Sales</FullName><AccountType>atIncome</AccountType></Account>" &
+                                                           "<SalesTaxCode><ListID>T1</ListID><EditSequence>1</EditSequence><Name>Tax</Name><FullName>Tax</FullName><IsTaxable>true</IsTaxable></SalesTaxCode>")
+                      Dim frmM As frmMain = MainWindow()
+                      ' The chart of accounts as imported, with the default accounts chosen.
+                      globalClass.ExecuteParameterSQL("INSERT INTO ap_ChartOfAccounts (quickbooks_id, ap_Active, ap_AccountName, ap_TypeName, ap_AccountType_Setting) VALUES ('A1', 1, 'Inventory Asset', 'OtherCurrentAsset', 1), ('A2', 1, 'Cost of Goods Sold', 'CostOfGoodsSold', 2), ('A3', 1, 'Sales', 'Income', 3)")
+                      globalClass.ExecuteParameterSQL("INSERT INTO tbInventory (id, item_num, [description], item_type, quantity, price_as_is) VALUES (5, 'D-1', 'Drill', 1, 10, 25)")
+                      globalClass.ExecuteParameterSQL("INSERT INTO tbQuotes (inv_id, quote_id, client_id, item_num, [description], price_as_is, nQuantity, nExtendPrice) VALUES (5, '10001', 1, 'D-1', 'Drill', 25, 2, 50)")
+                      globalClass.ExecuteParameterSQL("INSERT INTO refInvoiceTerms (id, sDescription) VALUES (1, 'Net 30')")
+                      globalClass.ExecuteParameterSQL("INSERT INTO refInvoiceShip (id, sDescription) VALUES (1, 'UPS Ground')")
+                      frmM.OpenChildForm("Quotes", "Open", "10001", "")
+
+                      InvoiceChoice(frmM, True)
+                      TakeQuestion("Send Invoice #1 to QuickBooks?")
+                      TakeQuestion("There were problems sending Invoice.")
+                      Assert.Empty(XDocument.Load(sCompany).Root.Elements("Invoice"))
+
+                      globalClass.ExecuteParameterSQL("UPDATE tbInvoices SET terms_id = 1, shipping_id = 1 WHERE id = 1")
+                      InvoiceChoice(frmM, False)
+                      TakeQuestion("Send Invoice #1 to QuickBooks?")
+                      Dim xCompany As XElement = XDocument.Load(sCompany).Root
+                      Dim xInvoice As XElement = xCompany.Elements("Invoice").Single()
+                      Assert.Equal("10001", CStr(xInvoice.Element("RefNumber")))
+                      Assert.Equal("Sample Contact", CStr(xInvoice.Element("CustomerRef").Element("FullName")))
+                      Assert.Equal("Net 30", CStr(xInvoice.Element("TermsRef").Element("FullName")))
+                      Dim xLine As XElement = xInvoice.Element("InvoiceLines").Elements("InvoiceLine").Single()
+                      Assert.Equal(New String() {"Drill", "2", "25"}, {CStr(xLine.Element("ItemRef").Element("FullName")), CStr(xLine.Element("Quantity")), CStr(xLine.Element("Rate"))})
+                      Assert.Equal(CStr(xInvoice.Element("TxnID")), Rows("SELECT quickbooks_id FROM tbInvoices WHERE id = 1")(0)(0))
+                      Assert.Equal(CStr(xCompany.Elements("Customer").Single().Element("ListID")), Rows("SELECT quickbooks_id FROM tbClientInfo WHERE id = 1")(0)(0))
+                  End Sub)
+    End Sub
+End Class
