@@ -169,7 +169,7 @@ Partial Public Class frmEbay
                     l_quantity = CStr(n_ds.Tables(0).Rows(0).Item("quantity"))
                 End If
 
-                If n_ds.Tables(0).Rows(0).Item("cat_id") Is Nothing Then
+                If IsDBNull(n_ds.Tables(0).Rows(0).Item("cat_id")) Then
                     l_cat_id = ""
                 Else
                     ' A category id of zero or less counts as no category, so the category label
@@ -181,7 +181,7 @@ Partial Public Class frmEbay
                     End If
                 End If
 
-                If n_ds.Tables(0).Rows(0).Item("subcat_id") Is Nothing Then
+                If IsDBNull(n_ds.Tables(0).Rows(0).Item("subcat_id")) Then
                     l_subcat_id = ""
                 Else
                     If n_ds.Tables(0).Rows(0).Item("subcat_id") > 0 Then
