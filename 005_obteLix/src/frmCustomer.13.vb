@@ -193,6 +193,7 @@ Partial Public Class frmCustomer
                 AddToActivityGrid(CLng(txtClientId.Text))
             Else
                 ClearCustomerFields()
+                BlankBoundFields()
             End If
             Results_Numbering(1, "First")
             If Not txtCompany1.Text Is Nothing Then

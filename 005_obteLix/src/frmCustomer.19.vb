@@ -92,6 +92,17 @@ Partial Public Class frmCustomer
     End Sub
 
     ''' <summary>
+    ''' Blanks the boxes bound to the customer rows when a search leaves none: Windows blanks a
+    ''' bound box once its list is empty, Mono's binding leaves the last customer's values in it
+    ''' (its number, which the toolbar's Quote and the tabs then use).
+    ''' </summary>
+    Private Sub BlankBoundFields()
+        For Each oBinding As Binding In Me.BindingContext(DataSet_Cust461, "tbClientInfo").Bindings
+            If TypeOf oBinding.Control Is TextBoxBase Then oBinding.Control.Text = ""
+        Next
+    End Sub
+
+    ''' <summary>
     ''' Keeps the changes made to the record left behind: they stay in the data set, marked to be
     ''' saved with the next save (which sends every changed row).
     ''' </summary>

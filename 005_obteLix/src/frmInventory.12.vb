@@ -387,7 +387,7 @@ Partial Public Class frmInventory
                         arrInvQuote = String.Concat(arrInvQuote, ",", sValue.ToString)
                     End If
                 Else
-                    If InStr(arrInvQuote, sValue.ToString) = 0 Then
+                    If arrInvQuote <> sValue.ToString Then
                         arrInvQuote = arrInvQuote & "," & sValue.ToString
                         bAddItem = True
                     Else

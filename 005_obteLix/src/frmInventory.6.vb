@@ -1,7 +1,9 @@
 Partial Public Class frmInventory
     Inherits System.Windows.Forms.Form
 
-    Private Sub Form_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.GotFocus
+    ' A window in its tab page gets no GotFocus as it first opens (its own field takes the focus
+    ' while it loads), so this also runs when it is first shown.
+    Private Sub Form_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.GotFocus, MyBase.Shown
         Dim sArray() As String
         Try
             If Not (DS_tmpINV Is Nothing) Then

@@ -1,0 +1,298 @@
+Imports obteLix
+Imports Xunit
+
+''' <summary>
+''' The customer window's jobs as the user does them: find, show, edit and save, add, copy and
+''' delete customers, move between them, and the lists and notes kept with a customer.
+''' </summary>
+Public Class CustomerJobTests
+    Inherits UserSteps
+
+    Private Shared Sub AddCustomer(ByVal nId As Integer, ByVal sCompany As String, ByVal sContact As String)
+        Sql("INSERT INTO tbClientInfo (id, nActive, client_isactive, orig_client_id, client_name, contact_name, billto_active, shipto_active) VALUES (?, 1, 1, '0', ?, ?, 1, 0)", nId, sCompany, sContact)
+    End Sub
+
+    ''' <summary>The customer window opened from the module list, with three customers on file.</summary>
+    Private Shared Function OpenCustomers() As Form
+        Dim frmM As frmMain = MainWindow()
+        AddCustomer(2, "Acme Tools", "Bob Miller")
+        AddCustomer(3, "Zenith Supply", "Carla Diaz")
+        ClickModule(frmM, "Customers")
+        Return ShownForm("frmCustomer")
+    End Function
+
+    <Fact>
+    Public Sub Find_ByNameShowsTheMatchingCustomer()
+        InProgram(Sub()
+                      Dim frm As Form = OpenCustomers()
+                      Assert.Equal("Results: 1 of 3", Find(frm, "txtResults").Text)
+                      TypeIn(frm, "txtClientName", "Miller")
+                      Click(frm, "pictClientFind")
+                      Assert.Equal("2", Find(frm, "txtClientId").Text)
+                      Assert.Equal("Bob Miller", Find(frm, "txtClientName").Text)
+                      Assert.Equal("Acme Tools", Find(frm, "txtCompany1").Text)
+                      Assert.Equal("Results: 1 of 1", Find(frm, "txtResults").Text)
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Navigate_ButtonsMoveThroughTheCustomers()
+        InProgram(Sub()
+                      Dim frm As Form = OpenCustomers()
+                      Click(frm, "Button4")
+                      Assert.Equal(New String() {"3", "Carla Diaz", "Results: 3 of 3"}, {Find(frm, "txtClientId").Text, Find(frm, "txtClientName").Text, Find(frm, "txtResults").Text})
+                      Click(frm, "Button2")
+                      Assert.Equal(New String() {"2", "Bob Miller", "Results: 2 of 3"}, {Find(frm, "txtClientId").Text, Find(frm, "txtClientName").Text, Find(frm, "txtResults").Text})
+                      Click(frm, "Button1")
+                      Assert.Equal(New String() {"1", "Sample Contact", "Results: 1 of 3"}, {Find(frm, "txtClientId").Text, Find(frm, "txtClientName").Text, Find(frm, "txtResults").Text})
+                      Click(frm, "Button3")
+                      Assert.Equal(New String() {"2", "Bob Miller", "Results: 2 of 3"}, {Find(frm, "txtClientId").Text, Find(frm, "txtClientName").Text, Find(frm, "txtResults").Text})
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub EditAndSave_StoresTheChangedFields()
+        InProgram(Sub()
+                      Dim frm As Form = OpenCustomers()
+                      Click(frm, "Button3")
+                      TypeIn(frm, "txtTitle", "Buyer")
+                      ClickTab(frm, "tabCustMain2", "tabInfo2")
+                      TypeIn(frm, "txtCity", "Springfield")
+                      ClickTool(frm, "Save")
+                      Dim oRow As DataRow = Rows("SELECT contact_title, address_city, contact_name FROM tbClientInfo WHERE id = 2").Single()
+                      Assert.Equal(New Object() {"Buyer", "Springfield", "Bob Miller"}, oRow.ItemArray)
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub New_AddsACustomerThatIsSavedWithItsName()
+        InProgram(Sub()
+                      Dim frm As Form = OpenCustomers()
+                      ClickTool(frm, "New")
+                      Assert.Equal("4", Find(frm, "txtClientId").Text)
+                      Assert.Equal("", Find(frm, "txtClientName").Text)
+                      TypeIn(frm, "txtClientName", "Dana White")
+                      ClickTool(frm, "Save")
+                      Assert.Equal("Dana White", Rows("SELECT contact_name FROM tbClientInfo WHERE id = 4").Single()(0))
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Copy_MakesANewCustomerFromTheShownOne()
+        InProgram(Sub()
+                      Dim frm As Form = OpenCustomers()
+                      Click(frm, "Button3")
+                      ClickTool(frm, "Copy")
+                      Assert.Equal("4", Find(frm, "txtClientId").Text)
+                      Assert.Equal(New Object() {"Acme Tools", "Bob Miller"}, Rows("SELECT client_name, contact_name FROM tbClientInfo WHERE id = 4").Single().ItemArray)
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Delete_AsksThenRemovesTheCustomer()
+        InProgram(Sub()
+                      Dim frm As Form = OpenCustomers()
+                      Click(frm, "Button4")
+                      ClickTool(frm, "Delete")
+                      Assert.Equal("Would you like to Delete Customer selected?", TakeMessage())
+                      Assert.Empty(Rows("SELECT id FROM tbClientInfo WHERE id = 3"))
+                      Assert.Equal("Results: 2 of 2", Find(frm, "txtResults").Text)
+                  End Sub)
+    End Sub
+    <Fact>
+    Public Sub GlobalSearch_TheMainWindowsFindBoxOpensTheChosenCustomer()
+        InProgram(Sub()
+                      Dim frmM As frmMain = MainWindow()
+                      AddCustomer(2, "Acme Tools", "Bob Miller")
+                      AddCustomer(3, "Zenith Supply", "Carla Diaz")
+                      TypeIn(frmM, "txtInputBox", "Diaz")
+                      InDialog("frmSearch_Customer", Sub() Press(frmM, "txtInputBox", Keys.Enter),
+                               Sub(dlg)
+                                   Dim lvw As ListView = CType(Find(dlg, "lvwResults"), ListView)
+                                   Assert.Equal(New String() {"3"}, lvw.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
+                                   lvw.Items(0).Selected = True
+                                   Click(dlg, "cmdOK")
+                               End Sub)
+                      Dim frm As Form = ShownForm("frmCustomer")
+                      Assert.Equal(New String() {"3", "Carla Diaz", "Results: 1 of 1"}, {Find(frm, "txtClientId").Text, Find(frm, "txtClientName").Text, Find(frm, "txtResults").Text})
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Email_AddedInThePopupBecomesTheCustomersAddress()
+        InProgram(Sub()
+                      Dim frm As Form = OpenCustomers()
+                      Click(frm, "Button3")
+                      InDialog("frmAddEmail_Popup", Sub() Click(frm, "pictEmailAdd"),
+                               Sub(dlg)
+                                   TypeIn(dlg, "txtAdd", "bob@acme.test")
+                                   Click(dlg, "Button1")
+                                   CType(Find(dlg, "ListBox1"), ListBox).SelectedIndex = 0
+                                   Click(dlg, "cmdOK")
+                               End Sub)
+                      Assert.Equal("bob@acme.test", Find(frm, "txtEmail").Text)
+                      Assert.Equal(New Object() {2L, "bob@acme.test"}, Rows("SELECT client_id, email_address FROM tbClientEmails").Single().ItemArray)
+                      ClickTool(frm, "Save")
+                      Assert.Equal("bob@acme.test", Rows("SELECT contact_email FROM tbClientInfo WHERE id = 2").Single()(0))
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Website_AddedInThePopupBecomesTheCustomersWebsite()
+        InProgram(Sub()
+                      Dim frm As Form = OpenCustomers()
+                      Click(frm, "Button3")
+                      InDialog("frmAddWebsite_Popup", Sub() Click(frm, "pictWebsiteAdd"),
+                               Sub(dlg)
+                                   TypeIn(dlg, "txtAdd", "www.acme.test")
+                                   Click(dlg, "Button1")
+                                   CType(Find(dlg, "ListBox1"), ListBox).SelectedIndex = 0
+                                   Click(dlg, "cmdOK")
+                               End Sub)
+                      Assert.Equal("www.acme.test", Find(frm, "txtWebsite").Text)
+                      Assert.Equal(New Object() {2L, "www.acme.test"}, Rows("SELECT client_id, website_address FROM tbClientWebsites").Single().ItemArray)
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Address_EditedInTheAddressBookFillsTheCustomersAddress()
+        InProgram(Sub()
+                      Dim frm As Form = OpenCustomers()
+                      Click(frm, "Button3")
+                      ClickTab(frm, "tabCustMain2", "tabInfo2")
+                      InDialog("frmAddAddress_Popup", Sub() Click(frm, "pictAddressMaintain"),
+                               Sub(dlg)
+                                   TypeIn(dlg, "txtAddress1", "12 Main St")
+                                   TypeIn(dlg, "txtCity", "Springfield")
+                                   Click(dlg, "cmdOK")
+                               End Sub)
+                      Assert.Equal("Updates have been applied successfully.", TakeMessage())
+                      Assert.Equal(New String() {"12 Main St", "Springfield"}, {Find(frm, "txtAddress1").Text, Find(frm, "txtCity").Text})
+                      Assert.Equal(New Object() {"12 Main St", "Springfield", 1L}, Rows("SELECT address_line_a, address_city, nType FROM tbClientAddresses2 WHERE client_id = 2").Single().ItemArray)
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub WantedItem_AddedInThePopupIsListedAndStored()
+        InProgram(Sub()
+                      Dim frmM As frmMain = MainWindow()
+                      Sql("INSERT INTO refInventoryCategory (id, cat_name, nRank, nTop, nActive) VALUES (1, 'Lamps', 1, 0, 1)")
+                      ClickModule(frmM, "Customers")
+                      Dim frm As Form = ShownForm("frmCustomer")
+                      ClickTab(frm, "tabCustMain2", "tabListed2")
+                      InDialog("frmAddWanted_Popup", Sub() Click(frm, "PictureBox4"),
+                               Sub(dlg)
+                                   Choose(dlg, "cboWantedCategory", "1 - Lamps")
+                                   TypeIn(dlg, "txtWantedOther", "brass desk lamp")
+                                   Click(dlg, "cmdOK")
+                               End Sub)
+                      Dim oItem As ListViewItem = CType(Find(frm, "ListView1"), ListView).Items.Cast(Of ListViewItem)().Single()
+                      Assert.Equal(New String() {"1 - Lamps", "brass desk lamp"}, {oItem.Text, oItem.SubItems(3).Text})
+                      Assert.Equal(New Object() {1L, 1L, "brass desk lamp", 1L}, Rows("SELECT client_id, cat_id, [description], sActive FROM tbClientWanted").Single().ItemArray)
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Categories_TickedInTheTreeAreSavedWithTheCustomer()
+        InProgram(Sub()
+                      Dim frmM As frmMain = MainWindow()
+                      Sql("INSERT INTO refCustomerCategory (id, custcat_name, [active]) VALUES (1, 'Dealers', 1), (2, 'Schools', 1)")
+                      Sql("INSERT INTO refCustomerSubCategory (id, custcat_id, custsubcat_name, [active]) VALUES (5, 2, 'Colleges', 1)")
+                      ClickModule(frmM, "Customers")
+                      Dim frm As Form = ShownForm("frmCustomer")
+                      ClickTab(frm, "tabCustMain2", "tabCustCat2")
+                      Dim tvw As TreeView = CType(Find(frm, "treeCustomer"), TreeView)
+                      Assert.Equal(New String() {"Dealers", "Schools"}, tvw.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+                      tvw.Nodes(1).Nodes(0).Checked = True
+                      ClickTool(frm, "Save")
+                      Assert.Equal(New String() {"2/0", "2/5"}, Rows("SELECT cat_id, subcat_id FROM tbClientCategory WHERE client_id = 1 ORDER BY subcat_id").Select(Function(r) r(0).ToString & "/" & r(1).ToString))
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub UserDefinedFields_AreSavedWithTheCustomer()
+        InProgram(Sub()
+                      Dim frm As Form = OpenCustomers()
+                      ClickTab(frm, "tabCustMain2", "tabUD2")
+                      TypeIn(frm, "txtUserDefined3", "Gold member")
+                      ClickTool(frm, "Save")
+                      Assert.Equal("Gold member", Rows("SELECT ud3 FROM tbClientInfo_UD WHERE client_id = 1").Single()(0))
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Activity_QuickAddOnTheDashboardIsListedAndStored()
+        InProgram(Sub()
+                      Dim frm As Form = OpenCustomers()
+                      Choose(frm, "C1cboAddActivity_Type", "Phone call")
+                      TypeIn(frm, "txt_QuickAdd_Subject", "Asked for a price list")
+                      TypeIn(frm, "txt_QuickAdd_Details", "Send it on Monday")
+                      Click(frm, "cmdQuickAdd")
+                      Assert.Equal(New Object() {1L, 1L, "Asked for a price list", "Send it on Monday"}, Rows("SELECT client_id, type_id, history_title, history_details FROM tbClientHistory").Single().ItemArray)
+                      Dim grd As DataGridView = CType(Find(frm, "C1True_FlexActivity"), DataGridView)
+                      Assert.Equal(1, grd.Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow))
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Activity_AddedInTheActivityDialogIsStored()
+        InProgram(Sub()
+                      Dim frm As Form = OpenCustomers()
+                      InDialog("frmEditHistory", Sub() CType(Find(frm, "C1True_FlexActivity"), Control).ContextMenu.MenuItems.Cast(Of MenuItem)().Single(Function(m) m.Text = "Add activity...").PerformClick(),
+                               Sub(dlg)
+                                   Choose(dlg, "cboType", "1: C - Phone call")
+                                   TypeIn(dlg, "txtDescription", "Called back")
+                                   Click(dlg, "cmdOK")
+                               End Sub)
+                      Assert.Equal(New Object() {1L, "Called back"}, Rows("SELECT client_id, history_title FROM tbClientHistory").Single().ItemArray)
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Reminder_ForTheNextContactGoesToTheCalendar()
+        InProgram(Sub()
+                      Dim frm As Form = OpenCustomers()
+                      CType(Find(frm, "DateTimePicker2"), DateTimePicker).Value = Today.AddDays(3)
+                      Click(frm, "pictNextContact_Calendar")
+                      Dim oRow As DataRow = Rows("SELECT cust_id, [subject], start_date FROM Appointment").Single()
+                      Assert.Equal(1L, oRow(0))
+                      Assert.Equal("Reminder for: Sample Contact", oRow(1))
+                      Assert.Equal(Today.AddDays(3), CDate(oRow(2)).Date)
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Quote_StartsADocumentForTheShownCustomer()
+        InProgram(Sub()
+                      Dim frm As Form = OpenCustomers()
+                      Click(frm, "Button3")
+                      ClickTool(frm, "Quote")
+                      Dim frmQ As Form = ShownForm("frmQuote")
+                      Assert.Equal(New String() {"2", "Bob Miller", "Acme Tools"}, {Find(frmQ, "lblCustId").Text, Find(frmQ, "lblCustomer").Text, Find(frmQ, "lblCompany").Text})
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Offline_NewCustomerIsRefusedWithoutAllocatedIds()
+        InProgram(Sub()
+                      Dim frm As Form = OpenCustomers()
+                      ClickMenu(globalClass.frm_Main, "Admin", "Go Online / Offline...")
+                      Assert.Equal("Work offline with the local copy of the data?", TakeMessage())
+                      ClickTool(frm, "New")
+                      Assert.StartsWith("Currently, you are working in offline mode.  There is not any more allocated space to add new Customers.", TakeMessage())
+                      Assert.Equal(3, Rows("SELECT id FROM tbClientInfo").Length)
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Find_WithNoMatchLeavesNoCustomerShown()
+        InProgram(Sub()
+                      Dim frm As Form = OpenCustomers()
+                      TypeIn(frm, "txtClientName", "Nobody")
+                      Click(frm, "pictClientFind")
+                      Assert.Equal(New String() {"", ""}, {Find(frm, "txtClientId").Text, Find(frm, "txtClientName").Text})
+                      Assert.EndsWith(" of 0", Find(frm, "txtResults").Text)
+                      Assert.Equal(3, Rows("SELECT id FROM tbClientInfo WHERE contact_name <> 'Nobody'").Length)
+                  End Sub)
+    End Sub
+End Class
