@@ -1,6 +1,7 @@
 Imports System.Drawing
 Imports System.IO
 Imports System.Reflection
+Imports System.Text.RegularExpressions
 Imports obteLix
 Imports Xunit
 
@@ -144,6 +145,15 @@ Public Class InventoryJobTests
                  End Sub)
     End Sub
 
+    ''' <summary>
+    ''' The program's picture folder (its settings, read at the login) is the test's own folder.
+    ''' </summary>
+    Private Shared Sub PictureFolderInTestFolder()
+        Dim sIni As String = File.ReadAllText(globalClass.gINI_FILE)
+        sIni = Regex.Replace(sIni, "(?m)^\[General\]\s*$", "[General]" & vbLf & "PictureSharedPath=" & Folder.Replace("$", "$$") & vbLf & "PictureSharedPath_Online=" & Folder.Replace("$", "$$"))
+        File.WriteAllText(globalClass.gINI_FILE, sIni)
+    End Sub
+
     ''' <summary>A red picture file of the test's own.</summary>
     Private Shared Function RedPicture(ByVal sName As String) As String
         Dim sFile As String = Path.Combine(Folder, sName)
@@ -159,9 +169,10 @@ Public Class InventoryJobTests
     <Fact>
     Public Sub Picture_AddedFromAFileIsShownAndSavedWithTheItem()
         InProgram(Sub()
+                      PictureFolderInTestFolder()
                       Dim frm As Form = OpenInventory()
                       ClickTab(frm, "tabInvMain2", "tabPictures2")
-                      Dim sName As String = "lamp" & Guid.NewGuid().ToString("N") & ".jpg"
+                      Dim sName As String = "lamp.jpg"
                       AddPicture(frm, RedPicture(sName))
                       Assert.Equal(New String() {sName}, CType(Find(frm, "pictureInvList"), ListBox).Items.Cast(Of Object)().Select(Function(o) o.ToString()))
                       Assert.NotNull(CType(Find(frm, "pictureInventory"), PictureBox).Image)
@@ -179,9 +190,10 @@ Public Class InventoryJobTests
     <Fact>
     Public Sub Picture_GreyScaleTurnsTheShownPictureGrey()
         InProgram(Sub()
+                      PictureFolderInTestFolder()
                       Dim frm As Form = OpenInventory()
                       ClickTab(frm, "tabInvMain2", "tabPictures2")
-                      AddPicture(frm, RedPicture("lamp" & Guid.NewGuid().ToString("N") & ".jpg"))
+                      AddPicture(frm, RedPicture("lamp.jpg"))
                       Dim pic As PictureBox = CType(Find(frm, "pictureInventory"), PictureBox)
                       Dim cBefore As Color = CType(pic.Image, Bitmap).GetPixel(20, 15)
                       Assert.True(cBefore.R > cBefore.G + 100)
