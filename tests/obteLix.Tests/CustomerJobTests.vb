@@ -21,6 +21,11 @@ Public Class CustomerJobTests
         Return ShownForm("frmCustomer")
     End Function
 
+    ''' <summary>The customer number, contact name and record counter the window shows.</summary>
+    Private Shared Function Shown(ByVal frm As Form) As String()
+        Return New String() {Find(frm, "txtClientId").Text, Find(frm, "txtClientName").Text, Find(frm, "txtResults").Text}
+    End Function
+
     <Fact>
     Public Sub Find_ByNameShowsTheMatchingCustomer()
         InProgram(Sub()
@@ -28,10 +33,8 @@ Public Class CustomerJobTests
                       Assert.Equal("Results: 1 of 3", Find(frm, "txtResults").Text)
                       TypeIn(frm, "txtClientName", "Miller")
                       Click(frm, "pictClientFind")
-                      Assert.Equal("2", Find(frm, "txtClientId").Text)
-                      Assert.Equal("Bob Miller", Find(frm, "txtClientName").Text)
+                      Assert.Equal(New String() {"2", "Bob Miller", "Results: 1 of 1"}, Shown(frm))
                       Assert.Equal("Acme Tools", Find(frm, "txtCompany1").Text)
-                      Assert.Equal("Results: 1 of 1", Find(frm, "txtResults").Text)
                   End Sub)
     End Sub
 
@@ -40,13 +43,13 @@ Public Class CustomerJobTests
         InProgram(Sub()
                       Dim frm As Form = OpenCustomers()
                       Click(frm, "Button4")
-                      Assert.Equal(New String() {"3", "Carla Diaz", "Results: 3 of 3"}, {Find(frm, "txtClientId").Text, Find(frm, "txtClientName").Text, Find(frm, "txtResults").Text})
+                      Assert.Equal(New String() {"3", "Carla Diaz", "Results: 3 of 3"}, Shown(frm))
                       Click(frm, "Button2")
-                      Assert.Equal(New String() {"2", "Bob Miller", "Results: 2 of 3"}, {Find(frm, "txtClientId").Text, Find(frm, "txtClientName").Text, Find(frm, "txtResults").Text})
+                      Assert.Equal(New String() {"2", "Bob Miller", "Results: 2 of 3"}, Shown(frm))
                       Click(frm, "Button1")
-                      Assert.Equal(New String() {"1", "Sample Contact", "Results: 1 of 3"}, {Find(frm, "txtClientId").Text, Find(frm, "txtClientName").Text, Find(frm, "txtResults").Text})
+                      Assert.Equal(New String() {"1", "Sample Contact", "Results: 1 of 3"}, Shown(frm))
                       Click(frm, "Button3")
-                      Assert.Equal(New String() {"2", "Bob Miller", "Results: 2 of 3"}, {Find(frm, "txtClientId").Text, Find(frm, "txtClientName").Text, Find(frm, "txtResults").Text})
+                      Assert.Equal(New String() {"2", "Bob Miller", "Results: 2 of 3"}, Shown(frm))
                   End Sub)
     End Sub
 
@@ -96,7 +99,7 @@ Public Class CustomerJobTests
                       ClickTool(frm, "Delete")
                       Assert.Equal("Would you like to Delete Customer selected?", TakeMessage())
                       Assert.Empty(Rows("SELECT id FROM tbClientInfo WHERE id = 3"))
-                      Assert.Equal("Results: 2 of 2", Find(frm, "txtResults").Text)
+                      Assert.Equal(New String() {"2", "Bob Miller", "Results: 2 of 2"}, Shown(frm))
                   End Sub)
     End Sub
     <Fact>
@@ -114,7 +117,7 @@ Public Class CustomerJobTests
                                    Click(dlg, "cmdOK")
                                End Sub)
                       Dim frm As Form = ShownForm("frmCustomer")
-                      Assert.Equal(New String() {"3", "Carla Diaz", "Results: 1 of 1"}, {Find(frm, "txtClientId").Text, Find(frm, "txtClientName").Text, Find(frm, "txtResults").Text})
+                      Assert.Equal(New String() {"3", "Carla Diaz", "Results: 1 of 1"}, Shown(frm))
                   End Sub)
     End Sub
 

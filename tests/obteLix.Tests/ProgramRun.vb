@@ -83,15 +83,24 @@ Public Module ProgramRun
             oStart.RedirectStandardError = True
             oStart.EnvironmentVariables("MONO_IOMAP") = "all"
             oStart.EnvironmentVariables("HOME") = sFolder
-            Using oProgram As Process = Process.Start(oStart)
-                Dim tOut = oProgram.StandardOutput.ReadToEndAsync()
-                Dim tErr = oProgram.StandardError.ReadToEndAsync()
-                Dim bEnded As Boolean = oProgram.WaitForExit(120000)
-                If Not bEnded Then oProgram.Kill()
-                oProgram.WaitForExit()
-                Dim sOutput As String = tOut.Result & tErr.Result
-                Assert.True(bEnded AndAlso sOutput.Contains(PassMark), If(bEnded, "", "The program did not end in 2 minutes. ") & sOutput)
-            End Using
+            Dim bEnded As Boolean
+            Dim sOutput As String = ""
+            ' Now and then a program finds no X display as it starts: it starts again, in an
+            ' empty folder.
+            For nTry As Integer = 1 To 3
+                Using oProgram As Process = Process.Start(oStart)
+                    Dim tOut = oProgram.StandardOutput.ReadToEndAsync()
+                    Dim tErr = oProgram.StandardError.ReadToEndAsync()
+                    bEnded = oProgram.WaitForExit(120000)
+                    If Not bEnded Then oProgram.Kill()
+                    oProgram.WaitForExit()
+                    sOutput = tOut.Result & tErr.Result
+                End Using
+                If Not (bEnded AndAlso sOutput.Contains("Could not open display")) Then Exit For
+                Directory.Delete(sFolder, True)
+                Directory.CreateDirectory(sFolder)
+            Next
+            Assert.True(bEnded AndAlso sOutput.Contains(PassMark), If(bEnded, "", "The program did not end in 2 minutes. ") & sOutput)
         Finally
             Try
                 Directory.Delete(sFolder, True)
