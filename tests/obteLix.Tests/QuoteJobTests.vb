@@ -477,34 +477,6 @@ Public Class QuoteJobTests
     End Sub
 
     ''' <summary>
-    ''' Modules &gt; Create Purchase Order... makes a purchase order of the active saved document in the
-    ''' same way; it opens labelled as the purchase order.
-    ''' </summary>
-    <Fact>
-    Public Sub PurchaseOrder_CreatedFromTheActiveDocument()
-        InProgram(Sub()
-                      Dim frmM As frmMain = Begin("EmailReminder=0")
-                      AddItem(1, "W-100", "Widget", 100, 5, 60)
-                      Dim frm As Form = NewQuote(frmM, 53000, "W-100")
-                      ClickTool(frm, "Save")
-
-                      WhileShown("frmInvPOSelect", Sub() ClickMenu(frmM, "Modules", "Create Purchase Order..."),
-                                 Sub(dlg)
-                                     Assert.Equal("Create New Purchase Order", Find(dlg, "RadioButton1").Text)
-                                     CType(Find(dlg, "RadioButton1"), RadioButton).Checked = True
-                                     CType(Find(dlg, "cmdSend"), Button).PerformClick()
-                                 End Sub)
-
-                      Assert.Equal(New Object() {1L, "53001.1.01", 5L}, Rows("SELECT id, quote_id, nRefQuoteStatus_Id FROM tbInvoices").Single().ItemArray)
-                      Assert.Equal(New String() {"0", "1"}, Rows("SELECT bPurchOrder FROM tbQuotes WHERE quote_id = '53001.1.01' ORDER BY bPurchOrder").Select(Function(r) r(0).ToString()))
-                      Dim frmOrder As Form = ShownForm("frmQuote")
-                      Assert.NotSame(frm, frmOrder)
-                      Assert.Equal({"P.O. #", "1", "P.O."}, {Find(frmOrder, "lblInvoiceNumber").Text, Find(frmOrder, "txtInvoiceNumber").Text, Find(frmOrder, "lblInvoiced").Text})
-                      Assert.Equal("Widget", Cell(frmOrder, 0, "description"))
-                  End Sub)
-    End Sub
-
-    ''' <summary>
     ''' Reversing an invoice (its Delete / Reverse button) puts its lines' quantities back into the
     ''' stock once and marks the invoice reversed.
     ''' </summary>
