@@ -283,7 +283,7 @@ Partial Public Class frmEmail
                 sLicenseKey = globalClass.gREGISTER_KEY
                 ' An empty licence key disables Send in bulk mode, while Send Test stays visible.
                 ' Any non-empty key enables Send.
-                If sLicenseKey.Length = 0 Then
+                If Len(sLicenseKey) = 0 Then
                     lblBulkSend.Visible = True
                     cmdSend.ForeColor = Color.White
                     cmdSend.BackColor = Color.LightCoral

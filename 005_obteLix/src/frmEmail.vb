@@ -125,7 +125,7 @@ Partial Public Class frmEmail
                 ' otherwise trial attempts above zero are needed. Without a key, sBulk must also
                 ' be non-empty before the trial count is considered. A missing or unreadable
                 ' register row leaves sLICENSE empty and the count 0, so bulk stays locked.
-                If sKey.Length <> 0 Then
+                If Len(sKey) <> 0 Then
                     If UCase(sLICENSE) = "LICENSE" Then
                         bBulkLocked = False
                         ' -1 marks a licensed copy, so the "Trial Evaluations remaining" label

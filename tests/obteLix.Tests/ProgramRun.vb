@@ -149,12 +149,19 @@ Public Module ProgramRun
             For Each frm As Form In OpenForms()
                 If frm.GetType().Name = mDialog AndAlso frm.Visible AndAlso frm.Modal AndAlso frm.Enabled Then
                     mDialogSeen = True
-                    Try
-                        mDialogCheck(frm)
-                    Catch ex As Exception
-                        mFaults.Add(ex)
-                    End Try
-                    frm.Close()
+                    ' The check runs from the dialog's message queue, after this tick: Mono fires
+                    ' no tick of a timer while one runs, and the check may bring up a message box
+                    ' or a dialog of its own that a tick must answer.
+                    Dim frmDialog As Form = frm
+                    Dim check As Action(Of Form) = mDialogCheck
+                    frm.BeginInvoke(New MethodInvoker(Sub()
+                                                          Try
+                                                              check(frmDialog)
+                                                          Catch ex As Exception
+                                                              mFaults.Add(ex)
+                                                          End Try
+                                                          frmDialog.Close()
+                                                      End Sub))
                 End If
             Next
         Finally
