@@ -157,6 +157,9 @@ Partial Public Class frmInbox
                 Me.treeInbox.Nodes(3).Tag = "Outlook_Tasks"
                 Me.treeInbox.Nodes(3).ImageIndex = 9
                 Me.treeInbox.ExpandAll()
+                ' Mono's ExpandAll selects the last node of a tree too short to show them all, and
+                ' the folder selected is the one listed: the Inbox the window opens on is selected.
+                Me.treeInbox.SelectedNode = Me.treeInbox.Nodes(0)
                 Exit Sub
 
             End If

@@ -7,9 +7,9 @@ Imports Xunit
 
 ''' <summary>
 ''' The mail jobs' tests share the program's Email and Temp\AttachmentDir folders beside the
-''' program (the inbox opened by ModuleWindowTests lists them too), so they run one at a time.
+''' program (the inbox that other tests open lists them too), so they run one at a time and alone.
 ''' </summary>
-<CollectionDefinition("Program mail folders")>
+<CollectionDefinition("Program mail folders", DisableParallelization:=True)>
 Public Class MailFoldersCollection
 End Class
 
@@ -133,6 +133,11 @@ Public Module MailFolders
         GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ctl, New Object() {EventArgs.Empty})
         Pump(100)
     End Sub
+
+    ''' <summary>The texts of the notifications that pop up (VbPowerPack's NotificationWindow).</summary>
+    Public Function Notifications() As IEnumerable(Of String)
+        Return Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible AndAlso f.GetType().Name = "NotificationForm").Select(Function(f) CStr(f.GetType().GetField("message", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f))).ToList()
+    End Function
 
     ''' <summary>In an open-file dialog that is shown, types the file's path and presses Open.</summary>
     Public Sub PickFile(ByVal frmDialog As Form, ByVal sFile As String)
