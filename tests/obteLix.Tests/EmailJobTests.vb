@@ -59,6 +59,8 @@ Public Class EmailJobTests
                                   Assert.Equal("Widget 10.00", System.Text.Encoding.UTF8.GetString(oContent.ToArray()))
                               End Using
 
+                              ' A copy for the inbox's Sent Items, and the customer's history.
+                              Assert.Equal("Your prices", MimeMessage.Load(Directory.GetFiles(Path.Combine(EmailFolder, "Sent Items"), "*.eml").Single()).Subject)
                               Dim oHistory As DataRow = globalClass.FillParameterDataSet("SELECT * FROM tbClientHistory WHERE client_id = 1", "tbClientHistory").Tables(0).Rows.Cast(Of DataRow)().Single()
                               Assert.Equal(6, CInt(oHistory("type_id")))
                               Assert.Equal("Generated Letter for: Sample Contact <contact@sample.test>", oHistory("history_title"))

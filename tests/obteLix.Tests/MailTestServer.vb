@@ -41,7 +41,10 @@ Public Class MailTestServer
         oStart.RedirectStandardError = True
         mServer = Process.Start(oStart)
         Dim tReady = mServer.StandardOutput.ReadLineAsync()
-        Assert.True(tReady.Wait(30000) AndAlso tReady.Result = "ready", "The mail server did not start (ports 25 and 110 need root).")
+        If Not (tReady.Wait(30000) AndAlso tReady.Result = "ready") Then
+            Dispose()
+            Assert.Fail("The mail server did not start (ports 25 and 110 need root).")
+        End If
     End Sub
 
     ''' <summary>
