@@ -410,13 +410,17 @@ Public Class frmAddAddress_Popup
 
             Dim ourSQLjobsInsert As String
             ' Only line A, country 'US' and type 1 are given. The other columns are left out of
-            ' the insert.
+            ' the insert and set to empty text below.
             ourSQLjobsInsert = "INSERT into tbClientAddresses2 (client_id, address_line_a, address_country, nType) " & _
                  " VALUES (" & lClientId & ",'','US',1)"
 
             bReturn = globalClass.GetDataAndUpdate(ourSQLjobsInsert, 0, "", "", False)
 
             If bReturn = True Then
+
+                ' The update command matches every original column with =, which never matches
+                ' NULL: the columns the insert leaves out start as empty text.
+                globalClass.ExecuteParameterSQL("UPDATE tbClientAddresses2 SET address_line_b = '', address_city = '', address_state = '', address_postalcode = '' WHERE client_id = ? AND address_line_b IS NULL AND address_city IS NULL AND address_state IS NULL AND address_postalcode IS NULL", lClientId)
 
                 ' The fill uses the client-filtered query set in Load, and ShowLast then moves to
                 ' the last row fetched.

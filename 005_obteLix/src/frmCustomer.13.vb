@@ -121,10 +121,25 @@ Partial Public Class frmCustomer
                         End If
                     ElseIf UCase(sSearchMode) = "ADVANCED_CUSTTYPE" Then
                         Dim sCatIds As String = Trim(sSearchText)
+                        ' With sub-categories ticked the dialog hands back
+                        ' "(cats) AND subcat_id IN (subs)".
+                        Dim arrSubIds() As String = New String() {}
+                        Dim nSub As Integer = InStr(sCatIds, "AND subcat_id IN (", CompareMethod.Text)
+                        If nSub > 0 Then
+                            arrSubIds = Split(ToIdList(Trim(Mid(sCatIds, nSub + 18)).TrimEnd(")"c)), ",")
+                            sCatIds = Trim(sCatIds.Substring(0, nSub - 1))
+                        End If
                         If sCatIds.StartsWith("(") AndAlso sCatIds.EndsWith(")") Then
                             sCatIds = sCatIds.Substring(1, sCatIds.Length - 2)
                         End If
                         sCustSQL = bSQLCust_ORIG & " WHERE tbClientInfo.id IN (SELECT client_id FROM  tbClientCategory WHERE cat_id IN (" & ToIdList(sCatIds) & "))"
+                        Me.AdsDataAdapter1.SelectCommand.Parameters.Clear()
+                        If arrSubIds.Length > 0 Then
+                            sCustSQL = sCustSQL & " AND tbClientInfo.id IN (SELECT client_id FROM tbClientCategory WHERE subcat_id IN (" & String.Join(",", Enumerable.Repeat("?", arrSubIds.Length)) & "))"
+                            For Each sSubId As String In arrSubIds
+                                Me.AdsDataAdapter1.SelectCommand.Parameters.Add(New AdsParameter("p" & (Me.AdsDataAdapter1.SelectCommand.Parameters.Count + 1), CLng(sSubId)))
+                            Next
+                        End If
                         sCustFilter = " " & sORDER_BY
                     Else
                         Select Case UCase(sSearchMode)

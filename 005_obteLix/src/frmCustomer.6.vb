@@ -30,9 +30,10 @@ Partial Public Class frmCustomer
     Private Shared sSQLCust_ORIG As String
 
     ''' <summary>
-    ''' Builds the customer list query and fills every lookup list, once. While bCUST_MODE is "LOAD"
-    ''' it does nothing. A non-empty sWhereClause replaces the active or inactive filter. Any
-    ''' exception is swallowed by the outer Try, and nothing is reported to the caller.
+    ''' Builds the customer list query and fills every lookup list, once per window. While
+    ''' bCUST_MODE is "LOAD" (frmCustomer_Load clears it as each window loads) it does nothing. A
+    ''' non-empty sWhereClause replaces the active or inactive filter. Any exception is swallowed
+    ''' by the outer Try, and nothing is reported to the caller.
     ''' </summary>
     Public Sub LoadCustomerLists(Optional ByVal sWhereClause As String = "")
         Dim bResult As Boolean = False
@@ -446,9 +447,9 @@ Partial Public Class frmCustomer
                     End With
 
                     ' Setting the mode last means it is reached only when every list above was
-                    ' bound without error. After that, further calls do nothing until the mode is
-                    ' changed away from "LOAD" elsewhere. A call that failed part way leaves the
-                    ' mode unchanged, so the next call runs the whole load again.
+                    ' bound without error. After that, further calls do nothing until the next
+                    ' window's frmCustomer_Load clears the mode. A call that failed part way leaves
+                    ' the mode unchanged, so the next call runs the whole load again.
                     globalClass.bCUST_MODE = "LOAD"
 
             End Select

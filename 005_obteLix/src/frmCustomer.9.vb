@@ -47,6 +47,9 @@ Partial Public Class frmCustomer
                 AddHandler DataSet_Cust461.Tables.CollectionChanged, AddressOf wmClientDataset_Tables_CollectionChanged
                 DataSet_CustActivity1 = New DataSet
                 Ref_QuoteHistoryType1 = New DataSet
+                ' Each window binds its own lists: the "LOAD" mode an earlier window's
+                ' LoadCustomerLists left is cleared, so this window's call fills them.
+                globalClass.bCUST_MODE = ""
 
                 ' One sorter instance serves both list views, so a sort column and order set
                 ' through one also apply to the other.

@@ -357,7 +357,7 @@ Partial Public Class frmReportPreview
     ''' <summary>
     ''' Shows the report sReportName in c1rptMAIN: its definition from Reports.xml (beside the
     ''' program), its rows from the definition's query and its pages in the preview. The customer
-    ''' history (C1REPORT3) keeps the rows of the customer sCustViewHistory when one is named; the
+    ''' history (C1REPORT3) keeps the rows of the contact sCustViewHistory when one is named; the
     ''' sales summary (C1REPORT21) fills the typed summary table and draws the sales chart from it.
     ''' </summary>
     Private Sub fnCREATE_REPORTS(ByVal c1rptMAIN As C1.Win.C1Report.C1Report)
@@ -380,7 +380,7 @@ Partial Public Class frmReportPreview
                 globalClass.GetDataIntoDataSet(c1rptMAIN.DataSource.RecordSource, "tbReport", dsReport, True)
                 dvReport = dsReport.Tables(0).DefaultView
                 If UCase(sReportName) = "C1REPORT3" AndAlso Len(sCustViewHistory) > 0 Then
-                    dvReport.RowFilter = "client_name = '" & Replace(sCustViewHistory, "'", "''") & "'"
+                    dvReport.RowFilter = "contact_name = '" & Replace(sCustViewHistory, "'", "''") & "'"
                 End If
                 C1Chart1.Visible = False
             End If

@@ -39,6 +39,26 @@ Public Class CustomerJobTests
     End Sub
 
     <Fact>
+    Public Sub SecondWindow_HasItsListsAndSavesTheCustomersType()
+        InProgram(Sub()
+                      Dim frmM As frmMain = MainWindow()
+                      Sql("INSERT INTO refContactType (id, [description]) VALUES (1, 'Dealer'), (2, 'School')")
+                      ClickModule(frmM, "Customers")
+                      Dim frm1 As Form = ShownForm("frmCustomer")
+                      ClickMenu(frmM, "Customer", "Open Customer Window")
+                      Dim frm2 As Form = ShownForm("frmCustomer")
+                      Assert.NotSame(frm1, frm2)
+                      For Each frm As Form In {frm1, frm2}
+                          Assert.Equal(2, CType(Find(frm, "cboContactType"), ComboBox).Items.Count)
+                          Assert.True(CType(Find(frm, "C1cboAddActivity_Type"), ComboBox).FindStringExact("Phone call") >= 0)
+                      Next
+                      Choose(frm2, "cboContactType", "School")
+                      ClickTool(frm2, "Save")
+                      Assert.Equal(2L, Rows("SELECT contact_type FROM tbClientInfo WHERE id = 1").Single()(0))
+                  End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Navigate_ButtonsMoveThroughTheCustomers()
         InProgram(Sub()
                       Dim frm As Form = OpenCustomers()
@@ -102,6 +122,25 @@ Public Class CustomerJobTests
                       Assert.Equal(New String() {"2", "Bob Miller", "Results: 2 of 2"}, Shown(frm))
                   End Sub)
     End Sub
+
+    <Fact>
+    Public Sub FindByType_WithASubCategoryListsJustItsCustomers()
+        InProgram(Sub()
+                      Dim frmM As frmMain = MainWindow()
+                      AddCustomer(2, "Acme Tools", "Bob Miller")
+                      AddCustomer(3, "Zenith Supply", "Carla Diaz")
+                      Sql("INSERT INTO refCustomerCategory (id, custcat_name, [active]) VALUES (1, 'Dealer', 1)")
+                      Sql("INSERT INTO refCustomerSubCategory (id, custcat_id, custsubcat_name, [active]) VALUES (5, 1, 'Retail', 1), (6, 1, 'Wholesale', 1)")
+                      Sql("INSERT INTO tbClientCategory (client_id, cat_id, subcat_id) VALUES (2, 1, 0), (2, 1, 5), (3, 1, 0), (3, 1, 6)")
+                      InDialog("frmSearch_CustomerType", Sub() ClickMenu(frmM, "Customer", "Find Customer by Type..."),
+                               Sub(dlg)
+                                   CType(Find(dlg, "treeCustomerSearch"), TreeView).Nodes(0).Nodes(0).Checked = True
+                                   Click(dlg, "cmdOK")
+                               End Sub)
+                      Assert.Equal(New String() {"2", "Bob Miller", "Results: 1 of 1"}, Shown(ShownForm("frmCustomer")))
+                  End Sub)
+    End Sub
+
     <Fact>
     Public Sub GlobalSearch_TheMainWindowsFindBoxOpensTheChosenCustomer()
         InProgram(Sub()
@@ -172,6 +211,29 @@ Public Class CustomerJobTests
                       Assert.Equal("Updates have been applied successfully.", TakeMessage())
                       Assert.Equal(New String() {"12 Main St", "Springfield"}, {Find(frm, "txtAddress1").Text, Find(frm, "txtCity").Text})
                       Assert.Equal(New Object() {"12 Main St", "Springfield", 1L}, Rows("SELECT address_line_a, address_city, nType FROM tbClientAddresses2 WHERE client_id = 2").Single().ItemArray)
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Address_NewOnesAddedInTheAddressBookAreStored()
+        InProgram(Sub()
+                      Dim frm As Form = OpenCustomers()
+                      Click(frm, "Button3")
+                      ClickTab(frm, "tabCustMain2", "tabInfo2")
+                      InDialog("frmAddAddress_Popup", Sub() Click(frm, "pictAddressMaintain"),
+                               Sub(dlg)
+                                   ' The toolbar's buttons: 0 Add New Address, 1 Save.
+                                   Dim tbr As ToolBar = CType(Find(dlg, "ToolBar1"), ToolBar)
+                                   Dim clickTool As Action(Of Integer) = Sub(n) GetType(ToolBar).GetMethod("OnButtonClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(tbr, New Object() {New ToolBarButtonClickEventArgs(tbr.Buttons(n))})
+                                   clickTool(0)
+                                   TypeIn(dlg, "txtAddress1", "2 Dock Rd")
+                                   clickTool(1)
+                                   clickTool(0)
+                                   TypeIn(dlg, "txtAddress1", "3 Mill Ln")
+                                   Click(dlg, "cmdOK")
+                               End Sub)
+                      Assert.Equal(New String() {"Updates have been applied successfully.", "Updates have been applied successfully."}, {TakeMessage(), TakeMessage()})
+                      Assert.Equal(New String() {"", "2 Dock Rd", "3 Mill Ln"}, Rows("SELECT address_line_a FROM tbClientAddresses2 WHERE client_id = 2 ORDER BY address_id").Select(Function(r) r(0).ToString))
                   End Sub)
     End Sub
 
@@ -248,6 +310,21 @@ Public Class CustomerJobTests
                                    Click(dlg, "cmdOK")
                                End Sub)
                       Assert.Equal(New Object() {1L, "Called back"}, Rows("SELECT client_id, history_title FROM tbClientHistory").Single().ItemArray)
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ActivityReport_ListsTheShownCustomersActivities()
+        InProgram(Sub()
+                      Dim frm As Form = OpenCustomers()
+                      Sql("INSERT INTO tbClientHistory (client_id, type_id, history_title) VALUES (1, 1, 'Sample call'), (2, 1, 'Price list sent'), (2, 1, 'Order taken')")
+                      Click(frm, "Button3")
+                      InDialog("frmReportPreview", Sub() Click(frm, "pictHistoryView"),
+                               Sub(dlg)
+                                   Dim rpt As C1.Win.C1Report.C1Report = CType(dlg.GetType().GetProperty("C1Report3", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(dlg), C1.Win.C1Report.C1Report)
+                                   Dim dvRows As DataView = CType(rpt.DataSource.Recordset, DataView)
+                                   Assert.Equal(New String() {"Order taken", "Price list sent"}, dvRows.Cast(Of DataRowView)().Select(Function(r) r("history_title").ToString).OrderBy(Function(t) t))
+                               End Sub)
                   End Sub)
     End Sub
 
