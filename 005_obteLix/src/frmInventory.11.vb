@@ -458,7 +458,41 @@ Partial Public Class frmInventory
         End Try
 
     End Sub
+    ''' <summary>
+    ''' Stores the specification in the editor as the chosen template's, or, with none chosen, as
+    ''' a new template named by the text typed in the template list; the list is then filled again.
+    ''' </summary>
     Private Sub cmdLNHEADERTEMPLATEINSERTUPDATE(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox3.Click
+
+        Dim sID As String = ""
+        Dim sName As String = Trim(Me.C1cboInvTemplates.Text)
+        Dim sSpecs As String
+
+        Try
+
+            Try
+                sID = Me.C1cboInvTemplates.SelectedValue.ToString
+            Catch ex As Exception
+                sID = ""
+            End Try
+            If Len(sID) = 0 And Len(sName) = 0 Then
+                MessageBox.Show("Please type a name for the new Item Specification template.", "Inventory - Save Specification template", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                Exit Sub
+            End If
+            ' The source view holds the latest edits while it is the one shown.
+            If Me.Tab_Specs.SelectedIndex <> 0 Then Me.Html_InvSpecs.InnerHtml = Trim(Me.RichEditHTML.Text)
+            ' Stored as Load_Inv_Template reads it: each double quote as two single quotes.
+            sSpecs = Replace(Trim(Me.Html_InvSpecs.InnerHtml), Chr(34), "''")
+            If Len(sID) > 0 Then
+                globalClass.ExecuteParameterSQL("UPDATE refInventorySpecTemplates SET inv_spec = ? WHERE id = ?", sSpecs, CLng(sID))
+            Else
+                globalClass.ExecuteParameterSQL("INSERT INTO refInventorySpecTemplates (inv_description, inv_spec, nActive) VALUES (?, ?, 1)", sName, sSpecs)
+            End If
+            PopulatecboInv_Templates()
+
+        Catch ex As Exception
+            MessageBox.Show("Problem saving Specification template - " + ex.Message.ToString + vbNewLine + vbNewLine + "Please try again.", "Inventory - Save Specification template", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        End Try
 
     End Sub
 #End Region

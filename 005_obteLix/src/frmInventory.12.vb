@@ -34,11 +34,11 @@ Partial Public Class frmInventory
             ElseIf ds.Tables(0).Rows.Count <= 0 Then
                 lbl_TipChartOfAccounts.Visible = True
             Else
-                C1ap_cboChartOfAccounts.DataSource = ds.Tables(0)
                 ' The "refInventoryAccounts." prefix matches the table name given to GetDataIntoDataSet
                 ' above. Change both together.
                 C1ap_cboChartOfAccounts.DisplayMember = "refInventoryAccounts.sDescription"
                 C1ap_cboChartOfAccounts.ValueMember = "refInventoryAccounts.id"
+                C1ap_cboChartOfAccounts.DataSource = ds.Tables(0)
                 lbl_TipChartOfAccounts.Visible = False
             End If
             ' Cleared so that no account shows as chosen straight after a reload.
@@ -112,7 +112,8 @@ Partial Public Class frmInventory
                     ' prompt appears.
                     sTempItemEnd = Replace(sTempItemEnd.ToString, "'", "''''", 1, -1, CompareMethod.Text)
 
-                    Dim sTempString As String = sTempItemEnd.ToString
+                    ' Replace gives Nothing for an empty specification, which has no ToString.
+                    Dim sTempString As String = sTempItemEnd
                     sTempItemEnd = Replace(sTempString, Chr(34), "''''", 1, -1, CompareMethod.Text) 'replace double quotes
 
                 End If

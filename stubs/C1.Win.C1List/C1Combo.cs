@@ -2,7 +2,10 @@
 // here. C1Combo is a Windows Forms ComboBox bound through DataSource/DisplayMember/ValueMember
 // (member names may be written "table.column" for a DataTable source) whose drop-down draws
 // the visible columns of its source side by side, as laid out through Columns and
-// Splits(0).DisplayColumns. Only the members that the program calls are here.
+// Splits(0).DisplayColumns. A change of the source or of its members chooses no row: the
+// selection changes are raised only when a row is chosen (SelectedIndex/SelectedValue, the user's
+// pick), so the list may be filled again any number of times. Only the members that the program
+// calls are here.
 using System;
 using System.Collections;
 using System.Collections.Generic;
@@ -191,6 +194,7 @@ namespace C1.Win.C1List
     {
         private string displayMember = "";
         private string valueMember = "";
+        private bool binding;
 
         public C1Combo()
         {
@@ -201,6 +205,13 @@ namespace C1.Win.C1List
 
         public SplitCollection Splits { get; } = new SplitCollection();
 
+        /// <summary>The rows of the list; a new source leaves no row chosen.</summary>
+        public new object DataSource
+        {
+            get { return base.DataSource; }
+            set { Bind(() => base.DataSource = value, true); }
+        }
+
         /// <summary>The column shown in the box; "table.column" names the column of a DataTable source.</summary>
         public new string DisplayMember
         {
@@ -208,7 +219,7 @@ namespace C1.Win.C1List
             set
             {
                 displayMember = value ?? "";
-                base.DisplayMember = MemberOf(displayMember);
+                Bind(() => base.DisplayMember = MemberOf(displayMember), false);
             }
         }
 
@@ -219,8 +230,42 @@ namespace C1.Win.C1List
             set
             {
                 valueMember = value ?? "";
-                base.ValueMember = MemberOf(valueMember);
+                Bind(() => base.ValueMember = MemberOf(valueMember), false);
             }
+        }
+
+        /// <summary>
+        /// Makes a change of the binding that raises no selection change (Mono's ComboBox selects
+        /// the source's current row as it binds); the row chosen before stays chosen, none after a
+        /// new source.
+        /// </summary>
+        private void Bind(Action change, bool newSource)
+        {
+            int row = newSource ? -1 : SelectedIndex;
+            binding = true;
+            try
+            {
+                change();
+                // A bound list takes no selection at the first -1 (as in a bound ComboBox).
+                for (int i = 0; i < 2 && SelectedIndex != row; i++)
+                    SelectedIndex = row;
+            }
+            finally
+            {
+                binding = false;
+            }
+        }
+
+        protected override void OnSelectedIndexChanged(EventArgs e)
+        {
+            if (!binding)
+                base.OnSelectedIndexChanged(e);
+        }
+
+        protected override void OnSelectedValueChanged(EventArgs e)
+        {
+            if (!binding)
+                base.OnSelectedValueChanged(e);
         }
 
         internal int RowCount
@@ -245,12 +290,14 @@ namespace C1.Win.C1List
 
         protected override void OnDataSourceChanged(EventArgs e)
         {
+            // The members are set once the list holds the new rows: Mono's ComboBox selects its
+            // current row when the display member changes, which fails on the rows of the old source.
+            base.OnDataSourceChanged(e);
             if (DataSource != null)
             {
                 base.DisplayMember = MemberOf(displayMember);
                 base.ValueMember = MemberOf(valueMember);
             }
-            base.OnDataSourceChanged(e);
             BuildColumns();
         }
 

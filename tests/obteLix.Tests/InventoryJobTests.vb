@@ -7,8 +7,8 @@ Imports Xunit
 
 ''' <summary>
 ''' The inventory window's jobs as the user does them: find, add, edit and save, copy and delete
-''' items, move between them, pictures, specification and user-defined fields, the quote basket
-''' and purchase orders.
+''' items, move between them, pictures, specification (and its templates), account and
+''' user-defined fields, the quote basket and purchase orders.
 ''' </summary>
 Public Class InventoryJobTests
     Inherits UserSteps
@@ -17,9 +17,13 @@ Public Class InventoryJobTests
         Sql("INSERT INTO tbInventory (id, item_num, [description], manufacturer, cat_id, cat_name, [quantity], price_as_is, nActive) VALUES (?, ?, ?, 'Lumo', 1, 'Lamps', 1, ?, 1)", nId, sItemNum, sDescription, dPrice)
     End Sub
 
-    ''' <summary>The inventory window opened from the module list, with three items on file.</summary>
-    Private Shared Function OpenInventory() As Form
+    ''' <summary>
+    ''' The inventory window opened from the module list, with three items on file; beforeOpen
+    ''' runs first in the main window.
+    ''' </summary>
+    Private Shared Function OpenInventory(Optional ByVal beforeOpen As Action(Of frmMain) = Nothing) As Form
         Dim frmM As frmMain = MainWindow()
+        If beforeOpen IsNot Nothing Then beforeOpen(frmM)
         Sql("INSERT INTO refInventoryCategory (id, cat_name, nRank, nTop, nActive) VALUES (1, 'Lamps', 1, 0, 1), (2, 'Tables', 2, 0, 1)")
         AddItem(1, "A-100", "Brass desk lamp", 49.5)
         AddItem(2, "A-200", "Floor lamp", 89)
@@ -213,6 +217,67 @@ Public Class InventoryJobTests
                       Find(frm, "Html_InvSpecs").Controls.OfType(Of TextBox)().Single().Text = "<b>Solid brass</b>, 40 cm"
                       ClickTool(frm, "Save")
                       Assert.Equal("<b>Solid brass</b>, 40 cm", Rows("SELECT inv_spec FROM tbInventorySpecs WHERE inventory_id = 1").Single()(0))
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SpecTemplate_SavedFromTheEditorFillsAnotherItemsSpecification()
+        InProgram(Sub()
+                      Dim frm As Form = OpenInventory()
+                      ClickTab(frm, "tabInvMain2", "tabSpecs2")
+                      Dim txtSpec As TextBox = Find(frm, "Html_InvSpecs").Controls.OfType(Of TextBox)().Single()
+                      txtSpec.Text = "<b>Solid brass</b>, 40 cm"
+                      Find(frm, "C1cboInvTemplates").Text = "Brass lamp"
+                      Click(frm, "PictureBox3")
+                      Assert.Equal(New Object() {"Brass lamp", "<b>Solid brass</b>, 40 cm"}, Rows("SELECT inv_description, inv_spec FROM refInventorySpecTemplates").Single().ItemArray)
+                      ClickTab(frm, "tabInvMain2", "tabDetail2")
+                      Click(frm, "Button3")
+                      ClickTab(frm, "tabInvMain2", "tabSpecs2")
+                      Assert.Equal("", txtSpec.Text)
+                      Choose(frm, "C1cboInvTemplates", "Brass lamp")
+                      Assert.Equal("<b>Solid brass</b>, 40 cm", txtSpec.Text)
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SpecTemplate_NewTemplatesLeaveTheItemsSpecification()
+        InProgram(Sub()
+                      Dim frm As Form = OpenInventory()
+                      ClickTab(frm, "tabInvMain2", "tabSpecs2")
+                      Dim txtSpec As TextBox = Find(frm, "Html_InvSpecs").Controls.OfType(Of TextBox)().Single()
+                      txtSpec.Text = "Solid brass"
+                      For Each sName As String In {"Lamps", "Tables", "Chairs"}
+                          InDialog("frmTemplate", Sub() Click(frm, "PictureBox1"),
+                                   Sub(dlg)
+                                       Find(dlg, "txtName").Text = sName
+                                       Click(dlg, "cmdOK")
+                                   End Sub)
+                      Next
+                      Assert.Equal("Solid brass", txtSpec.Text)
+                      Dim cbo As ComboBox = CType(Find(frm, "C1cboInvTemplates"), ComboBox)
+                      Assert.Equal(New String() {"Chairs", "Lamps", "Tables"}, cbo.Items.Cast(Of Object)().Select(Function(o) cbo.GetItemText(o)))
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ChartOfAccounts_ImportedAccountIsChosenAndSavedWithTheItem()
+        InProgram(Sub()
+                      Dim sCompany As String = Path.Combine(Folder, "company.xml")
+                      File.WriteAllText(sCompany, "<QBCompany NextID=""100""><Account><ListID>A1</ListID><Name>Sales</Name><FullName>Sales</FullName><AccountType>atIncome</AccountType><Balance>0</Balance><Desc>Sales income</Desc></Account>" &
+                                        "<Account><ListID>A2</ListID><Name>Inventory Asset</Name><FullName>Inventory Asset</FullName><AccountType>atOtherCurrentAsset</AccountType><Balance>0</Balance></Account></QBCompany>")
+                      Environment.SetEnvironmentVariable("QBFC_COMPANY_FILE", sCompany)
+                      Dim frm As Form = OpenInventory(Sub(frmM) WhileShown("frmQBManager", Sub() ClickMenu(frmM, "Admin", "QuickBooks", "QuickBooks Manager..."),
+                                                                           Sub(frmQB)
+                                                                               CType(Find(frmQB, "ImageButton1"), Button).PerformClick()
+                                                                               Assert.StartsWith("Are you sure that you want to Import Chart of Accounts", TakeMessage())
+                                                                           End Sub))
+                      ClickTab(frm, "tabInvMain2", "tabAP2")
+                      Dim cbo As ComboBox = CType(Find(frm, "C1ap_cboChartOfAccounts"), ComboBox)
+                      Assert.Equal(New String() {"Inventory Asset", "Sales"}, cbo.Items.Cast(Of Object)().Select(Function(o) cbo.GetItemText(o)))
+                      Choose(frm, "C1ap_cboChartOfAccounts", "Sales")
+                      Assert.Equal("Sales income", Find(frm, "ap_txtAccountDescription").Text)
+                      ClickTool(frm, "Save")
+                      Assert.Equal(Rows("SELECT id FROM ap_ChartOfAccounts WHERE quickbooks_id = 'A1'").Single()(0).ToString(), Rows("SELECT ap_ChartOfAccountId FROM tbInventory WHERE id = 1").Single()(0).ToString())
                   End Sub)
     End Sub
 
