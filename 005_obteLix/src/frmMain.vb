@@ -703,6 +703,15 @@ Public Class frmMain
                     & "sQuoteHeaderComment, sQuoteFooterComment, sQuoteSignature, last_updated_userid, last_updated, date_created, nQuote_Template, sOfflineStatus " _
                     & "FROM tbQuotes WHERE quote_id = ? AND (bINVOICE = 0 OR bINVOICE IS NULL) AND (bPURCHORDER = 0 OR bPURCHORDER IS NULL)", _
                     IIf(bINVOICE, 0, nInvoiceId), IIf(bINVOICE, nInvoiceId, 0), sQuoteId)
+
+                ' An invoice takes its lines' quantities out of the stock, the lines and amounts
+                ' that its reversal (frmQuote C1Command11_Click) puts back; an order takes none.
+                If bINVOICE Then
+                    ds = globalClass.FillParameterDataSet("SELECT inv_id, nQuantity FROM tbQuotes WHERE quote_id = ? AND bINVOICE = ? AND inv_id > 0", "tbQuotes", sQuoteId, nInvoiceId)
+                    For Each rowLine As DataRow In ds.Tables(0).Rows
+                        globalClass.ExecuteParameterSQL("UPDATE tbInventory SET [quantity] = [quantity] - ? WHERE id = ?", CInt(Val(rowLine("nQuantity").ToString)), rowLine("inv_id"))
+                    Next
+                End If
             Else
                 nInvoiceId = CInt(Val(sDocId))
                 ds = globalClass.FillParameterDataSet("SELECT quote_id FROM tbInvoices WHERE id = ?", "tbInvoices", nInvoiceId)

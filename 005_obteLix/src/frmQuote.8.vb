@@ -116,7 +116,10 @@ Partial Public Class frmQuote
                 sSQL = ""
             End If
 
-            If bQUOTE_OPEN_ID2 = "0" Or Not bQuoteExists Then
+            If sErrorType = "C" Then
+                ' No customer: nothing is saved and no number is used; the message follows below.
+                bSUCCESS = False
+            ElseIf bQUOTE_OPEN_ID2 = "0" Or Not bQuoteExists Then
                 '---------------------------------------------
                 'NEW document
                 '---------------------------------------------
@@ -298,7 +301,7 @@ Partial Public Class frmQuote
 
                     sInvQuote_TaxRate = IIf(Not IsDBNull(DataSet_tbQuoteGrid21.Tables(0).Rows(nRow)("nTax")), DataSet_tbQuoteGrid21.Tables(0).Rows(nRow)("nTax").ToString(), "0")
                     sInvQuote_ShipCost = IIf(Not IsDBNull(DataSet_tbQuoteGrid21.Tables(0).Rows(nRow)("nShipCost")), DataSet_tbQuoteGrid21.Tables(0).Rows(nRow)("nShipCost").ToString(), "0")
-                    sInvQuote_ShipEdit = IIf(Not IsDBNull(DataSet_tbQuoteGrid21.Tables(0).Rows(nRow)("bShipEdit")), DataSet_tbQuoteGrid21.Tables(0).Rows(nRow)("nShipCost").ToString(), "0")
+                    sInvQuote_ShipEdit = IIf(Not IsDBNull(DataSet_tbQuoteGrid21.Tables(0).Rows(nRow)("bShipEdit")), DataSet_tbQuoteGrid21.Tables(0).Rows(nRow)("bShipEdit").ToString(), "0")
 
                     sInvQuote_UnitWeight = IIf(Not IsDBNull(DataSet_tbQuoteGrid21.Tables(0).Rows(nRow)("sUnitWeight")), DataSet_tbQuoteGrid21.Tables(0).Rows(nRow)("sUnitWeight").ToString(), "")
                     sInvQuote_ExtWeight = IIf(Not IsDBNull(DataSet_tbQuoteGrid21.Tables(0).Rows(nRow)("sExtendWeight")), DataSet_tbQuoteGrid21.Tables(0).Rows(nRow)("sExtendWeight").ToString(), "")
@@ -899,7 +902,7 @@ Partial Public Class frmQuote
 
                         sInvQuote_TaxRate = IIf(Not IsDBNull(DataSet_tbQuoteGrid21.Tables(0).Rows(nRow)("nTax")), DataSet_tbQuoteGrid21.Tables(0).Rows(nRow)("nTax").ToString(), "0")
                         sInvQuote_ShipCost = IIf(Not IsDBNull(DataSet_tbQuoteGrid21.Tables(0).Rows(nRow)("nShipCost")), DataSet_tbQuoteGrid21.Tables(0).Rows(nRow)("nShipCost").ToString(), "0")
-                        sInvQuote_ShipEdit = IIf(Not IsDBNull(DataSet_tbQuoteGrid21.Tables(0).Rows(nRow)("bShipEdit")), DataSet_tbQuoteGrid21.Tables(0).Rows(nRow)("nShipCost").ToString(), "0")
+                        sInvQuote_ShipEdit = IIf(Not IsDBNull(DataSet_tbQuoteGrid21.Tables(0).Rows(nRow)("bShipEdit")), DataSet_tbQuoteGrid21.Tables(0).Rows(nRow)("bShipEdit").ToString(), "0")
 
                         sInvQuote_UnitWeight = IIf(Not IsDBNull(DataSet_tbQuoteGrid21.Tables(0).Rows(nRow)("sUnitWeight")), DataSet_tbQuoteGrid21.Tables(0).Rows(nRow)("sUnitWeight").ToString(), "")
                         sInvQuote_ExtWeight = IIf(Not IsDBNull(DataSet_tbQuoteGrid21.Tables(0).Rows(nRow)("sExtendWeight")), DataSet_tbQuoteGrid21.Tables(0).Rows(nRow)("sExtendWeight").ToString(), "")

@@ -467,7 +467,7 @@ Partial Public Class frmQuote
         Me.lblCustId.Location = New System.Drawing.Point(10, 100)
         Me.lblCustId.Name = "lblCustId"
         Me.lblCustId.Size = New System.Drawing.Size(20, 16)
-        Me.lblCustId.Text = "0"
+        Me.lblCustId.Text = ""
         Me.lblCustId.Visible = False
         '
         'Label5

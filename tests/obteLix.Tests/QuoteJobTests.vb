@@ -245,6 +245,51 @@ Public Class QuoteJobTests
     End Sub
 
     ''' <summary>
+    ''' A new document without a customer cannot be saved: the grid menu's save says that it needs
+    ''' a customer, stores nothing and uses no number.
+    ''' </summary>
+    <Fact>
+    Public Sub Save_WithoutCustomerIsRefused()
+        InProgram(Sub()
+                      Dim frmM As frmMain = Begin()
+                      AddItem(1, "W-100", "Widget", 100, 5, 60)
+                      SetNumbering(53000)
+                      ClickModule(frmM, "Quotes")
+                      Dim frm As Form = ShownForm("frmQuote")
+                      WhileShown("frmSearch_InvCategory", Sub() Click(Find(frm, "pictQuoteAdd")), Sub(dlg) Pick(dlg, "W-100"))
+
+                      ClickGridMenu(frm, "Save Document")
+
+                      Assert.Equal("You must select a customer in order to save a document.  Please try again.", Messages.Single())
+                      Messages.Clear()
+                      Assert.Equal("0", Find(frm, "lblQuoteId").Text)
+                      Assert.Empty(Rows("SELECT id FROM tbQuotes"))
+                      Assert.Equal(53000L, Rows("SELECT nMax FROM refQuoteMax_Mask").Single()(0))
+                  End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' A line whose S&amp;H cost is typed in manual mode is stored with that cost and with its
+    ''' flag (0, manual), in the new document and in its next revision.
+    ''' </summary>
+    <Fact>
+    Public Sub Save_ManualShippingKeepsItsFlag()
+        InProgram(Sub()
+                      Dim frmM As frmMain = Begin("Freight=1,10", "EmailReminder=0")
+                      AddItem(1, "W-100", "Widget", 100, 5, 60)
+                      Dim frm As Form = NewQuote(frmM, 54000, "W-100")
+                      ClickGridMenu(frm, "Manual Edit Mode for [S&H Cost]")
+                      TypeInCell(frm, 0, "nShipCost", "3")
+
+                      ClickTool(frm, "Save")
+                      ClickTool(frm, "Save")
+
+                      Assert.Equal(New String() {"3", "0"}, Rows("SELECT nShipCost, bShipEdit FROM tbQuotes_Audit WHERE quote_id = '54001.1.01'").Single().ItemArray.Select(Function(o) o.ToString()))
+                      Assert.Equal(New String() {"3", "0"}, Rows("SELECT nShipCost, bShipEdit FROM tbQuotes WHERE quote_id = '54001.1.02'").Single().ItemArray.Select(Function(o) o.ToString()))
+                  End Sub)
+    End Sub
+
+    ''' <summary>
     ''' Lines that are no inventory search result: a blank line (grid menu), a miscellaneous line
     ''' (its popup) and a quick-add item, which also goes into the inventory; Delete removes the
     ''' selected line after the confirmation.
@@ -477,8 +522,35 @@ Public Class QuoteJobTests
     End Sub
 
     ''' <summary>
-    ''' Reversing an invoice (its Delete / Reverse button) puts its lines' quantities back into the
-    ''' stock once and marks the invoice reversed.
+    ''' An invoice (Modules &gt; Create Invoice...) takes its lines' quantities out of the stock; a
+    ''' purchase order of the same document takes none.
+    ''' </summary>
+    <Fact>
+    Public Sub Invoice_TakesItsLinesOutOfStock()
+        InProgram(Sub()
+                      BeforeLogin("UPDATE tbPermissions SET can_quickbooks = 0")
+                      Dim frmM As frmMain = Begin("EmailReminder=0")
+                      AddItem(1, "W-100", "Widget", 100, 10, 60)
+                      AddItem(2, "G-200", "Gadget", 50, 5, 20)
+                      Dim frm As Form = NewQuote(frmM, 55000, "W-100", "G-200")
+                      TypeInCell(frm, 0, "quantity_quote", "2")
+                      ClickTool(frm, "Save")
+
+                      WhileShown("frmInvPOSelect", Sub() ClickMenu(frmM, "Modules", "Create Invoice..."),
+                                 Sub(dlg)
+                                     CType(Find(dlg, "RadioButton1"), RadioButton).Checked = True
+                                     CType(Find(dlg, "cmdSend"), Button).PerformClick()
+                                 End Sub)
+                      Assert.Equal({8.0, 4.0}, Rows("SELECT [quantity] FROM tbInventory ORDER BY id").Select(Function(r) CDbl(r(0))))
+
+                      frmM.AddInvoice(False, True, "55001.1.01")
+                      Assert.Equal({8.0, 4.0}, Rows("SELECT [quantity] FROM tbInventory ORDER BY id").Select(Function(r) CDbl(r(0))))
+                  End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Reversing an invoice (its Delete / Reverse button) puts its lines' quantities, which the
+    ''' invoice took out, back into the stock once and marks the invoice reversed.
     ''' </summary>
     <Fact>
     Public Sub Invoice_ReverseRestocksItsLines()
@@ -491,13 +563,14 @@ Public Class QuoteJobTests
                       ClickTool(frm, "Save")
                       frmM.AddInvoice(True, True, "")
                       Dim frmInvoice As Form = ShownForm("frmQuote")
+                      Assert.Equal(2.0, CDbl(Rows("SELECT [quantity] FROM tbInventory WHERE id = 1").Single()(0)))
 
                       ClickTool(frmInvoice, "Delete / Reverse")
 
                       Assert.Equal({"Would you like to Reverse Invoice # 1?", "Successfully reversed Invoice # 1 and replenished the Inventory." & vbCrLf & vbCrLf & "You may use the {Copy} feature to create a new transaction with the correct detail."}, Messages)
                       Messages.Clear()
                       Assert.Equal("REVERSED", Find(frmInvoice, "lblInvoiced").Text)
-                      Assert.Equal(8.0, CDbl(Rows("SELECT [quantity] FROM tbInventory WHERE id = 1").Single()(0)))
+                      Assert.Equal(5.0, CDbl(Rows("SELECT [quantity] FROM tbInventory WHERE id = 1").Single()(0)))
                       Assert.Equal("1", Rows("SELECT bReversed FROM tbInvoices WHERE id = 1").Single()(0).ToString())
                   End Sub)
     End Sub
