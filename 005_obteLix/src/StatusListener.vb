@@ -15,6 +15,15 @@ Public Class StatusListener
         ' The window's handle is made now, on the thread that made the window, so that the
         ' messages of the task threads reach it through BeginInvoke.
         Dim hWnd As IntPtr = statusForm.Handle
+        ' The user's Close hides the window, which the next message shows again.
+        AddHandler statusForm.FormClosing, AddressOf StatusForm_FormClosing
+    End Sub
+
+    Private Sub StatusForm_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs)
+        If e.CloseReason = CloseReason.UserClosing Then
+            e.Cancel = True
+            mStatusForm.Hide()
+        End If
     End Sub
 
     ''' <summary>

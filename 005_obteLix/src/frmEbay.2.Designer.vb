@@ -57,6 +57,8 @@ Partial Class frmEbay
     Friend WithEvents C1Command4 As C1.Win.C1Command.C1Command
     Friend WithEvents C1CommandLink5 As C1.Win.C1Command.C1CommandLink
     Friend WithEvents C1Command5 As C1.Win.C1Command.C1Command
+    Friend WithEvents C1CommandLink6 As C1.Win.C1Command.C1CommandLink
+    Friend WithEvents C1Command6 As C1.Win.C1Command.C1Command
     Friend WithEvents txtPaypalEmail As System.Windows.Forms.TextBox
     Friend WithEvents txtSalesTax As System.Windows.Forms.TextBox
     Friend WithEvents txtShippingInsurance As System.Windows.Forms.TextBox

@@ -21,6 +21,8 @@ Partial Class frmEbay
         Me.C1CommandLink4 = New C1.Win.C1Command.C1CommandLink
         Me.C1Command5 = New C1.Win.C1Command.C1Command
         Me.C1CommandLink5 = New C1.Win.C1Command.C1CommandLink
+        Me.C1Command6 = New C1.Win.C1Command.C1Command
+        Me.C1CommandLink6 = New C1.Win.C1Command.C1CommandLink
         Me.C1ToolBar1 = New C1.Win.C1Command.C1ToolBar
         Me.TabControl1 = New System.Windows.Forms.TabControl
         Me.TabPage1 = New System.Windows.Forms.TabPage
@@ -183,6 +185,7 @@ Partial Class frmEbay
         Me.C1CommandHolder1.Commands.Add(Me.C1Command3)
         Me.C1CommandHolder1.Commands.Add(Me.C1Command4)
         Me.C1CommandHolder1.Commands.Add(Me.C1Command5)
+        Me.C1CommandHolder1.Commands.Add(Me.C1Command6)
         Me.C1CommandHolder1.Owner = Me
         '
         'C1Command1
@@ -210,6 +213,11 @@ Partial Class frmEbay
         Me.C1Command5.Name = "C1Command5"
         Me.C1Command5.Text = "Open Template"
         '
+        'C1Command6
+        '
+        Me.C1Command6.Name = "C1Command6"
+        Me.C1Command6.Text = "Save Pending"
+        '
         'C1CommandLink1
         '
         Me.C1CommandLink1.Command = Me.C1Command1
@@ -235,10 +243,15 @@ Partial Class frmEbay
         Me.C1CommandLink5.Command = Me.C1Command5
         Me.C1CommandLink5.ButtonLook = C1.Win.C1Command.ButtonLookFlags.Text
         '
+        'C1CommandLink6
+        '
+        Me.C1CommandLink6.Command = Me.C1Command6
+        Me.C1CommandLink6.ButtonLook = C1.Win.C1Command.ButtonLookFlags.Text
+        '
         'C1ToolBar1
         '
         Me.C1ToolBar1.CommandHolder = Me.C1CommandHolder1
-        Me.C1ToolBar1.CommandLinks.AddRange(New C1.Win.C1Command.C1CommandLink() {Me.C1CommandLink1, Me.C1CommandLink2, Me.C1CommandLink3, Me.C1CommandLink4, Me.C1CommandLink5})
+        Me.C1ToolBar1.CommandLinks.AddRange(New C1.Win.C1Command.C1CommandLink() {Me.C1CommandLink1, Me.C1CommandLink2, Me.C1CommandLink3, Me.C1CommandLink6, Me.C1CommandLink4, Me.C1CommandLink5})
         Me.C1ToolBar1.Dock = System.Windows.Forms.DockStyle.Top
         Me.C1ToolBar1.Location = New System.Drawing.Point(0, 0)
         Me.C1ToolBar1.Movable = False

@@ -133,7 +133,7 @@ Partial Public Class frmEbay
                 l_subcat_id = ""
 
                 ' SET INVENTORY ITEM VALUES
-                If n_ds.Tables(0).Rows(0).Item(Replace(l_price_use, "t1.", "", 1, 1, CompareMethod.Text)) Is Nothing Then
+                If IsDBNull(n_ds.Tables(0).Rows(0).Item(Replace(l_price_use, "t1.", "", 1, 1, CompareMethod.Text))) Then
                     l_price = ""
                 Else
                     l_price = FormatCurrency(n_ds.Tables(0).Rows(0).Item(Replace(l_price_use, "t1.", "", 1, 1, CompareMethod.Text)), 2)
@@ -145,25 +145,25 @@ Partial Public Class frmEbay
                     l_id = CStr(n_ds.Tables(0).Rows(0).Item("id"))
                 End If
 
-                If Not n_ds.Tables(0).Rows(0).Item("description") Is Nothing Then
+                If Not IsDBNull(n_ds.Tables(0).Rows(0).Item("description")) Then
                     l_description = CStr(n_ds.Tables(0).Rows(0).Item("description"))
                 Else
                     l_description = ""
                 End If
 
-                If Not n_ds.Tables(0).Rows(0).Item("detail") Is Nothing Then
+                If Not IsDBNull(n_ds.Tables(0).Rows(0).Item("detail")) Then
                     l_detail = CStr(n_ds.Tables(0).Rows(0).Item("detail"))
                 Else
                     l_detail = ""
                 End If
 
-                If n_ds.Tables(0).Rows(0).Item("nShipCost") Is Nothing Then
+                If IsDBNull(n_ds.Tables(0).Rows(0).Item("nShipCost")) Then
                     l_shipping = ""
                 Else
                     l_shipping = CStr(n_ds.Tables(0).Rows(0).Item("nShipCost"))
                 End If
 
-                If n_ds.Tables(0).Rows(0).Item("quantity") Is Nothing Then
+                If IsDBNull(n_ds.Tables(0).Rows(0).Item("quantity")) Then
                     l_quantity = ""
                 Else
                     l_quantity = CStr(n_ds.Tables(0).Rows(0).Item("quantity"))

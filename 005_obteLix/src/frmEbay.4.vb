@@ -375,6 +375,52 @@ Partial Public Class frmEbay
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Save Pending: stores the item as the window shows it in the eBay store as a new listing
+    ''' waiting to go to eBay; the next Send/Receive lists it. Each click stores one more listing.
+    ''' </summary>
+    Private Sub C1Command6_Click(ByVal sender As System.Object, ByVal e As C1.Win.C1Command.ClickEventArgs) Handles C1Command6.Click
+        Try
+            mItem.Title = txtItemTitle.Text
+            mItem.SubTitle = txtSubtitle.Text
+            mItem.Description = HtmlEditorControl1.InnerHtml
+            mItem.Quantity = CInt(txtQuantity.Text)
+            mItem.StartPrice = Decimal.Parse(txtStartPrice.Text, Globalization.NumberStyles.Currency)
+            If cboDuration.SelectedValue IsNot Nothing Then mItem.Duration = CInt(cboDuration.SelectedValue)
+            mItem.Type = If(RadioButton2.Checked, eBay.SDK.Model.Item.ItemTypes.FixedPrice, eBay.SDK.Model.Item.ItemTypes.Auction)
+            mItem.PaymentTerms = New eBay.SDK.Model.Item.PaymentTerms()
+            With mItem.PaymentTerms
+                .PayPalAccepted = chkPayment_Paypal.Checked
+                .PayPalEmailAddress = txtPaypalEmail.Text
+                .VisaMaster = chkPayment_Visa.Checked
+                .AmEx = chkPayment_Amex.Checked
+                .Discover = chkPayment_Discover.Checked
+                .MOCashiers = chkPayment_MoneyOrder.Checked
+                .PersonalCheck = chkPayment_PersonalCheck.Checked
+                .COD = chkPayment_COD.Checked
+                .Other = chkPayment_Other.Checked
+                .SeeDescription = chkPayment_SeeItemDescription.Checked
+            End With
+
+            mItemData = New eBay.SDK.Integration.ItemAppData()
+            mItemData.AppSku = lblItemNumber.Text
+            mItem.AppData = mItemData
+            CType(globalClass.EBS, eBay.SDK.Integration.EBaySession).SaveItem(mItem)
+            ' The pictures go with it: the store keeps an item's pictures in ItemImages.
+            For Each picItem As PictureBox In New PictureBox() {C1PictureBox1, C1PictureBox2, C1PictureBox3, C1PictureBox4, C1PictureBox5, C1PictureBox6, C1PictureBox7, C1PictureBox8, C1PictureBox9}
+                If picItem.Image IsNot Nothing Then
+                    Dim msPicture As New IO.MemoryStream()
+                    picItem.Image.Save(msPicture, Imaging.ImageFormat.Jpeg)
+                    globalClass.ExecuteParameterSQL("INSERT INTO ItemImages (AppItemId, ImageData) VALUES (?, ?)", mItemData.AppItemId, msPicture.ToArray())
+                End If
+            Next
+            showMessage("The item waits to be listed: Send/Receive lists it on eBay.")
+
+        Catch ex As Exception
+            showMessage("Problem saving the eBay item - " & ex.Message & vbCrLf & vbCrLf & "Please try again or contact Support.")
+        End Try
+    End Sub
+
     Private Sub C1Command5_Click(ByVal sender As System.Object, ByVal e As C1.Win.C1Command.ClickEventArgs) Handles C1Command5.Click
         Try
             Call OpenItem(eBayType.Template)

@@ -125,11 +125,7 @@ Public Class EbayJobTests
                           Assert.Equal("Please select primary category first.", Messages.Single())
                           Messages.Clear()
 
-                          WhileShown("frmSearch_InvCategory", Sub() Click(Find(frmItem, "pictEbay_AddInventory")),
-                                     Sub(frm)
-                                         CType(Find(frm, "lvwResults"), ListView).Items.Cast(Of ListViewItem)().Single(Function(i) i.Text = "7").Selected = True
-                                         CType(Find(frm, "cmdOK"), Button).PerformClick()
-                                     End Sub)
+                          AddInventoryItem(frmItem, "7")
                           Assert.Equal("The Old Man and the Sea", Find(frmItem, "txtItemTitle").Text)
                           Assert.Equal(FormatCurrency(9.99, 2), Find(frmItem, "txtStartPrice").Text)
                           Assert.Equal("3", Find(frmItem, "txtQuantity").Text)
@@ -154,32 +150,79 @@ Public Class EbayJobTests
                   End Sub)
     End Sub
 
+    ''' <summary>Brings the inventory item of that id into the item window from the inventory search.</summary>
+    Private Shared Sub AddInventoryItem(ByVal frmItem As Form, ByVal sId As String)
+        WhileShown("frmSearch_InvCategory", Sub() Click(Find(frmItem, "pictEbay_AddInventory")),
+                   Sub(frm)
+                       CType(Find(frm, "lvwResults"), ListView).Items.Cast(Of ListViewItem)().Single(Function(i) i.Text = sId).Selected = True
+                       CType(Find(frm, "cmdOK"), Button).PerformClick()
+                   End Sub)
+    End Sub
+
+    Private Shared Sub ClickTool(ByVal frmItem As Form, ByVal sText As String)
+        CType(Find(frmItem, "C1ToolBar1"), ToolStrip).Items.Cast(Of ToolStripItem)().Single(Function(i) i.Text = sText).PerformClick()
+    End Sub
+
     ''' <summary>
-    ''' Send/Receive in the item window runs the send/receive tasks again: an item waiting in the
-    ''' store to be listed goes to eBay, which gives it its item number.
+    ''' Two inventory items (one with a picture, one without detail, quantity or price) brought
+    ''' into the item window, each given a category, a duration and a price, wait in the store
+    ''' after Save Pending; the next Send/Receive lists both with the values the window showed.
     ''' </summary>
     <Fact>
-    Public Sub SendReceive_ListsTheItemWaitingToBeListed()
+    Public Sub SendReceive_ListsTheItemsTheWindowSaved()
         InProgram(Sub()
                       Using oServer As New ApiServer()
                           Dim frmM As frmMain = MainWindow()
+                          globalClass.ExecuteParameterSQL("INSERT INTO tbInventory (id, item_num, [description], [detail], quantity, price_as_is) VALUES (7, 'B-1', 'The Old Man and the Sea', 'First edition', 1, 9.99)")
+                          globalClass.ExecuteParameterSQL("INSERT INTO tbInventory (id, item_num, [description]) VALUES (8, 'B-2', 'Moby Dick')")
+                          Dim msPicture As New MemoryStream()
+                          Dim bmpPicture As New Drawing.Bitmap(8, 8)
+                          bmpPicture.Save(msPicture, Drawing.Imaging.ImageFormat.Jpeg)
+                          globalClass.ExecuteParameterSQL("INSERT INTO tbInventoryPictures (inventory_id, picture_name, pic_image) VALUES (7, 'front', ?)", msPicture.ToArray())
                           Dim frmItem As Form = StartModule(frmM, oServer)
                           WaitFor(Function() globalClass.oTAPP.Scheduler.IsIdle, "the start's send/receive tasks")
+                          Assert.All({"cboCounter", "cboGalleryPicture", "cboPictureServices", "cboShippingInsurance", "cboRegion", "cboCountry"}, Sub(n) Assert.NotEqual(0, CType(Find(frmItem, n), ComboBox).Items.Count))
+                          Dim cboDuration As ComboBox = CType(Find(frmItem, "cboDuration"), ComboBox)
 
-                          ' An item the eBay store holds to be listed (the window itself saves none).
-                          Dim oItem As New eBay.SDK.Model.Item.Item()
-                          oItem.Title = "The Old Man and the Sea"
-                          oItem.CategoryId = 377
-                          oItem.StartPrice = 9.99D
-                          Dim oApp As New eBay.SDK.Integration.ItemAppData()
-                          oApp.AppStatus = eBay.SDK.Integration.AppStatusEnum.PendingAdd
-                          oItem.AppData = oApp
-                          CType(globalClass.EBS, eBay.SDK.Integration.EBaySession).SaveItem(oItem)
+                          For Each arrItem As String() In {New String() {"7", "Fiction", "3 days", ""}, New String() {"8", "Nonfiction", "10 days", "4.50"}}
+                              AddInventoryItem(frmItem, arrItem(0))
+                              WhileShown("frmEbay_CategorySelect", Sub() Click(Find(frmItem, "pictEbay_Category1")), Sub(frm) PickCategory(frm, arrItem(1)))
+                              cboDuration.SelectedIndex = cboDuration.FindStringExact(arrItem(2))
+                              If arrItem(3) <> "" Then
+                                  Find(frmItem, "txtStartPrice").Text = arrItem(3)
+                                  Find(frmItem, "txtQuantity").Text = "2"
+                                  CType(Find(frmItem, "RadioButton2"), RadioButton).Checked = True
+                              End If
+                              ClickTool(frmItem, "Save Pending")
+                              Assert.Equal("The item waits to be listed: Send/Receive lists it on eBay.", Messages.Single())
+                              Messages.Clear()
+                          Next
 
-                          CType(Find(frmItem, "C1ToolBar1"), ToolStrip).Items.Cast(Of ToolStripItem)().Single(Function(i) i.Text = "Send/Receive").PerformClick()
-                          WaitFor(Function() Rows("SELECT ItemId FROM Items WHERE ItemId <> ''").Length = 1, "the listed item")
-                          Dim sItemId As String = CStr(Rows("SELECT ItemId FROM Items")(0)(0))
-                          Assert.Contains("<ItemId>" & sItemId & "</ItemId>", File.ReadAllText(Path.Combine(oServer.Data, "items.xml")))
+                          ClickTool(frmItem, "Send/Receive")
+                          WaitFor(Function() Rows("SELECT ItemId FROM Items WHERE ItemId <> ''").Length = 2, "the listed items")
+                          Dim xItems As XElement = XDocument.Load(Path.Combine(oServer.Data, "items.xml")).Root
+                          Assert.Equal({"The Old Man and the Sea|377|1|9.99|3|1", "Moby Dick|378|2|4.50|10|"},
+                                       xItems.Elements("Item").Select(Function(x) String.Join("|", x.Element("Title").Value, x.Element("Category").Value, x.Element("Quantity").Value, Decimal.Parse(x.Element("StartPrice").Value, Globalization.CultureInfo.InvariantCulture).ToString("0.00", Globalization.CultureInfo.InvariantCulture), x.Element("Duration").Value, x.Element("PhotoCount")?.Value)))
+                      End Using
+                  End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' The status window that the user closes comes back with the next Send/Receive's progress.
+    ''' </summary>
+    <Fact>
+    Public Sub StatusWindow_ShowsAgainAfterItsClose()
+        InProgram(Sub()
+                      Using oServer As New ApiServer()
+                          Dim frmItem As Form = StartModule(MainWindow(), oServer)
+                          WaitFor(Function() globalClass.oTAPP.Scheduler.IsIdle, "the start's send/receive tasks")
+                          Dim frmStat As Form = ShownForm("frmStatus")
+                          Pump(500)
+                          Click(Find(frmStat, "cmdClose"))
+                          Pump(200)
+                          Assert.False(frmStat.Visible)
+                          ClickTool(frmItem, "Send/Receive")
+                          WaitFor(Function() frmStat.Visible, "the status window")
                       End Using
                   End Sub)
     End Sub

@@ -69,22 +69,28 @@ CREATE TABLE ref_ebay_counter (
   id INTEGER PRIMARY KEY,
   sDescription TEXT
 );
+-- The eBay item window's lists (frmEbay.msBindCombos); a duration's id is its days, as a listing sends it.
+INSERT INTO ref_ebay_counter (id, sDescription) VALUES (0, 'No counter'), (1, 'Basic style'), (2, 'Retro style'), (3, 'Hidden');
 CREATE TABLE ref_ebay_duration (
   id INTEGER PRIMARY KEY,
   sDescription TEXT
 );
+INSERT INTO ref_ebay_duration (id, sDescription) VALUES (1, '1 day'), (3, '3 days'), (5, '5 days'), (7, '7 days'), (10, '10 days');
 CREATE TABLE ref_ebay_gallery_picture (
   id INTEGER PRIMARY KEY,
   sDescription TEXT
 );
+INSERT INTO ref_ebay_gallery_picture (id, sDescription) VALUES (0, 'None'), (1, 'Gallery'), (2, 'Featured in Gallery');
 CREATE TABLE ref_ebay_picture_services (
   id INTEGER PRIMARY KEY,
   sDescription TEXT
 );
+INSERT INTO ref_ebay_picture_services (id, sDescription) VALUES (0, 'None'), (1, 'Standard'), (2, 'Supersize');
 CREATE TABLE ref_ebay_ship_insurance (
   id INTEGER PRIMARY KEY,
   sDescription TEXT
 );
+INSERT INTO ref_ebay_ship_insurance (id, sDescription) VALUES (0, 'Not offered'), (1, 'Optional'), (2, 'Required'), (3, 'Included in shipping and handling');
 CREATE TABLE refContactMethod (
   id INTEGER PRIMARY KEY,
   description TEXT
@@ -107,6 +113,7 @@ CREATE TABLE refCountry (
   id INTEGER PRIMARY KEY,
   sDescription TEXT
 );
+INSERT INTO refCountry (id, sDescription) VALUES (1, 'United States'), (2, 'Canada'), (3, 'United Kingdom'), (4, 'Australia');
 CREATE TABLE refCustomerCategory (
   id INTEGER PRIMARY KEY,
   custcat_name TEXT,
@@ -285,6 +292,7 @@ CREATE TABLE refRegion (
   id INTEGER PRIMARY KEY,
   sDescription TEXT
 );
+INSERT INTO refRegion (id, sDescription) VALUES (0, 'None');
 CREATE TABLE refREPORT_GROUPS (
   id INTEGER PRIMARY KEY,
   sDescription TEXT,
