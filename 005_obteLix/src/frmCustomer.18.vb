@@ -344,7 +344,7 @@ Partial Public Class frmCustomer
     ''' <summary>
     ''' Closes the active tab. It first removes the customer's form from CustWinCollection,
     ''' using the tab page's Tag as the key. It then clears the unsaved-changes flag and
-    ''' disposes and removes the page.
+    ''' removes and disposes the page.
     ''' </summary>
     Private Sub cmdCONT_CloseTab_Click()
         Dim objtabcontrol As Crownwood.DotNetMagic.Controls.TabControl
@@ -369,10 +369,11 @@ Partial Public Class frmCustomer
                 ' cleared.
                 Me.dataSetHasChangesCust = False
 
-                globalClass.frm_Main.TabbedGroups1.ActiveLeaf.TabPages(index).Dispose()
                 ' Any failure while closing is caught and ignored, so the tab may stay open
-                ' with no message.
-                objtabcontrol.TabPages.Remove(objtabcontrol.SelectedTab)
+                ' with no message. The page is taken out of its tab control, then disposed.
+                Dim tpClosed As Crownwood.DotNetMagic.Controls.TabPage = globalClass.frm_Main.TabbedGroups1.ActiveLeaf.TabPages(index)
+                objtabcontrol.TabPages.Remove(tpClosed)
+                tpClosed.Dispose()
 
             End If
 

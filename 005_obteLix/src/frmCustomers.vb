@@ -215,7 +215,9 @@ Partial Public Class frmCustomer
 
     End Sub
 
-    Private Sub wmClientDataset_Tables_CollectionChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    ' Also runs when the window gets the focus again (the main window focuses the window it
+    ' brings back), as the inventory window's Form_GotFocus does.
+    Private Sub wmClientDataset_Tables_CollectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.GotFocus
         Dim aDetails() As String
         Dim nLenResult As Integer
 

@@ -358,7 +358,7 @@ Partial Public Class frmInventory
     End Sub
 
     ''' <summary>
-    ''' Removes this window's entry from InvWinCollection, then disposes and removes the selected
+    ''' Removes this window's entry from InvWinCollection, then removes and disposes the selected
     ''' tab page of the active group.
     ''' </summary>
     Private Sub Close_Current_TabPage()
@@ -386,10 +386,10 @@ Partial Public Class frmInventory
                 ' The flag is cleared before the page goes away, so the form is closed with no
                 ' pending edits recorded.
                 dataInvHasChanges = False
-                ' The page is disposed first and then taken out of the control's TabPages.
-                ' SelectedTab is read only after Dispose.
-                globalClass.frm_Main.TabbedGroups2.ActiveLeaf.TabPages(iSelectedTab).Dispose()
-                tcGeneric.TabPages.Remove(tcGeneric.SelectedTab)
+                ' The page is taken out of the control's TabPages, then disposed.
+                Dim tpClosed As Crownwood.DotNetMagic.Controls.TabPage = globalClass.frm_Main.TabbedGroups2.ActiveLeaf.TabPages(iSelectedTab)
+                tcGeneric.TabPages.Remove(tpClosed)
+                tpClosed.Dispose()
             End If
         Catch ex As Exception
 

@@ -141,6 +141,11 @@ namespace Crownwood.DotNetMagic.Controls
 
         public void Remove(TabPage page)
         {
+            // Mono's tab control moves the focus out of a page being taken out before it mends its
+            // selected index, and reads the page that is gone (ArgumentOutOfRangeException): the
+            // focus goes to the tab control first.
+            if (page != null && page.ContainsFocus)
+                owner.Select();
             Pages.Remove(page);
         }
 

@@ -276,6 +276,22 @@ Public Class CustomerJobTests
     End Sub
 
     <Fact>
+    Public Sub Menu_EnabledAgainWhenTheCustomerWindowIsBackFromInventory()
+        InProgram(Sub()
+                      Dim frm As Form = OpenCustomers()
+                      ClickModule(globalClass.frm_Main, "Inventory")
+                      ShownForm("frmInventory")
+                      ClickModule(globalClass.frm_Main, "Customers (1)")
+                      Click(frm, "Button3")
+                      TypeIn(frm, "txtTitle", "Buyer")
+                      ClickMenu(globalClass.frm_Main, "Customer", "Save Customer")
+                      Assert.Equal("Buyer", Rows("SELECT contact_title FROM tbClientInfo WHERE id = 2").Single()(0))
+                      ClickMenu(globalClass.frm_Main, "Customer", "Start Quote for Customer")
+                      Assert.Equal("2", Find(ShownForm("frmQuote"), "lblCustId").Text)
+                  End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Offline_NewCustomerIsRefusedWithoutAllocatedIds()
         InProgram(Sub()
                       Dim frm As Form = OpenCustomers()

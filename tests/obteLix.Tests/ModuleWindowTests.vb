@@ -37,6 +37,21 @@ Public Class ModuleWindowTests
     End Sub
 
     <Fact>
+    Public Sub Inventory_CloseButtonClosesOnlyTheWindow()
+        InProgram(Sub()
+                      Dim frmM As frmMain = MainWindow()
+                      ClickModule(frmM, "Inventory")
+                      Dim frm As Form = ShownForm("frmInventory")
+                      CType(Find(frm, "Button6"), Button).PerformClick()
+                      Pump(300)
+                      Assert.True(frm.IsDisposed)
+                      Assert.True(frmM.Visible)
+                      ClickModule(frmM, "Customers")
+                      Assert.Equal("Sample Contact", Find(ShownForm("frmCustomer"), "txtClientName").Text)
+                  End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Quotes_OpensANewDocumentWithTheDefaultTemplate()
         InProgram(Sub()
                       ClickModule(MainWindow(), "Quotes")
