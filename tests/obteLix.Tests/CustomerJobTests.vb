@@ -238,6 +238,33 @@ Public Class CustomerJobTests
     End Sub
 
     <Fact>
+    Public Sub Reminder_QuickAddedIsListedInRemindersAndCalendarUntilDismissed()
+        InProgram(Sub()
+                      Dim frm As Form = OpenCustomers()
+                      CType(Find(frm, "Date_QuickAdd_Remind"), DateTimePicker).Value = Today
+                      CType(Find(frm, "Time_QuickAdd_Reminder"), DateTimePicker).Value = Now.AddMinutes(-5)
+                      TypeIn(frm, "txt_QuickAdd_Subject", "Call about the lamps")
+                      Click(frm, "cmdQuickAdd")
+                      ClickModule(globalClass.frm_Main, "Calendar")
+                      Dim lvwDay As ListView = CType(Find(ShownForm("frmCalendar1"), "lvwDay"), ListView)
+                      Assert.Equal("Call about the lamps Sample Company", lvwDay.Items.Cast(Of ListViewItem)().Single().SubItems(1).Text)
+                      InDialog("frmReminder", Sub() ClickMenu(globalClass.frm_Main, "Modules", "Reminders"),
+                               Sub(dlg)
+                                   Dim grd As DataGridView = CType(Find(dlg, "C1FlexReminder"), DataGridView)
+                                   Assert.Equal("Call about the lamps", grd.Rows(0).Cells(1).FormattedValue)
+                                   Using bmp As New Drawing.Bitmap(grd.Width, grd.Height)
+                                       grd.DrawToBitmap(bmp, New Drawing.Rectangle(0, 0, grd.Width, grd.Height))
+                                       Dim rect As Drawing.Rectangle = grd.GetCellDisplayRectangle(1, 0, False)
+                                       Assert.True(Enumerable.Range(rect.Left, rect.Width).Any(Function(x) Enumerable.Range(rect.Top, rect.Height).Any(Function(y) bmp.GetPixel(x, y).GetBrightness() < 0.3)), "The reminder's text is not drawn")
+                                   End Using
+                                   grd.Rows(0).Cells(0).Value = True
+                                   Click(dlg, "cmdDone")
+                               End Sub)
+                      Assert.Equal(1L, Rows("SELECT remind_done FROM tbClientHistory").Single()(0))
+                  End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Activity_AddedInTheActivityDialogIsStored()
         InProgram(Sub()
                       Dim frm As Form = OpenCustomers()

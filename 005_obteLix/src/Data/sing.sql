@@ -374,7 +374,7 @@ CREATE TABLE tbClientHistory (
   history_details TEXT,
   remind_date TEXT,
   remind_time TEXT,
-  remind_done INTEGER,
+  remind_done INTEGER DEFAULT 0,
   admin_datecreated TEXT,
   outlook_id TEXT,
   sName TEXT,
