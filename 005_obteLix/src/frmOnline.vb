@@ -407,10 +407,10 @@ Public Class frmOnline
                         Try
                             Thread.Sleep(2000)
                             ' The pattern "*.a*" takes every file in the offline data folder whose
-                            ' extension starts with "a".
+                            ' extension starts with "a"; each replaces the server's copy.
                             fileEntries = Directory.GetFiles(data_path, "*.a*")
                             For c = 0 To UBound(fileEntries)
-                                File.Copy(fileEntries(c), network_path & Path.GetFileName(fileEntries(c)))
+                                File.Copy(fileEntries(c), network_path & Path.GetFileName(fileEntries(c)), True)
                             Next
 
                             'just to process events

@@ -1426,8 +1426,12 @@ Partial Public Class globalClass
                                     For nCol = 0 To dsNew.Tables(0).Columns.Count - 1
                                         drNew(dsNew.Tables(0).Columns(nCol).ColumnName.ToString) = dsNew.Tables(0).Rows(i)(nCol)
                                     Next
-                                Else
+                                ElseIf i < dsOnline.Tables(sTable).Rows.Count Then
                                     dsOnline.Tables(sTable).Rows(i).ItemArray = dsNew.Tables(sTable).Rows(i).ItemArray
+                                Else
+                                    ' A row added offline (its id above the server's, in the space
+                                    ' allocated for offline work) is not on the server yet.
+                                    dsOnline.Tables(sTable).Rows.Add(dsNew.Tables(sTable).Rows(i).ItemArray)
                                 End If
                             Catch ex As Exception
                             End Try

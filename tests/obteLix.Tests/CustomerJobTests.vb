@@ -330,6 +330,62 @@ Public Class CustomerJobTests
                   End Sub)
     End Sub
 
+    ''' <summary>
+    ''' The network copy of the database in a folder of its own (the settings name it), the local
+    ''' copy in the test's folder: logs in (online), goes offline, gives the offline copy room for
+    ''' new customers and opens the customer window.
+    ''' </summary>
+    Private Shared Function OpenCustomersOffline() As Form
+        Dim sNetwork As String = IO.Path.Combine(Folder, "network")
+        IO.Directory.CreateDirectory(sNetwork)
+        IO.File.Copy(IO.Path.Combine(Folder, "sing.add"), IO.Path.Combine(sNetwork, "sing.add"))
+        IO.File.WriteAllText(globalClass.gINI_FILE, Text.RegularExpressions.Regex.Replace(IO.File.ReadAllText(globalClass.gINI_FILE), "(?m)^Network=.*$", "Network=" & sNetwork.Replace("$", "$$")))
+        ClickMenu(MainWindow(), "Admin", "Go Online / Offline...")
+        Assert.Equal("Work offline with the local copy of the data?", TakeMessage())
+        Sql("UPDATE zOptions SET offlineTableNumber = 100")
+        ClickModule(globalClass.frm_Main, "Customers")
+        Return ShownForm("frmCustomer")
+    End Function
+
+    ''' <summary>Goes back online with the option of that name in the online dialog.</summary>
+    Private Shared Sub GoOnline(ByVal sOption As String)
+        InDialog("frmOnline", Sub() ClickMenu(globalClass.frm_Main, "Admin", "Go Online / Offline..."),
+                 Sub(dlg)
+                     CType(Find(dlg, sOption), RadioButton).Checked = True
+                     Click(dlg, "cmdApply")
+                 End Sub)
+        Assert.True(Messages.Remove("Successfully created a backup of the database. "), "No backup. Messages: " & String.Join(" | ", Messages))
+        Assert.True(globalClass.gCHECK_ONLINE)
+    End Sub
+
+    <Fact>
+    Public Sub Online_SynchronisingCopiesACustomerAddedOffline()
+        InProgram(Sub()
+                      Dim frm As Form = OpenCustomersOffline()
+                      ClickTool(frm, "New")
+                      TypeIn(frm, "txtClientName", "Dana White")
+                      ClickTool(frm, "Save")
+                      GoOnline("btnOnline2")
+                      Assert.Equal("Dana White", Rows("SELECT contact_name FROM tbClientInfo WHERE id = 2").Single()(0))
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Online_UploadingAllCopiesACustomerAndAppointmentAddedOffline()
+        InProgram(Sub()
+                      Dim frm As Form = OpenCustomersOffline()
+                      ClickTool(frm, "New")
+                      TypeIn(frm, "txtClientName", "Dana White")
+                      ClickTool(frm, "Save")
+                      CType(Find(frm, "DateTimePicker2"), DateTimePicker).Value = Today.AddDays(3)
+                      Click(frm, "pictNextContact_Calendar")
+                      GoOnline("btnOnline3")
+                      Assert.Equal("Are you sure that you want to force upload this offline database copy?", TakeMessage())
+                      Assert.Equal("Dana White", Rows("SELECT contact_name FROM tbClientInfo WHERE id = 2").Single()(0))
+                      Assert.Equal("Reminder for: Dana White", Rows("SELECT [subject] FROM Appointment WHERE cust_id = 2").Single()(0))
+                  End Sub)
+    End Sub
+
     <Fact>
     Public Sub Find_WithNoMatchLeavesNoCustomerShown()
         InProgram(Sub()

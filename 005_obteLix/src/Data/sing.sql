@@ -225,6 +225,9 @@ CREATE TABLE refOffline (
   nChild INTEGER,
   sOnline INTEGER
 );
+INSERT INTO refOffline (id, sTableName, sOnline_Description, sOnline_Key, sForeign_Key, nParent, nChild, sOnline) VALUES
+  (1, 'tbClientInfo', 'Customers', 'id', '', 2, 0, 1),
+  (2, 'tbInventory', 'Inventory', 'id', '', 1, 0, 1);
 CREATE TABLE refQuote (
   id INTEGER PRIMARY KEY,
   sDescription TEXT,
