@@ -300,6 +300,33 @@ Public Class CustomerJobTests
     End Sub
 
     <Fact>
+    Public Sub Reminder_QuickAddedIsListedInRemindersAndCalendarUntilDismissed()
+        InProgram(Sub()
+                      Dim frm As Form = OpenCustomers()
+                      CType(Find(frm, "Date_QuickAdd_Remind"), DateTimePicker).Value = Today
+                      CType(Find(frm, "Time_QuickAdd_Reminder"), DateTimePicker).Value = Now.AddMinutes(-5)
+                      TypeIn(frm, "txt_QuickAdd_Subject", "Call about the lamps")
+                      Click(frm, "cmdQuickAdd")
+                      ClickModule(globalClass.frm_Main, "Calendar")
+                      Dim lvwDay As ListView = CType(Find(ShownForm("frmCalendar1"), "lvwDay"), ListView)
+                      Assert.Equal("Call about the lamps Sample Company", lvwDay.Items.Cast(Of ListViewItem)().Single().SubItems(1).Text)
+                      InDialog("frmReminder", Sub() ClickMenu(globalClass.frm_Main, "Modules", "Reminders"),
+                               Sub(dlg)
+                                   Dim grd As DataGridView = CType(Find(dlg, "C1FlexReminder"), DataGridView)
+                                   Assert.Equal("Call about the lamps", grd.Rows(0).Cells(1).FormattedValue)
+                                   Using bmp As New Drawing.Bitmap(grd.Width, grd.Height)
+                                       grd.DrawToBitmap(bmp, New Drawing.Rectangle(0, 0, grd.Width, grd.Height))
+                                       Dim rect As Drawing.Rectangle = grd.GetCellDisplayRectangle(1, 0, False)
+                                       Assert.True(Enumerable.Range(rect.Left, rect.Width).Any(Function(x) Enumerable.Range(rect.Top, rect.Height).Any(Function(y) bmp.GetPixel(x, y).GetBrightness() < 0.3)), "The reminder's text is not drawn")
+                                   End Using
+                                   grd.Rows(0).Cells(0).Value = True
+                                   Click(dlg, "cmdDone")
+                               End Sub)
+                      Assert.Equal(1L, Rows("SELECT remind_done FROM tbClientHistory").Single()(0))
+                  End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Activity_AddedInTheActivityDialogIsStored()
         InProgram(Sub()
                       Dim frm As Form = OpenCustomers()
@@ -353,6 +380,22 @@ Public Class CustomerJobTests
     End Sub
 
     <Fact>
+    Public Sub Menu_EnabledAgainWhenTheCustomerWindowIsBackFromInventory()
+        InProgram(Sub()
+                      Dim frm As Form = OpenCustomers()
+                      ClickModule(globalClass.frm_Main, "Inventory")
+                      ShownForm("frmInventory")
+                      ClickModule(globalClass.frm_Main, "Customers (1)")
+                      Click(frm, "Button3")
+                      TypeIn(frm, "txtTitle", "Buyer")
+                      ClickMenu(globalClass.frm_Main, "Customer", "Save Customer")
+                      Assert.Equal("Buyer", Rows("SELECT contact_title FROM tbClientInfo WHERE id = 2").Single()(0))
+                      ClickMenu(globalClass.frm_Main, "Customer", "Start Quote for Customer")
+                      Assert.Equal("2", Find(ShownForm("frmQuote"), "lblCustId").Text)
+                  End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Offline_NewCustomerIsRefusedWithoutAllocatedIds()
         InProgram(Sub()
                       Dim frm As Form = OpenCustomers()
@@ -361,6 +404,62 @@ Public Class CustomerJobTests
                       ClickTool(frm, "New")
                       Assert.StartsWith("Currently, you are working in offline mode.  There is not any more allocated space to add new Customers.", TakeMessage())
                       Assert.Equal(3, Rows("SELECT id FROM tbClientInfo").Length)
+                  End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' The network copy of the database in a folder of its own (the settings name it), the local
+    ''' copy in the test's folder: logs in (online), goes offline, gives the offline copy room for
+    ''' new customers and opens the customer window.
+    ''' </summary>
+    Private Shared Function OpenCustomersOffline() As Form
+        Dim sNetwork As String = IO.Path.Combine(Folder, "network")
+        IO.Directory.CreateDirectory(sNetwork)
+        IO.File.Copy(IO.Path.Combine(Folder, "sing.add"), IO.Path.Combine(sNetwork, "sing.add"))
+        IO.File.WriteAllText(globalClass.gINI_FILE, Text.RegularExpressions.Regex.Replace(IO.File.ReadAllText(globalClass.gINI_FILE), "(?m)^Network=.*$", "Network=" & sNetwork.Replace("$", "$$")))
+        ClickMenu(MainWindow(), "Admin", "Go Online / Offline...")
+        Assert.Equal("Work offline with the local copy of the data?", TakeMessage())
+        Sql("UPDATE zOptions SET offlineTableNumber = 100")
+        ClickModule(globalClass.frm_Main, "Customers")
+        Return ShownForm("frmCustomer")
+    End Function
+
+    ''' <summary>Goes back online with the option of that name in the online dialog.</summary>
+    Private Shared Sub GoOnline(ByVal sOption As String)
+        InDialog("frmOnline", Sub() ClickMenu(globalClass.frm_Main, "Admin", "Go Online / Offline..."),
+                 Sub(dlg)
+                     CType(Find(dlg, sOption), RadioButton).Checked = True
+                     Click(dlg, "cmdApply")
+                 End Sub)
+        Assert.True(Messages.Remove("Successfully created a backup of the database. "), "No backup. Messages: " & String.Join(" | ", Messages))
+        Assert.True(globalClass.gCHECK_ONLINE)
+    End Sub
+
+    <Fact>
+    Public Sub Online_SynchronisingCopiesACustomerAddedOffline()
+        InProgram(Sub()
+                      Dim frm As Form = OpenCustomersOffline()
+                      ClickTool(frm, "New")
+                      TypeIn(frm, "txtClientName", "Dana White")
+                      ClickTool(frm, "Save")
+                      GoOnline("btnOnline2")
+                      Assert.Equal("Dana White", Rows("SELECT contact_name FROM tbClientInfo WHERE id = 2").Single()(0))
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Online_UploadingAllCopiesACustomerAndAppointmentAddedOffline()
+        InProgram(Sub()
+                      Dim frm As Form = OpenCustomersOffline()
+                      ClickTool(frm, "New")
+                      TypeIn(frm, "txtClientName", "Dana White")
+                      ClickTool(frm, "Save")
+                      CType(Find(frm, "DateTimePicker2"), DateTimePicker).Value = Today.AddDays(3)
+                      Click(frm, "pictNextContact_Calendar")
+                      GoOnline("btnOnline3")
+                      Assert.Equal("Are you sure that you want to force upload this offline database copy?", TakeMessage())
+                      Assert.Equal("Dana White", Rows("SELECT contact_name FROM tbClientInfo WHERE id = 2").Single()(0))
+                      Assert.Equal("Reminder for: Dana White", Rows("SELECT [subject] FROM Appointment WHERE cust_id = 2").Single()(0))
                   End Sub)
     End Sub
 

@@ -232,6 +232,9 @@ CREATE TABLE refOffline (
   nChild INTEGER,
   sOnline INTEGER
 );
+INSERT INTO refOffline (id, sTableName, sOnline_Description, sOnline_Key, sForeign_Key, nParent, nChild, sOnline) VALUES
+  (1, 'tbClientInfo', 'Customers', 'id', '', 2, 0, 1),
+  (2, 'tbInventory', 'Inventory', 'id', '', 1, 0, 1);
 CREATE TABLE refQuote (
   id INTEGER PRIMARY KEY,
   sDescription TEXT,
@@ -382,7 +385,7 @@ CREATE TABLE tbClientHistory (
   history_details TEXT,
   remind_date TEXT,
   remind_time TEXT,
-  remind_done INTEGER,
+  remind_done INTEGER DEFAULT 0,
   admin_datecreated TEXT,
   outlook_id TEXT,
   sName TEXT,
