@@ -346,7 +346,7 @@ Partial Public Class frmCustomer
     ''' using the tab page's Tag as the key. It then clears the unsaved-changes flag and
     ''' removes and disposes the page.
     ''' </summary>
-    Private Sub cmdCONT_CloseTab_Click()
+    Private Sub cmdCONT_CloseTab_Click() Handles C1Command7.Click
         Dim objtabcontrol As Crownwood.DotNetMagic.Controls.TabControl
         Dim index As Integer
 

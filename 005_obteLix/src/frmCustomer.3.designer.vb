@@ -329,7 +329,7 @@ Partial Class frmCustomer
         'C1Command7
         '
         Me.C1Command7.Name = "C1Command7"
-        Me.C1Command7.Text = "C1Command7"
+        Me.C1Command7.Text = "Close"
         '
         'C1Command8
         '
@@ -604,7 +604,7 @@ Partial Class frmCustomer
         '
         'C1ToolBar1
         '
-        Me.C1ToolBar1.CommandLinks.AddRange(New C1.Win.C1Command.C1CommandLink() {Me.C1CommandLink1, Me.C1CommandLink2, Me.C1CommandLink3, Me.C1CommandLink4, Me.C1Command_FilterSearch, Me.C1CommandLink8, Me.C1CommandLink9})
+        Me.C1ToolBar1.CommandLinks.AddRange(New C1.Win.C1Command.C1CommandLink() {Me.C1CommandLink1, Me.C1CommandLink2, Me.C1CommandLink3, Me.C1CommandLink4, Me.C1Command_FilterSearch, Me.C1CommandLink8, Me.C1CommandLink9, Me.C1CommandLink7})
         Me.C1ToolBar1.ButtonLookHorz = C1.Win.C1Command.ButtonLookFlags.Text
         Me.C1ToolBar1.CommandHolder = Me.C1CommandHolder1
         Me.C1ToolBar1.Dock = System.Windows.Forms.DockStyle.Top

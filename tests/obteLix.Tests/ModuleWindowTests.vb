@@ -7,6 +7,8 @@ Imports Xunit
 ''' first data from the new database.
 ''' </summary>
 Public Class ModuleWindowTests
+    Inherits UserSteps
+
     ''' <summary>The page of the main window that holds the module window, and its title.</summary>
     Private Shared Function PageTitle(ByVal frm As Form) As String
         Return frm.Parent.Text
@@ -37,12 +39,19 @@ Public Class ModuleWindowTests
     End Sub
 
     <Fact>
-    Public Sub Inventory_CloseButtonClosesOnlyTheWindow()
+    Public Sub InventoryAndCustomer_CloseButtonsCloseOnlyTheirWindow()
         InProgram(Sub()
                       Dim frmM As frmMain = MainWindow()
                       ClickModule(frmM, "Inventory")
                       Dim frm As Form = ShownForm("frmInventory")
                       CType(Find(frm, "Button6"), Button).PerformClick()
+                      Pump(300)
+                      Assert.True(frm.IsDisposed)
+                      Assert.True(frmM.Visible)
+                      ClickModule(frmM, "Customers")
+                      frm = ShownForm("frmCustomer")
+                      Assert.Equal("Sample Contact", Find(frm, "txtClientName").Text)
+                      ClickTool(frm, "Close")
                       Pump(300)
                       Assert.True(frm.IsDisposed)
                       Assert.True(frmM.Visible)
