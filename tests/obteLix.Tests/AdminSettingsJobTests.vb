@@ -73,6 +73,37 @@ Public Class AdminSettingsJobTests
                   End Sub)
     End Sub
     ''' <summary>
+    ''' A price modifier typed into the new row of the Prices tab's grid, with Tab from cell to
+    ''' cell, is stored at Apply and offered in the quote window's list of modifiers.
+    ''' </summary>
+    <Fact>
+    Public Sub PriceModifiers_NewRowTypedInGridIsStoredAndOfferedInQuotes()
+        InProgram(Sub()
+                      Dim frmM As frmMain = MainWindow()
+                      WhileShown("frmAdminSettings", Sub() ClickMenu(frmM, "Admin", "Settings..."),
+                                 Sub(frm)
+                                     CType(Find(frm, "TabControl1"), TabControl).SelectedTab = CType(Find(frm, "TabPage4"), TabPage)
+                                     Dim grd As DataGridView = CType(Find(frm, "C1TrueDBGrid_PriceMods"), DataGridView)
+                                     grd.Focus()
+                                     grd.CurrentCell = grd.Rows(grd.NewRowIndex).Cells(1)
+                                     For Each sText As String In {"0", "0.05", "5% Discount"}
+                                         Assert.True(grd.BeginEdit(True), "The cell cannot be edited")
+                                         grd.EditingControl.Text = sText
+                                         Dim msgTab As Message = Message.Create(grd.EditingControl.Handle, &H100, New IntPtr(Keys.Tab), IntPtr.Zero)
+                                         grd.EditingControl.PreProcessMessage(msgTab)
+                                         Pump(50)
+                                     Next
+                                     Apply(frm)
+                                 End Sub)
+                      Assert.Equal(New Object() {0L, 0.05, "5% Discount"}, Rows("SELECT nCalc, nPriceDiscount, sPriceDescription FROM refQuotePriceMods WHERE id > 2").Cast(Of DataRow)().Single().ItemArray)
+
+                      ClickModule(frmM, "Quotes")
+                      Dim frmQ As Form = ShownForm("frmQuote")
+                      Dim ddn As DataGridView = CType(frmQ.GetType().GetProperty("C1TrueDBDropdown_Discount", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frmQ), DataGridView)
+                      Assert.Contains("5% Discount", ddn.Rows.Cast(Of DataGridViewRow)().Select(Function(r) Convert.ToString(r.Cells(1).Value)))
+                  End Sub)
+    End Sub
+    ''' <summary>
     ''' A user added in the Users tab is stored with a profile row and listed by the login; at the
     ''' first login, with no password yet, an empty password is refused and the one chosen opens
     ''' the main window, without the modules the user was not granted (eBay, QuickBooks, settings).
