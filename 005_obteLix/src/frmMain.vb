@@ -687,7 +687,9 @@ Public Class frmMain
                 End If
                 sCustId = ds.Tables(0).Rows(0)("client_id").ToString
 
-                globalClass.ExecuteParameterSQL("INSERT INTO tbInvoices (quote_id, cust_id, nRefQuoteStatus_Id, nPaid) VALUES (?, ?, ?, 0)", sQuoteId, CInt(Val(sCustId)), IIf(bINVOICE, 4, 5))
+                ' The invoice takes the terms and ship method of the database (row 1 of refInvoiceTerms
+                ' and refInvoiceShip), which its send to QuickBooks joins.
+                globalClass.ExecuteParameterSQL("INSERT INTO tbInvoices (quote_id, cust_id, nRefQuoteStatus_Id, nPaid, terms_id, shipping_id) VALUES (?, ?, ?, 0, ?, ?)", sQuoteId, CInt(Val(sCustId)), IIf(bINVOICE, 4, 5), 1, 1)
                 ds = globalClass.FillParameterDataSet("SELECT Max(id) AS id FROM tbInvoices WHERE quote_id = ?", "tbInvoices", sQuoteId)
                 nInvoiceId = CInt(ds.Tables(0).Rows(0)("id"))
 

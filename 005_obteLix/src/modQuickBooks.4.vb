@@ -299,8 +299,8 @@ Partial Module modQuickBooks
             sSQL = "SELECT * FROM ap_ChartOfAccounts_TaxLine WHERE ap_TaxName = '" & QuoteSqlText(sAcctTaxName.ToString) & "' AND ap_TaxId = '" & QuoteSqlText(nAcctTaxId.ToString) & "'"
             bln = globalClass.GetDataIntoDataSet(sSQL, "ap_ChartOfAccounts_TaxLine", ds, True)
             If bln = True Then
-                If Not ds.Tables(0).Rows(0)("sAcctTaxName") Is Nothing Then
-                    sAcctTaxName = ds.Tables(0).Rows(0)("sAcctTaxName").ToString
+                If Not ds.Tables(0).Rows(0)("ap_TaxName") Is Nothing Then
+                    sAcctTaxName = ds.Tables(0).Rows(0)("ap_TaxName").ToString
                 Else
                     sAcctTaxName = ""
                 End If

@@ -57,9 +57,6 @@ Partial Module modQuickBooks
                         Else
                             tmpName = .FirstName.GetValue.ToString
                         End If
-                        If InStr(tmpName, "'") > 0 Then
-                            tmpName = Replace(tmpName, "'", "''")
-                        End If
                     ElseIf Not .LastName Is Nothing Then
                         tmpName = .LastName.GetValue.ToString
                     ElseIf Not .FullName Is Nothing Then

@@ -231,11 +231,16 @@ namespace QBFC4Lib
     public interface IORInvoiceLineRet { IInvoiceLineRet InvoiceLineRet { get; } }
     public interface IInvoiceLineRet { IQBBaseRef ItemRef { get; } IQBIDType TxnLineID { get; } }
     public interface IItemRet { IQBStringType EditSequence { get; } IQBStringType FullName { get; } IQBIDType ListID { get; } IQBStringType Name { get; } }
-    public interface IItemInventoryRet : IItemRet { }
-    public interface IItemInventoryAssemblyRet : IItemRet { }
-    public interface IItemNonInventoryRet : IItemRet { }
-    public interface IItemOtherChargeRet : IItemRet { }
-    public interface IItemServiceRet : IItemRet { }
+    public interface IItemInventoryRet : IItemRet { IQBDoubleType QuantityOnHand { get; } IQBStringType SalesDesc { get; } IQBDoubleType SalesPrice { get; } }
+    public interface IItemInventoryAssemblyRet : IItemRet { IQBDoubleType QuantityOnHand { get; } IQBStringType SalesDesc { get; } IQBDoubleType SalesPrice { get; } }
+    public interface IItemNonInventoryRet : IItemRet { IORSalesPurchase ORSalesPurchase { get; } }
+    public interface IItemOtherChargeRet : IItemRet { IORSalesPurchase ORSalesPurchase { get; } }
+    public interface IItemServiceRet : IItemRet { IORSalesPurchase ORSalesPurchase { get; } }
+    // The sales side of an item that is only sold or only bought (SalesOrPurchase), or both (SalesAndPurchase).
+    public interface IORSalesPurchase { ISalesOrPurchase SalesOrPurchase { get; } ISalesAndPurchase SalesAndPurchase { get; } }
+    public interface ISalesOrPurchase { IQBStringType Desc { get; } IORPrice ORPrice { get; } }
+    public interface IORPrice { IQBDoubleType Price { get; } }
+    public interface ISalesAndPurchase { IQBStringType SalesDesc { get; } IQBDoubleType SalesPrice { get; } }
     public interface IItemSalesTaxRet { IQBStringType EditSequence { get; } IQBIDType ListID { get; } IQBStringType Name { get; } IQBDoubleType TaxRate { get; } }
     public interface IOtherNameRet { IQBStringType EditSequence { get; } IQBIDType ListID { get; } }
     public interface ISalesRepRet

@@ -15,7 +15,7 @@ namespace QBFC4Lib
         IEmployeeQuery, IInvoiceQuery, IItemInventoryQuery, IItemInventoryAssemblyQuery, IItemNonInventoryQuery,
         IItemOtherChargeQuery, IItemSalesTaxQuery, IItemServiceQuery, IOtherNameQuery, ISalesRepQuery,
         ISalesTaxCodeQuery, IShipMethodQuery, IStandardTermsQuery, IVendorQuery,
-        IQBBaseRef, IAddress, ITaxLineInfoRet,
+        IQBBaseRef, IAddress, ITaxLineInfoRet, IORSalesPurchase, ISalesOrPurchase, IORPrice, ISalesAndPurchase,
         IAccountAdd, ICustomerAdd, ICustomerMod, IEmployeeAdd, IEmployeeMod, IInvoiceAdd, IInvoiceMod, IDiscountLineAdd,
         IORDiscountLineAdd, IORInvoiceLineAdd, IORInvoiceLineMod, IInvoiceLineAdd, IInvoiceLineMod, IORRatePriceLevel,
         IItemInventoryAdd, IItemInventoryMod, IItemInventoryAssemblyAdd, IItemInventoryAssemblyMod, IItemNonInventoryAdd,
@@ -89,6 +89,7 @@ namespace QBFC4Lib
         public IQBDoubleType ReorderPoint => Number();
         public IQBDoubleType BuildPoint => Number();
         public IQBDoubleType SalesPrice => Number();
+        public IQBDoubleType Price => Number();
         public IQBDoubleType Amount => Number();
         public IQBDoubleType Quantity => Number();
         public IQBDoubleType Rate => Number();
@@ -101,6 +102,8 @@ namespace QBFC4Lib
         public IAddress BillAddress => Sub();
         public IAddress ShipAddress => Sub();
         public ITaxLineInfoRet TaxLineInfoRet => Sub();
+        public ISalesOrPurchase SalesOrPurchase => Sub();
+        public ISalesAndPurchase SalesAndPurchase => Sub();
         public IDiscountLineAdd DiscountLineAdd => Sub("DiscountLine");
         public IQBBaseRef ItemSalesTaxRef => Sub();
         public IQBBaseRef SalesTaxCodeRef => Sub();
@@ -129,6 +132,8 @@ namespace QBFC4Lib
         public INameRangeFilter NameRangeFilter => this;
         public IORDiscountLineAdd ORDiscountLineAdd => this;
         public IORRatePriceLevel ORRatePriceLevel => this;
+        public IORSalesPurchase ORSalesPurchase => this;
+        public IORPrice ORPrice => this;
         public IInvoiceLineAdd InvoiceLineAdd => this;
         public IInvoiceLineMod InvoiceLineMod => this;
         public IInvoiceLineRet InvoiceLineRet => this;

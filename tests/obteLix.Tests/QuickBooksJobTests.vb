@@ -20,9 +20,9 @@ Public Class QuickBooksJobTests
         Return globalClass.FillParameterDataSet(sSQL, "t", arrValues).Tables(0).Rows.Cast(Of DataRow)().ToArray()
     End Function
 
-    ''' <summary>Runs job in the QuickBooks Manager, opened from the main window's menu.</summary>
+    ''' <summary>Runs job in the QuickBooks Manager, opened from the main window's menu (after the login).</summary>
     Private Shared Sub InManager(ByVal job As Action(Of Form))
-        Dim frmM As frmMain = MainWindow()
+        Dim frmM As frmMain = If(globalClass.frm_Main, MainWindow())
         WhileShown("frmQBManager", Sub() ClickMenu(frmM, "Admin", "QuickBooks", "QuickBooks Manager..."), job)
     End Sub
 
@@ -33,12 +33,13 @@ Public Class QuickBooksJobTests
 
     ''' <summary>
     ''' Import Customers brings every active top-level customer into the customer table, the
-    ''' first one listed too; jobs (sub-customers) and inactive customers stay out.
+    ''' first one listed too, with its name as written (O'Neal); jobs (sub-customers) and inactive
+    ''' customers stay out.
     ''' </summary>
     <Fact>
     Public Sub ImportCustomers_BringsEveryActiveCustomer()
         InProgram(Sub()
-                      CompanyFile(Customer("C1", "Abbott Supply", "Ann", "Abbott", "Austin", "TX") &
+                      CompanyFile(Customer("C1", "Abbott Supply", "Ann", "O'Neal", "Austin", "TX") &
                                   Customer("C2", "Baker Tools", "Bob", "Baker", "Boston", "MA") &
                                   "<Customer><ListID>C3</ListID><Name>Job 1</Name><FullName>Baker Tools:Job 1</FullName><ParentRef><ListID>C2</ListID><FullName>Baker Tools</FullName></ParentRef></Customer>" &
                                   "<Customer><ListID>C4</ListID><Name>Carter Co</Name><FullName>Carter Co</FullName><IsActive>false</IsActive></Customer>" &
@@ -51,7 +52,7 @@ Public Class QuickBooksJobTests
                                 End Sub)
                       Dim arrImported = Rows("SELECT quickbooks_id, client_name, contact_name, address_city, address_state, employee_id FROM tbClientInfo WHERE quickbooks_id IS NOT NULL ORDER BY quickbooks_id")
                       Assert.Equal(New String() {"C1", "C2", "C5", "C6", "C7"}, arrImported.Select(Function(r) CStr(r(0))))
-                      Assert.Equal(New Object() {"C1", "Abbott Supply", "Ann Abbott", "Austin", "TX", 1L}, arrImported(0).ItemArray)
+                      Assert.Equal(New Object() {"C1", "Abbott Supply", "Ann O'Neal", "Austin", "TX", 1L}, arrImported(0).ItemArray)
                   End Sub)
     End Sub
 
@@ -63,15 +64,16 @@ Public Class QuickBooksJobTests
 
     ''' <summary>
     ''' Import Inventory Items asks for each of the five item kinds and brings their items into
-    ''' the inventory table with their kind.
+    ''' the inventory table with their kind, sales description (the name where there is none),
+    ''' sales price and quantity on hand; an imported item goes on a quote with its price.
     ''' </summary>
     <Fact>
     Public Sub ImportItems_BringsTheFiveItemKinds()
         InProgram(Sub()
-                      CompanyFile("<ItemInventory><ListID>I1</ListID><Name>Drill</Name><FullName>Drill</FullName></ItemInventory>" &
-                                  "<ItemService><ListID>I2</ListID><Name>Repair</Name><FullName>Repair</FullName></ItemService>" &
-                                  "<ItemNonInventory><ListID>I3</ListID><Name>Gloves</Name><FullName>Gloves</FullName></ItemNonInventory>" &
-                                  "<ItemInventoryAssembly><ListID>I4</ListID><Name>Tool Kit</Name><FullName>Tool Kit</FullName></ItemInventoryAssembly>" &
+                      CompanyFile("<ItemInventory><ListID>I1</ListID><Name>Drill</Name><FullName>Drill</FullName><SalesDesc>Cordless drill</SalesDesc><SalesPrice>49.5</SalesPrice><QuantityOnHand>12</QuantityOnHand></ItemInventory>" &
+                                  "<ItemService><ListID>I2</ListID><Name>Repair</Name><FullName>Repair</FullName><SalesOrPurchase><Desc>Repair hour</Desc><Price>60</Price></SalesOrPurchase></ItemService>" &
+                                  "<ItemNonInventory><ListID>I3</ListID><Name>Gloves</Name><FullName>Gloves</FullName><SalesAndPurchase><SalesDesc>Work gloves</SalesDesc><SalesPrice>8</SalesPrice></SalesAndPurchase></ItemNonInventory>" &
+                                  "<ItemInventoryAssembly><ListID>I4</ListID><Name>Tool Kit</Name><FullName>Tool Kit</FullName><SalesPrice>120</SalesPrice><QuantityOnHand>3</QuantityOnHand></ItemInventoryAssembly>" &
                                   "<ItemOtherCharge><ListID>I5</ListID><Name>Freight</Name><FullName>Freight</FullName></ItemOtherCharge>")
                       InManager(Sub(frm)
                                     Dim oButton As ToolStripItem = CType(Find(frm, "C1ToolBar1"), ToolStrip).Items.Cast(Of ToolStripItem)().Single(Function(i) i.Text = "Import Inventory Items")
@@ -80,53 +82,48 @@ Public Class QuickBooksJobTests
                                         TakeQuestion("Are you sure that you want to synchronize all Inventory [" & sKind & "] Item List from QuickBooks?")
                                     Next
                                 End Sub)
-                      Dim arrImported = Rows("SELECT quickbooks_id, [description], ap_Description FROM tbInventory WHERE quickbooks_id IS NOT NULL ORDER BY quickbooks_id")
-                      Assert.Equal(New String() {"I1 Drill Inventory Part", "I2 Repair Service", "I3 Gloves Non-inventory Part", "I4 Tool Kit Inventory Assembly", "I5 Freight Other Charge"},
+                      Dim arrImported = Rows("SELECT quickbooks_id, [description], price_as_is, quantity, ap_Description FROM tbInventory WHERE quickbooks_id IS NOT NULL ORDER BY quickbooks_id")
+                      Assert.Equal(New String() {"I1 Cordless drill 49.5 12 Inventory Part", "I2 Repair hour 60  Service", "I3 Work gloves 8  Non-inventory Part", "I4 Tool Kit 120 3 Inventory Assembly", "I5 Freight   Other Charge"},
                                    arrImported.Select(Function(r) String.Join(" ", r.ItemArray)))
+
+                      ClickModule(globalClass.frm_Main, "Quotes")
+                      Dim frmQ As Form = ShownForm("frmQuote")
+                      WhileShown("frmSearch_InvCategory", Sub() GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Find(frmQ, "pictQuoteAdd"), New Object() {EventArgs.Empty}),
+                                 Sub(dlg)
+                                     Dim lvw As ListView = CType(Find(dlg, "lvwResults"), ListView)
+                                     lvw.Items.Cast(Of ListViewItem)().Single(Function(i) i.SubItems(2).Text = "Cordless drill").Selected = True
+                                     CType(Find(dlg, "cmdOK"), Button).PerformClick()
+                                 End Sub)
+                      Dim grd As C1.Win.C1TrueDBGrid.C1TrueDBGrid = CType(Find(frmQ, "C1QuoteView2"), C1.Win.C1TrueDBGrid.C1TrueDBGrid)
+                      Assert.Equal(New String() {"Cordless drill", "49.5"}, {grd.Columns("description").CellText(0), grd.Columns("price_as_is").CellText(0)})
                   End Sub)
     End Sub
 
     ''' <summary>
-    ''' Import Chart of Accounts brings each account with its type and balance into the chart of
-    ''' accounts.
+    ''' Import Chart of Accounts brings each account with its type, balance and tax line into the
+    ''' chart of accounts; a second import keeps the tax line's name and its row.
     ''' </summary>
     <Fact>
     Public Sub ImportChartOfAccounts_BringsEachAccount()
         InProgram(Sub()
-                      CompanyFile("<Account><ListID>A1</ListID><Name>Sales</Name><FullName>Sales</FullName><AccountType>atIncome</AccountType><Balance>1250.5</Balance><Desc>Sales income</Desc></Account>" &
+                      CompanyFile("<Account><ListID>A1</ListID><Name>Sales</Name><FullName>Sales</FullName><AccountType>atIncome</AccountType><Balance>1250.5</Balance><Desc>Sales income</Desc><TaxLineInfoRet><TaxLineID>7</TaxLineID><TaxLineName>Gross receipts</TaxLineName></TaxLineInfoRet></Account>" &
                                   "<Account><ListID>A2</ListID><Name>Inventory Asset</Name><FullName>Inventory Asset</FullName><AccountType>atOtherCurrentAsset</AccountType><Balance>300</Balance></Account>")
-                      InManager(Sub(frm)
-                                    CType(Find(frm, "ImageButton1"), Button).PerformClick()
-                                    TakeQuestion("Are you sure that you want to Import Chart of Accounts list from QuickBooks?")
-                                End Sub)
-                      Dim arrImported = Rows("SELECT t1.quickbooks_id, t1.ap_AccountName, t1.ap_Description, t1.ap_Balance, t2.ap_AccountType FROM ap_ChartOfAccounts t1 INNER JOIN ap_ChartOfAccounts_Type t2 ON t1.ap_TypeId = t2.id ORDER BY t1.quickbooks_id")
-                      Assert.Equal(New String() {"A1 Sales Sales income 1250.5 Income", "A2 Inventory Asset  300 OtherCurrentAsset"},
+                      For nImport As Integer = 1 To 2
+                          InManager(Sub(frm)
+                                        CType(Find(frm, "ImageButton1"), Button).PerformClick()
+                                        TakeQuestion("Are you sure that you want to Import Chart of Accounts list from QuickBooks?")
+                                    End Sub)
+                      Next
+                      Dim arrImported = Rows("SELECT t1.quickbooks_id, t1.ap_AccountName, t1.ap_Description, t1.ap_Balance, t2.ap_AccountType, t1.ap_TaxLineName, t1.ap_TaxLineId FROM ap_ChartOfAccounts t1 INNER JOIN ap_ChartOfAccounts_Type t2 ON t1.ap_TypeId = t2.id ORDER BY t1.quickbooks_id")
+                      Assert.Equal(New String() {"A1 Sales Sales income 1250.5 Income Gross receipts 2", "A2 Inventory Asset  300 OtherCurrentAsset  1"},
                                    arrImported.Select(Function(r) String.Join(" ", r.ItemArray)))
                   End Sub)
-    End Sub
-    ''' <summary>
-    ''' Runs Modules > Create Invoice... on the quote document shown: Create New Invoice, or Edit
-    ''' Invoice (the document's invoice, picked in the list of invoices).
-    ''' </summary>
-    Private Shared Sub InvoiceChoice(ByVal frmM As frmMain, ByVal bCreate As Boolean)
-        WhileShown("frmInvPOSelect", Sub() ClickMenu(frmM, "Modules", "Create Invoice..."),
-                   Sub(frm)
-                       If bCreate Then
-                           CType(Find(frm, "RadioButton1"), RadioButton).Checked = True
-                           CType(Find(frm, "cmdSend"), Button).PerformClick()
-                       Else
-                           CType(Find(frm, "radioEdit"), RadioButton).Checked = True
-                           WhileShown("frmSearch_Invoices", Sub() CType(Find(frm, "cmdSend"), Button).PerformClick(),
-                                      Sub(frmSearch) CType(Find(frmSearch, "cmdOK"), Button).PerformClick())
-                       End If
-                   End Sub)
     End Sub
 
     ''' <summary>
     ''' An invoice created from a saved quote document (Modules > Create Invoice...) is offered
-    ''' to QuickBooks at once; with no terms and ship method (which no window of the program sets)
-    ''' the send is refused. Given them, Edit Invoice offers it again, and Yes adds it to
-    ''' QuickBooks with its customer, sales rep and item, and the invoice keeps its transaction id.
+    ''' to QuickBooks at once, and Yes adds it to QuickBooks with its customer, the database's
+    ''' terms, and its item, and the invoice keeps its transaction id.
     ''' </summary>
     <Fact>
     Public Sub SendInvoice_FromTheInvoicePromptAddsItToQuickBooks()
@@ -140,17 +137,13 @@ Public Class QuickBooksJobTests
                       globalClass.ExecuteParameterSQL("INSERT INTO ap_ChartOfAccounts (quickbooks_id, ap_Active, ap_AccountName, ap_TypeName, ap_AccountType_Setting) VALUES ('A1', 1, 'Inventory Asset', 'OtherCurrentAsset', 1), ('A2', 1, 'Cost of Goods Sold', 'CostOfGoodsSold', 2), ('A3', 1, 'Sales', 'Income', 3)")
                       globalClass.ExecuteParameterSQL("INSERT INTO tbInventory (id, item_num, [description], item_type, quantity, price_as_is) VALUES (5, 'D-1', 'Drill', 1, 10, 25)")
                       globalClass.ExecuteParameterSQL("INSERT INTO tbQuotes (inv_id, quote_id, client_id, item_num, [description], price_as_is, nQuantity, nExtendPrice) VALUES (5, '10001', 1, 'D-1', 'Drill', 25, 2, 50)")
-                      globalClass.ExecuteParameterSQL("INSERT INTO refInvoiceTerms (id, sDescription) VALUES (1, 'Net 30')")
-                      globalClass.ExecuteParameterSQL("INSERT INTO refInvoiceShip (id, sDescription) VALUES (1, 'UPS Ground')")
                       frmM.OpenChildForm("Quotes", "Open", "10001", "")
 
-                      InvoiceChoice(frmM, True)
-                      TakeQuestion("Send Invoice #1 to QuickBooks?")
-                      TakeQuestion("There were problems sending Invoice.")
-                      Assert.Empty(XDocument.Load(sCompany).Root.Elements("Invoice"))
-
-                      globalClass.ExecuteParameterSQL("UPDATE tbInvoices SET terms_id = 1, shipping_id = 1 WHERE id = 1")
-                      InvoiceChoice(frmM, False)
+                      WhileShown("frmInvPOSelect", Sub() ClickMenu(frmM, "Modules", "Create Invoice..."),
+                                 Sub(frm)
+                                     CType(Find(frm, "RadioButton1"), RadioButton).Checked = True
+                                     CType(Find(frm, "cmdSend"), Button).PerformClick()
+                                 End Sub)
                       TakeQuestion("Send Invoice #1 to QuickBooks?")
                       Dim xCompany As XElement = XDocument.Load(sCompany).Root
                       Dim xInvoice As XElement = xCompany.Elements("Invoice").Single()

@@ -25,8 +25,7 @@ CREATE TABLE ap_ChartOfAccounts_TaxLine (
   id INTEGER PRIMARY KEY AUTOINCREMENT,
   ap_TaxId TEXT,
   ap_TaxName TEXT,
-  ap_Active INTEGER,
-  sAcctTaxName TEXT
+  ap_Active INTEGER
 );
 CREATE TABLE ap_ChartOfAccounts_Type (
   id INTEGER PRIMARY KEY AUTOINCREMENT,
@@ -197,11 +196,13 @@ CREATE TABLE refInvoiceShip (
   sDescription TEXT,
   quickbooks_id TEXT
 );
+INSERT INTO refInvoiceShip (id, sDescription) VALUES (1, 'UPS Ground');
 CREATE TABLE refInvoiceTerms (
   id INTEGER PRIMARY KEY,
   sDescription TEXT,
   quickbooks_id TEXT
 );
+INSERT INTO refInvoiceTerms (id, sDescription) VALUES (1, 'Net 30');
 CREATE TABLE refIP (
   id INTEGER PRIMARY KEY,
   sWin_UserName TEXT,
