@@ -333,7 +333,7 @@ Partial Public Class frmQuote
 
                         sItemNum = dsFIND.Tables(0).Rows(0)("item_num").ToString
                         n_VendorCost = dsFIND.Tables(0).Rows(0)("purchase_cost").ToString
-                        POQty = CStr(dsFIND.Tables(0).Rows(0)("quantity"))
+                        POQty = dsFIND.Tables(0).Rows(0)("quantity").ToString
                         nShipCost = dsFIND.Tables(0).Rows(0)("nShipCost").ToString
                         sMFG = dsFIND.Tables(0).Rows(0)("manufacturer").ToString
                         PO_Num = ""

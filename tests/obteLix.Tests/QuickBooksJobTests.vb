@@ -65,7 +65,8 @@ Public Class QuickBooksJobTests
     ''' <summary>
     ''' Import Inventory Items asks for each of the five item kinds and brings their items into
     ''' the inventory table with their kind, sales description (the name where there is none),
-    ''' sales price and quantity on hand; an imported item goes on a quote with its price.
+    ''' sales price and quantity on hand; imported items (with or without one) go on a quote
+    ''' with their price.
     ''' </summary>
     <Fact>
     Public Sub ImportItems_BringsTheFiveItemKinds()
@@ -88,14 +89,16 @@ Public Class QuickBooksJobTests
 
                       ClickModule(globalClass.frm_Main, "Quotes")
                       Dim frmQ As Form = ShownForm("frmQuote")
-                      WhileShown("frmSearch_InvCategory", Sub() GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Find(frmQ, "pictQuoteAdd"), New Object() {EventArgs.Empty}),
-                                 Sub(dlg)
-                                     Dim lvw As ListView = CType(Find(dlg, "lvwResults"), ListView)
-                                     lvw.Items.Cast(Of ListViewItem)().Single(Function(i) i.SubItems(2).Text = "Cordless drill").Selected = True
-                                     CType(Find(dlg, "cmdOK"), Button).PerformClick()
-                                 End Sub)
+                      For Each sItem As String In {"Cordless drill", "Repair hour"}
+                          WhileShown("frmSearch_InvCategory", Sub() GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Find(frmQ, "pictQuoteAdd"), New Object() {EventArgs.Empty}),
+                                     Sub(dlg)
+                                         Dim lvw As ListView = CType(Find(dlg, "lvwResults"), ListView)
+                                         lvw.Items.Cast(Of ListViewItem)().Single(Function(i) i.SubItems(2).Text = sItem).Selected = True
+                                         CType(Find(dlg, "cmdOK"), Button).PerformClick()
+                                     End Sub)
+                      Next
                       Dim grd As C1.Win.C1TrueDBGrid.C1TrueDBGrid = CType(Find(frmQ, "C1QuoteView2"), C1.Win.C1TrueDBGrid.C1TrueDBGrid)
-                      Assert.Equal(New String() {"Cordless drill", "49.5"}, {grd.Columns("description").CellText(0), grd.Columns("price_as_is").CellText(0)})
+                      Assert.Equal(New String() {"Cordless drill 49.5", "Repair hour 60"}, {0, 1}.Select(Function(n) grd.Columns("description").CellText(n) & " " & grd.Columns("price_as_is").CellText(n)))
                   End Sub)
     End Sub
 
