@@ -303,6 +303,7 @@ Public Class CustomerJobTests
     Public Sub Reminder_QuickAddedIsListedInRemindersAndCalendarUntilDismissed()
         InProgram(Sub()
                       Dim frm As Form = OpenCustomers()
+                      Choose(frm, "C1cboAddActivity_Type", "Phone call")
                       CType(Find(frm, "Date_QuickAdd_Remind"), DateTimePicker).Value = Today
                       CType(Find(frm, "Time_QuickAdd_Reminder"), DateTimePicker).Value = Now.AddMinutes(-5)
                       TypeIn(frm, "txt_QuickAdd_Subject", "Call about the lamps")
