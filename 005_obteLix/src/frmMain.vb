@@ -1000,6 +1000,11 @@ Public Class frmMain
 
             Cursor.Current = Cursors.WaitCursor
             globalClass.SetConnection()
+            If Not globalClass.gCHECK_ONLINE Then
+                ' The offline copy adds up to offlineTableNumber rows beyond its ids of now
+                ' (CheckOfflineRecordSpace).
+                globalClass.ExecuteParameterSQL("UPDATE zOptions SET offlineMaxCustId = IFNULL((SELECT MAX(id) FROM tbClientInfo), 0), offlineMaxInvId = IFNULL((SELECT MAX(id) FROM tbInventory), 0) WHERE user_id = ?", globalClass.sUserId)
+            End If
             globalClass.LoadGlobalCustomers()
             globalClass.LoadGlobalInventory()
         Catch ex As Exception

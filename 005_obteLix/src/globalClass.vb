@@ -1902,7 +1902,8 @@ Partial Public Class globalClass
             bSuccess = GetDataIntoDataSet(sSQL, sDataTable, dsMax)
             If bSuccess Then
                 If dsMax.Tables(0).Rows.Count > 0 Then
-                    nMaxRec = CDbl(dsMax.Tables(0).Rows(0)(0).ToString)
+                    ' An empty table has no highest id (NULL): 0.
+                    nMaxRec = Val(dsMax.Tables(0).Rows(0)(0).ToString)
                 End If
                 If Len(nMaxRec) > 0 Then
                     nTableNumber = 0

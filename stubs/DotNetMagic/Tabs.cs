@@ -141,11 +141,17 @@ namespace Crownwood.DotNetMagic.Controls
 
         public void Remove(TabPage page)
         {
-            // Mono's tab control moves the focus out of a page being taken out before it mends its
-            // selected index, and reads the page that is gone (ArgumentOutOfRangeException): the
-            // focus goes to the tab control first.
-            if (page != null && page.ContainsFocus)
+            // Mono's tab control moves the focus, or the active control of the container above it,
+            // out of a page being taken out before it mends its selected index, and reads the page
+            // that is gone (ArgumentOutOfRangeException): the tab control takes them first.
+            var container = owner.GetContainerControl() as ContainerControl;
+            if (page != null && (page.ContainsFocus || container != null && page.Contains(container.ActiveControl)))
                 owner.Select();
+            // Mono keeps the index of a selected page taken out and never shows the page that moves
+            // into its place: that page (else the one before) is selected first.
+            int index = Pages.IndexOf(page);
+            if (index >= 0 && index == owner.SelectedIndex && Pages.Count > 1)
+                owner.SelectedIndex = index + 1 < Pages.Count ? index + 1 : index - 1;
             Pages.Remove(page);
         }
 

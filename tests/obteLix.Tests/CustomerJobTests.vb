@@ -397,21 +397,24 @@ Public Class CustomerJobTests
     End Sub
 
     <Fact>
-    Public Sub Offline_NewCustomerIsRefusedWithoutAllocatedIds()
+    Public Sub Offline_NewCustomersStopAtTheAllocatedRows()
         InProgram(Sub()
                       Dim frm As Form = OpenCustomers()
+                      Sql("UPDATE zOptions SET offlineTableNumber = 2")
                       ClickMenu(globalClass.frm_Main, "Admin", "Go Online / Offline...")
                       Assert.Equal("Work offline with the local copy of the data?", TakeMessage())
                       ClickTool(frm, "New")
+                      TypeIn(frm, "txtClientName", "Dana White")
+                      ClickTool(frm, "Save")
+                      ClickTool(frm, "New")
                       Assert.StartsWith("Currently, you are working in offline mode.  There is not any more allocated space to add new Customers.", TakeMessage())
-                      Assert.Equal(3, Rows("SELECT id FROM tbClientInfo").Length)
+                      Assert.Equal(4, Rows("SELECT id FROM tbClientInfo").Length)
                   End Sub)
     End Sub
 
     ''' <summary>
     ''' The network copy of the database in a folder of its own (the settings name it), the local
-    ''' copy in the test's folder: logs in (online), goes offline, gives the offline copy room for
-    ''' new customers and opens the customer window.
+    ''' copy in the test's folder: logs in (online), goes offline and opens the customer window.
     ''' </summary>
     Private Shared Function OpenCustomersOffline() As Form
         Dim sNetwork As String = IO.Path.Combine(Folder, "network")
@@ -420,7 +423,6 @@ Public Class CustomerJobTests
         IO.File.WriteAllText(globalClass.gINI_FILE, Text.RegularExpressions.Regex.Replace(IO.File.ReadAllText(globalClass.gINI_FILE), "(?m)^Network=.*$", "Network=" & sNetwork.Replace("$", "$$")))
         ClickMenu(MainWindow(), "Admin", "Go Online / Offline...")
         Assert.Equal("Work offline with the local copy of the data?", TakeMessage())
-        Sql("UPDATE zOptions SET offlineTableNumber = 100")
         ClickModule(globalClass.frm_Main, "Customers")
         Return ShownForm("frmCustomer")
     End Function
@@ -437,14 +439,24 @@ Public Class CustomerJobTests
     End Sub
 
     <Fact>
-    Public Sub Online_SynchronisingCopiesACustomerAddedOffline()
+    Public Sub Online_SynchronisingCopiesCustomersAndAnItemAddedOffline()
         InProgram(Sub()
                       Dim frm As Form = OpenCustomersOffline()
-                      ClickTool(frm, "New")
-                      TypeIn(frm, "txtClientName", "Dana White")
-                      ClickTool(frm, "Save")
+                      For Each sName As String In {"Dana White", "Eve Black"}
+                          ClickTool(frm, "New")
+                          TypeIn(frm, "txtClientName", sName)
+                          ClickTool(frm, "Save")
+                      Next
+                      Sql("INSERT INTO refInventoryCategory (id, cat_name, nRank, nTop, nActive) VALUES (1, 'Lamps', 1, 0, 1)")
+                      ClickModule(globalClass.frm_Main, "Inventory")
+                      Dim frmItem As Form = ShownForm("frmInventory")
+                      ClickTool(frmItem, "Add")
+                      TypeIn(frmItem, "txtDescription", "Wall lamp")
+                      Choose(frmItem, "cboCategory", "Lamps")
+                      ClickTool(frmItem, "Save")
                       GoOnline("btnOnline2")
-                      Assert.Equal("Dana White", Rows("SELECT contact_name FROM tbClientInfo WHERE id = 2").Single()(0))
+                      Assert.Equal(New Object() {"Sample Contact", "Dana White", "Eve Black"}, Rows("SELECT contact_name FROM tbClientInfo ORDER BY id").Select(Function(r) r(0)))
+                      Assert.Equal("Wall lamp", Rows("SELECT [description] FROM tbInventory").Single()(0))
                   End Sub)
     End Sub
 

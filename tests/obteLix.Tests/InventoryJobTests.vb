@@ -349,6 +349,7 @@ Public Class InventoryJobTests
     Public Sub Offline_NewItemIsRefusedWithoutAllocatedIds()
         InProgram(Sub()
                       Dim frm As Form = OpenInventory()
+                      Sql("UPDATE zOptions SET offlineTableNumber = 0")
                       ClickMenu(globalClass.frm_Main, "Admin", "Go Online / Offline...")
                       Assert.Equal("Work offline with the local copy of the data?", TakeMessage())
                       ClickTool(frm, "Add")

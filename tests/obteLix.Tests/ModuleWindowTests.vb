@@ -61,6 +61,55 @@ Public Class ModuleWindowTests
     End Sub
 
     <Fact>
+    Public Sub Customer_ClosedRightAfterASaveLeavesTheProgramRunning()
+        InProgram(Sub()
+                      Dim frmM As frmMain = MainWindow()
+                      ClickModule(frmM, "Customers")
+                      Dim frm1 As Form = ShownForm("frmCustomer")
+                      ClickMenu(frmM, "Customer", "Open Customer Window")
+                      ' The right-hand window, then the one left alone.
+                      For Each frm As Form In {ShownForm("frmCustomer"), frm1}
+                          TypeIn(frm, "txtTitle", "Buyer" & frm.Parent.Text)
+                          ClickTool(frm, "Save")
+                          Messages.Clear()
+                          ClickTool(frm, "Close")
+                          Pump(300)
+                          Assert.True(frm.IsDisposed)
+                      Next
+                      Assert.True(frmM.Visible)
+                      Assert.Equal("Buyer Customer - 1 ", Rows("SELECT contact_title FROM tbClientInfo WHERE id = 1").Single()(0))
+                  End Sub)
+    End Sub
+
+    ''' <summary>Closing the selected left window of two shows the other one, which closes too.</summary>
+    <Fact>
+    Public Sub InventoryAndCustomer_ClosingTheLeftOfTwoShowsTheOther()
+        InProgram(Sub()
+                      Dim frmM As frmMain = MainWindow()
+                      For Each arrModule As String() In {New String() {"Inventory", "frmInventory"}, New String() {"Customers", "frmCustomer"}}
+                          ClickModule(frmM, arrModule(0))
+                          Dim frm1 As Form = ShownForm(arrModule(1))
+                          Dim sMenu As String = arrModule(0).TrimEnd("s"c)
+                          ClickMenu(frmM, sMenu, "Open " & sMenu & " Window")
+                          Dim frm2 As Form = ShownForm(arrModule(1))
+                          Dim tc As TabControl = CType(frm1.Parent.Parent, TabControl)
+                          tc.SelectedIndex = 0
+                          Pump(100)
+                          If TypeOf frm1 Is frmInventory Then
+                              CType(Find(frm1, "Button6"), Button).PerformClick()
+                          Else
+                              ClickTool(frm1, "Close")
+                          End If
+                          Pump(300)
+                          Assert.True(frm1.IsDisposed)
+                          Assert.True(frm2.Visible AndAlso frm2.Parent.Visible, arrModule(1) & " left is not shown")
+                          Assert.Same(frm2.Parent, tc.SelectedTab)
+                          Assert.StartsWith("Results: ", Find(frm2, "txtResults").Text)
+                      Next
+                  End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Quotes_OpensANewDocumentWithTheDefaultTemplate()
         InProgram(Sub()
                       ClickModule(MainWindow(), "Quotes")

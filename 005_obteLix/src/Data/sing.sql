@@ -857,7 +857,7 @@ CREATE TABLE zOptions (
 -- The administrator (demo mode tells the user "* password is admin").
 INSERT INTO tbEmployees (employee_id, employee_firstname, employee_lastname, employee_email, login_password, admin_isactive) VALUES (1, 'Admin', 'User', '', 'admin', 1);
 INSERT INTO tbPermissions (employee_id, can_export, can_quickbooks, can_taskbar_customer, can_taskbar_inventory, can_taskbar_quote, can_taskbar_calendar, can_taskbar_execsuite, can_taskbar_inbox, can_taskbar_browser, can_taskbar_admin, show_only_my_activity, can_ebay, can_db_remote, can_db_internet) VALUES (1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1);
-INSERT INTO zOptions (id, user_id, nActive, profile_desc, email_POP, email_SMTP, email_Username, email_Password, email_POP_User, email_POP_Pass, email_From, email_Signature, email_Secure, email_LeavePOP, offlineTableNumber, offlineMaxInvId, offlineMaxCustId, sStatus) VALUES (1, 1, 1, 'Default', '', '', '', '', '', '', '', '', 0, 0, 0, 0, 0, 0);
+INSERT INTO zOptions (id, user_id, nActive, profile_desc, email_POP, email_SMTP, email_Username, email_Password, email_POP_User, email_POP_Pass, email_From, email_Signature, email_Secure, email_LeavePOP, offlineTableNumber, offlineMaxInvId, offlineMaxCustId, sStatus) VALUES (1, 1, 1, 'Default', '', '', '', '', '', '', '', '', 0, 0, 100, 0, 0, 0);
 -- The login's connection check reads one customer.
 INSERT INTO tbClientInfo (id, nActive, client_isactive, orig_client_id, client_name, contact_name, billto_active, shipto_active) VALUES (1, 1, 1, '0', 'Sample Company', 'Sample Contact', 1, 0);
 -- Activity types: the program writes 4 (quote), 6 (e-mail) and 7 (bulk e-mail); 1 is for entries made by hand.
