@@ -4,8 +4,8 @@
 // the visible columns of its source side by side, as laid out through Columns and
 // Splits(0).DisplayColumns. A change of the source or of its members chooses no row: the
 // selection changes are raised only when a row is chosen (SelectedIndex/SelectedValue, the user's
-// pick), so the list may be filled again any number of times. Only the members that the program
-// calls are here.
+// pick), so the list may be filled again any number of times; the text in the box stays. Only the
+// members that the program calls are here.
 using System;
 using System.Collections;
 using System.Collections.Generic;
@@ -237,11 +237,12 @@ namespace C1.Win.C1List
         /// <summary>
         /// Makes a change of the binding that raises no selection change (Mono's ComboBox selects
         /// the source's current row as it binds); the row chosen before stays chosen, none after a
-        /// new source.
+        /// new source, whose box keeps its text (a value typed before the list is filled again).
         /// </summary>
         private void Bind(Action change, bool newSource)
         {
             int row = newSource ? -1 : SelectedIndex;
+            string text = Text;
             binding = true;
             try
             {
@@ -249,6 +250,9 @@ namespace C1.Win.C1List
                 // A bound list takes no selection at the first -1 (as in a bound ComboBox).
                 for (int i = 0; i < 2 && SelectedIndex != row; i++)
                     SelectedIndex = row;
+                // Put in the edit box: the Text setter would choose a row of that text.
+                if (newSource && Text.Length == 0 && !string.IsNullOrEmpty(text))
+                    SelectedText = text;
             }
             finally
             {

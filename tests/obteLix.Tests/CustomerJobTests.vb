@@ -101,6 +101,22 @@ Public Class CustomerJobTests
     End Sub
 
     <Fact>
+    Public Sub New_TypedCompanyAndGroupingAreSavedAndStayShown()
+        InProgram(Sub()
+                      Dim frm As Form = OpenCustomers()
+                      For Each arrTyped As String() In {New String() {"Walker Books Ltd", "Trade fair 2026"}, New String() {"Stone Antiques", "Trade fair 2026"}}
+                          ClickTool(frm, "New")
+                          TypeIn(frm, "txtClientName", "Dana White")
+                          TypeIn(frm, "cboCompany", arrTyped(0))
+                          TypeIn(frm, "C1cboCustGrouping", arrTyped(1))
+                          ClickTool(frm, "Save")
+                          Assert.Equal(arrTyped, {Find(frm, "cboCompany").Text, Find(frm, "C1cboCustGrouping").Text})
+                          Assert.Equal(arrTyped, Rows("SELECT client_name, parent_ref FROM tbClientInfo WHERE id = ?", CLng(Find(frm, "txtClientId").Text)).Single().ItemArray)
+                      Next
+                  End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Copy_MakesANewCustomerFromTheShownOne()
         InProgram(Sub()
                       Dim frm As Form = OpenCustomers()
