@@ -260,6 +260,18 @@ namespace C1.Win.C1List
             }
         }
 
+        /// <summary>The chosen row; choosing it again shows its text in a box emptied meanwhile (Text = "").</summary>
+        public override int SelectedIndex
+        {
+            get { return base.SelectedIndex; }
+            set
+            {
+                if (value >= 0 && value == base.SelectedIndex)
+                    base.Text = GetItemText(SelectedItem);
+                base.SelectedIndex = value;
+            }
+        }
+
         protected override void OnSelectedIndexChanged(EventArgs e)
         {
             if (!binding)

@@ -128,6 +128,23 @@ Public Class CustomerJobTests
     End Sub
 
     <Fact>
+    Public Sub Copy_KeepsTheCustomersTypeShownAndSaved()
+        InProgram(Sub()
+                      Dim frmM As frmMain = MainWindow()
+                      Sql("INSERT INTO refContactType (id, [description]) VALUES (1, 'Dealer'), (2, 'School')")
+                      Sql("INSERT INTO tbClientInfo (id, nActive, client_isactive, orig_client_id, client_name, contact_name, contact_type, contact_type_desc, billto_active, shipto_active) VALUES (2, 1, 1, '0', 'Acme Tools', 'Bob Miller', 2, 'School', 1, 0)")
+                      AddCustomer(3, "Zenith Supply", "Carla Diaz")
+                      ClickModule(frmM, "Customers")
+                      Dim frm As Form = ShownForm("frmCustomer")
+                      Click(frm, "Button3")
+                      ClickTool(frm, "Copy")
+                      Assert.Equal("School", Find(frm, "cboContactType").Text)
+                      ClickTool(frm, "Save")
+                      Assert.Equal(New Object() {2L, "School", 2L, "School"}, Rows("SELECT o.contact_type, o.contact_type_desc, c.contact_type, c.contact_type_desc FROM tbClientInfo o, tbClientInfo c WHERE o.id = 2 AND c.id = 4").Single().ItemArray)
+                  End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Delete_AsksThenRemovesTheCustomer()
         InProgram(Sub()
                       Dim frm As Form = OpenCustomers()
