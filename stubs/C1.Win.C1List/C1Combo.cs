@@ -294,12 +294,12 @@ namespace C1.Win.C1List
             return DataManager == null ? Items[row] : DataManager.List[row];
         }
 
-        /// <summary>A member name as the binding of this source takes it: a DataTable's own name before the column is dropped.</summary>
+        /// <summary>A member name as the binding of this source takes it: the table name before the column (whatever table it names) is dropped.</summary>
         private string MemberOf(string member)
         {
             var table = DataSource as DataTable ?? (DataSource as DataView)?.Table;
             int dot = member.IndexOf('.');
-            if (table != null && dot > 0 && string.Equals(member.Substring(0, dot), table.TableName, StringComparison.OrdinalIgnoreCase))
+            if (table != null && dot > 0)
                 return member.Substring(dot + 1);
             return member;
         }

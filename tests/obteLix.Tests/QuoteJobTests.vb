@@ -219,6 +219,34 @@ Public Class QuoteJobTests
     End Sub
 
     ''' <summary>
+    ''' The sales person and close % lists: a new document takes the user's initials (Admin User:
+    ''' AU), saved as that sales person's id; the entries chosen then are saved with the next
+    ''' revision, which keeps the document's line.
+    ''' </summary>
+    <Fact>
+    Public Sub Save_KeepsTheChosenSalesPersonAndClosePercent()
+        InProgram(Sub()
+                      Dim frmM As frmMain = Begin("EmailReminder=0")
+                      globalClass.ExecuteParameterSQL("INSERT INTO tbSalesPersons (id, sInitials, sFirstName, sLastName, nActive) VALUES (1, 'AU', 'Admin', 'User', 1), (2, 'BM', 'Bob', 'Miller', 1)")
+                      globalClass.ExecuteParameterSQL("INSERT INTO refQuoteForecastPercent (id, desc_percent) VALUES (1, '25'), (2, '75')")
+                      AddItem(1, "W-100", "Widget", 100, 5, 60)
+                      Dim frm As Form = NewQuote(frmM, 42500, "W-100")
+                      Assert.Equal("AU", Find(frm, "C1cboSalesPerson").Text)
+                      ClickTool(frm, "Save")
+                      Assert.Equal(1L, Rows("SELECT nSalesPersonId FROM tbQuotes WHERE quote_id = '42501.1.01'").Single()(0))
+                      For Each arrPick As String() In {New String() {"C1cboSalesPerson", "BM"}, New String() {"C1cbo_ClosePercentage", "75"}}
+                          Dim cbo As ComboBox = CType(Find(frm, arrPick(0)), ComboBox)
+                          cbo.SelectedIndex = cbo.FindStringExact(arrPick(1))
+                          Assert.Equal(arrPick(1), cbo.Text)
+                      Next
+
+                      ClickTool(frm, "Save")
+
+                      Assert.Equal(New Object() {"Widget", 2L, 75.0}, Rows("SELECT [description], nSalesPersonId, quote_forecast_close FROM tbQuotes WHERE quote_id = '42501.1.02'").Single().ItemArray)
+                  End Sub)
+    End Sub
+
+    ''' <summary>
     ''' A document whose lines were all deleted cannot be saved: its toolbar is disabled, and the
     ''' grid menu's save says that it needs a product and stores nothing.
     ''' </summary>
