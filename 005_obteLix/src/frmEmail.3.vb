@@ -420,7 +420,7 @@ Partial Public Class frmEmail
         End If
     End Sub
     ''' <summary>
-    ''' Removes the selected entry from the list only; no file is deleted from disk.
+    ''' Removes the selected entry from the list and from txtAttachment; no file is deleted from disk.
     ''' </summary>
     Private Sub DeleteFileFromfrmEMail()
         Dim selFile As String = ""
@@ -429,6 +429,8 @@ Partial Public Class frmEmail
         Try
             selFile_Pathfile = lstAttachFiles.Items(lstAttachFiles.SelectedItems(0).Index).Tag
             lstAttachFiles.Items(lstAttachFiles.SelectedItems(0).Index).Remove()
+            ' The next Add lists txtAttachment again, so it keeps only the entries left in the list.
+            txtAttachment.Text = String.Join(";" & vbCrLf, lstAttachFiles.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
         Catch ex As Exception
             MessageBox.Show("Problem deleting attachment files for Email - " & ex.Message.ToString & vbCrLf & vbCrLf &
                            "Please try again or contact Support.",

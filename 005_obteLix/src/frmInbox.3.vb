@@ -684,8 +684,10 @@ Partial Public Class frmInbox
             frmEmail.gCLIENT_ID = ""
             frmEmail.gFROM_NAME = ""
             frmEmail.gFROM_EMAIL = ""
+            frmEmail.gSUBJECT = ""
             frmEmail.gBODY = ""
             frmEmail.gHTML = ""
+            frmEmail.gATTACHFILE = ""
             frmEmail.bBULK = False
             frmEmail.bFORWARD_REPLY = "FALSE"
             i.Show()

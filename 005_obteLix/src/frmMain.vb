@@ -924,8 +924,10 @@ Public Class frmMain
             frmEmail.gCLIENT_ID = ""
             frmEmail.gFROM_NAME = ""
             frmEmail.gFROM_EMAIL = ""
+            frmEmail.gSUBJECT = ""
             frmEmail.gBODY = ""
             frmEmail.gHTML = ""
+            frmEmail.gATTACHFILE = ""
             frmEmail.bBULK = False
             frmEmail.bFORWARD_REPLY = "FALSE"
             Dim frm As New frmEmail

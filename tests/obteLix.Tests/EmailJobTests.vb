@@ -72,6 +72,49 @@ Public Class EmailJobTests
                   End Sub)
     End Sub
 
+    ''' <summary>
+    ''' An attachment taken off the list (Delete key) stays off when another file is added after
+    ''' it, and is not sent.
+    ''' </summary>
+    <Fact>
+    Public Sub Attachments_ARemovedFileStaysOffWhenAnotherIsAddedAndIsNotSent()
+        InProgram(Sub()
+                      MailFolders.Clear()
+                      Using oServer As New MailTestServer()
+                          Try
+                              Dim frmM As frmMain = LogInAsSender()
+                              oServer.UseInSettings("admin@shop.test")
+                              ClickMenu(frmM, "Modules", "New E-mail")
+                              Dim frm As Form = ShownForm("frmEmail")
+                              Find(frm, "txtToEmail").Text = "bob@example.test"
+                              Find(frm, "txtSubject").Text = "Our papers"
+                              Find(frm, "txtBodyPlain").Text = "Attached."
+                              CType(Find(frm, "TabControl1"), TabControl).SelectedTab = CType(Find(frm, "TabPage3"), TabPage)
+                              Dim lvw As ListView = CType(Find(frm, "lstAttachFiles"), ListView)
+                              Dim Attach = Sub(sName As String)
+                                               Dim sFile As String = Path.Combine(Folder, sName)
+                                               File.WriteAllText(sFile, sName)
+                                               WhileShown("DialogForm", Sub() CType(Find(frm, "Button1"), Button).PerformClick(), Sub(dlg) PickFile(dlg, sFile))
+                                           End Sub
+                              Attach("pricelist.txt")
+                              Attach("terms.txt")
+                              Attach("catalogue.txt")
+                              lvw.Items(1).Selected = True
+                              GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(lvw, New Object() {New KeyEventArgs(Keys.Delete)})
+                              Attach("map.txt")
+                              Assert.Equal({"pricelist.txt", "catalogue.txt", "map.txt"}, lvw.Items.Cast(Of ListViewItem)().Select(Function(i) Path.GetFileName(i.Text)))
+
+                              CType(Find(frm, "cmdSend"), Button).PerformClick()
+                              Assert.Equal("The email was sent.", Messages.Single())
+                              Messages.Clear()
+                              Assert.Equal({"pricelist.txt", "catalogue.txt", "map.txt"}, oServer.Messages().Single().Attachments.OfType(Of MimePart)().Select(Function(p) p.FileName))
+                          Finally
+                              MailFolders.Clear()
+                          End Try
+                      End Using
+                  End Sub)
+    End Sub
+
     <Fact>
     Public Sub NewEmail_ToACustomerPickedFromTheSearchIsSavedAsADraft()
         InProgram(Sub()

@@ -183,6 +183,33 @@ Public Class InboxJobTests
                   End Sub)
     End Sub
 
+    ''' <summary>
+    ''' A new e-mail, from the main window's menu or the inbox's toolbar, starts empty: the subject
+    ''' and attachment of the message forwarded before it stay behind.
+    ''' </summary>
+    <Fact>
+    Public Sub NewEmail_AfterAForwardStartsWithoutItsSubjectOrAttachment()
+        InProgram(Sub()
+                      MailFolders.Clear()
+                      Try
+                          KeepInInbox(PriceRequest())
+                          Dim frm As Form = OpenInbox()
+                          For Each openNew As Action In {Sub() ClickMenu(globalClass.frm_Main, "Modules", "New E-mail"), Sub() ClickTool(frm, "New Email")}
+                              SelectMessage(frm, "Price request")
+                              ClickTool(frm, "Forward")
+                              CType(Find(ShownForm("frmEmail"), "cmdClose"), Button).PerformClick()
+                              openNew()
+                              Dim frmNew As Form = ShownForm("frmEmail")
+                              Assert.Equal("", Find(frmNew, "txtSubject").Text)
+                              Assert.Equal(0, CType(Find(frmNew, "lstAttachFiles"), ListView).Items.Count)
+                              CType(Find(frmNew, "cmdClose"), Button).PerformClick()
+                          Next
+                      Finally
+                          MailFolders.Clear()
+                      End Try
+                  End Sub)
+    End Sub
+
     <Fact>
     Public Sub Delete_RemovesTheMessageFileAndItsIndexLine()
         InProgram(Sub()
