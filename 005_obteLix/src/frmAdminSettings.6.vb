@@ -695,9 +695,17 @@ Partial Public Class frmAdminSettings
 
                     dsChangesPriceMods.EnforceConstraints = True
 
-                    ' Only the change copy is accepted here; DataSet_refQuotePriceMods is left as
-                    ' it is.
                     dsChangesPriceMods.AcceptChanges()
+
+                    ' The grid then holds the stored rows (their ids too), so the next Apply
+                    ' stores none of them again. They are read in before the old rows go: Mono's
+                    ' grid shows no row filled into its DataSet after a Clear.
+                    Dim arrOldRows() As DataRow = DataSet_refQuotePriceMods.Tables(0).Select()
+                    Me.AdsDataAdapter1.Fill(DataSet_refQuotePriceMods, sTable)
+                    For Each rowOld As DataRow In arrOldRows
+                        rowOld.Delete()
+                    Next
+                    DataSet_refQuotePriceMods.AcceptChanges()
                 End If
             End With
 

@@ -38,9 +38,9 @@ Partial Module modQuickBooks
 
             ' Get Inventory ItemType
             sSQL = "SELECT * FROM ap_ItemType"
-            ' Only the first ap_ItemType row is read, and it selects the kind of QuickBooks item
-            ' (1 inventory to 5 other charge). If the read fails, the item is treated as
-            ' inventory.
+            ' The kind of QuickBooks item (an ap_ItemType id, 1 inventory to 5 other charge) is the
+            ' one passed in (the item's item_type); without one, the first ap_ItemType row's. If
+            ' the read fails, the item is treated as inventory.
             bWasError = globalClass.GetDataIntoDataSet(sSQL, "ap_ItemType", db, True)
             If Not bWasError Then
                 nItemType = 1
@@ -50,6 +50,7 @@ Partial Module modQuickBooks
                 Else
                     nItemType = CInt(db.Tables(0).Rows(0)("id"))
                 End If
+                If IsNumeric(nInvItemType) Then nItemType = CInt(nInvItemType)
             End If
 
             Select Case nTYPE

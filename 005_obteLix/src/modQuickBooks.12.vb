@@ -88,7 +88,6 @@ Partial Module modQuickBooks
                         ' sItem_ListId is read here as the parent id before the reply overwrites
                         ' it.
                         .ParentRef.ListID.SetValue(sItem_ListId.ToString) ' - required
-                        .ParentRef.FullName.SetValue(sQB_Name.ToString) '- required
 
                         .AssetAccountRef.ListID.SetValue("") ' - not required
                         .AssetAccountRef.FullName.SetValue("") '- not required
@@ -115,7 +114,6 @@ Partial Module modQuickBooks
                 With pOItemNonInvtAddRq
                     .Name.SetValue(sQB_Name.ToString)
                     .ParentRef.ListID.SetValue(sItem_ListId.ToString) 'listid is required
-                    .ParentRef.FullName.SetValue(sQB_Name.ToString) 'fullname is required... 
                     .AssetAccountRef.ListID.SetValue("")
                     .AssetAccountRef.FullName.SetValue("")
                     .COGSAccountRef.ListID.SetValue("")
@@ -267,7 +265,6 @@ Partial Module modQuickBooks
                         ' sItem_ListId is the caller's input here and becomes the output once the
                         ' reply arrives.
                         .ParentRef.ListID.SetValue(sItem_ListId.ToString)
-                        .ParentRef.FullName.SetValue(sQB_Name.ToString)
 
                         With .AssetAccountRef
                             .ListID.SetValue("") 'ok
@@ -314,7 +311,6 @@ Partial Module modQuickBooks
                     End If
 
                     .ParentRef.ListID.SetValue(sItem_ListId.ToString) 'required
-                    .ParentRef.FullName.SetValue(sQB_Name.ToString) 'required
 
                     'optional items here - note you can lookup description and price also... 
                     With .AssetAccountRef

@@ -64,7 +64,6 @@ Partial Module modQuickBooks
                             ' ParentRef takes sItem_ListId as the caller passed it; this same
                             ' variable is overwritten later with the item's own ListID.
                             .ParentRef.ListID.SetValue(sItem_ListId.ToString)
-                            .ParentRef.FullName.SetValue(sQB_Name.ToString)
                             .AssetAccountRef.ListID.SetValue("")
                             .AssetAccountRef.FullName.SetValue("")
                             .COGSAccountRef.ListID.SetValue("")
@@ -95,7 +94,6 @@ Partial Module modQuickBooks
 
                     .Name.SetValue(sQB_Name.ToString)
                     .ParentRef.ListID.SetValue(sItem_ListId.ToString)
-                    .ParentRef.FullName.SetValue(sQB_Name.ToString)
                     .AssetAccountRef.ListID.SetValue("")
                     .AssetAccountRef.FullName.SetValue("")
                     .COGSAccountRef.ListID.SetValue("")
@@ -218,7 +216,6 @@ Partial Module modQuickBooks
                             .ListID.SetValue(sQuickBooks_Id.ToString)
                             .EditSequence.SetValue(EditSequence.ToString)
                             .ParentRef.ListID.SetValue(sItem_ListId.ToString)
-                            .ParentRef.FullName.SetValue(sQB_Name.ToString)
                             .AssetAccountRef.ListID.SetValue("")
                             .AssetAccountRef.FullName.SetValue("")
                             .COGSAccountRef.ListID.SetValue("")
@@ -245,7 +242,6 @@ Partial Module modQuickBooks
                 With requestMsgSet.AppendItemOtherChargeAddRq
                     .Name.SetValue(sQB_Name.ToString)
                     .ParentRef.ListID.SetValue(sItem_ListId.ToString)
-                    .ParentRef.FullName.SetValue(sQB_Name.ToString)
                     .AssetAccountRef.ListID.SetValue("")
                     .AssetAccountRef.FullName.SetValue("")
                     .COGSAccountRef.ListID.SetValue("")

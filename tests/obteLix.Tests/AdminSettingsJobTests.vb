@@ -104,6 +104,36 @@ Public Class AdminSettingsJobTests
                   End Sub)
     End Sub
     ''' <summary>
+    ''' Price modifiers added in the grid are stored once, however often Apply is pressed, and an
+    ''' edit of one made after the first Apply is stored at the next.
+    ''' </summary>
+    <Fact>
+    Public Sub PriceModifiers_StoredOnceOverTwoAppliesWithTheEditBetween()
+        InProgram(Sub()
+                      WhileShown("frmAdminSettings", Sub() ClickMenu(MainWindow(), "Admin", "Settings..."),
+                                 Sub(frm)
+                                     CType(Find(frm, "TabControl1"), TabControl).SelectedTab = CType(Find(frm, "TabPage4"), TabPage)
+                                     Dim grd As DataGridView = CType(Find(frm, "C1TrueDBGrid_PriceMods"), DataGridView)
+                                     grd.Focus()
+                                     ' Types the texts into the cells from the given one on, with Tab from cell to cell, as the user does.
+                                     Dim TypeRow = Sub(nRow As Integer, nCell As Integer, arrTexts() As String)
+                                                       grd.CurrentCell = grd.Rows(nRow).Cells(nCell)
+                                                       For Each sText As String In arrTexts
+                                                           Assert.True(grd.BeginEdit(True), "The cell cannot be edited")
+                                                           grd.EditingControl.Text = sText
+                                                           grd.EditingControl.PreProcessMessage(Message.Create(grd.EditingControl.Handle, &H100, New IntPtr(Keys.Tab), IntPtr.Zero))
+                                                           Pump(50)
+                                                       Next
+                                                   End Sub
+                                     TypeRow(grd.NewRowIndex, 1, {"0", "0.05", "5% Discount", "1", "0.08", "8% Markup"})
+                                     Apply(frm)
+                                     TypeRow(4, 3, {"7% Markup"})
+                                     Apply(frm)
+                                 End Sub)
+                      Assert.Equal(New Object() {"5% Discount", "7% Markup"}, Rows("SELECT sPriceDescription FROM refQuotePriceMods WHERE id > 2 ORDER BY id").Cast(Of DataRow)().Select(Function(r) r(0)))
+                  End Sub)
+    End Sub
+    ''' <summary>
     ''' A user added in the Users tab is stored with a profile row and listed by the login; at the
     ''' first login, with no password yet, an empty password is refused and the one chosen opens
     ''' the main window, without the modules the user was not granted (eBay, QuickBooks, settings).

@@ -123,6 +123,19 @@ Public Class QuickBooksJobTests
                   End Sub)
     End Sub
 
+    ''' <summary>The company's accounts and tax code, for the items an invoice sends.</summary>
+    Private Const Accounts As String = "<Account><ListID>A1</ListID><Name>Inventory Asset</Name><FullName>Inventory Asset</FullName><AccountType>atOtherCurrentAsset</AccountType></Account>" &
+                                       "<Account><ListID>A2</ListID><Name>Cost of Goods Sold</Name><FullName>Cost of Goods Sold</FullName><AccountType>atCostOfGoodsSold</AccountType></Account>" &
+                                       "<Account><ListID>A3</ListID><Name>Sales</Name><FullName>Sales</FullName><AccountType>atIncome</AccountType></Account>" &
+                                       "<SalesTaxCode><ListID>T1</ListID><EditSequence>1</EditSequence><Name>Tax</Name><FullName>Tax</FullName><IsTaxable>true</IsTaxable></SalesTaxCode>"
+
+    ''' <summary>Logs in, with the chart of accounts as imported and the default accounts chosen.</summary>
+    Private Shared Function MainWindowWithAccounts() As frmMain
+        Dim frmM As frmMain = MainWindow()
+        globalClass.ExecuteParameterSQL("INSERT INTO ap_ChartOfAccounts (quickbooks_id, ap_Active, ap_AccountName, ap_TypeName, ap_AccountType_Setting) VALUES ('A1', 1, 'Inventory Asset', 'OtherCurrentAsset', 1), ('A2', 1, 'Cost of Goods Sold', 'CostOfGoodsSold', 2), ('A3', 1, 'Sales', 'Income', 3)")
+        Return frmM
+    End Function
+
     ''' <summary>
     ''' An invoice created from a saved quote document (Modules > Create Invoice...) is offered
     ''' to QuickBooks at once, and Yes adds it to QuickBooks with its customer, the database's
@@ -131,13 +144,8 @@ Public Class QuickBooksJobTests
     <Fact>
     Public Sub SendInvoice_FromTheInvoicePromptAddsItToQuickBooks()
         InProgram(Sub()
-                      Dim sCompany As String = CompanyFile("<Account><ListID>A1</ListID><Name>Inventory Asset</Name><FullName>Inventory Asset</FullName><AccountType>atOtherCurrentAsset</AccountType></Account>" &
-                                                           "<Account><ListID>A2</ListID><Name>Cost of Goods Sold</Name><FullName>Cost of Goods Sold</FullName><AccountType>atCostOfGoodsSold</AccountType></Account>" &
-                                                           "<Account><ListID>A3</ListID><Name>Sales</Name><FullName>Sales</FullName><AccountType>atIncome</AccountType></Account>" &
-                                                           "<SalesTaxCode><ListID>T1</ListID><EditSequence>1</EditSequence><Name>Tax</Name><FullName>Tax</FullName><IsTaxable>true</IsTaxable></SalesTaxCode>")
-                      Dim frmM As frmMain = MainWindow()
-                      ' The chart of accounts as imported, with the default accounts chosen.
-                      globalClass.ExecuteParameterSQL("INSERT INTO ap_ChartOfAccounts (quickbooks_id, ap_Active, ap_AccountName, ap_TypeName, ap_AccountType_Setting) VALUES ('A1', 1, 'Inventory Asset', 'OtherCurrentAsset', 1), ('A2', 1, 'Cost of Goods Sold', 'CostOfGoodsSold', 2), ('A3', 1, 'Sales', 'Income', 3)")
+                      Dim sCompany As String = CompanyFile(Accounts)
+                      Dim frmM As frmMain = MainWindowWithAccounts()
                       globalClass.ExecuteParameterSQL("INSERT INTO tbInventory (id, item_num, [description], item_type, quantity, price_as_is) VALUES (5, 'D-1', 'Drill', 1, 10, 25)")
                       globalClass.ExecuteParameterSQL("INSERT INTO tbQuotes (inv_id, quote_id, client_id, item_num, [description], price_as_is, nQuantity, nExtendPrice) VALUES (5, '10001', 1, 'D-1', 'Drill', 25, 2, 50)")
                       frmM.OpenChildForm("Quotes", "Open", "10001", "")
@@ -157,6 +165,36 @@ Public Class QuickBooksJobTests
                       Assert.Equal(New String() {"Drill", "2", "25"}, {CStr(xLine.Element("ItemRef").Element("FullName")), CStr(xLine.Element("Quantity")), CStr(xLine.Element("Rate"))})
                       Assert.Equal(CStr(xInvoice.Element("TxnID")), Rows("SELECT quickbooks_id FROM tbInvoices WHERE id = 1")(0)(0))
                       Assert.Equal(CStr(xCompany.Elements("Customer").Single().Element("ListID")), Rows("SELECT quickbooks_id FROM tbClientInfo WHERE id = 1")(0)(0))
+                  End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' An invoice's lines whose items are a service and a non-inventory part, imported from
+    ''' QuickBooks, point at those items in QuickBooks: no item is made there, and the local items
+    ''' keep their QuickBooks ids.
+    ''' </summary>
+    <Fact>
+    Public Sub SendInvoice_LinesKeepTheirItemsKinds()
+        InProgram(Sub()
+                      Dim sCompany As String = CompanyFile(Accounts & "<ItemService><ListID>I2</ListID><EditSequence>1</EditSequence><Name>Repair</Name><FullName>Repair</FullName><SalesOrPurchase><Desc>Repair hour</Desc><Price>60</Price></SalesOrPurchase></ItemService>" &
+                                                           "<ItemNonInventory><ListID>I3</ListID><EditSequence>1</EditSequence><Name>Gloves</Name><FullName>Gloves</FullName><SalesAndPurchase><SalesDesc>Work gloves</SalesDesc><SalesPrice>8</SalesPrice></SalesAndPurchase></ItemNonInventory>")
+                      Dim frmM As frmMain = MainWindowWithAccounts()
+                      globalClass.ExecuteParameterSQL("INSERT INTO tbInventory (id, [description], item_type, price_as_is, quickbooks_id) VALUES (6, 'Repair hour', 4, 60, 'I2'), (7, 'Work gloves', 2, 8, 'I3')")
+                      globalClass.ExecuteParameterSQL("INSERT INTO tbQuotes (inv_id, quote_id, client_id, [description], price_as_is, nQuantity, nExtendPrice) VALUES (6, '10001', 1, 'Repair hour', 60, 2, 120), (7, '10001', 1, 'Work gloves', 8, 5, 40)")
+                      frmM.OpenChildForm("Quotes", "Open", "10001", "")
+
+                      WhileShown("frmInvPOSelect", Sub() ClickMenu(frmM, "Modules", "Create Invoice..."),
+                                 Sub(frm)
+                                     CType(Find(frm, "RadioButton1"), RadioButton).Checked = True
+                                     CType(Find(frm, "cmdSend"), Button).PerformClick()
+                                 End Sub)
+                      TakeQuestion("Send Invoice #1 to QuickBooks?")
+                      Dim xCompany As XElement = XDocument.Load(sCompany).Root
+                      Dim xLines = xCompany.Elements("Invoice").Single().Element("InvoiceLines").Elements("InvoiceLine")
+                      Assert.Equal(New String() {"I2 2", "I3 5"}, xLines.Select(Function(l) CStr(l.Element("ItemRef").Element("ListID")) & " " & CStr(l.Element("Quantity"))))
+                      ' No item is made but the customer's sales tax item.
+                      Assert.Equal(New String() {"I2", "I3"}, xCompany.Elements().Where(Function(x) x.Name.LocalName.StartsWith("Item") AndAlso x.Name.LocalName <> "ItemSalesTax").Select(Function(x) CStr(x.Element("ListID"))))
+                      Assert.Equal(New String() {"I2", "I3"}, Rows("SELECT quickbooks_id FROM tbInventory WHERE id IN (6, 7) ORDER BY id").Select(Function(r) CStr(r(0))))
                   End Sub)
     End Sub
 End Class
