@@ -137,6 +137,20 @@ Public Class QuickBooksJobTests
     End Function
 
     ''' <summary>
+    ''' Opens the saved quote document 10001, creates its invoice (Modules > Create Invoice...)
+    ''' and answers Yes to sending it to QuickBooks.
+    ''' </summary>
+    Private Shared Sub SendInvoiceOfQuote(ByVal frmM As frmMain)
+        frmM.OpenChildForm("Quotes", "Open", "10001", "")
+        WhileShown("frmInvPOSelect", Sub() ClickMenu(frmM, "Modules", "Create Invoice..."),
+                   Sub(frm)
+                       CType(Find(frm, "RadioButton1"), RadioButton).Checked = True
+                       CType(Find(frm, "cmdSend"), Button).PerformClick()
+                   End Sub)
+        TakeQuestion("Send Invoice #1 to QuickBooks?")
+    End Sub
+
+    ''' <summary>
     ''' An invoice created from a saved quote document (Modules > Create Invoice...) is offered
     ''' to QuickBooks at once, and Yes adds it to QuickBooks with its customer, the database's
     ''' terms, and its item, and the invoice keeps its transaction id.
@@ -148,14 +162,7 @@ Public Class QuickBooksJobTests
                       Dim frmM As frmMain = MainWindowWithAccounts()
                       globalClass.ExecuteParameterSQL("INSERT INTO tbInventory (id, item_num, [description], item_type, quantity, price_as_is) VALUES (5, 'D-1', 'Drill', 1, 10, 25)")
                       globalClass.ExecuteParameterSQL("INSERT INTO tbQuotes (inv_id, quote_id, client_id, item_num, [description], price_as_is, nQuantity, nExtendPrice) VALUES (5, '10001', 1, 'D-1', 'Drill', 25, 2, 50)")
-                      frmM.OpenChildForm("Quotes", "Open", "10001", "")
-
-                      WhileShown("frmInvPOSelect", Sub() ClickMenu(frmM, "Modules", "Create Invoice..."),
-                                 Sub(frm)
-                                     CType(Find(frm, "RadioButton1"), RadioButton).Checked = True
-                                     CType(Find(frm, "cmdSend"), Button).PerformClick()
-                                 End Sub)
-                      TakeQuestion("Send Invoice #1 to QuickBooks?")
+                      SendInvoiceOfQuote(frmM)
                       Dim xCompany As XElement = XDocument.Load(sCompany).Root
                       Dim xInvoice As XElement = xCompany.Elements("Invoice").Single()
                       Assert.Equal("10001", CStr(xInvoice.Element("RefNumber")))
@@ -181,14 +188,7 @@ Public Class QuickBooksJobTests
                       Dim frmM As frmMain = MainWindowWithAccounts()
                       globalClass.ExecuteParameterSQL("INSERT INTO tbInventory (id, [description], item_type, price_as_is, quickbooks_id) VALUES (6, 'Repair hour', 4, 60, 'I2'), (7, 'Work gloves', 2, 8, 'I3')")
                       globalClass.ExecuteParameterSQL("INSERT INTO tbQuotes (inv_id, quote_id, client_id, [description], price_as_is, nQuantity, nExtendPrice) VALUES (6, '10001', 1, 'Repair hour', 60, 2, 120), (7, '10001', 1, 'Work gloves', 8, 5, 40)")
-                      frmM.OpenChildForm("Quotes", "Open", "10001", "")
-
-                      WhileShown("frmInvPOSelect", Sub() ClickMenu(frmM, "Modules", "Create Invoice..."),
-                                 Sub(frm)
-                                     CType(Find(frm, "RadioButton1"), RadioButton).Checked = True
-                                     CType(Find(frm, "cmdSend"), Button).PerformClick()
-                                 End Sub)
-                      TakeQuestion("Send Invoice #1 to QuickBooks?")
+                      SendInvoiceOfQuote(frmM)
                       Dim xCompany As XElement = XDocument.Load(sCompany).Root
                       Dim xLines = xCompany.Elements("Invoice").Single().Element("InvoiceLines").Elements("InvoiceLine")
                       Assert.Equal(New String() {"I2 2", "I3 5"}, xLines.Select(Function(l) CStr(l.Element("ItemRef").Element("ListID")) & " " & CStr(l.Element("Quantity"))))
