@@ -66,7 +66,7 @@ Partial Public Class frmInventory
 	Dim bTABBOM_CLICK As Boolean = False
 	Dim bTABPICTURES_CLICK As Boolean = False
 	Dim bTABUSERDEFINED_CLICK As Boolean = False
-	Dim dataInvHasChanges As Boolean = False
+	Friend dataInvHasChanges As Boolean = False
 	Dim nINVRecords_Current As Double = 0
 	Public nINVRecords_Total As Double = 0
 

@@ -325,9 +325,19 @@ Public Class frmMain
                 tc.HotTrack = True
                 tc.HotTextColor = Color.Maroon
                 tc.Appearance = Crownwood.DotNetMagic.Controls.VisualAppearance.MultiDocument
+                AddHandler tc.SelectedIndexChanged, AddressOf ModuleTabs_SelectedIndexChanged
             End If
         Catch ex As Exception
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' The window of the page that a module's tabs show, picked or left after a close, is the
+    ''' module's active window.
+    ''' </summary>
+    Private Sub ModuleTabs_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+        Dim tc As Crownwood.DotNetMagic.Controls.TabControl = CType(sender, Crownwood.DotNetMagic.Controls.TabControl)
+        If tc.SelectedTab IsNot Nothing Then SelectChildWindow(FindChildWindow(CStr(tc.SelectedTab.Tag)))
     End Sub
 
     Private Function AllGroups() As Crownwood.DotNetMagic.Controls.TabbedGroups()
@@ -819,6 +829,8 @@ Public Class frmMain
         Dim frmC As frmCustomer = ActiveCustomerForm()
         If frmC Is Nothing Then
             frmC = CType(OpenChildForm("Customer", "Open", "", ""), frmCustomer)
+        Else
+            SelectChildWindow(FindChildWindow(frmC))
         End If
         If frmC IsNot Nothing Then frmC.Add_Customer()
     End Sub
@@ -857,13 +869,19 @@ Public Class frmMain
     End Sub
 
     Private Sub mnuInvSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuInvSave.Click
-        If ActiveInventoryForm() IsNot Nothing Then ActiveInventoryForm().SaveInventory()
+        ' As the window's own Save, the item shown is saved.
+        If ActiveInventoryForm() IsNot Nothing Then
+            ActiveInventoryForm().dataInvHasChanges = True
+            ActiveInventoryForm().SaveInventory()
+        End If
     End Sub
 
     Private Sub mnuInvNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuInvNew.Click
         Dim frmI As frmInventory = ActiveInventoryForm()
         If frmI Is Nothing Then
             frmI = CType(OpenChildForm("Inventory", "Open", "", ""), frmInventory)
+        Else
+            SelectChildWindow(FindChildWindow(frmI))
         End If
         If frmI IsNot Nothing Then frmI.AddInventory()
     End Sub

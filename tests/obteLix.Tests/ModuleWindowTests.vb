@@ -77,7 +77,7 @@ Public Class ModuleWindowTests
                           Assert.True(frm.IsDisposed)
                       Next
                       Assert.True(frmM.Visible)
-                      Assert.Equal("Buyer Customer - 1 ", Rows("SELECT contact_title FROM tbClientInfo WHERE id = 1").Single()(0))
+                      Assert.Equal("Buyer Customer - Sample Contact ", Rows("SELECT contact_title FROM tbClientInfo WHERE id = 1").Single()(0))
                   End Sub)
     End Sub
 
@@ -106,6 +106,49 @@ Public Class ModuleWindowTests
                           Assert.Same(frm2.Parent, tc.SelectedTab)
                           Assert.StartsWith("Results: ", Find(frm2, "txtResults").Text)
                       Next
+                  End Sub)
+    End Sub
+
+    ''' <summary>Closing the right window of two leaves the left one as the one the module's menu saves.</summary>
+    <Fact>
+    Public Sub InventoryAndCustomer_ClosingTheRightOfTwoLeavesTheLeftForTheMenus()
+        InProgram(Sub()
+                      Dim frmM As frmMain = MainWindow()
+                      Sql("INSERT INTO refInventoryCategory (id, cat_name, nRank, nTop, nActive) VALUES (1, 'Lamps', 1, 0, 1)")
+                      Sql("INSERT INTO tbInventory (id, item_num, [description], cat_id, nActive) VALUES (1, 'A-100', 'Lamp', 1, 1)")
+                      For Each arrModule As String() In {New String() {"Inventory", "frmInventory", "Item", "txtDescription"}, New String() {"Customers", "frmCustomer", "Customer", "txtTitle"}}
+                          ClickModule(frmM, arrModule(0))
+                          Dim frm1 As Form = ShownForm(arrModule(1))
+                          Dim sMenu As String = arrModule(0).TrimEnd("s"c)
+                          ClickMenu(frmM, sMenu, "Open " & sMenu & " Window")
+                          Dim frm2 As Form = ShownForm(arrModule(1))
+                          If TypeOf frm2 Is frmInventory Then
+                              CType(Find(frm2, "Button6"), Button).PerformClick()
+                          Else
+                              ClickTool(frm2, "Close")
+                          End If
+                          Pump(300)
+                          Assert.Equal(frm1.Parent.Text, CType(Find(frmM, "StatusBar1"), StatusBar).Panels(0).Text)
+                          TypeIn(frm1, arrModule(3), "Kept")
+                          ClickMenu(frmM, sMenu, "Save " & arrModule(2))
+                          Assert.Empty(Messages)
+                      Next
+                      Assert.Equal("Kept", Rows("SELECT [description] FROM tbInventory WHERE id = 1").Single()(0))
+                      Assert.Equal("Kept", Rows("SELECT contact_title FROM tbClientInfo WHERE id = 1").Single()(0))
+                  End Sub)
+    End Sub
+
+    ''' <summary>Customer > New Customer with another module on screen adds in the customer window, shown.</summary>
+    <Fact>
+    Public Sub Customer_NewFromTheMenuShowsTheCustomerWindow()
+        InProgram(Sub()
+                      Dim frmM As frmMain = MainWindow()
+                      ClickModule(frmM, "Customers")
+                      Dim frm As Form = ShownForm("frmCustomer")
+                      ClickModule(frmM, "Inventory")
+                      ClickMenu(frmM, "Customer", "New Customer")
+                      Assert.True(frm.Parent.Parent.Parent.Visible)
+                      Assert.Equal("", Find(frm, "txtClientName").Text)
                   End Sub)
     End Sub
 
