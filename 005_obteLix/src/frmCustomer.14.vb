@@ -458,6 +458,7 @@ Partial Public Class frmCustomer
             frmEmail.gBODY = ""
             frmEmail.gHTML = ""
             frmEmail.gATTACHFILE = ""
+            frmEmail.bFORWARD_REPLY = "FALSE"
 
             ' ShowDialog blocks, so the last-email update below runs only after the dialog closes,
             ' whether or not a message was sent. A blank or non-numeric id makes CLng throw, and

@@ -531,6 +531,12 @@ Partial Public Class frmReportPreview
                     frmEmail.gHTML = ""
                     frmEmail.gATTACHFILE = ""
                     frmEmail.bBULK = False
+                    frmEmail.bFORWARD_REPLY = "FALSE"
+                    frmEmail.gCLIENT_ID = ""
+                    frmEmail.gTO_NAME = ""
+                    frmEmail.gTO_EMAIL = ""
+                    frmEmail.gFROM_NAME = ""
+                    frmEmail.gFROM_EMAIL = ""
 
                     ' The attachment is set only when the rendered file is on disk. Otherwise the
                     ' mail form opens with no attachment.

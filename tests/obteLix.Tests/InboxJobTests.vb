@@ -210,6 +210,48 @@ Public Class InboxJobTests
                   End Sub)
     End Sub
 
+    ''' <summary>
+    ''' After a reply, a customer window's E-mail and a report's E-mail... open as new e-mails, and
+    ''' the report goes out filed under no customer, not under the one e-mailed before it.
+    ''' </summary>
+    <Fact>
+    Public Sub CustomerAndReportEmail_AfterAReplyOpenNewAndTheReportIsFiledUnderNoCustomer()
+        InProgram(Sub()
+                      MailFolders.Clear()
+                      Using oServer As New MailTestServer()
+                          Try
+                              KeepInInbox(PriceRequest())
+                              Dim frm As Form = OpenInbox()
+                              oServer.UseInSettings("sales@shop.test")
+                              globalClass.ExecuteParameterSQL("UPDATE tbEmployees SET employee_email = ? WHERE employee_id = 1", "sales@shop.test")
+                              SelectMessage(frm, "Price request")
+                              ClickTool(frm, "Reply To")
+                              CType(Find(ShownForm("frmEmail"), "cmdClose"), Button).PerformClick()
+                              ClickModule(globalClass.frm_Main, "Customers")
+                              WhileShown("frmEmail", Sub() ClickTool(ShownForm("frmCustomer"), "E-mail"),
+                                         Sub(frmNew) Assert.Equal("Send Customer Email", Find(frmNew, "lblHeader").Text))
+                              WhileShown("frmReportPreview", Sub() ClickMenu(globalClass.frm_Main, "Modules", "Reports"),
+                                         Sub(frmReport)
+                                             Dim tvw As TreeView = CType(Find(frmReport, "treeReportViewer"), TreeView)
+                                             tvw.SelectedNode = tvw.Nodes.Cast(Of TreeNode)().SelectMany(Function(n) n.Nodes.Cast(Of TreeNode)()).Single(Function(n) n.Text = "Customer Contact List")
+                                             WhileShown("DialogForm", Sub() CType(Find(frmReport, "cmdViewReport"), Button).PerformClick(), Sub(dlg) PickFile(dlg, Path.Combine(Folder, "contacts.html")))
+                                             Dim frmNew As Form = ShownForm("frmEmail")
+                                             Assert.Equal("Send Customer Email", Find(frmNew, "lblHeader").Text)
+                                             Find(frmNew, "txtToEmail").Text = "alice@example.test"
+                                             Find(frmNew, "txtSubject").Text = "Customer contact list"
+                                             CType(Find(frmNew, "cmdSend"), Button).PerformClick()
+                                             Assert.Equal("The email was sent.", Messages.Single())
+                                             Messages.Clear()
+                                         End Sub)
+                              Assert.Null(oServer.Messages().Single().Headers("CustNumber"))
+                              Assert.Equal(0, globalClass.FillParameterDataSet("SELECT history_id FROM tbClientHistory", "tbClientHistory").Tables(0).Rows.Count)
+                          Finally
+                              MailFolders.Clear()
+                          End Try
+                      End Using
+                  End Sub)
+    End Sub
+
     <Fact>
     Public Sub Delete_RemovesTheMessageFileAndItsIndexLine()
         InProgram(Sub()
