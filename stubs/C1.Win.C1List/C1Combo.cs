@@ -195,6 +195,7 @@ namespace C1.Win.C1List
         private string displayMember = "";
         private string valueMember = "";
         private bool binding;
+        private bool choosingNone;
 
         public C1Combo()
         {
@@ -205,11 +206,14 @@ namespace C1.Win.C1List
 
         public SplitCollection Splits { get; } = new SplitCollection();
 
-        /// <summary>The rows of the list; a new source leaves no row chosen.</summary>
+        /// <summary>
+        /// The rows of the list; a new source leaves no row chosen. The list has a currency of its
+        /// own (a BindingSource over the source), so two lists of one table keep their own choice.
+        /// </summary>
         public new object DataSource
         {
-            get { return base.DataSource; }
-            set { Bind(() => base.DataSource = value, true); }
+            get { return (base.DataSource as BindingSource)?.DataSource; }
+            set { Bind(() => base.DataSource = value == null ? null : new BindingSource(value, ""), true); }
         }
 
         /// <summary>The column shown in the box; "table.column" names the column of a DataTable source.</summary>
@@ -247,8 +251,7 @@ namespace C1.Win.C1List
             try
             {
                 change();
-                // A bound list takes no selection at the first -1 (as in a bound ComboBox).
-                for (int i = 0; i < 2 && SelectedIndex != row; i++)
+                if (SelectedIndex != row)
                     SelectedIndex = row;
                 // Put in the edit box: the Text setter would choose a row of that text.
                 if (newSource && Text.Length == 0 && !string.IsNullOrEmpty(text))
@@ -260,16 +263,38 @@ namespace C1.Win.C1List
             }
         }
 
-        /// <summary>The chosen row; choosing it again shows its text in a box emptied meanwhile (Text = "").</summary>
+        /// <summary>
+        /// The chosen row; choosing it again shows its text in a box emptied meanwhile (Text = "").
+        /// -1 (also a SelectedValue that no row has) chooses no row.
+        /// </summary>
         public override int SelectedIndex
         {
             get { return base.SelectedIndex; }
             set
             {
+                // Mono's bound list, told of -1, moves its currency to the first row and chooses it.
+                if (choosingNone)
+                    return;
                 if (value >= 0 && value == base.SelectedIndex)
                     base.Text = GetItemText(SelectedItem);
-                base.SelectedIndex = value;
+                choosingNone = value < 0;
+                try
+                {
+                    base.SelectedIndex = value;
+                }
+                finally
+                {
+                    choosingNone = false;
+                }
             }
+        }
+
+        /// <summary>The user's pick of the chosen row, too, shows its text in a box emptied meanwhile.</summary>
+        protected override void OnSelectionChangeCommitted(EventArgs e)
+        {
+            if (SelectedIndex >= 0 && Text != GetItemText(SelectedItem))
+                base.Text = GetItemText(SelectedItem);
+            base.OnSelectionChangeCommitted(e);
         }
 
         protected override void OnSelectedIndexChanged(EventArgs e)
@@ -396,7 +421,7 @@ namespace C1.Win.C1List
                 bool inList = (e.State & DrawItemState.ComboBoxEdit) == 0 && columns.Count > 0;
                 if (!inList)
                 {
-                    TextRenderer.DrawText(e.Graphics, GetItemText(RowAt(e.Index)), e.Font, e.Bounds, e.ForeColor, TextFormatFlags.Left | TextFormatFlags.VerticalCenter);
+                    TextRenderer.DrawText(e.Graphics, GetItemText(RowAt(e.Index)), e.Font, e.Bounds, e.ForeColor, TextFormatFlags.Left | TextFormatFlags.VerticalCenter | TextFormatFlags.NoPrefix);
                 }
                 else
                 {
@@ -407,7 +432,7 @@ namespace C1.Win.C1List
                             continue;
                         var cell = new Rectangle(x, e.Bounds.Top, column.Width, e.Bounds.Height);
                         var text = Convert.ToString(column.DataColumn.CellValue(e.Index), CultureInfo.CurrentCulture);
-                        TextRenderer.DrawText(e.Graphics, text, e.Font, cell, e.ForeColor, AlignmentOf(column.Style.HorizontalAlignment) | TextFormatFlags.VerticalCenter | TextFormatFlags.EndEllipsis);
+                        TextRenderer.DrawText(e.Graphics, text, e.Font, cell, e.ForeColor, AlignmentOf(column.Style.HorizontalAlignment) | TextFormatFlags.VerticalCenter | TextFormatFlags.EndEllipsis | TextFormatFlags.NoPrefix);
                         x += column.Width;
                     }
                 }

@@ -117,6 +117,49 @@ Public Class CustomerJobTests
     End Sub
 
     <Fact>
+    Public Sub New_PickedCompanyAndGroupingOfTheCustomerBeforeAreSavedAndStayShown()
+        InProgram(Sub()
+                      Dim frmM As frmMain = MainWindow()
+                      Sql("INSERT INTO refCustomerCompany (sDescription, nActive) VALUES ('Stone Antiques', 1), ('Walker Books', 1)")
+                      Sql("INSERT INTO refCustomerGroupings (sDescription, nActive) VALUES ('Trade fair', 1), ('Walk-in', 1)")
+                      Sql("INSERT INTO tbClientInfo (id, nActive, client_isactive, orig_client_id, client_name, parent_ref, contact_name, billto_active, shipto_active) VALUES (2, 1, 1, '0', 'Stone Antiques', 'Trade fair', 'Bob Miller', 1, 0)")
+                      ClickModule(frmM, "Customers")
+                      Dim frm As Form = ShownForm("frmCustomer")
+                      Click(frm, "Button3")
+                      For nNew As Integer = 1 To 3
+                          ClickTool(frm, "New")
+                          TypeIn(frm, "txtClientName", "Dana White")
+                          PickInList(frm, "cboCompany", "Stone Antiques")
+                          PickInList(frm, "C1cboCustGrouping", "Trade fair")
+                          ClickTool(frm, "Save")
+                          Assert.Equal({"Stone Antiques", "Trade fair"}, {Find(frm, "cboCompany").Text, Find(frm, "C1cboCustGrouping").Text})
+                          Assert.Equal(New Object() {"Stone Antiques", "Trade fair"}, Rows("SELECT client_name, parent_ref FROM tbClientInfo WHERE id = ?", CLng(Find(frm, "txtClientId").Text)).Single().ItemArray)
+                      Next
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CompanyList_ShowsTheAmpersandOfAnEntry()
+        InProgram(Sub()
+                      Dim frmM As frmMain = MainWindow()
+                      Sql("INSERT INTO refCustomerCompany (sDescription, nActive) VALUES ('Stone & O''Hara', 1)")
+                      ClickModule(frmM, "Customers")
+                      Dim cbo As ComboBox = CType(Find(ShownForm("frmCustomer"), "cboCompany"), ComboBox)
+                      Dim lst As Control = DropDown(cbo)
+                      ' The drop-down's first entry as drawn, and the entry's text drawn plainly: the ink reaches as far.
+                      Dim InkRight = Function(bmp As Drawing.Bitmap) Enumerable.Range(0, bmp.Width).Last(Function(x) Enumerable.Range(0, cbo.ItemHeight).Any(Function(y) bmp.GetPixel(x, y).GetBrightness() < 0.5))
+                      Using bmpList As New Drawing.Bitmap(lst.Width, cbo.ItemHeight), bmpText As New Drawing.Bitmap(lst.Width, cbo.ItemHeight)
+                          lst.DrawToBitmap(bmpList, New Drawing.Rectangle(Drawing.Point.Empty, bmpList.Size))
+                          Using g As Drawing.Graphics = Drawing.Graphics.FromImage(bmpText)
+                              g.Clear(Drawing.Color.White)
+                              TextRenderer.DrawText(g, "Stone & O'Hara", cbo.Font, Drawing.Point.Empty, Drawing.Color.Black, TextFormatFlags.NoPrefix)
+                          End Using
+                          Assert.InRange(InkRight(bmpList) - InkRight(bmpText), -2, 2)
+                      End Using
+                  End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Copy_MakesANewCustomerFromTheShownOne()
         InProgram(Sub()
                       Dim frm As Form = OpenCustomers()

@@ -207,6 +207,22 @@ Public Class EbayJobTests
                   End Sub)
     End Sub
 
+    ''' <summary>The Sales Tax clear button empties Sales Tax and leaves the State chosen.</summary>
+    <Fact>
+    Public Sub SalesTaxClear_EmptiesSalesTaxAndKeepsTheState()
+        InProgram(Sub()
+                      Using oServer As New ApiServer()
+                          Dim frmItem As Form = StartModule(MainWindow(), oServer)
+                          Dim cboState As ComboBox = CType(Find(frmItem, "cboState"), ComboBox)
+                          Dim cboSalesTax As ComboBox = CType(Find(frmItem, "cboSalesTax"), ComboBox)
+                          cboState.SelectedIndex = cboState.FindStringExact("CA")
+                          cboSalesTax.SelectedIndex = cboSalesTax.FindStringExact("CA")
+                          Click(Find(frmItem, "pictSalesTax_Clear"))
+                          Assert.Equal({"CA", "", "-1"}, {cboState.Text, cboSalesTax.Text, CStr(cboSalesTax.SelectedIndex)})
+                      End Using
+                  End Sub)
+    End Sub
+
     ''' <summary>
     ''' The status window that the user closes comes back with the next Send/Receive's progress.
     ''' </summary>

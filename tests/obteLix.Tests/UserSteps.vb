@@ -70,6 +70,22 @@ Public MustInherit Class UserSteps
         Pump(50)
     End Sub
 
+    ''' <summary>Drops the list of the list box down; returns the drop-down (Mono's list of the box).</summary>
+    Protected Shared Function DropDown(ByVal cbo As ComboBox) As Control
+        cbo.DroppedDown = True
+        Pump(50)
+        Return CType(GetType(ComboBox).GetField("listbox_ctrl", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(cbo), Control)
+    End Function
+
+    ''' <summary>Picks the entry of that text in the list box of that name with the mouse: drops the list down and clicks the entry.</summary>
+    Protected Shared Sub PickInList(ByVal frm As Control, ByVal sName As String, ByVal sText As String)
+        Dim cbo As ComboBox = CType(Find(frm, sName), ComboBox)
+        Dim nIndex As Integer = cbo.FindStringExact(sText)
+        Assert.True(nIndex >= 0, sName & " lacks " & sText)
+        GetType(Control).GetMethod("OnMouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(DropDown(cbo), New Object() {New MouseEventArgs(MouseButtons.Left, 1, 5, nIndex * cbo.ItemHeight + cbo.ItemHeight \ 2, 0)})
+        Pump(50)
+    End Sub
+
     ''' <summary>
     ''' Does what opens a modal dialog, and once the dialog waits for the user, does the user's
     ''' steps in it (which close it: OK, Cancel); messages the dialog shows are answered meanwhile.
