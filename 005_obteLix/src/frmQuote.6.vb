@@ -825,7 +825,7 @@ Partial Public Class frmQuote
 											' Looks up the salesperson by id and shows the
 											' initials from column 0. Any lookup error blanks the
 											' box.
-											C1cboSalesPerson.Text = C1cboSalesPerson.Columns(0).CellValue(C1cboSalesPerson.FindString(dsQuote.Tables(0).Rows(iRow)("nSalesPersonId").ToString, 0, "id")).ToString
+											C1cboSalesPerson.Text = C1cboSalesPerson.Columns(0).CellValue(C1cboSalesPerson.FindStringExact(dsQuote.Tables(0).Rows(iRow)("nSalesPersonId").ToString, 0, 3)).ToString
 										Catch ex As Exception
 											C1cboSalesPerson.Text = ""
 										End Try

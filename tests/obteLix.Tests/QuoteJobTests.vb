@@ -247,6 +247,35 @@ Public Class QuoteJobTests
     End Sub
 
     ''' <summary>
+    ''' A document reopened shows the sales person it was saved with, of ten, also one whose id
+    ''' begins another's (MK, id 1, and AB, id 10), and saves it again with that one.
+    ''' </summary>
+    <Fact>
+    Public Sub Open_ShowsAndSavesTheSalesPersonItWasSavedWith()
+        InProgram(Sub()
+                      Dim frmM As frmMain = Begin("EmailReminder=0")
+                      For nId As Integer = 1 To 10
+                          globalClass.ExecuteParameterSQL("INSERT INTO tbSalesPersons (id, sInitials, sFirstName, sLastName, nActive) VALUES (?, ?, 'Sales', 'Person', 1)", nId, If(nId = 1, "MK", If(nId = 10, "AB", "P" & nId)))
+                      Next
+                      AddItem(1, "W-100", "Widget", 100, 5, 60)
+                      For Each arrPerson As String() In {New String() {"MK", "1", "43501"}, New String() {"AB", "10", "43511"}}
+                          Dim frm As Form = NewQuote(frmM, CInt(arrPerson(2)) - 1, "W-100")
+                          Dim cbo As ComboBox = CType(Find(frm, "C1cboSalesPerson"), ComboBox)
+                          cbo.SelectedIndex = cbo.FindStringExact(arrPerson(0))
+                          ClickTool(frm, "Save")
+                          frm.Close()
+                          Pump(100)
+                          frmM.OpenChildForm("Quotes", "OPEN...", arrPerson(2) & ".1.01", "")
+                          frm = ShownForm("frmQuote")
+                          Assert.Equal(arrPerson(0), Find(frm, "C1cboSalesPerson").Text)
+                          ClickTool(frm, "Save")
+                          Assert.Equal(CLng(arrPerson(1)), Rows("SELECT nSalesPersonId FROM tbQuotes WHERE quote_id = ?", arrPerson(2) & ".1.02").Single()(0))
+                          frm.Close()
+                      Next
+                  End Sub)
+    End Sub
+
+    ''' <summary>
     ''' A document whose lines were all deleted cannot be saved: its toolbar is disabled, and the
     ''' grid menu's save says that it needs a product and stores nothing.
     ''' </summary>
