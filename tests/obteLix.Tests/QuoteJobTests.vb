@@ -20,7 +20,7 @@ Public Class QuoteJobTests
     ''' Logs in on a US-English machine whose quote settings (torderex.ini, [Quotes]) are
     ''' arrSettings ("Key=Value"); returns the main window.
     ''' </summary>
-    Private Shared Function Begin(ByVal ParamArray arrSettings() As String) As frmMain
+    Friend Shared Function Begin(ByVal ParamArray arrSettings() As String) As frmMain
         Thread.CurrentThread.CurrentCulture = New CultureInfo("en-US")
         If arrSettings.Length > 0 Then
             File.AppendAllText(globalClass.gINI_FILE, vbCrLf & "[Quotes]" & vbCrLf & String.Join(vbCrLf, arrSettings) & vbCrLf)
@@ -29,7 +29,7 @@ Public Class QuoteJobTests
     End Function
 
     ''' <summary>Runs SQL on the test's database before the login (the start's settings).</summary>
-    Private Shared Sub BeforeLogin(ByVal sSQL As String)
+    Friend Shared Sub BeforeLogin(ByVal sSQL As String)
         Using oConnection As New Advantage.Data.Provider.AdsConnection("Data Source=" & Path.Combine(Folder, "sing.add"))
             oConnection.Open()
             Using oCommand As New Advantage.Data.Provider.AdsCommand(sSQL, oConnection)
@@ -45,7 +45,7 @@ Public Class QuoteJobTests
     End Sub
 
     ''' <summary>A click on the button of the quote window's toolbar with that text.</summary>
-    Private Shared Sub ClickTool(ByVal frm As Form, ByVal sText As String)
+    Friend Shared Sub ClickTool(ByVal frm As Form, ByVal sText As String)
         Dim tbr As ToolStrip = CType(Find(frm, "C1ToolBar1"), ToolStrip)
         Dim oItem As ToolStripItem = tbr.Items.Cast(Of ToolStripItem)().Single(Function(i) i.Text = sText)
         Assert.True(oItem.Enabled, "The toolbar button " & sText & " is disabled")
@@ -66,7 +66,7 @@ Public Class QuoteJobTests
     End Function
 
     ''' <summary>An inventory item with its price, stock and cost.</summary>
-    Private Shared Sub AddItem(ByVal nId As Integer, ByVal sItemNum As String, ByVal sDescription As String, ByVal nPrice As Double, ByVal nStock As Integer, ByVal nCost As Double)
+    Friend Shared Sub AddItem(ByVal nId As Integer, ByVal sItemNum As String, ByVal sDescription As String, ByVal nPrice As Double, ByVal nStock As Integer, ByVal nCost As Double)
         globalClass.ExecuteParameterSQL("INSERT INTO tbInventory (id, item_num, [description], [model], [detail], ser_num, price_as_is, [quantity], purchase_cost, nActive, cat_id) VALUES (?, ?, ?, ?, '', '', ?, ?, ?, 1, 1)", nId, sItemNum, sDescription, "M-" & sItemNum, nPrice, nStock, nCost)
     End Sub
 
@@ -87,7 +87,7 @@ Public Class QuoteJobTests
     ''' Opens the quote window (module list) for a new document numbered after nLastNumber, picks
     ''' the seeded customer and adds the inventory items of those item numbers from the search.
     ''' </summary>
-    Private Shared Function NewQuote(ByVal frmM As frmMain, ByVal nLastNumber As Integer, ByVal ParamArray arrItems() As String) As Form
+    Friend Shared Function NewQuote(ByVal frmM As frmMain, ByVal nLastNumber As Integer, ByVal ParamArray arrItems() As String) As Form
         SetNumbering(nLastNumber)
         ClickModule(frmM, "Quotes")
         Dim frm As Form = ShownForm("frmQuote")
@@ -443,6 +443,34 @@ Public Class QuoteJobTests
                       For Each sText As String In {"Document # " & sId, "Widget", "Gadget", "Sprocket", "Sub-Total: $211.11", "Total: $251.11"}
                           Assert.Contains(sText, sPdf)
                       Next
+                  End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' The Discount/Markup drop-down reaches the last of five price modifiers: the mouse wheel
+    ''' scrolls it into the drop-down, and a click picks it for the line, whose price follows.
+    ''' </summary>
+    <Fact>
+    Public Sub Modifier_LastOfFivePickedInTheDropDown()
+        InProgram(Sub()
+                      Dim frmM As frmMain = Begin()
+                      globalClass.ExecuteParameterSQL("INSERT INTO refQuotePriceMods (id, sPriceDescription, nPriceDiscount, nCalc) VALUES (3, '15% Markup', 0.15, 1), (4, '8% Loyalty Discount', 0.08, 0)")
+                      AddItem(1, "W-100", "Widget", 100, 5, 60)
+                      Dim frm As Form = NewQuote(frmM, 62000, "W-100")
+                      Dim grd As C1.Win.C1TrueDBGrid.C1TrueDBGrid = Grid(frm)
+                      grd.CurrentCell = grd.Rows(0).Cells(CType(grd, DataGridView).Columns.Cast(Of DataGridViewColumn)().First(Function(c) c.DataPropertyName = "nPriceModifier").Index)
+                      grd.BeginEdit(True)
+                      Pump(50)
+                      Dim ddn As DataGridView = CType(frm.GetType().GetProperty("C1TrueDBDropdown_Discount", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm), DataGridView)
+                      GetType(Control).GetMethod("OnMouseWheel", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ddn, New Object() {New MouseEventArgs(MouseButtons.None, 0, 10, 40, -480)})
+                      Pump(50)
+                      Dim rctLast As Drawing.Rectangle = ddn.RectangleToScreen(ddn.GetRowDisplayRectangle(4, False))
+                      Assert.True(rctLast.Height > 0 AndAlso ddn.Parent.RectangleToScreen(ddn.Parent.ClientRectangle).Contains(rctLast), "The last row shows outside the drop-down")
+
+                      GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ddn, New Object() {New DataGridViewCellEventArgs(0, 4)})
+                      Pump(50)
+
+                      Assert.Equal({"8% Loyalty Discount", "92"}, {Cell(frm, 0, "nPriceModifier"), Cell(frm, 0, "nExtendPrice")})
                   End Sub)
     End Sub
 
