@@ -297,6 +297,25 @@ Public Class QuoteJobTests
     End Sub
 
     ''' <summary>
+    ''' On a fresh database the close % list has its entries: the one picked is saved as the
+    ''' document's close %.
+    ''' </summary>
+    <Fact>
+    Public Sub Save_StoresTheClosePercentPickedOnAFreshDatabase()
+        InProgram(Sub()
+                      Dim frmM As frmMain = Begin()
+                      AddItem(1, "W-100", "Widget", 100, 5, 60)
+                      Dim frm As Form = NewQuote(frmM, 61000, "W-100")
+                      Dim cbo As ComboBox = CType(Find(frm, "C1cbo_ClosePercentage"), ComboBox)
+                      cbo.SelectedIndex = cbo.FindStringExact("50")
+
+                      ClickTool(frm, "Save")
+
+                      Assert.Equal(50.0, CDbl(Rows("SELECT quote_forecast_close FROM tbQuotes WHERE quote_id = '61001.1.01'").Single()(0)))
+                  End Sub)
+    End Sub
+
+    ''' <summary>
     ''' A line whose S&amp;H cost is typed in manual mode is stored with that cost and with its
     ''' flag (0, manual), in the new document and in its next revision.
     ''' </summary>

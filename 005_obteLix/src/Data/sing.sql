@@ -997,6 +997,18 @@ INSERT INTO refQuoteMax_Mask (nMax, sMask) VALUES (10000, 'NNNNN-UU-RR');
 INSERT INTO refQuotePriceMods (id, sPriceDescription, nPriceDiscount, nCalc) VALUES (0, '', 0, 0);
 INSERT INTO refQuotePriceMods (id, sPriceDescription, nPriceDiscount, nCalc) VALUES (1, '10% Discount', 0.10, 0);
 INSERT INTO refQuotePriceMods (id, sPriceDescription, nPriceDiscount, nCalc) VALUES (2, '10% Markup', 0.10, 1);
+-- The quote window's close % entries, whose text its save stores as the number quote_forecast_close; an entry's id is its percent.
+INSERT INTO refQuoteForecastPercent (id, desc_percent) VALUES (0, '0');
+INSERT INTO refQuoteForecastPercent (id, desc_percent) VALUES (10, '10');
+INSERT INTO refQuoteForecastPercent (id, desc_percent) VALUES (20, '20');
+INSERT INTO refQuoteForecastPercent (id, desc_percent) VALUES (30, '30');
+INSERT INTO refQuoteForecastPercent (id, desc_percent) VALUES (40, '40');
+INSERT INTO refQuoteForecastPercent (id, desc_percent) VALUES (50, '50');
+INSERT INTO refQuoteForecastPercent (id, desc_percent) VALUES (60, '60');
+INSERT INTO refQuoteForecastPercent (id, desc_percent) VALUES (70, '70');
+INSERT INTO refQuoteForecastPercent (id, desc_percent) VALUES (80, '80');
+INSERT INTO refQuoteForecastPercent (id, desc_percent) VALUES (90, '90');
+INSERT INTO refQuoteForecastPercent (id, desc_percent) VALUES (100, '100');
 -- The report window's tree: its groups and their reports (sC1REPORT names a report of Reports.xml).
 INSERT INTO refREPORT_GROUPS (id, sDescription, nOrder) VALUES (1, 'Customers', 1);
 INSERT INTO refREPORT_GROUPS (id, sDescription, nOrder) VALUES (2, 'Inventory', 2);
