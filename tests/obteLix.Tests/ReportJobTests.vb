@@ -167,4 +167,35 @@ Public Class ReportJobTests
                                            End Sub)
                   End Sub)
     End Sub
+
+    ''' <summary>
+    ''' After an invoice and a purchase order of a document, whose invoice window shows its lines,
+    ''' the quote reports show that document and another once each, with its own total.
+    ''' </summary>
+    <Fact>
+    Public Sub QuoteReports_ShowADocumentOnceBesideItsInvoiceAndOrder()
+        InProgram(Sub()
+                      QuoteJobTests.BeforeLogin("UPDATE tbPermissions SET can_quickbooks = 0")
+                      Dim frmM As frmMain = QuoteJobTests.Begin("EmailReminder=0")
+                      QuoteJobTests.AddItem(1, "W-100", "Widget", 100, 5, 60)
+                      Dim frm As Form = QuoteJobTests.NewQuote(frmM, 63000, "W-100")
+                      QuoteJobTests.ClickTool(frm, "Save")
+                      QuoteJobTests.ClickTool(frm, "Copy")
+                      QuoteJobTests.ClickTool(ShownForm("frmQuote"), "Save")
+                      frmM.AddInvoice(True, True, "63001.1.01")
+                      Assert.Equal("Widget", CType(Find(ShownForm("frmQuote"), "C1QuoteView2"), C1.Win.C1TrueDBGrid.C1TrueDBGrid).Columns("description").CellText(0))
+                      frmM.AddInvoice(False, True, "63001.1.01")
+
+                      InReportWindow(frmM, Sub(frmR)
+                                               For Each sReport As String In {"Recent Quote Activity", "Recent Quote Activity by Item", "Sales Forecast", "Quote Detail"}
+                                                   PickReport(frmR, sReport)
+                                                   SaveAs(frmR, Path.Combine(Folder, sReport & ".pdf"), 2)
+                                                   Dim arrLines() As String = QuoteJobTests.PdfText(Path.Combine(Folder, sReport & ".pdf")).Split(ChrW(10))
+                                                   For Each sId As String In {"63001.1.01", "63002.1.01"}
+                                                       Assert.Contains("$100.00", arrLines.Single(Function(l) l.Contains(sId)))
+                                                   Next
+                                               Next
+                                           End Sub)
+                  End Sub)
+    End Sub
 End Class
