@@ -190,11 +190,11 @@ Private Sub goAttachTo_Customer()
                         sHtmlBody = ""
                     End If
 
+                    sAttachment = Replace(sAttachment, "'", "''", 1, -1, CompareMethod.Text)
+
                     If Len(sAttachment) = 0 Then
                         sAttachment = ""
                     End If
-
-                    sAttachment = Replace(sAttachment, "'", "''", 1, -1, CompareMethod.Text)
 
                     sHistoryComments = "SUBJECT: " & sSubject.ToString & " BODY: " & sBody.ToString & " HTML: " & sHtmlBody.ToString & " ATTACHMENT: " & sAttachment.ToString
 

@@ -328,18 +328,22 @@ Public Class InboxJobTests
         InProgram(Sub()
                       MailFolders.Clear()
                       Try
-                          KeepInInbox(PriceRequest())
+                          KeepInInbox(PriceRequest(), Greeting())
                           Dim frm As Form = OpenInbox()
-                          SelectMessage(frm, "Price request")
-                          WhileShown("frmSearch_Customer", Sub() ClickTool(frm, "Attach Email", "Attach Email to Customer"),
-                                     Sub(dlg)
-                                         CType(Find(dlg, "lvwResults"), ListView).Items.Cast(Of ListViewItem)().Single(Function(i) i.Text = "1").Selected = True
-                                         CType(Find(dlg, "cmdOK"), Button).PerformClick()
-                                     End Sub)
-                          Assert.Equal("Success!  Attached 1 email(s) to Customer.", Messages.Single())
-                          Messages.Clear()
+                          For Each sSubject As String In {"Price request", "Hello"}
+                              SelectMessage(frm, sSubject)
+                              WhileShown("frmSearch_Customer", Sub() ClickTool(frm, "Attach Email", "Attach Email to Customer"),
+                                         Sub(dlg)
+                                             CType(Find(dlg, "lvwResults"), ListView).Items.Cast(Of ListViewItem)().Single(Function(i) i.Text = "1").Selected = True
+                                             CType(Find(dlg, "cmdOK"), Button).PerformClick()
+                                         End Sub)
+                              Assert.Equal("Success!  Attached 1 email(s) to Customer.", Messages.Single())
+                              Messages.Clear()
+                          Next
 
-                          Dim oHistory As DataRow = globalClass.FillParameterDataSet("SELECT * FROM tbClientHistory WHERE client_id = 1", "tbClientHistory").Tables(0).Rows.Cast(Of DataRow)().Single()
+                          ' A mail without an attachment is filed too, naming none.
+                          Assert.EndsWith(" ATTACHMENT: ", CStr(globalClass.FillParameterDataSet("SELECT history_details FROM tbClientHistory WHERE history_details LIKE 'SUBJECT: Hello%'", "tbClientHistory").Tables(0).Rows.Cast(Of DataRow)().Single()(0)))
+                          Dim oHistory As DataRow = globalClass.FillParameterDataSet("SELECT * FROM tbClientHistory WHERE client_id = 1 AND history_details LIKE 'SUBJECT: Price%'", "tbClientHistory").Tables(0).Rows.Cast(Of DataRow)().Single()
                           Assert.Equal(6, CInt(oHistory("type_id")))
                           Assert.Equal("Generated Letter for: Carol Buyer <carol@buyer.test>", oHistory("history_title"))
                           Assert.StartsWith("SUBJECT: Price request BODY: Please send your prices.", CStr(oHistory("history_details")))
