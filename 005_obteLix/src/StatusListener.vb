@@ -7,6 +7,8 @@ Public Class StatusListener
     Inherits eBay.SDK.Integration.StatusListener
 
     Private mStatusForm As frmStatus
+    ' The failures of a run, shown under each progress message until the user closes the window.
+    Private mFailures As String = ""
 
     Public Sub New(ByVal statusForm As frmStatus)
         MyBase.New()
@@ -23,6 +25,7 @@ Public Class StatusListener
         If e.CloseReason = CloseReason.UserClosing Then
             e.Cancel = True
             mStatusForm.Hide()
+            mFailures = ""
         End If
     End Sub
 
@@ -36,6 +39,11 @@ Public Class StatusListener
         If action > 0 Then
             sText = msg & vbCrLf & action.ToString() & "%"
         End If
+
+        If msg.IndexOf("fail", StringComparison.OrdinalIgnoreCase) >= 0 OrElse msg.StartsWith("[Task error]") Then
+            mFailures = mFailures & vbCrLf & msg
+        End If
+        sText = sText & mFailures
 
         If mStatusForm Is Nothing OrElse mStatusForm.IsDisposed Then
             Exit Sub

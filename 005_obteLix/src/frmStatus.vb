@@ -21,6 +21,11 @@ Public Class frmStatus
     ''' </summary>
     Public Sub ShowMessage(ByVal sMessage As String, ByVal bShowClose As Boolean)
         lblMessage.Text = sMessage
+        ' A message longer than the label (such as a run's failures under its progress) makes the window taller.
+        Dim iNeeded As Integer = TextRenderer.MeasureText(sMessage, lblMessage.Font, New Size(lblMessage.Width, 0), TextFormatFlags.WordBreak).Height
+        If iNeeded > lblMessage.Height Then
+            Me.Height += iNeeded - lblMessage.Height
+        End If
         If bShowClose Then
             cmdClose.Visible = True
             Me.Cursor = Cursors.Default

@@ -224,21 +224,38 @@ Public Class EbayJobTests
     End Sub
 
     ''' <summary>
-    ''' The status window that the user closes comes back with the next Send/Receive's progress.
+    ''' A listing that eBay refuses (an auction of 5) stays readable in the status window under the
+    ''' run's later messages until the user closes it; the window comes back with the next
+    ''' Send/Receive's progress, without the failures shown before.
     ''' </summary>
     <Fact>
-    Public Sub StatusWindow_ShowsAgainAfterItsClose()
+    Public Sub StatusWindow_KeepsARefusalUntilItsCloseAndShowsAgain()
         InProgram(Sub()
                       Using oServer As New ApiServer()
-                          Dim frmItem As Form = StartModule(MainWindow(), oServer)
+                          Dim frmM As frmMain = MainWindow()
+                          globalClass.ExecuteParameterSQL("INSERT INTO tbInventory (id, item_num, [description]) VALUES (8, 'B-2', 'Moby Dick')")
+                          Dim frmItem As Form = StartModule(frmM, oServer)
                           WaitFor(Function() globalClass.oTAPP.Scheduler.IsIdle, "the start's send/receive tasks")
+                          AddInventoryItem(frmItem, "8")
+                          WhileShown("frmEbay_CategorySelect", Sub() Click(Find(frmItem, "pictEbay_Category1")), Sub(frm) PickCategory(frm, "Fiction"))
+                          Find(frmItem, "txtStartPrice").Text = "4.50"
+                          Find(frmItem, "txtQuantity").Text = "5"
+                          ClickTool(frmItem, "Save Pending")
+                          Messages.Clear()
                           Dim frmStat As Form = ShownForm("frmStatus")
-                          Pump(500)
-                          Click(Find(frmStat, "cmdClose"))
-                          Pump(200)
-                          Assert.False(frmStat.Visible)
-                          ClickTool(frmItem, "Send/Receive")
-                          WaitFor(Function() frmStat.Visible, "the status window")
+                          For Each iRun As Integer In {1, 2}
+                              ClickTool(frmItem, "Send/Receive")
+                              WaitFor(Function() Rows("SELECT ItemId FROM Items WHERE AppError LIKE '[38]%'").Length = 1 AndAlso globalClass.oTAPP.Scheduler.IsIdle, "the refused listing")
+                              Pump(500)
+                              Dim lblShown As Control = Find(frmStat, "lblMessage")
+                              Assert.True(frmStat.Visible)
+                              Assert.Single(Text.RegularExpressions.Regex.Matches(lblShown.Text, "Listing item failed: \[38\] The quantity"))
+                              Assert.InRange(TextRenderer.MeasureText(lblShown.Text, lblShown.Font, New Drawing.Size(lblShown.Width, 0), TextFormatFlags.WordBreak).Height, 0, lblShown.Height)
+                              globalClass.ExecuteParameterSQL("UPDATE Items SET AppError = ''")
+                              Click(Find(frmStat, "cmdClose"))
+                              Pump(200)
+                              Assert.False(frmStat.Visible)
+                          Next
                       End Using
                   End Sub)
     End Sub
