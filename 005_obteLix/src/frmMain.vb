@@ -296,11 +296,16 @@ Public Class frmMain
     Private Sub SelectChildWindow(ByVal oWindow As ChildWindow)
         If oWindow Is Nothing Then Exit Sub
 
+        ' A hidden window brought back with an active control hands the focus on to that control
+        ' and raises no GotFocus of its own, on which the customer and inventory windows enable
+        ' their menus: it is raised here.
+        Dim bRaise As Boolean = Not oWindow.Form.Visible AndAlso oWindow.Form.ActiveControl IsNot Nothing
         ShowModuleGroup(oWindow.Group)
         oWindow.Page.Selected = True
         SetActiveKey(oWindow.Form.GetType(), CInt(oWindow.Key))
         StatusBar1.Panels(0).Text = oWindow.Page.Title
         oWindow.Form.Focus()
+        If bRaise Then InvokeGotFocus(oWindow.Form, EventArgs.Empty)
     End Sub
 
     Private Sub ShowModuleGroup(ByVal tgGroup As Crownwood.DotNetMagic.Controls.TabbedGroups)

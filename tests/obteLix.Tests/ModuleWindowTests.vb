@@ -152,6 +152,28 @@ Public Class ModuleWindowTests
                   End Sub)
     End Sub
 
+    ''' <summary>New Item with the customer window on screen, and New Customer with the inventory window, are saved by their menu.</summary>
+    <Fact>
+    Public Sub InventoryAndCustomer_NewFromTheMenuOverTheOtherIsSavedByTheMenu()
+        InProgram(Sub()
+                      Dim frmM As frmMain = MainWindow()
+                      Sql("INSERT INTO refInventoryCategory (id, cat_name, nRank, nTop, nActive) VALUES (1, 'Lamps', 1, 0, 1)")
+                      ClickModule(frmM, "Customers")
+                      Dim frmC As Form = ShownForm("frmCustomer")
+                      ClickModule(frmM, "Inventory")
+                      Dim frmI As Form = ShownForm("frmInventory")
+                      ClickMenu(frmM, "Customer", "New Customer")
+                      TypeIn(frmC, "txtClientName", "Dana White")
+                      ClickMenu(frmM, "Customer", "Save Customer")
+                      ClickMenu(frmM, "Inventory", "New Item")
+                      TypeIn(frmI, "txtDescription", "Wall lamp")
+                      Choose(frmI, "cboCategory", "Lamps")
+                      ClickMenu(frmM, "Inventory", "Save Item")
+                      Assert.Equal("Wall lamp", Rows("SELECT [description] FROM tbInventory").Single()(0))
+                      Assert.Equal("Dana White", Rows("SELECT contact_name FROM tbClientInfo WHERE id = 2").Single()(0))
+                  End Sub)
+    End Sub
+
     <Fact>
     Public Sub Quotes_OpensANewDocumentWithTheDefaultTemplate()
         InProgram(Sub()
