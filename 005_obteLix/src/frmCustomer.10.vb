@@ -508,9 +508,10 @@ Partial Public Class frmCustomer
 			If Me.dataSetHasChangesCust Then
 
 				If Not globalClass.gCHECK_ONLINE Then
-					' An offline-added record keeps "A" so it is not turned into a modify. The
-					' binary comparison stops Option Compare Text from matching a lowercase "a".
-					If StrComp(txtOfflineStatus.Text, "A", CompareMethod.Binary) <> 0 Then
+					' An offline-added record keeps "A" so it is not turned into a modify, and a
+					' deleted one keeps "D". The binary comparison stops Option Compare Text from
+					' matching a lowercase "a".
+					If StrComp(txtOfflineStatus.Text, "A", CompareMethod.Binary) <> 0 AndAlso StrComp(txtOfflineStatus.Text, "D", CompareMethod.Binary) <> 0 Then
 						txtOfflineStatus.Text = "M"
 					End If
 				End If

@@ -281,9 +281,9 @@ Partial Public Class frmCustomer
         ' Only edits made while offline change the status. Online edits set just the change flag.
         If (globalClass.gCHECK_ONLINE = False) Then
 
-            ' A status of "A" is left as it is. Any other value, including empty, is replaced by
-            ' "M".
-            If Not (txtOfflineStatus.Text = "A") Then
+            ' A status of "A" or "D" is left as it is. Any other value, including empty, is
+            ' replaced by "M".
+            If Not (txtOfflineStatus.Text = "A" Or txtOfflineStatus.Text = "D") Then
                 ' The status is set through the bound text box rather than the row, so it reaches
                 ' sOfflineStatus when that binding writes back to the source.
                 txtOfflineStatus.Text = "M"

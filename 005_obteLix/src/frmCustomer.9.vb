@@ -463,9 +463,9 @@ Partial Public Class frmCustomer
             ' *** ONLY worry about Locally connected db
             ' **********************************
             If globalClass.gCHECK_ONLINE = False Then
-                ' Only for the local database: an A status is left alone and anything else becomes
-                ' M, even when no rows were loaded.
-                If txtOfflineStatus.Text = "A" Then
+                ' Only for the local database: an A or D status is left alone and anything else
+                ' becomes M, even when no rows were loaded.
+                If txtOfflineStatus.Text = "A" Or txtOfflineStatus.Text = "D" Then
                 Else
                     txtOfflineStatus.Text = "M"
                 End If

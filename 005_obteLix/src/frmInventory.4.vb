@@ -31,8 +31,8 @@ Partial Public Class frmInventory
 
                 End If
 
-                'mark the record as modified while working offline
-                If Not globalClass.gCHECK_ONLINE AndAlso txtOfflineStatus.Text <> "A" Then
+                'mark the record as modified while working offline; added and deleted ones keep their mark
+                If Not globalClass.gCHECK_ONLINE AndAlso txtOfflineStatus.Text <> "A" AndAlso txtOfflineStatus.Text <> "D" Then
 
                     txtOfflineStatus.Text = "M"
 

@@ -1401,7 +1401,7 @@ Partial Public Class globalClass
                             Try
                                 nKey = CDbl(dsOld.Tables(0).Rows(i)(sKey))
                                 drFind = dsNew.Tables(0).Rows.Find(nKey)
-                                If drFind Is Nothing Then
+                                If drFind IsNot Nothing Then
                                     Try
                                         dsOnline.Tables(0).Rows.Find(nKey).Delete()
                                     Catch ex As Exception

@@ -491,14 +491,19 @@ Public Class CustomerJobTests
     ''' <summary>
     ''' The network copy of the database in a folder of its own (the settings name it), the local
     ''' copy in the test's folder: logs in (online), goes offline and opens the customer window.
+    ''' Rows that offline adds are on file in both copies.
     ''' </summary>
-    Private Shared Function OpenCustomersOffline() As Form
+    Private Shared Function OpenCustomersOffline(Optional ByVal offline As Action = Nothing) As Form
         Dim sNetwork As String = IO.Path.Combine(Folder, "network")
         IO.Directory.CreateDirectory(sNetwork)
         IO.File.Copy(IO.Path.Combine(Folder, "sing.add"), IO.Path.Combine(sNetwork, "sing.add"))
         IO.File.WriteAllText(globalClass.gINI_FILE, Text.RegularExpressions.Regex.Replace(IO.File.ReadAllText(globalClass.gINI_FILE), "(?m)^Network=.*$", "Network=" & sNetwork.Replace("$", "$$")))
         ClickMenu(MainWindow(), "Admin", "Go Online / Offline...")
         Assert.Equal("Work offline with the local copy of the data?", TakeMessage())
+        If offline IsNot Nothing Then
+            offline()
+            IO.File.Copy(IO.Path.Combine(Folder, "sing.add"), IO.Path.Combine(sNetwork, "sing.add"), True)
+        End If
         ClickModule(globalClass.frm_Main, "Customers")
         Return ShownForm("frmCustomer")
     End Function
@@ -532,6 +537,38 @@ Public Class CustomerJobTests
                       ClickTool(frmItem, "Save")
                       GoOnline("btnOnline2")
                       Assert.Equal(New Object() {"Sample Contact", "Dana White", "Eve Black"}, Rows("SELECT contact_name FROM tbClientInfo ORDER BY id").Select(Function(r) r(0)))
+                      Assert.Equal("Wall lamp", Rows("SELECT [description] FROM tbInventory").Single()(0))
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Online_SynchronisingDeletesTheCustomersAndItemDeletedOffline()
+        InProgram(Sub()
+                      Dim frm As Form = OpenCustomersOffline(Sub()
+                                                                 AddCustomer(2, "Acme Tools", "Bob Miller")
+                                                                 AddCustomer(3, "Zenith Supply", "Carla Diaz")
+                                                                 AddCustomer(4, "Oak Hall", "Dana White")
+                                                                 Sql("INSERT INTO tbInventory (id, [description], nActive) VALUES (1, 'Desk lamp', 1), (2, 'Wall lamp', 1)")
+                                                             End Sub)
+                      Click(frm, "Button3")
+                      ClickMenu(globalClass.frm_Main, "Customer", "Delete Customer")
+                      Assert.Equal("Would you like to Delete Customer selected?", TakeMessage())
+                      ClickMenu(globalClass.frm_Main, "Customer", "Save Customer")
+                      Click(frm, "Button3")
+                      ClickTool(frm, "Delete")
+                      TakeMessage()
+                      ClickTool(frm, "Save")
+                      Click(frm, "Button3")
+                      TypeIn(frm, "txtTitle", "Buyer")
+                      ClickTool(frm, "Save")
+                      ClickModule(globalClass.frm_Main, "Inventory")
+                      ShownForm("frmInventory")
+                      ClickMenu(globalClass.frm_Main, "Inventory", "Delete Item")
+                      Assert.Equal("Would you like to Delete Inventory item selected?", TakeMessage())
+                      Assert.Equal(New Object() {2L, 3L, 1L}, Rows("SELECT id FROM tbClientInfo WHERE sOfflineStatus = 'D' UNION ALL SELECT id FROM tbInventory WHERE sOfflineStatus = 'D'").Select(Function(r) r(0)))
+                      GoOnline("btnOnline2")
+                      Assert.Equal(New Object() {"Sample Contact", "Dana White"}, Rows("SELECT contact_name FROM tbClientInfo ORDER BY id").Select(Function(r) r(0)))
+                      Assert.Equal("Buyer", Rows("SELECT contact_title FROM tbClientInfo WHERE id = 4").Single()(0))
                       Assert.Equal("Wall lamp", Rows("SELECT [description] FROM tbInventory").Single()(0))
                   End Sub)
     End Sub
