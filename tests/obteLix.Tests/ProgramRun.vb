@@ -84,22 +84,15 @@ Public Module ProgramRun
             oStart.EnvironmentVariables("MONO_IOMAP") = "all"
             oStart.EnvironmentVariables("HOME") = sFolder
             Dim bEnded As Boolean
-            Dim sOutput As String = ""
-            ' Now and then a program finds no X display as it starts: it starts again, in an
-            ' empty folder.
-            For nTry As Integer = 1 To 3
-                Using oProgram As Process = Process.Start(oStart)
-                    Dim tOut = oProgram.StandardOutput.ReadToEndAsync()
-                    Dim tErr = oProgram.StandardError.ReadToEndAsync()
-                    bEnded = oProgram.WaitForExit(120000)
-                    If Not bEnded Then oProgram.Kill()
-                    oProgram.WaitForExit()
-                    sOutput = tOut.Result & tErr.Result
-                End Using
-                If Not (bEnded AndAlso sOutput.Contains("Could not open display")) Then Exit For
-                Directory.Delete(sFolder, True)
-                Directory.CreateDirectory(sFolder)
-            Next
+            Dim sOutput As String
+            Using oProgram As Process = Process.Start(oStart)
+                Dim tOut = oProgram.StandardOutput.ReadToEndAsync()
+                Dim tErr = oProgram.StandardError.ReadToEndAsync()
+                bEnded = oProgram.WaitForExit(120000)
+                If Not bEnded Then oProgram.Kill()
+                oProgram.WaitForExit()
+                sOutput = tOut.Result & tErr.Result
+            End Using
             Assert.True(bEnded AndAlso sOutput.Contains(PassMark), If(bEnded, "", "The program did not end in 2 minutes. ") & sOutput)
         Finally
             Try
@@ -122,6 +115,10 @@ Public Module ProgramRun
         File.WriteAllText(Path.Combine(mFolder, "torderex.ini"), sIni)
         globalClass.gINI_FILE = Path.Combine(mFolder, "torderex.ini")
 
+        ' The pointer goes to the screen's corner, off the centred windows: the tests' programs
+        ' share one display, and Mono's window centring loops on BadWindow while it looks for the
+        ' window under the pointer if another program's window there is destroyed meanwhile.
+        Cursor.Position = New Drawing.Point(0, 0)
         AddHandler Application.ThreadException, Sub(sender, e) mFaults.Add(e.Exception)
         mTimer = New Timer()
         mTimer.Interval = 50
