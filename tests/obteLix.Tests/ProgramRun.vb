@@ -11,8 +11,8 @@ Imports Xunit
 ''' Runs each test in a program process of its own, as the README starts the program: the test
 ''' assembly is an executable beside obteLix.exe and its files (torderex.ini, Data\sing.sql,
 ''' QuoteGrid.xml, Reports.xml, ...), so Application.StartupPath is the program's folder, and the
-''' program's End and Application.Exit end only that process. The test host starts
-''' "mono obteLix.Tests.exe Class.Test folder"; there the test's job runs on the main (STA) thread
+''' program's End and Application.Exit end only that process. The test host copies that folder
+''' and starts "mono obteLix.Tests.exe Class.Test folder" in the copy; there the test's job runs on the main (STA) thread
 ''' against a database made from Data\sing.sql in the test's own temporary folder, which the
 ''' program's settings file (globalClass.gINI_FILE, read by the login) names.
 ''' Message boxes are answered with their first button and kept in Messages; a test must take the
@@ -76,8 +76,12 @@ Public Module ProgramRun
         Dim oTest As MethodBase = New StackFrame(1).GetMethod()
         Dim sFolder As String = Path.Combine(Path.GetTempPath(), "obteLix-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(sFolder)
+        ' The program writes beside itself (grid layouts, print files, mail), and the tests run side
+        ' by side: each runs a copy of the program's folder.
+        Dim sProgram As String = sFolder & "-program"
         Try
-            Dim oStart As New ProcessStartInfo("mono", String.Format("--debug ""{0}"" {1}.{2} ""{3}""", Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "obteLix.Tests.exe"), oTest.DeclaringType.FullName, oTest.Name, sFolder))
+            CopyFolder(AppDomain.CurrentDomain.BaseDirectory, sProgram)
+            Dim oStart As New ProcessStartInfo("mono", String.Format("--debug ""{0}"" {1}.{2} ""{3}""", Path.Combine(sProgram, "obteLix.Tests.exe"), oTest.DeclaringType.FullName, oTest.Name, sFolder))
             oStart.UseShellExecute = False
             oStart.RedirectStandardOutput = True
             oStart.RedirectStandardError = True
@@ -95,11 +99,23 @@ Public Module ProgramRun
             End Using
             Assert.True(bEnded AndAlso sOutput.Contains(PassMark), If(bEnded, "", "The program did not end in 2 minutes. ") & sOutput)
         Finally
-            Try
-                Directory.Delete(sFolder, True)
-            Catch ex As Exception
-            End Try
+            For Each sDelete As String In {sFolder, sProgram}
+                Try
+                    Directory.Delete(sDelete, True)
+                Catch ex As Exception
+                End Try
+            Next
         End Try
+    End Sub
+
+    Private Sub CopyFolder(ByVal sFrom As String, ByVal sTo As String)
+        Directory.CreateDirectory(sTo)
+        For Each sFile As String In Directory.GetFiles(sFrom)
+            File.Copy(sFile, Path.Combine(sTo, Path.GetFileName(sFile)))
+        Next
+        For Each sSub As String In Directory.GetDirectories(sFrom)
+            CopyFolder(sSub, Path.Combine(sTo, Path.GetFileName(sSub)))
+        Next
     End Sub
 
     Private Sub RunJob(ByVal job As Action)
