@@ -12,9 +12,10 @@ Imports Xunit
 ''' assembly is an executable beside obteLix.exe and its files (torderex.ini, Data\sing.sql,
 ''' QuoteGrid.xml, Reports.xml, ...), so Application.StartupPath is the program's folder, and the
 ''' program's End and Application.Exit end only that process. The test host copies that folder
-''' and starts "mono obteLix.Tests.exe Class.Test folder" in the copy; there the test's job runs on the main (STA) thread
-''' against a database made from Data\sing.sql in the test's own temporary folder, which the
-''' program's settings file (globalClass.gINI_FILE, read by the login) names.
+''' and starts "mono obteLix.Tests.exe Class.Test folder" in the copy; there the test's job runs
+''' on the main (STA) thread against a database made from Data\sing.sql in the test's own
+''' temporary folder, which the program's settings file (globalClass.gINI_FILE, read by the login)
+''' names.
 ''' Message boxes are answered with their first button and kept in Messages; a test must take the
 ''' ones it expects, and any other message or unhandled exception fails it.
 ''' </summary>
