@@ -81,7 +81,7 @@ Public Module ProgramRun
         ' by side: each runs a copy of the program's folder.
         Dim sProgram As String = sFolder & "-program"
         Try
-            CopyFolder(AppDomain.CurrentDomain.BaseDirectory, sProgram)
+            FileIO.FileSystem.CopyDirectory(AppDomain.CurrentDomain.BaseDirectory, sProgram)
             Dim oStart As New ProcessStartInfo("mono", String.Format("--debug ""{0}"" {1}.{2} ""{3}""", Path.Combine(sProgram, "obteLix.Tests.exe"), oTest.DeclaringType.FullName, oTest.Name, sFolder))
             oStart.UseShellExecute = False
             oStart.RedirectStandardOutput = True
@@ -107,16 +107,6 @@ Public Module ProgramRun
                 End Try
             Next
         End Try
-    End Sub
-
-    Private Sub CopyFolder(ByVal sFrom As String, ByVal sTo As String)
-        Directory.CreateDirectory(sTo)
-        For Each sFile As String In Directory.GetFiles(sFrom)
-            File.Copy(sFile, Path.Combine(sTo, Path.GetFileName(sFile)))
-        Next
-        For Each sSub As String In Directory.GetDirectories(sFrom)
-            CopyFolder(sSub, Path.Combine(sTo, Path.GetFileName(sSub)))
-        Next
     End Sub
 
     Private Sub RunJob(ByVal job As Action)
