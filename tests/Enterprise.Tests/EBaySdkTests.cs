@@ -263,6 +263,9 @@ namespace Enterprise.Tests
                 Assert.False(copy.AmEx || copy.COD);
                 Assert.Equal(EscrowEnum.EscrowPaidByBuyer, copy.Escrow);
             }
+            terms.Escrow = EscrowEnum.EscrowPaidBySeller;
+            new PaymentTermsSerializer(stored).FromXml(new PaymentTermsSerializer(terms).ToXml());
+            Assert.Equal(EscrowEnum.EscrowPaidBySeller, stored.Escrow);
 
             Assert.Throws<SdkException>(() => new PaymentTermsSerializer(new PaymentTerms()).FromXml("<Other/>"));
         }
@@ -273,6 +276,7 @@ namespace Enterprise.Tests
             PaymentTerms terms = new PaymentTerms();
             terms.AmEx = false;
             terms.COD = true;
+            terms.Escrow = EscrowEnum.EscrowPaidBySeller;
             PaymentTermsSerializer serializer = new PaymentTermsSerializer(terms);
             serializer.ModifiedOnly = true;
             XmlDocument request = new XmlDocument();
@@ -281,7 +285,8 @@ namespace Enterprise.Tests
 
             Assert.Equal("false", node.SelectSingleNode("AmEx").InnerText);
             Assert.Equal("true", node.SelectSingleNode("COD").InnerText);
-            Assert.Equal(2, node.ChildNodes.Count);
+            Assert.Equal("true", node.SelectSingleNode("EscrowBySeller").InnerText);
+            Assert.Equal(3, node.ChildNodes.Count);
         }
 
         [Fact]

@@ -87,14 +87,19 @@ namespace eBay.SDK.Model.Item
 			
 			mPaymentTerms.LoanCheck = XmlUtil.GetBoolean(nav, "LoanCheck");
 
-			// Only the "Escrow" flag is read, so a parse can yield NoEscrow or EscrowPaidByBuyer
-			// but never EscrowPaidBySeller. Escrow is reset first, which is why a missing element
+			// The "Escrow" flag yields EscrowPaidByBuyer and the "EscrowBySeller" flag yields
+			// EscrowPaidBySeller. Escrow is reset first, which is why a missing element
 			// means no escrow.
 			mPaymentTerms.Escrow = EscrowEnum.NoEscrow;
 			bool bEscrow = XmlUtil.GetBoolean(nav, "Escrow");
 			if (bEscrow)
 			{
 				mPaymentTerms.Escrow = EscrowEnum.EscrowPaidByBuyer;
+			}
+			bool bEscrowBySeller = XmlUtil.GetBoolean(nav, "EscrowBySeller");
+			if (bEscrowBySeller)
+			{
+				mPaymentTerms.Escrow = EscrowEnum.EscrowPaidBySeller;
 			}
 		}
 
@@ -206,8 +211,8 @@ namespace eBay.SDK.Model.Item
 			{
 				helper.AddChild("VisaMaster", mPaymentTerms.VisaMaster);
 			}
-            // Escrow is written on every call, regardless of ModifiedOnly or the modified list,
-            // and only when it is not NoEscrow. The two escrow types go to different elements.
+            // Escrow is written only when it is not NoEscrow, and in ModifiedOnly mode only when
+            // Escrow is on the modified list. The two escrow types go to different elements.
             switch (mPaymentTerms.Escrow)
             {
                 case EscrowEnum.EscrowPaidByBuyer :
@@ -217,7 +222,7 @@ namespace eBay.SDK.Model.Item
                     }
                 case EscrowEnum.EscrowPaidBySeller :
                     {
-                        helper.AddChild("EscrowBySeller", true);
+                        helper.AddChild("EscrowBySeller", true, "Escrow");
                         break;
                     }
                 default :
