@@ -606,7 +606,11 @@ namespace eBay.SDK.Integration
 						"MinimumReservePrice", reservePriceMinimum.ToString(),
 						mAppEnvId, mAppUserId, siteId);
 				}
-				catch { }
+				catch (Exception ex)
+				{
+					UpdateStatus(ex.Message, 20);
+					throw;
+				}
 
 				if (cats != null)
 				{
@@ -2637,7 +2641,7 @@ namespace eBay.SDK.Integration
 							}
 						}
 
-						// PageNumber only advances when the page succeeds. If GetSellerList throws
+						// PageNumber advances after each page, whether it succeeds or fails. If GetSellerList throws
 						// before totalPages is set on page 1, totalPages stays 0 and the loop
 						// ends.
 						api.PageNumber++;
@@ -2652,6 +2656,7 @@ namespace eBay.SDK.Integration
 							ex.GetType().Name,
 							ex.Message);
 						UpdateStatus(val, 0);
+						api.PageNumber++;
 					}
 
 				}while(api.PageNumber-1 < totalPages);
@@ -3214,6 +3219,7 @@ FROM Items WHERE AppStatus=? AND AppEnvId=? AND AppUserId=?",
                         }
                     }
                     item.QuantitySold = item.Quantity - numLeft;
+                    SaveItemEventFields(item);
                 }
                 else
                     throw new PlatformNotificationException("PN: Invalid item type found.");

@@ -10,6 +10,7 @@ using System.IO;
 using System.Net;
 using System.Net.Sockets;
 using System.Threading;
+using System.Threading.Tasks;
 using System.Xml;
 using System.Xml.XPath;
 using Advantage.Data.Provider;
@@ -705,11 +706,13 @@ namespace Enterprise.Tests
             {
                 DateTime end = DateTime.UtcNow.AddDays(3);
                 run.Write("items.xml", "<Items>" + EBayRun.ServerItem("110000000111", ItemTypes.FixedPrice, 3, end, "") +
-                    EBayRun.ServerItem("110000000112", ItemTypes.FixedPrice, 3, end, "") + EBayRun.ServerItem("110000000113", ItemTypes.Auction, 1, DateTime.UtcNow.AddDays(-1), "") + "</Items>");
+                    EBayRun.ServerItem("110000000112", ItemTypes.FixedPrice, 3, end, "") + EBayRun.ServerItem("110000000113", ItemTypes.Auction, 1, DateTime.UtcNow.AddDays(-1), "") +
+                    EBayRun.ServerItem("110000000114", ItemTypes.FixedPrice, 3, end, "<Duration>7 days</Duration>") + "</Items>");
                 run.SaveItem("110000000112", "Old title", 377, 5m, AppStatusEnum.Active, delegate(Item item) { ((ItemAppData)item.AppData).AppSku = "SKU-12"; });
-                new AppSettingsImpl(run.Store.DbHelper).SetString("GetSellerListConfig", "14,2", run.Env.AppEnvId, -1, SiteIdEnum.Unknown);
+                new AppSettingsImpl(run.Store.DbHelper).SetString("GetSellerListConfig", "14,1", run.Env.AppEnvId, -1, SiteIdEnum.Unknown);
 
-                run.Sync.ImportItemsFromEBay();
+                // The last page cannot be read; the import goes past it and ends.
+                Assert.True(Task.Run(() => run.Sync.ImportItemsFromEBay()).Wait(TimeSpan.FromMinutes(1)));
 
                 DataTable items = run.Rows("SELECT ItemId, AppSku, Title, AppStatus FROM Items ORDER BY ItemId");
                 Assert.Equal(3, items.Rows.Count);
