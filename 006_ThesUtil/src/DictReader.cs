@@ -85,6 +85,8 @@ namespace ThesUtil
 			}
 			stream = null;
 			reader = null;
+			bufferLength = 0;
+			bufferPos = 0;
 		}
 
 		private bool BufFillUp()
