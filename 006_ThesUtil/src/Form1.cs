@@ -333,10 +333,14 @@ namespace ThesUtil
 		}
 
 		/// <summary>
-		/// Runs on the worker thread that raised the event, not on the UI thread.
+		/// Raised on the worker thread and posted on to the UI thread before touching controls.
 		/// </summary>
 		private void OnStatus( object sender, Utils.StatusEventArgs e )
 		{
+			if( this.InvokeRequired ) {
+				this.BeginInvoke( new Utils.StatusHandler( this.OnStatus ), new object[] { sender, e } );
+				return;
+			}
 			switch( e.Status  ) {
 				// Start disables both buttons so only one job runs at a time; Complete and Error
 				// turn them back on.
