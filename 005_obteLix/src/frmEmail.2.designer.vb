@@ -1,4 +1,0 @@
-Partial Class frmEmail
-    Inherits System.Windows.Forms.Form
-
-End Class
