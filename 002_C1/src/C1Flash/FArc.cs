@@ -40,8 +40,8 @@ namespace C1.C1Flash
                 ShapeBuilder builder = new ShapeBuilder(this.Geometry);
                 base.SetID(builder.ID);
                 base.WriteFillStyle(writer, builder);
-                int centerX = this.Geometry.wd + (this.Geometry.alf / 2);
-                int centerY = this.Geometry.we + (this.Geometry.alg / 2);
+                int centerX = this.Geometry.Left + (this.Geometry.Width / 2);
+                int centerY = this.Geometry.Top + (this.Geometry.Height / 2);
                 // The modulo keeps the sign, so a start of -30 stays -30. A sweep that is a
                 // non-zero multiple of 360, such as 720, reduces to 0 and is set back to a full
                 // turn instead of vanishing.
@@ -64,7 +64,7 @@ namespace C1.C1Flash
                 }
                 float start = (float) (this.startAngle * 0.017453292519943295);
                 float sweep = (float) (this.sweepAngle * 0.017453292519943295);
-                this.WriteArc(writer, builder, centerX, centerY, this.Geometry.alf / 2, this.Geometry.alg / 2, start, sweep);
+                this.WriteArc(writer, builder, centerX, centerY, this.Geometry.Width / 2, this.Geometry.Height / 2, start, sweep);
                 writer.A0(builder);
                 base._defineWritten = true;
             }

@@ -35,11 +35,11 @@ namespace C1.C1Flash
                 // tangents. The 8 curves return to the start.
                 double near = 0.1465;
                 double far = 0.207;
-                int width = this.Geometry.alf;
-                int height = this.Geometry.alg;
+                int width = this.Geometry.Width;
+                int height = this.Geometry.Height;
                 double startRatio = 0.8535;
-                int startX = (int) (this.Geometry.wd + (startRatio * width));
-                int startY = (int) (this.Geometry.we + (startRatio * height));
+                int startX = (int) (this.Geometry.Left + (startRatio * width));
+                int startY = (int) (this.Geometry.Top + (startRatio * height));
                 builder.ajx.kj(new StyleChangeRecord(false, true, true, false, true, startX, startY, this._fillStyleID0, this._fillStyleID1, this._lineStyleID, null, null));
                 builder.ajx.kj(new CurveRecord((int) (-near * width), (int) (near * height), (int) (-far * width), 0));
                 builder.ajx.kj(new CurveRecord((int) (-far * width), 0, (int) (-near * width), (int) (-near * height)));

@@ -9,8 +9,8 @@ namespace C1.C1Flash
     public abstract partial class FShape : FObject
     {
         /// <summary>
-        /// Geometry fields are used this way by the shape classes: wd/we are the left/top corner,
-        /// and alf/alg are the width and height, as FOval shows. wf/wg are averaged with wd/we to
+        /// Geometry fields are used this way by the shape classes: Left/Top are the left/top corner,
+        /// and Width/Height are the width and height, as FOval shows. Right/Bottom are averaged with Left/Top to
         /// find the centre.
         /// </summary>
         internal ShapeGeometry Geometry;
@@ -82,7 +82,7 @@ namespace C1.C1Flash
         {
             get
             {
-                return this.Geometry.AP();
+                return this.Geometry.ToRectangle();
             }
         }
 
@@ -198,20 +198,20 @@ namespace C1.C1Flash
         protected virtual void SetGradientFillMatrix(bool linear)
         {
             this.FillKind = linear ? FillStyleKind.LinearGradient : FillStyleKind.RadialGradient;
-            int centerX = (this.Geometry.wd + this.Geometry.wf) / 2;
-            int centerY = (this.Geometry.we + this.Geometry.wg) / 2;
+            int centerX = (this.Geometry.Left + this.Geometry.Right) / 2;
+            int centerY = (this.Geometry.Top + this.Geometry.Bottom) / 2;
             int scaleX;
             int scaleY;
             if (!linear)
             {
-                float scale = (float) Math.Sqrt((double) ((this.Geometry.alf * this.Geometry.alf) + (this.Geometry.alg * this.Geometry.alg))) / 32768f;
+                float scale = (float) Math.Sqrt((double) ((this.Geometry.Width * this.Geometry.Width) + (this.Geometry.Height * this.Geometry.Height))) / 32768f;
                 scaleX = Constants.FloatToFixed(scale);
                 scaleY = Constants.FloatToFixed(scale);
             }
             else
             {
-                float horizontal = this.Geometry.alf / 32768f;
-                float vertical = this.Geometry.alg / 32768f;
+                float horizontal = this.Geometry.Width / 32768f;
+                float vertical = this.Geometry.Height / 32768f;
                 scaleX = Constants.FloatToFixed(horizontal);
                 scaleY = Constants.FloatToFixed(vertical);
             }
@@ -476,8 +476,8 @@ namespace C1.C1Flash
 
         internal override Matrix GetBaseCharacter()
         {
-            int centerX = (this.Geometry.wd + this.Geometry.wf) / 2;
-            int centerY = (this.Geometry.we + this.Geometry.wg) / 2;
+            int centerX = (this.Geometry.Left + this.Geometry.Right) / 2;
+            int centerY = (this.Geometry.Top + this.Geometry.Bottom) / 2;
             float scaleX = Constants.FixedToFloat(this._scaleX);
             float scaleY = Constants.FixedToFloat(this._scaleY);
             float rotation = Constants.FixedToFloat(this._rotation);
@@ -507,13 +507,13 @@ namespace C1.C1Flash
                     {
                         // 1310720 is 20 in 16.16 fixed point, so a tiled bitmap is drawn at 20
                         // units per pixel. The origin is moved back by 20 from the shape's corner.
-                        matrix = new Matrix(1310720, 1310720, 0, 0, this.Geometry.wd - 20, this.Geometry.we - 20);
+                        matrix = new Matrix(1310720, 1310720, 0, 0, this.Geometry.Left - 20, this.Geometry.Top - 20);
                     }
                     else
                     {
                         // Stretches the image over the shape: 65536 * width / image width. A
                         // 2000-wide shape with a 100-pixel image gives a scale of 20.0 (1310720).
-                        matrix = new Matrix((65536 * this.Geometry.alf) / this.FillData.ub, (65536 * this.Geometry.alg) / this.FillData.uc, 0, 0, this.Geometry.wd - 20, this.Geometry.we - 20);
+                        matrix = new Matrix((65536 * this.Geometry.Width) / this.FillData.ub, (65536 * this.Geometry.Height) / this.FillData.uc, 0, 0, this.Geometry.Left - 20, this.Geometry.Top - 20);
                     }
                     fillStyle = new BitmapFillStyle(this.FillData.ue, true, this.FillData.uf.ID, matrix);
                     FillStyle placeholderStyle = new BitmapFillStyle(false, (ushort) 65535, matrix);

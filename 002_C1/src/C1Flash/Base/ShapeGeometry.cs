@@ -3,31 +3,31 @@ namespace C1.C1Flash.Base
     using System.Drawing;
 
     /// <summary>
-    /// A shape's box in twips: wd/we the left/top corner, wf/wg the right/bottom corner, alf/alg
+    /// A shape's box in twips: Left/Top the left/top corner, Right/Bottom the right/bottom corner, Width/Height
     /// the width and height.
     /// </summary>
     internal class ShapeGeometry
     {
-        internal int wd;
-        internal int we;
-        internal int wf;
-        internal int wg;
-        internal int alf;
-        internal int alg;
+        internal int Left;
+        internal int Top;
+        internal int Right;
+        internal int Bottom;
+        internal int Width;
+        internal int Height;
 
         internal ShapeGeometry(int left, int top, int right, int bottom)
         {
-            this.wd = left;
-            this.we = top;
-            this.wf = right;
-            this.wg = bottom;
-            this.alf = right - left;
-            this.alg = bottom - top;
+            this.Left = left;
+            this.Top = top;
+            this.Right = right;
+            this.Bottom = bottom;
+            this.Width = right - left;
+            this.Height = bottom - top;
         }
 
-        internal Rectangle AP()
+        internal Rectangle ToRectangle()
         {
-            return new Rectangle(this.wd, this.we, this.alf, this.alg);
+            return new Rectangle(this.Left, this.Top, this.Width, this.Height);
         }
 
         /// <summary>
@@ -36,12 +36,12 @@ namespace C1.C1Flash.Base
         internal void Write(BitWriter writer)
         {
             writer.Align();
-            int bits = BitWriter.SignedBits(this.wd, this.wf, this.we, this.wg);
+            int bits = BitWriter.SignedBits(this.Left, this.Right, this.Top, this.Bottom);
             writer.WriteBits(bits, 5);
-            writer.WriteBits(this.wd, bits);
-            writer.WriteBits(this.wf, bits);
-            writer.WriteBits(this.we, bits);
-            writer.WriteBits(this.wg, bits);
+            writer.WriteBits(this.Left, bits);
+            writer.WriteBits(this.Right, bits);
+            writer.WriteBits(this.Top, bits);
+            writer.WriteBits(this.Bottom, bits);
             writer.Align();
         }
     }
