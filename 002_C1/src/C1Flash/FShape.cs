@@ -267,27 +267,27 @@ namespace C1.C1Flash
                 case PixelFormat.Format16bppRgb555:
                 case PixelFormat.Format16bppRgb565:
                 case PixelFormat.Format16bppArgb1555:
-                    format = BitmapFormat.XU;
+                    format = BitmapFormat.Rgb15;
                     break;
 
                 case PixelFormat.Format24bppRgb:
-                    format = BitmapFormat.XV;
+                    format = BitmapFormat.Rgb24;
                     pixels = this.ReadColorPixels(data, 3, false);
                     break;
 
                 case PixelFormat.Format32bppRgb:
                 case PixelFormat.Format32bppPArgb:
-                    format = BitmapFormat.XV;
+                    format = BitmapFormat.Rgb24;
                     pixels = this.ReadColorPixels(data, 4, false);
                     break;
 
                 case PixelFormat.Format32bppArgb:
-                    format = BitmapFormat.XV;
+                    format = BitmapFormat.Rgb24;
                     pixels = this.ReadColorPixels(data, 4, true);
                     break;
 
                 case PixelFormat.Format8bppIndexed:
-                    format = BitmapFormat.XT;
+                    format = BitmapFormat.ColorMapped8;
                     pixels = this.CopyRawPixels(data);
                     break;
             }
@@ -357,7 +357,7 @@ namespace C1.C1Flash
                 Bitmap bitmap = img as Bitmap;
                 if (bitmap != null)
                 {
-                    BitmapFormat format = BitmapFormat.XV;
+                    BitmapFormat format = BitmapFormat.Rgb24;
                     byte[] pixels = null;
                     byte[] palette = null;
                     bool supported;
@@ -437,28 +437,28 @@ namespace C1.C1Flash
         {
             this._defineWritten = false;
             this.FillKind = FillStyleKind.Bitmap;
-            this.FillData.ua = BitmapFillKind.Jpeg;
-            this.FillData.ub = width;
-            this.FillData.uc = height;
-            this.FillData.ud = jpegData.Length;
+            this.FillData.Kind = BitmapFillKind.Jpeg;
+            this.FillData.Width = width;
+            this.FillData.Height = height;
+            this.FillData.DataLength = jpegData.Length;
             // Whether the fill tiles is read from ImageFillType at this moment. Changing
             // ImageFillType later does not update an image that is already set.
-            this.FillData.ue = this.ImageFill == FImageFillType.Tile;
-            this.FillData.uf = new JpegImage(jpegData);
-            return this.FillData.uf.ID;
+            this.FillData.Tiled = this.ImageFill == FImageFillType.Tile;
+            this.FillData.Image = new JpegImage(jpegData);
+            return this.FillData.Image.ID;
         }
 
         internal int SetLosslessFill(BitmapFormat format, int width, int height, bool hasAlpha, byte[] pixels, byte[] palette)
         {
             this._defineWritten = false;
             this.FillKind = FillStyleKind.Bitmap;
-            this.FillData.ua = BitmapFillKind.Lossless;
-            this.FillData.ub = width;
-            this.FillData.uc = height;
-            this.FillData.ue = this.ImageFill == FImageFillType.Tile;
+            this.FillData.Kind = BitmapFillKind.Lossless;
+            this.FillData.Width = width;
+            this.FillData.Height = height;
+            this.FillData.Tiled = this.ImageFill == FImageFillType.Tile;
             // The width and height are narrowed to ushort, so sizes above 65535 wrap around.
-            this.FillData.uf = new LosslessImage(format, (ushort) width, (ushort) height, palette, pixels, hasAlpha);
-            return this.FillData.uf.ID;
+            this.FillData.Image = new LosslessImage(format, (ushort) width, (ushort) height, palette, pixels, hasAlpha);
+            return this.FillData.Image.ID;
         }
 
         /// <summary>
@@ -501,9 +501,9 @@ namespace C1.C1Flash
             {
                 case FillStyleKind.Bitmap:
                 {
-                    writer.A0(this.FillData.uf);
+                    writer.A0(this.FillData.Image);
                     Matrix matrix;
-                    if (this.FillData.ue)
+                    if (this.FillData.Tiled)
                     {
                         // 1310720 is 20 in 16.16 fixed point, so a tiled bitmap is drawn at 20
                         // units per pixel. The origin is moved back by 20 from the shape's corner.
@@ -513,9 +513,9 @@ namespace C1.C1Flash
                     {
                         // Stretches the image over the shape: 65536 * width / image width. A
                         // 2000-wide shape with a 100-pixel image gives a scale of 20.0 (1310720).
-                        matrix = new Matrix((65536 * this.Geometry.Width) / this.FillData.ub, (65536 * this.Geometry.Height) / this.FillData.uc, 0, 0, this.Geometry.Left - 20, this.Geometry.Top - 20);
+                        matrix = new Matrix((65536 * this.Geometry.Width) / this.FillData.Width, (65536 * this.Geometry.Height) / this.FillData.Height, 0, 0, this.Geometry.Left - 20, this.Geometry.Top - 20);
                     }
-                    fillStyle = new BitmapFillStyle(this.FillData.ue, true, this.FillData.uf.ID, matrix);
+                    fillStyle = new BitmapFillStyle(this.FillData.Tiled, true, this.FillData.Image.ID, matrix);
                     FillStyle placeholderStyle = new BitmapFillStyle(false, (ushort) 65535, matrix);
                     // The placeholder style is registered before the real one, so the ID taken at
                     // 462 follows it.

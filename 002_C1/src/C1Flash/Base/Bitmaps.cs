@@ -11,28 +11,28 @@ namespace C1.C1Flash.Base
     }
 
     /// <summary>
-    /// The lossless bitmap formats as SWF numbers them: XT 8-bit colour-mapped, XU 15-bit RGB,
-    /// XV 24-bit RGB or 32-bit ARGB.
+    /// The lossless bitmap formats as SWF numbers them: ColorMapped8 8-bit colour-mapped, Rgb15 15-bit RGB,
+    /// Rgb24 24-bit RGB or 32-bit ARGB.
     /// </summary>
     internal enum BitmapFormat
     {
-        XT = 3,
-        XU = 4,
-        XV = 5
+        ColorMapped8 = 3,
+        Rgb15 = 4,
+        Rgb24 = 5
     }
 
     /// <summary>
-    /// A shape's image fill: ua the kind, ub/uc the image's width and height in pixels, ud the
-    /// JPEG data length, ue whether it tiles, uf the bitmap definition.
+    /// A shape's image fill: Kind the kind, Width/Height the image's width and height in pixels, DataLength the
+    /// JPEG data length, Tiled whether it tiles, Image the bitmap definition.
     /// </summary>
     internal struct FillRecord
     {
-        internal BitmapFillKind ua;
-        internal int ub;
-        internal int uc;
-        internal int ud;
-        internal bool ue;
-        internal BitmapImage uf;
+        internal BitmapFillKind Kind;
+        internal int Width;
+        internal int Height;
+        internal int DataLength;
+        internal bool Tiled;
+        internal BitmapImage Image;
     }
 
     /// <summary>
@@ -78,8 +78,8 @@ namespace C1.C1Flash.Base
 
     /// <summary>
     /// DefineBitsLossless, or DefineBitsLossless2 when the image has alpha. Pixels come as
-    /// R, G, B, A (or 0) per pixel for XV and as palette indexes in rows padded to 4 bytes for
-    /// XT, whose palette holds R, G, B (and A) per entry. The image data is zlib-compressed.
+    /// R, G, B, A (or 0) per pixel for Rgb24 and as palette indexes in rows padded to 4 bytes for
+    /// ColorMapped8, whose palette holds R, G, B (and A) per entry. The image data is zlib-compressed.
     /// </summary>
     internal class LosslessImage : BitmapImage
     {
@@ -91,12 +91,12 @@ namespace C1.C1Flash.Base
         private bool _hasAlpha;
 
         /// <summary>
-        /// Throws when the pixels, or an XT image's palette, are missing; FShape.FillImage then
+        /// Throws when the pixels, or a ColorMapped8 image's palette, are missing; FShape.FillImage then
         /// stores the image as JPEG.
         /// </summary>
         internal LosslessImage(BitmapFormat format, ushort width, ushort height, byte[] palette, byte[] pixels, bool hasAlpha)
         {
-            if ((pixels == null) || ((format == BitmapFormat.XT) && (palette == null)))
+            if ((pixels == null) || ((format == BitmapFormat.ColorMapped8) && (palette == null)))
             {
                 throw new ArgumentException("The lossless bitmap has no pixel data or palette.");
             }
@@ -123,7 +123,7 @@ namespace C1.C1Flash.Base
             writer.WriteUI16(this._width);
             writer.WriteUI16(this._height);
             MemoryStream data = new MemoryStream();
-            if (this._format == BitmapFormat.XT)
+            if (this._format == BitmapFormat.ColorMapped8)
             {
                 writer.WriteUI8((this._palette.Length / (this._hasAlpha ? 4 : 3)) - 1);
                 data.Write(this._palette, 0, this._palette.Length);
