@@ -87,11 +87,11 @@ namespace C1.C1Flash
             // open arc is drawn with the line style alone.
             if (this.isPie || this.isChord || (Math.Abs(sweep) >= 6.2831853071795862))
             {
-                builder.ajx.kj(new StyleChangeRecord(false, true, true, false, true, startX, startY, this._fillStyleID0, this._fillStyleID1, this._lineStyleID, null, null));
+                builder.Records.AddRecord(new StyleChangeRecord(false, true, true, false, true, startX, startY, this._fillStyleID0, this._fillStyleID1, this._lineStyleID, null, null));
             }
             else
             {
-                builder.ajx.kj(new StyleChangeRecord(false, true, true, false, true, startX, startY, 0u, 0u, this._lineStyleID, null, null));
+                builder.Records.AddRecord(new StyleChangeRecord(false, true, true, false, true, startX, startY, 0u, 0u, this._lineStyleID, null, null));
             }
             int lastX = startX;
             int lastY = startY;
@@ -105,7 +105,7 @@ namespace C1.C1Flash
                 angle += step / 2f;
                 int anchorX = (int) (centerX + (radiusX * Math.Cos((double) angle)));
                 int anchorY = (int) (centerY + (radiusY * Math.Sin((double) angle)));
-                builder.ajx.kj(new CurveRecord(controlX - lastX, controlY - lastY, anchorX - controlX, anchorY - controlY));
+                builder.Records.AddRecord(new CurveRecord(controlX - lastX, controlY - lastY, anchorX - controlX, anchorY - controlY));
                 lastX = anchorX;
                 lastY = anchorY;
             }
@@ -113,14 +113,14 @@ namespace C1.C1Flash
             // line back to the start.
             if (this.isPie)
             {
-                builder.ajx.kj(new LineRecord(centerX - lastX, centerY - lastY));
-                builder.ajx.kj(new LineRecord(startX - centerX, startY - centerY));
+                builder.Records.AddRecord(new LineRecord(centerX - lastX, centerY - lastY));
+                builder.Records.AddRecord(new LineRecord(startX - centerX, startY - centerY));
             }
             else if (this.isChord)
             {
-                builder.ajx.kj(new LineRecord(startX - lastX, startY - lastY));
+                builder.Records.AddRecord(new LineRecord(startX - lastX, startY - lastY));
             }
-            builder.ajx.kj(new EndShapeRecord());
+            builder.Records.AddRecord(new EndShapeRecord());
         }
     }
 }

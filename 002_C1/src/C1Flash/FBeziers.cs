@@ -99,11 +99,11 @@ namespace C1.C1Flash
                 // the line style alone.
                 if (this.points[0] == this.points[this.points.Length - 1])
                 {
-                    builder.ajx.kj(new StyleChangeRecord(false, true, true, false, true, this.points[0].X, this.points[0].Y, this._fillStyleID0, this._fillStyleID1, this._lineStyleID, null, null));
+                    builder.Records.AddRecord(new StyleChangeRecord(false, true, true, false, true, this.points[0].X, this.points[0].Y, this._fillStyleID0, this._fillStyleID1, this._lineStyleID, null, null));
                 }
                 else
                 {
-                    builder.ajx.kj(new StyleChangeRecord(false, true, true, false, true, this.points[0].X, this.points[0].Y, 0u, 0u, this._lineStyleID, null, null));
+                    builder.Records.AddRecord(new StyleChangeRecord(false, true, true, false, true, this.points[0].X, this.points[0].Y, 0u, 0u, this._lineStyleID, null, null));
                 }
                 Point point = this.points[0];
                 int index = 1;
@@ -116,12 +116,12 @@ namespace C1.C1Flash
                     // Curves where both deltas are zero are skipped.
                     if (((controlDeltaX != 0) || (controlDeltaY != 0)) || ((anchorDeltaX != 0) || (anchorDeltaY != 0)))
                     {
-                        builder.ajx.kj(new CurveRecord(controlDeltaX, controlDeltaY, anchorDeltaX, anchorDeltaY));
+                        builder.Records.AddRecord(new CurveRecord(controlDeltaX, controlDeltaY, anchorDeltaX, anchorDeltaY));
                     }
                     point = this.points[index + 1];
                     index += 2;
                 }
-                builder.ajx.kj(new EndShapeRecord());
+                builder.Records.AddRecord(new EndShapeRecord());
                 writer.A0(builder);
                 base._defineWritten = true;
             }

@@ -40,16 +40,16 @@ namespace C1.C1Flash
                 double startRatio = 0.8535;
                 int startX = (int) (this.Geometry.Left + (startRatio * width));
                 int startY = (int) (this.Geometry.Top + (startRatio * height));
-                builder.ajx.kj(new StyleChangeRecord(false, true, true, false, true, startX, startY, this._fillStyleID0, this._fillStyleID1, this._lineStyleID, null, null));
-                builder.ajx.kj(new CurveRecord((int) (-near * width), (int) (near * height), (int) (-far * width), 0));
-                builder.ajx.kj(new CurveRecord((int) (-far * width), 0, (int) (-near * width), (int) (-near * height)));
-                builder.ajx.kj(new CurveRecord((int) (-near * width), (int) (-near * height), 0, (int) (-far * height)));
-                builder.ajx.kj(new CurveRecord(0, (int) (-far * height), (int) (near * width), (int) (-near * height)));
-                builder.ajx.kj(new CurveRecord((int) (near * width), (int) (-near * height), (int) (far * width), 0));
-                builder.ajx.kj(new CurveRecord((int) (far * width), 0, (int) (near * width), (int) (near * height)));
-                builder.ajx.kj(new CurveRecord((int) (near * width), (int) (near * height), 0, (int) (far * height)));
-                builder.ajx.kj(new CurveRecord(0, (int) (far * height), (int) (-near * width), (int) (near * height)));
-                builder.ajx.kj(new EndShapeRecord());
+                builder.Records.AddRecord(new StyleChangeRecord(false, true, true, false, true, startX, startY, this._fillStyleID0, this._fillStyleID1, this._lineStyleID, null, null));
+                builder.Records.AddRecord(new CurveRecord((int) (-near * width), (int) (near * height), (int) (-far * width), 0));
+                builder.Records.AddRecord(new CurveRecord((int) (-far * width), 0, (int) (-near * width), (int) (-near * height)));
+                builder.Records.AddRecord(new CurveRecord((int) (-near * width), (int) (-near * height), 0, (int) (-far * height)));
+                builder.Records.AddRecord(new CurveRecord(0, (int) (-far * height), (int) (near * width), (int) (-near * height)));
+                builder.Records.AddRecord(new CurveRecord((int) (near * width), (int) (-near * height), (int) (far * width), 0));
+                builder.Records.AddRecord(new CurveRecord((int) (far * width), 0, (int) (near * width), (int) (near * height)));
+                builder.Records.AddRecord(new CurveRecord((int) (near * width), (int) (near * height), 0, (int) (far * height)));
+                builder.Records.AddRecord(new CurveRecord(0, (int) (far * height), (int) (-near * width), (int) (near * height)));
+                builder.Records.AddRecord(new EndShapeRecord());
                 writer.A0(builder);
                 base._defineWritten = true;
             }

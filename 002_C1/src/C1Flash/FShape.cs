@@ -519,7 +519,7 @@ namespace C1.C1Flash
                     FillStyle placeholderStyle = new BitmapFillStyle(false, (ushort) 65535, matrix);
                     // The placeholder style is registered before the real one, so the ID taken at
                     // 462 follows it.
-                    builder.ajx.kf(placeholderStyle);
+                    builder.Records.AddFillStyle(placeholderStyle);
                     break;
                 }
                 case FillStyleKind.Solid:
@@ -536,7 +536,7 @@ namespace C1.C1Flash
             }
             if (fillStyle != null)
             {
-                this._fillStyleID0 = (uint) builder.ajx.kf(fillStyle);
+                this._fillStyleID0 = (uint) builder.Records.AddFillStyle(fillStyle);
                 // With Winding fill mode both sides of each edge get the same style, so
                 // overlapping areas stay filled instead of alternating.
                 if (this._fillMode == System.Drawing.Drawing2D.FillMode.Winding)
@@ -546,7 +546,7 @@ namespace C1.C1Flash
             }
             if (this._lineWidth > 0)
             {
-                this._lineStyleID = (uint) builder.ajx.ki(this._lineWidth, new FColor(this._lineColor));
+                this._lineStyleID = (uint) builder.Records.AddLineStyle(this._lineWidth, new FColor(this._lineColor));
             }
         }
     }

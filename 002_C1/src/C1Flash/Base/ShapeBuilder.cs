@@ -7,7 +7,7 @@ namespace C1.C1Flash.Base
     /// </summary>
     internal class ShapeBuilder : FlashCharacter
     {
-        internal ShapeRecordList ajx = new ShapeRecordList();
+        internal ShapeRecordList Records = new ShapeRecordList();
         private ShapeGeometry _geometry;
 
         internal ShapeBuilder(ShapeGeometry geometry)
@@ -27,7 +27,7 @@ namespace C1.C1Flash.Base
         {
             writer.WriteUI16(this.ID);
             this._geometry.Write(writer);
-            this.ajx.Write(writer);
+            this.Records.Write(writer);
         }
     }
 
@@ -65,7 +65,7 @@ namespace C1.C1Flash.Base
         /// <summary>
         /// Adds a fill style and returns its index.
         /// </summary>
-        internal int kf(FillStyle style)
+        internal int AddFillStyle(FillStyle style)
         {
             this._fillStyles.Add(style);
             return this._fillStyles.Count;
@@ -74,7 +74,7 @@ namespace C1.C1Flash.Base
         /// <summary>
         /// Adds a line style and returns its index.
         /// </summary>
-        internal int ki(int width, FColor color)
+        internal int AddLineStyle(int width, FColor color)
         {
             this._lineStyles.Add(new LineStyle(width, color));
             return this._lineStyles.Count;
@@ -83,7 +83,7 @@ namespace C1.C1Flash.Base
         /// <summary>
         /// Appends a shape record.
         /// </summary>
-        internal void kj(ShapeRecord record)
+        internal void AddRecord(ShapeRecord record)
         {
             this._records.Add(record);
         }
