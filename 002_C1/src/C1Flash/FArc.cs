@@ -65,7 +65,7 @@ namespace C1.C1Flash
                 float start = (float) (this.startAngle * 0.017453292519943295);
                 float sweep = (float) (this.sweepAngle * 0.017453292519943295);
                 this.WriteArc(writer, builder, centerX, centerY, this.Geometry.Width / 2, this.Geometry.Height / 2, start, sweep);
-                writer.A0(builder);
+                writer.WriteCharacter(builder);
                 base._defineWritten = true;
             }
             if (!base._embedded)

@@ -122,7 +122,7 @@ namespace C1.C1Flash
                     index += 2;
                 }
                 builder.Records.AddRecord(new EndShapeRecord());
-                writer.A0(builder);
+                writer.WriteCharacter(builder);
                 base._defineWritten = true;
             }
             if (!base._embedded)

@@ -55,7 +55,7 @@ namespace C1.C1Flash
                 {
                     definition.js(actions);
                 }
-                writer.A0(definition);
+                writer.WriteCharacter(definition);
             }
             base.PlaceOnTimeline(writer, movie);
         }

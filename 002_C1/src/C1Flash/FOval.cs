@@ -50,7 +50,7 @@ namespace C1.C1Flash
                 builder.Records.AddRecord(new CurveRecord((int) (near * width), (int) (near * height), 0, (int) (far * height)));
                 builder.Records.AddRecord(new CurveRecord(0, (int) (far * height), (int) (-near * width), (int) (near * height)));
                 builder.Records.AddRecord(new EndShapeRecord());
-                writer.A0(builder);
+                writer.WriteCharacter(builder);
                 base._defineWritten = true;
             }
             if (!base._embedded)

@@ -501,7 +501,7 @@ namespace C1.C1Flash
             {
                 case FillStyleKind.Bitmap:
                 {
-                    writer.A0(this.FillData.Image);
+                    writer.WriteCharacter(this.FillData.Image);
                     Matrix matrix;
                     if (this.FillData.Tiled)
                     {

@@ -26,7 +26,7 @@ namespace C1.C1Flash.Base
         /// <summary>
         /// Writes a character definition: a shape, a button or a bitmap.
         /// </summary>
-        internal void A0(FlashCharacter definition)
+        internal void WriteCharacter(FlashCharacter definition)
         {
             this.WriteFlashRecord(definition);
         }
