@@ -17,8 +17,8 @@ namespace C1.C1Flash
             base.SetGradientFillMatrix(linear);
             if (!linear && (this.GradientMatrix != null))
             {
-                this.GradientMatrix.vk = (int) (this.GradientMatrix.vk * 0.7);
-                this.GradientMatrix.vl = (int) (this.GradientMatrix.vl * 0.7);
+                this.GradientMatrix.ScaleX = (int) (this.GradientMatrix.ScaleX * 0.7);
+                this.GradientMatrix.ScaleY = (int) (this.GradientMatrix.ScaleY * 0.7);
             }
         }
 

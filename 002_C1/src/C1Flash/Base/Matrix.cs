@@ -5,12 +5,12 @@ namespace C1.C1Flash.Base
     /// <summary>
     /// A SWF MATRIX: x' = x * ScaleX + y * RotateSkew1 + TranslateX and
     /// y' = x * RotateSkew0 + y * ScaleY + TranslateY. Scale and rotate are 16.16 fixed point,
-    /// translation is in twips. vk and vl are the scale on X and Y.
+    /// translation is in twips. ScaleX and ScaleY are the scale on X and Y.
     /// </summary>
     internal class Matrix
     {
-        internal int vk;
-        internal int vl;
+        internal int ScaleX;
+        internal int ScaleY;
         internal int RotateSkew0;
         internal int RotateSkew1;
         internal int TranslateX;
@@ -22,8 +22,8 @@ namespace C1.C1Flash.Base
 
         internal Matrix(int scaleX, int scaleY, int rotateSkew0, int rotateSkew1, int translateX, int translateY)
         {
-            this.vk = scaleX;
-            this.vl = scaleY;
+            this.ScaleX = scaleX;
+            this.ScaleY = scaleY;
             this.RotateSkew0 = rotateSkew0;
             this.RotateSkew1 = rotateSkew1;
             this.TranslateX = translateX;
@@ -34,7 +34,7 @@ namespace C1.C1Flash.Base
         {
             get
             {
-                return (this.vk == 65536) && (this.vl == 65536) && (this.RotateSkew0 == 0) && (this.RotateSkew1 == 0) && (this.TranslateX == 0) && (this.TranslateY == 0);
+                return (this.ScaleX == 65536) && (this.ScaleY == 65536) && (this.RotateSkew0 == 0) && (this.RotateSkew1 == 0) && (this.TranslateX == 0) && (this.TranslateY == 0);
             }
         }
 
@@ -44,14 +44,14 @@ namespace C1.C1Flash.Base
         /// </summary>
         internal void SetMatrixWithRebuild(Matrix matrix)
         {
-            double a = this.vk / 65536.0, b = this.RotateSkew0 / 65536.0, c = this.RotateSkew1 / 65536.0, d = this.vl / 65536.0;
-            double oa = matrix.vk / 65536.0, ob = matrix.RotateSkew0 / 65536.0, oc = matrix.RotateSkew1 / 65536.0, od = matrix.vl / 65536.0;
+            double a = this.ScaleX / 65536.0, b = this.RotateSkew0 / 65536.0, c = this.RotateSkew1 / 65536.0, d = this.ScaleY / 65536.0;
+            double oa = matrix.ScaleX / 65536.0, ob = matrix.RotateSkew0 / 65536.0, oc = matrix.RotateSkew1 / 65536.0, od = matrix.ScaleY / 65536.0;
             int tx = this.TranslateX;
             int ty = this.TranslateY;
-            this.vk = (int) Math.Round(((oa * a) + (oc * b)) * 65536.0);
+            this.ScaleX = (int) Math.Round(((oa * a) + (oc * b)) * 65536.0);
             this.RotateSkew0 = (int) Math.Round(((ob * a) + (od * b)) * 65536.0);
             this.RotateSkew1 = (int) Math.Round(((oa * c) + (oc * d)) * 65536.0);
-            this.vl = (int) Math.Round(((ob * c) + (od * d)) * 65536.0);
+            this.ScaleY = (int) Math.Round(((ob * c) + (od * d)) * 65536.0);
             this.TranslateX = (int) Math.Round((oa * tx) + (oc * ty)) + matrix.TranslateX;
             this.TranslateY = (int) Math.Round((ob * tx) + (od * ty)) + matrix.TranslateY;
         }
@@ -62,14 +62,14 @@ namespace C1.C1Flash.Base
         internal void Write(BitWriter writer)
         {
             writer.Align();
-            bool hasScale = (this.vk != 65536) || (this.vl != 65536);
+            bool hasScale = (this.ScaleX != 65536) || (this.ScaleY != 65536);
             writer.WriteBit(hasScale);
             if (hasScale)
             {
-                int bits = BitWriter.SignedBits(this.vk, this.vl);
+                int bits = BitWriter.SignedBits(this.ScaleX, this.ScaleY);
                 writer.WriteBits(bits, 5);
-                writer.WriteBits(this.vk, bits);
-                writer.WriteBits(this.vl, bits);
+                writer.WriteBits(this.ScaleX, bits);
+                writer.WriteBits(this.ScaleY, bits);
             }
             bool hasRotate = (this.RotateSkew0 != 0) || (this.RotateSkew1 != 0);
             writer.WriteBit(hasRotate);
