@@ -231,7 +231,7 @@ namespace C1.C1Flash
             {
                 this.GradientRamp = new GradientRamp();
             }
-            this.GradientRamp.A5(new GradientStop(ratio, color));
+            this.GradientRamp.AddStop(new GradientStop(ratio, color));
             this._defineWritten = false;
         }
 

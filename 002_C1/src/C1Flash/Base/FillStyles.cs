@@ -72,7 +72,7 @@ namespace C1.C1Flash.Base
         /// <summary>
         /// Appends a stop.
         /// </summary>
-        internal void A5(GradientStop stop)
+        internal void AddStop(GradientStop stop)
         {
             if (this._stops.Count == 8)
             {
