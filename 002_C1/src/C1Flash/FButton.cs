@@ -24,7 +24,7 @@ namespace C1.C1Flash
         {
             ButtonEvent buttonEvent = this.ToButtonEvent(ev);
             ButtonActions actions = this.GetActions(buttonEvent);
-            actions.eq(record);
+            actions.AddAction(record);
         }
 
         internal override void WriteDefinition(ShapeWriter writer, C1FlashMovie movie)
@@ -47,13 +47,13 @@ namespace C1.C1Flash
                     Matrix matrix = new Matrix();
                     ColorTransform transform = new ColorTransform(false, false, 0, 0, 0, 0, 0, 0, 0, 0);
                     ButtonRecord buttonRecord = new ButtonRecord(i == 0, i == 1, i == 2, i == 3, shape2.ID, 1, matrix, transform);
-                    definition.jt(buttonRecord);
+                    definition.AddRecord(buttonRecord);
                 }
                 // One ButtonActions per event. The Hashtable gives no fixed order, so events may
                 // be written in any order.
                 foreach (ButtonActions actions in this.actionTable.Values)
                 {
-                    definition.js(actions);
+                    definition.AddActions(actions);
                 }
                 writer.WriteCharacter(definition);
             }
@@ -70,7 +70,7 @@ namespace C1.C1Flash
             if (actions == null)
             {
                 actions = new ButtonActions();
-                actions.er(buttonEvent);
+                actions.SetCondition(buttonEvent);
                 this.actionTable.Add(buttonEvent, actions);
             }
             return actions;
@@ -81,34 +81,34 @@ namespace C1.C1Flash
             switch (ev)
             {
                 case FButtonEvent.MENU_DRAG_OUT:
-                    return ButtonEvent.HV;
+                    return ButtonEvent.OverDownToIdle;
 
                 case FButtonEvent.MENU_DRAG_OVER:
-                    return ButtonEvent.HW;
+                    return ButtonEvent.IdleToOverDown;
 
                 case FButtonEvent.PUSH_RELEASE_OUTSIDE:
-                    return ButtonEvent.HX;
+                    return ButtonEvent.OutDownToIdle;
 
                 case FButtonEvent.PUSH_DRAG_OVER:
-                    return ButtonEvent.HY;
+                    return ButtonEvent.OutDownToOverDown;
 
                 case FButtonEvent.PUSH_DRAG_OUT:
-                    return ButtonEvent.HZ;
+                    return ButtonEvent.OverDownToOutDown;
 
                 case FButtonEvent.RELEASE:
-                    return ButtonEvent.I0;
+                    return ButtonEvent.OverDownToOverUp;
 
                 case FButtonEvent.PRESS:
-                    return ButtonEvent.I1;
+                    return ButtonEvent.OverUpToOverDown;
 
                 case FButtonEvent.ROLL_OUT:
-                    return ButtonEvent.I2;
+                    return ButtonEvent.OverUpToIdle;
 
                 case FButtonEvent.ROLL_OVER:
-                    return ButtonEvent.I3;
+                    return ButtonEvent.IdleToOverUp;
             }
             // Any event not listed maps to the same value as RELEASE.
-            return ButtonEvent.I0;
+            return ButtonEvent.OverDownToOverUp;
         }
 
         private enum ButtonState

@@ -4,22 +4,22 @@ namespace C1.C1Flash.Base
 
     /// <summary>
     /// Button state transitions as the two condition bytes of a BUTTONCONDACTION hold them:
-    /// HV over-down to idle (menu drag out), HW idle to over-down (menu drag over), HX out-down
-    /// to idle (release outside), HY out-down to over-down (drag over), HZ over-down to out-down
-    /// (drag out), I0 over-down to over-up (release), I1 over-up to over-down (press), I2 over-up
-    /// to idle (roll out), I3 idle to over-up (roll over).
+    /// OverDownToIdle over-down to idle (menu drag out), IdleToOverDown idle to over-down (menu drag over), OutDownToIdle out-down
+    /// to idle (release outside), OutDownToOverDown out-down to over-down (drag over), OverDownToOutDown over-down to out-down
+    /// (drag out), OverDownToOverUp over-down to over-up (release), OverUpToOverDown over-up to over-down (press), OverUpToIdle over-up
+    /// to idle (roll out), IdleToOverUp idle to over-up (roll over).
     /// </summary>
     internal enum ButtonEvent
     {
-        HV = 0x0001,
-        HW = 0x8000,
-        HX = 0x4000,
-        HY = 0x2000,
-        HZ = 0x1000,
-        I0 = 0x0800,
-        I1 = 0x0400,
-        I2 = 0x0200,
-        I3 = 0x0100
+        OverDownToIdle = 0x0001,
+        IdleToOverDown = 0x8000,
+        OutDownToIdle = 0x4000,
+        OutDownToOverDown = 0x2000,
+        OverDownToOutDown = 0x1000,
+        OverDownToOverUp = 0x0800,
+        OverUpToOverDown = 0x0400,
+        OverUpToIdle = 0x0200,
+        IdleToOverUp = 0x0100
     }
 
     /// <summary>
@@ -47,7 +47,7 @@ namespace C1.C1Flash.Base
         /// <summary>
         /// Appends a character record.
         /// </summary>
-        internal void jt(ButtonRecord record)
+        internal void AddRecord(ButtonRecord record)
         {
             this._records.Add(record);
         }
@@ -55,7 +55,7 @@ namespace C1.C1Flash.Base
         /// <summary>
         /// Appends the actions of one event.
         /// </summary>
-        internal void js(ButtonActions actions)
+        internal void AddActions(ButtonActions actions)
         {
             this._actions.Add(actions);
         }
@@ -135,7 +135,7 @@ namespace C1.C1Flash.Base
         /// <summary>
         /// Sets the event.
         /// </summary>
-        internal void er(ButtonEvent condition)
+        internal void SetCondition(ButtonEvent condition)
         {
             this._condition = condition;
         }
@@ -143,7 +143,7 @@ namespace C1.C1Flash.Base
         /// <summary>
         /// Appends an action.
         /// </summary>
-        internal void eq(FActionRecord action)
+        internal void AddAction(FActionRecord action)
         {
             this._actions.Add(action);
         }
