@@ -235,7 +235,7 @@ namespace Enterprise.Tests
 				Assert.Equal( "No such text", Localizer.GetString( "No such text" ) );
 
 				Thread.CurrentThread.CurrentCulture = new CultureInfo( "en-US" );
-				Assert.Equal( "Invalid number of Points", cc.pk( "Invalid number of Points" ) );
+				Assert.Equal( "Invalid number of Points", Localizer.GetString( "Invalid number of Points" ) );
 			} finally {
 				Thread.CurrentThread.CurrentCulture = culture;
 			}

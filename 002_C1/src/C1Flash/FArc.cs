@@ -27,7 +27,7 @@ namespace C1.C1Flash
             // A shape can be a pie or a chord, but not both. Neither flag gives an open arc.
             if (pie && chord)
             {
-                throw new ArgumentException(global::C1.Util.Localization.cc.pk("At most only one can be True among the parameters pie and chord."));
+                throw new ArgumentException(global::C1.Util.Localization.Localizer.GetString("At most only one can be True among the parameters pie and chord."));
             }
             this.isPie = pie;
             this.isChord = chord;

@@ -19,7 +19,7 @@ namespace C1.C1Flash
             // such as 3, 5 or 7.
             if ((points.Length < 3) || ((points.Length - 1) % 2 != 0))
             {
-                throw new ArgumentException(cc.pk("Invalid number of Points"));
+                throw new ArgumentException(Localizer.GetString("Invalid number of Points"));
             }
             this.points = points;
         }
@@ -47,7 +47,7 @@ namespace C1.C1Flash
         {
             if ((cubic.Length < 4) || ((cubic.Length - 1) % 3 != 0))
             {
-                throw new ArgumentException(cc.pk("Invalid number of Points"));
+                throw new ArgumentException(Localizer.GetString("Invalid number of Points"));
             }
             int segmentCount = (cubic.Length - 1) / 3;
             Point[] pointArray = new Point[((segmentCount * 4) * 2) + 1];

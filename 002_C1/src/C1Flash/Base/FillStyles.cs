@@ -76,7 +76,7 @@ namespace C1.C1Flash.Base
         {
             if (this._stops.Count == 8)
             {
-                throw new ArgumentException(cc.pk("No more gradient record could be added, limitation is 8."));
+                throw new ArgumentException(Localizer.GetString("No more gradient record could be added, limitation is 8."));
             }
             this._stops.Add(stop);
         }

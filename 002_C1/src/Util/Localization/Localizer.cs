@@ -26,13 +26,4 @@ namespace C1.Util.Localization {
 			return text != null ? text : key;
 		}
 	}
-
-	/// <summary>
-	/// The shapes' name for Localizer.GetString.
-	/// </summary>
-	internal class cc {
-		internal static string pk(string key) {
-			return Localizer.GetString(key);
-		}
-	}
 }
