@@ -26,10 +26,10 @@ namespace C1.C1Flash
 
         internal static Point Lerp(Point from, Point to, float amount)
         {
-            Point empty = Point.Empty;
-            empty.X = (int) (from.X + ((to.X - from.X) * amount));
-            empty.Y = (int) (from.Y + ((to.Y - from.Y) * amount));
-            return empty;
+            Point result = Point.Empty;
+            result.X = (int) (from.X + ((to.X - from.X) * amount));
+            result.Y = (int) (from.Y + ((to.Y - from.Y) * amount));
+            return result;
         }
 
         internal static Point Midpoint(Point from, Point to)
