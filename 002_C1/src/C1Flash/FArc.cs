@@ -78,7 +78,7 @@ namespace C1.C1Flash
         {
             // Uses about 7 curves per full turn, plus one: 360 degrees gives 8 segments and 90
             // degrees gives 2. Each segment therefore spans no more than about 51 degrees.
-            int segments = (int) (1.0 + Math.Floor((double) ((7f * Math.Abs(sweep)) / 6.2831853071795862)));
+            int segments = (int) (1.0 + Math.Floor((7f * Math.Abs(sweep)) / 6.2831853071795862));
             float step = sweep / ((float) segments);
             float angle = start;
             int startX = (int) (centerX + (radiusX * Math.Cos((double) angle)));
