@@ -46,7 +46,7 @@ namespace C1.C1Flash
                     FShape shape2 = (FShape) this.Shapes[i];
                     Matrix matrix = new Matrix();
                     ColorTransform transform = new ColorTransform(false, false, 0, 0, 0, 0, 0, 0, 0, 0);
-                    ButtonRecord buttonRecord = new ButtonRecord(i == 0, i == 1, i == 2, i == 3, shape2.ID, 1, matrix, transform);
+                    ButtonRecord buttonRecord = new ButtonRecord(i == (int) ButtonState.Up, i == (int) ButtonState.Over, i == (int) ButtonState.Down, i == (int) ButtonState.HitTest, shape2.ID, 1, matrix, transform);
                     definition.AddRecord(buttonRecord);
                 }
                 // One ButtonActions per event. The Hashtable gives no fixed order, so events may
