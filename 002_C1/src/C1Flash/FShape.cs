@@ -517,8 +517,8 @@ namespace C1.C1Flash
                     }
                     fillStyle = new BitmapFillStyle(this.FillData.Tiled, true, this.FillData.Image.ID, matrix);
                     FillStyle placeholderStyle = new BitmapFillStyle(false, (ushort) 65535, matrix);
-                    // The placeholder style is registered before the real one, so the ID taken at
-                    // 462 follows it.
+                    // The placeholder style is registered before the real one, so the index that
+                    // _fillStyleID0 takes from AddFillStyle below follows it.
                     builder.Records.AddFillStyle(placeholderStyle);
                     break;
                 }
