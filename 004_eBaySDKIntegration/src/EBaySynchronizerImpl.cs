@@ -2214,20 +2214,20 @@ namespace eBay.SDK.Integration
 			api.ItemsPerPage = 25;
 			api.Timeout = mTimeoutGetFeedbacks;
 
-			DateTime lastFlashFileTime;
+			DateTime lastFeedbackTime;
 			string val;
 			if ( mAppSettings.GetString(LastFeedbackTime, out val, mAppEnvId, mAppUserId, siteId) )
 			{
-				lastFlashFileTime = DateTime.Parse(val).AddSeconds(1);
+				lastFeedbackTime = DateTime.Parse(val).AddSeconds(1);
 			}
 			else
 			{
 				// With no saved mark, the first run reaches back 29.95 days.
-				lastFlashFileTime = DateTime.UtcNow.AddDays(GET_FEEDBACK_FROM_DAYS);
+				lastFeedbackTime = DateTime.UtcNow.AddDays(GET_FEEDBACK_FROM_DAYS);
 			}
 
 			// do not save new update time unless we get any
-			DateTime newLastFlashFileTime = SDKUtil.NULL_TIME;
+			DateTime newLastFeedbackTime = SDKUtil.NULL_TIME;
 
 			int page = 1;
 			int received = 0;
@@ -2246,14 +2246,14 @@ namespace eBay.SDK.Integration
 						{
 							// The first record seen (the newest) becomes the next mark. The mark
 							// is kept even if processing that record fails.
-							if (newLastFlashFileTime == SDKUtil.NULL_TIME)
+							if (newLastFeedbackTime == SDKUtil.NULL_TIME)
 							{
-								newLastFlashFileTime = f.TimeOfComment;
+								newLastFeedbackTime = f.TimeOfComment;
 							}
 
 							// Feedback arrives newest first. The first entry older than the saved
 							// mark ends the whole run, including any later pages.
-							if (f.TimeOfComment.CompareTo(lastFlashFileTime) < 0)
+							if (f.TimeOfComment.CompareTo(lastFeedbackTime) < 0)
 							{
 								done = true;
 								break;
@@ -2334,9 +2334,9 @@ namespace eBay.SDK.Integration
 				}
 			}while (!done);
 
-			if (newLastFlashFileTime != SDKUtil.NULL_TIME)
+			if (newLastFeedbackTime != SDKUtil.NULL_TIME)
 			{
-				mAppSettings.SetString(LastFeedbackTime, newLastFlashFileTime.ToString(), mAppEnvId, mAppUserId, siteId);
+				mAppSettings.SetString(LastFeedbackTime, newLastFeedbackTime.ToString(), mAppEnvId, mAppUserId, siteId);
 			}
 			UpdateStatus("Finished getting feedback.", 100);
 		}
