@@ -956,20 +956,20 @@ namespace eBay.SDK.Integration
 
         internal ICategoryCollection GetAllParentCategoriesBySite(SiteIdEnum siteId, int categoryId)
 		{
-			ICategoryCollection blah = new CategoryCollection();
+			ICategoryCollection parents = new CategoryCollection();
 			ICategory cat = mEBS.Environment.LoadCategory(siteId, categoryId);
 			if (cat != null)
 			{
-				blah.Add(cat);
+				parents.Add(cat);
 				// Walks up the parent chain to level 1. The list starts with the category itself,
 				// followed by its ancestors.
 				while (cat.CategoryLevel > 1)
 				{
 					cat = mEBS.Environment.LoadCategory(cat.SiteId, cat.CategoryParentId);
-					blah.Add(cat);
+					parents.Add(cat);
 				}
 			}
-			return blah;
+			return parents;
 		}
 
 		private static bool ContainsInt(int[] ids, int val)
@@ -988,19 +988,19 @@ namespace eBay.SDK.Integration
 
 		internal bool IsCategoryChildOf(SiteIdEnum siteId, int categoryId, int[] parentIds)
 		{
-			bool isMotor = false;
+			bool isChild = false;
 
 			ICategoryCollection cats = GetAllParentCategoriesBySite(siteId, categoryId);
 			foreach (ICategory cat in cats)
 			{
 				if (ContainsInt(parentIds, cat.CategoryId))
 				{
-					isMotor = true;
+					isChild = true;
 					break;
 				}
 			}
 
-			return isMotor;
+			return isChild;
 		}
 
 		public void ListItemsToEBay()
