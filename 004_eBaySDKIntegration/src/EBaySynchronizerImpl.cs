@@ -1580,7 +1580,7 @@ namespace eBay.SDK.Integration
 					userId,
 					mAppEnvId,
 					mAppUserId,
-					(int)0);
+					0);
 
 				if (dr.Read())
 				{
@@ -1612,7 +1612,7 @@ namespace eBay.SDK.Integration
 					buyer.UserId,
 					mAppEnvId,
 					mAppUserId,
-					(int)0);
+					0);
 			}
 			else
 			{
@@ -1622,7 +1622,7 @@ namespace eBay.SDK.Integration
 					buyer.UserId,
 					mAppEnvId,
 					mAppUserId,
-					(int)0);
+					0);
 			}
 
 			// we have updated an item
@@ -2562,7 +2562,7 @@ namespace eBay.SDK.Integration
 					// already be changed while ItemsPerPage keeps 200.
 					string[] configKeyVal = val.Split(new char[]{','});
 					try{
-						((APICall)api).DetailLevel = Int32.Parse(configKeyVal[0]);
+						api.DetailLevel = Int32.Parse(configKeyVal[0]);
 						api.ItemsPerPage = Int32.Parse(configKeyVal[1]);
 					}
 					catch(Exception ex)
@@ -2717,9 +2717,9 @@ namespace eBay.SDK.Integration
 					mEBS.AppUser.StoreCategories = api2.GetStoreDetails();
 					
 					// ignore setups warnning - Store Doesn't have categories defined
-					if (((IAPICall)api2).Errors != null)
+					if (api2.Errors != null)
 					{
-						UpdateStatus("Warnning: " + ((APIException)((IAPICall)api2).Errors).Message, 100);
+						UpdateStatus("Warnning: " + api2.Errors.Message, 100);
 					}
 					
 				}
@@ -2997,7 +2997,7 @@ FROM Items WHERE AppStatus=? AND AppEnvId=? AND AppUserId=?",
 			ICheckoutStatusData checkoutStatus = sale.Checkout.Status;
 
 			IGetItemShippingCall api = new GetItemShippingCall();
-            ((IAPICall)api).ApiCallSession = mEBS.ApiCallSession;
+            api.ApiCallSession = mEBS.ApiCallSession;
 			api.ItemId = sale.ItemId;
 			api.QuantitySold = sale.QuantityPurchased;
 			api.ShipToZipcode = checkoutStatus.ShippingAddress.Zip;
