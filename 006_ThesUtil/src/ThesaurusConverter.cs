@@ -187,7 +187,7 @@ namespace ThesUtil
 						bw.Write( (byte)langIdx );
 						// Placeholder at offset 124 for the data start, filled in once the string
 						// pool has been written.
-						bw.Write( (int)0 );
+						bw.Write( 0 );
 						bw.Write( ( compress ) ? (short)2 : (short)1 );
 						bw.Write( (short)132 );
 
@@ -306,7 +306,7 @@ namespace ThesUtil
 						int wordCount = 0;
 						int synCount = 0;
 						byte step = 0;
-						double step2 = ( (double)fi.Length - dataStart) /100;
+						double percent = ( (double)fi.Length - dataStart) /100;
 
 						if( version>0 && version<3 ) { // 1, 2
 							// dataStart was stored plus one, so subtracting one gives the first
@@ -350,7 +350,7 @@ namespace ThesUtil
 									synCount ++;
 								}
 
-                                byte val = (byte)((p - dataStart) / step2);
+                                byte val = (byte)((p - dataStart) / percent);
 								if( step != val ) {
 									step = val;
 									RaiseStatus( new Utils.StatusEventArgs( "Writing words: " + val.ToString() + "%", Utils.StatusKind.Progress ) );
@@ -374,7 +374,7 @@ namespace ThesUtil
 		}
 
 		// find word assuming that the set is sorted
-		public static bool FindWordIndex(ArrayList list, string word, Utils.CultureComparer sortThread, out int idx )
+		public static bool FindWordIndex(ArrayList list, string word, Utils.CultureComparer comparer, out int idx )
 		{
 			bool found = false;
 
@@ -382,7 +382,7 @@ namespace ThesUtil
 
 			while( lo<=hi ) {
 				int i = (lo+hi)>>1;
-				int c = sortThread.Compare( word, ( list[i] as WordData ).Word ); 
+				int c = comparer.Compare( word, ( list[i] as WordData ).Word ); 
 
 				if( c<0 ) {
 					hi = i-1;
