@@ -244,7 +244,7 @@ Partial Public Class frmInventory
                         ' Redraw only when nothing is showing. If setting the index changed the
                         ' selection, the event has already drawn the picture.
                         If pictureInventory.Image Is Nothing Then
-                            Call sbDrawPictureMarkers()
+                            Call sbShowSelectedPicture()
                         End If
                     End Try
 
@@ -389,7 +389,7 @@ Partial Public Class frmInventory
 
         Finally
             ' This is in Finally so the new selection is drawn even if disposing fails.
-            Call sbDrawPictureMarkers()
+            Call sbShowSelectedPicture()
 
         End Try
 
@@ -401,7 +401,7 @@ Partial Public Class frmInventory
     ''' shown directly. Otherwise the empty name makes sbDisplayInvPicture look the picture up in
     ''' the database.
     ''' </summary>
-    Private Sub sbDrawPictureMarkers()
+    Private Sub sbShowSelectedPicture()
         Try
             Dim j As Integer
             Dim sItem As String
@@ -428,7 +428,7 @@ Partial Public Class frmInventory
     End Sub
 
     ''' <summary>
-    ''' Follows the same display path as sbDrawPictureMarkers, but _ORIG is inserted before every
+    ''' Follows the same display path as sbShowSelectedPicture, but _ORIG is inserted before every
     ''' .jpg. The value e is passed through as the index, yet sbDisplayInvPicture always uses the
     ''' current selection instead.
     ''' </summary>
