@@ -309,7 +309,7 @@ Partial Public Class frmInventory
         End Try
     End Sub
 
-    Private Sub search_nullString(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pictureInvDescription.Leave
+    Private Sub pictureInvDescription_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pictureInvDescription.Leave
         Try
             'Pictures
             globalClass.bPICTURE_CHANGES = True
