@@ -96,7 +96,7 @@ Partial Public Class frmInventory
 
 #Region "Expense Grid"
 
-    Private Sub vbpp_Load()
+    Private Sub SetExpenseGridStyle()
 
         With grdExpense
             .TableStyles.Clear()

@@ -383,7 +383,7 @@ Partial Public Class frmInventory
             ' matter.
             If UCase(tabInvMain2.SelectedTab.Name) = "TABCOSTS2" Then
 
-                Call vbpp_Load()
+                Call SetExpenseGridStyle()
                 Call loadCostsDetails()
                 Call Expense_Total()
                 ' CLng then CStr normalises the item number, for example " 0042" becomes "42".
