@@ -367,7 +367,7 @@ Partial Public Class frmInventory
     End Sub
 
 
-    Private Sub frmInventory_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lstInventoryHistory.ColumnClick
+    Private Sub lstInventoryHistory_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lstInventoryHistory.ColumnClick
         'DESCRIPTION: ORDER LISTING BY ASC/DESC ORDER
 
         Try
