@@ -121,8 +121,8 @@ Partial Public Class frmInventory
 
     End Function
 #End Region
-#Region "CachedDetailsDeleteRows"
-    Private Sub CachedDetailsDeleteRows(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox5.Click
+#Region "PictureBox5_Click"
+    Private Sub PictureBox5_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox5.Click
         Dim bDELETE As Boolean = False
         ' The result is ignored, so costs are recalculated even when the user declines the delete.
         bDELETE = InvComponentsDelete(False)
