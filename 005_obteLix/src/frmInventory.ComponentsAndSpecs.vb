@@ -74,7 +74,7 @@ Partial Public Class frmInventory
         Dim rFINDROW As DataRow = Nothing
         Dim nTARGETROW As Integer
         Dim i As Integer = 0
-        Dim aX As Integer = 0
+        Dim nAnswer As Integer = 0
 
         'INITIALIZE
         nTARGETROW = 0
@@ -84,9 +84,9 @@ Partial Public Class frmInventory
             Dim sCAP As String = "Delete Inventory Component"
             Dim nSTYLE As MessageBoxButtons = MessageBoxButtons.YesNoCancel
 
-            aX = MessageBox.Show(sMSG, sCAP, nSTYLE, MessageBoxIcon.Information)
+            nAnswer = MessageBox.Show(sMSG, sCAP, nSTYLE, MessageBoxIcon.Information)
 
-            If aX = vbYes Then
+            If nAnswer = vbYes Then
                 If bGRIDDELETE = False Then
                     nTARGETROW = Me.C1FlexInvBOM.Row
                     ' Rows.Find needs a primary key on _dtInvComponents. The grid's uniqueId cell
@@ -104,7 +104,7 @@ Partial Public Class frmInventory
                 bTABBOM_CLICK = True
                 Me.C1FlexInvBOM.Refresh()
                 Return True
-            ElseIf aX = vbNo Then
+            ElseIf nAnswer = vbNo Then
                 Return False
             Else
                 Return False
