@@ -87,7 +87,7 @@ Partial Public Class frmInventory
     Private Sub Load_Inv_Template(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles C1cboInvTemplates.SelectedValueChanged
         Dim sInvSpecs As String = ""
         Dim sTempItemEnd As String = ""
-        Dim sMsg As String = "", iCount As Integer = 0
+        Dim sMsg As String = "", nAnswer As Integer = 0
         Dim bContinue As Boolean = False
 
         Try
@@ -126,13 +126,13 @@ Partial Public Class frmInventory
 
             If Len(sTempItemEnd) > 0 Then
                 sMsg = "Are you sure that you want to replace the Item Specification that exists?"
-                iCount = MessageBox.Show(sMsg.ToString, "Item Specification Template", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+                nAnswer = MessageBox.Show(sMsg.ToString, "Item Specification Template", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                 ' MessageBox.Show returns a DialogResult, compared here with vbYes and vbNo. No
                 ' leaves bContinue False, so the existing spec is kept and bTABSPECS_CLICK is
                 ' cleared.
-                If iCount = vbYes Then
+                If nAnswer = vbYes Then
                     bContinue = True
-                ElseIf iCount <> vbNo Then
+                ElseIf nAnswer <> vbNo Then
                     Exit Sub
                 End If
             Else
