@@ -425,7 +425,7 @@ Partial Public Class frmInventory
     ''' <summary>
     ''' Selects the whole field so that typing replaces the previous search text.
     ''' </summary>
-    Private Sub NumericBox8_SelectAll(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined1.Enter
+    Private Sub txtInvDefined1_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined1.Enter
         txtInvDefined1.SelectAll()
     End Sub
 
@@ -435,7 +435,7 @@ Partial Public Class frmInventory
     ''' Mode 99 passes a WHERE fragment in place of an item number. The ud2 to ud14 handlers below
     ''' follow the same pattern.
     ''' </summary>
-    Private Sub NumericBox8_SelectAll_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtInvDefined1.KeyDown
+    Private Sub txtInvDefined1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtInvDefined1.KeyDown
 
         Try
 
@@ -456,11 +456,11 @@ Partial Public Class frmInventory
 
         Exit Sub
     End Sub
-    Private Sub NumericBox8_SelectAll_2(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined2.Enter
+    Private Sub txtInvDefined2_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined2.Enter
         txtInvDefined2.SelectAll()
     End Sub
 
-    Private Sub NumericBox8_SelectAll_2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtInvDefined2.KeyDown
+    Private Sub txtInvDefined2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtInvDefined2.KeyDown
 
         Try
 
@@ -482,10 +482,10 @@ Partial Public Class frmInventory
 
         Exit Sub
     End Sub
-    Private Sub NumericBox8_SelectAll_3(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined3.Enter
+    Private Sub txtInvDefined3_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined3.Enter
         txtInvDefined3.SelectAll()
     End Sub
-    Private Sub NumericBox8_SelectAll_3_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtInvDefined3.KeyDown
+    Private Sub txtInvDefined3_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtInvDefined3.KeyDown
 
         Try
 
@@ -506,10 +506,10 @@ Partial Public Class frmInventory
 
         Exit Sub
     End Sub
-    Private Sub NumericBox8_SelectAll_4(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined4.Enter
+    Private Sub txtInvDefined4_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined4.Enter
         txtInvDefined4.SelectAll()
     End Sub
-    Private Sub NumericBox8_SelectAll_4_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtInvDefined4.KeyDown
+    Private Sub txtInvDefined4_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtInvDefined4.KeyDown
 
         Try
 
@@ -530,10 +530,10 @@ Partial Public Class frmInventory
 
         Exit Sub
     End Sub
-    Private Sub NumericBox8_SelectAll_5(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined5.Enter
+    Private Sub txtInvDefined5_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined5.Enter
         txtInvDefined5.SelectAll()
     End Sub
-    Private Sub NumericBox8_SelectAll_5_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtInvDefined5.KeyDown
+    Private Sub txtInvDefined5_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtInvDefined5.KeyDown
 
         Try
 
@@ -554,10 +554,10 @@ Partial Public Class frmInventory
 
         Exit Sub
     End Sub
-    Private Sub NumericBox8_SelectAll_6(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined6.Enter
+    Private Sub txtInvDefined6_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined6.Enter
         txtInvDefined6.SelectAll()
     End Sub
-    Private Sub NumericBox8_SelectAll_6_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtInvDefined6.KeyDown
+    Private Sub txtInvDefined6_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtInvDefined6.KeyDown
 
         Try
 
@@ -576,10 +576,10 @@ Partial Public Class frmInventory
 
         Exit Sub
     End Sub
-    Private Sub NumericBox8_SelectAll_7(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined7.Enter
+    Private Sub txtInvDefined7_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined7.Enter
         txtInvDefined7.SelectAll()
     End Sub
-    Private Sub NumericBox8_SelectAll_7_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtInvDefined7.KeyDown
+    Private Sub txtInvDefined7_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtInvDefined7.KeyDown
 
         Try
 
@@ -600,10 +600,10 @@ Partial Public Class frmInventory
 
         Exit Sub
     End Sub
-    Private Sub NumericBox8_SelectAll_8(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined8.Enter
+    Private Sub txtInvDefined8_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined8.Enter
         txtInvDefined8.SelectAll()
     End Sub
-    Private Sub NumericBox8_SelectAll_8_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtInvDefined8.KeyDown
+    Private Sub txtInvDefined8_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtInvDefined8.KeyDown
 
         Try
 
@@ -624,10 +624,10 @@ Partial Public Class frmInventory
 
         Exit Sub
     End Sub
-    Private Sub NumericBox8_SelectAll_9(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined9.Enter
+    Private Sub txtInvDefined9_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined9.Enter
         txtInvDefined9.SelectAll()
     End Sub
-    Private Sub NumericBox8_SelectAll_9_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtInvDefined9.KeyDown
+    Private Sub txtInvDefined9_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtInvDefined9.KeyDown
 
         Try
 
@@ -652,11 +652,11 @@ Partial Public Class frmInventory
 
 
 
-    Private Sub NumericBox8_SelectAll_10(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined10.Enter
+    Private Sub txtInvDefined10_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined10.Enter
         txtInvDefined10.SelectAll()
     End Sub
 
-    Private Sub NumericBox8_SelectAll_10_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtInvDefined10.KeyDown
+    Private Sub txtInvDefined10_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtInvDefined10.KeyDown
 
         Try
 
@@ -679,12 +679,12 @@ Partial Public Class frmInventory
 
     End Sub
 
-    Private Sub NumericBox8_SelectAll_11(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined11.Enter
+    Private Sub txtInvDefined11_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined11.Enter
         txtInvDefined11.SelectAll()
     End Sub
 
 
-    Private Sub NumericBox8_SelectAll_11_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtInvDefined11.KeyDown
+    Private Sub txtInvDefined11_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtInvDefined11.KeyDown
 
         Try
 
@@ -708,12 +708,12 @@ Partial Public Class frmInventory
     End Sub
 
 
-    Private Sub NumericBox8_SelectAll_12(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined12.Enter
+    Private Sub txtInvDefined12_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined12.Enter
         txtInvDefined12.SelectAll()
     End Sub
 
 
-    Private Sub NumericBox8_SelectAll_12_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtInvDefined12.KeyDown
+    Private Sub txtInvDefined12_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtInvDefined12.KeyDown
 
         Try
 
@@ -737,12 +737,12 @@ Partial Public Class frmInventory
     End Sub
 
 
-    Private Sub NumericBox8_SelectAll_13(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined13.Enter
+    Private Sub txtInvDefined13_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined13.Enter
         txtInvDefined13.SelectAll()
     End Sub
 
 
-    Private Sub NumericBox8_SelectAll_13_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtInvDefined13.KeyDown
+    Private Sub txtInvDefined13_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtInvDefined13.KeyDown
 
         Try
 
@@ -766,12 +766,12 @@ Partial Public Class frmInventory
     End Sub
 
 
-    Private Sub NumericBox8_SelectAll_14(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined14.Enter
+    Private Sub txtInvDefined14_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined14.Enter
         txtInvDefined14.SelectAll()
     End Sub
 
 
-    Private Sub NumericBox8_SelectAll_14_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtInvDefined14.KeyDown
+    Private Sub txtInvDefined14_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtInvDefined14.KeyDown
 
         Try
 
@@ -795,7 +795,7 @@ Partial Public Class frmInventory
     End Sub
 
 
-    Private Sub NumericBox8_SelectAll_15(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined15.Enter
+    Private Sub txtInvDefined15_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtInvDefined15.Enter
         txtInvDefined15.SelectAll()
     End Sub
 
