@@ -402,7 +402,7 @@ Partial Public Class frmInventory
     ''' changed, a changed specification is to be saved. The HTML now shown is the new starting
     ''' point.
     ''' </summary>
-    Private Sub checkNewHistoryLogEntry()
+    Private Sub CheckHtmlChanges()
         Dim sDetail As String = HtmlEditorControl_InvDetail.InnerHtml
         Dim sSpecs As String = Html_InvSpecs.InnerHtml
         If sDetail <> gHTML_DETAIL_ORIG Then dataInvHasChanges = True

@@ -132,7 +132,7 @@ Partial Public Class frmInventory
 
                     Try
 
-                        Me.checkNewHistoryLogEntry()
+                        Me.CheckHtmlChanges()
 
                     Catch exFirstTime As Exception
                     End Try
@@ -287,7 +287,7 @@ Partial Public Class frmInventory
                 Try
                     ' Runs before the move, so it applies to the record being left. Its failures
                     ' are ignored.
-                    Me.checkNewHistoryLogEntry()
+                    Me.CheckHtmlChanges()
                 Catch exUpdate As Exception
                 End Try
 
@@ -335,7 +335,7 @@ Partial Public Class frmInventory
             Me.BindingContext(Data_tbInventory11, "tbInventory").Position < Data_tbInventory11.Tables(0).Rows.Count - 1 Then
 
                 Try
-                    checkNewHistoryLogEntry()
+                    CheckHtmlChanges()
                 Catch exUpdate As Exception
                 End Try
 
@@ -377,7 +377,7 @@ Partial Public Class frmInventory
                 Me.BindingContext(Data_tbInventory11, "tbInventory") Is Nothing = False Then
 
                 Try
-                    checkNewHistoryLogEntry()
+                    CheckHtmlChanges()
                 Catch exUpdate As Exception
                 End Try
 
@@ -419,7 +419,7 @@ Partial Public Class frmInventory
             txtDetail.Text = HtmlEditorControl_InvDetail.InnerHtml
 
             Try
-                checkNewHistoryLogEntry()
+                CheckHtmlChanges()
             Catch exUpdate As Exception
             End Try
 
