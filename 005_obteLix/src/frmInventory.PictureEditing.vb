@@ -132,7 +132,7 @@ Partial Public Class frmInventory
     Private Sub pictRotate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pictRotate.Click
 
         Dim iNewId As Long
-        Dim iTempId As Integer
+        Dim nOldWidth As Integer
 
         Try
             iNewId = CInt(Me.txtInvId.Text.ToString)
@@ -145,9 +145,9 @@ Partial Public Class frmInventory
 
             ' A quarter turn swaps the image's width and height, so the box swaps its size to
             ' match. The flip handlers leave the size alone.
-            iTempId = Me.pictureInventory.Width
+            nOldWidth = Me.pictureInventory.Width
             Me.pictureInventory.Width = Me.pictureInventory.Height
-            Me.pictureInventory.Height = iTempId
+            Me.pictureInventory.Height = nOldWidth
 
             globalClass.bPICTURE_CHANGES = True
 
@@ -160,7 +160,7 @@ Partial Public Class frmInventory
     Private Sub pictRotate2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pictRotate2.Click
 
         Dim iNewId As Long
-        Dim iTempId As Integer
+        Dim nOldWidth As Integer
 
         Try
             iNewId = CInt(Me.txtInvId.Text.ToString)
@@ -168,9 +168,9 @@ Partial Public Class frmInventory
             Me.pictureInventory.Image.RotateFlip(RotateFlipType.Rotate90FlipNone)
             Me.pictureInventory.Invalidate()
 
-            iTempId = Me.pictureInventory.Width
+            nOldWidth = Me.pictureInventory.Width
             Me.pictureInventory.Width = Me.pictureInventory.Height
-            Me.pictureInventory.Height = iTempId
+            Me.pictureInventory.Height = nOldWidth
 
             globalClass.bPICTURE_CHANGES = True
 
