@@ -435,7 +435,6 @@ Partial Public Class frmInventory
 
                 'added to show listview
                 Dim lvwItem As ListViewItem
-                Dim lvwSubItem As ListViewItem.ListViewSubItem
 
 
                 lstInventoryHistory.Items.Clear()
@@ -450,7 +449,7 @@ Partial Public Class frmInventory
 
                     lvwItem.SubItems.Add(dsData.Tables(0).Rows(iCtr).Item("history_details").ToString)
 
-                    lvwSubItem = lvwItem.SubItems.Add(dsData.Tables(0).Rows(iCtr).Item("admin_datecreated").ToString)
+                    lvwItem.SubItems.Add(dsData.Tables(0).Rows(iCtr).Item("admin_datecreated").ToString)
 
                     With dsData.Tables
                         lvwItem.SubItems.Add(.Item(0).Rows(iCtr).Item("quote_id").ToString)
