@@ -260,7 +260,7 @@ Partial Public Class frmInventory
                 Dim cExpTotal As String
                 ' With comma grouping, a total of 1234.5 shows as 1,234.50. Expense_NetProfit
                 ' parses this text back with CDbl.
-                cExpTotal = Format(CDbl(dTotalExpense), "##,##0.00").ToString
+                cExpTotal = Format(dTotalExpense, "##,##0.00").ToString
                 txtExpenseTotal.Text = cExpTotal.ToString
             Else
                 txtExpenseTotal.Text = "0.00"
@@ -311,7 +311,7 @@ Partial Public Class frmInventory
             ' A Double used as a condition is True when nonzero, so only an exact zero takes the
             ' "0.00" branch. A loss such as -80 is nonzero and is formatted with its minus sign.
             If dNetProfit Then
-                cNetProfit = Format(CDbl(dNetProfit), "##,##0.00").ToString
+                cNetProfit = Format(dNetProfit, "##,##0.00").ToString
                 txtExpenseNetProfit.Text = cNetProfit.ToString
             Else
                 txtExpenseNetProfit.Text = "0.00"
@@ -406,8 +406,8 @@ Partial Public Class frmInventory
                 sbGetInvPicture(False, 0)
                 ' These full-size dimensions are the base for the 75%, 50% and 25% buttons. Being
                 ' Shared, they are common to every open frmInventory.
-                imgWidth = CInt(pictureInventory.Image.Width)
-                imgHeight = CInt(pictureInventory.Image.Height)
+                imgWidth = pictureInventory.Image.Width
+                imgHeight = pictureInventory.Image.Height
             End If
 
         Catch excError As Exception
