@@ -30,15 +30,12 @@ Partial Public Class frmInventory
             If myItems.Count > 0 Then
 
                 ' The quote number comes from the fifth column (SubItems index 4) of the first
-                ' selected row. The row's own text is overwritten with it.
-                Dim item2 As Integer = myIndices(0)
-                Dim cItemText As String = myItems(0).Text
+                ' selected row.
                 Dim cQuoteText As String = myItems(0).SubItems(4).Text
-                cItemText = cQuoteText
 
                 ' Non-numeric or empty text makes CInt throw, and the outer Catch ends the handler
                 ' without a message. A value of 0 is rejected below.
-                Dim nByValue As Long = CInt(Trim(cItemText))
+                Dim nByValue As Long = CInt(Trim(cQuoteText))
                 Dim cQuoteNum As String
                 ' For example, quote 1042 gives "q-1042_Print.HTM".
                 cQuoteNum = "q-" & nByValue & "_Print.HTM"
