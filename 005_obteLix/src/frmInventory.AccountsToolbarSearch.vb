@@ -439,7 +439,7 @@ Partial Public Class frmInventory
 
         Try
 
-            If e.KeyValue = 13 Then
+            If e.KeyValue = Keys.Enter Then
                 If Not txtInvDefined1.Text Is Nothing Then
                     If Len(txtInvDefined1.Text.ToString) > 0 Then
 
@@ -464,7 +464,7 @@ Partial Public Class frmInventory
 
         Try
 
-            If e.KeyValue = 13 Then
+            If e.KeyValue = Keys.Enter Then
                 If Not txtInvDefined2.Text Is Nothing Then
                     If Len(txtInvDefined2.Text.ToString) > 0 Then
 
@@ -489,7 +489,7 @@ Partial Public Class frmInventory
 
         Try
 
-            If e.KeyValue = 13 Then
+            If e.KeyValue = Keys.Enter Then
                 If Not txtInvDefined3.Text Is Nothing Then
                     If Len(txtInvDefined3.Text.ToString) > 0 Then
 
@@ -513,7 +513,7 @@ Partial Public Class frmInventory
 
         Try
 
-            If e.KeyValue = 13 Then
+            If e.KeyValue = Keys.Enter Then
                 If Not txtInvDefined4.Text Is Nothing Then
                     If Len(txtInvDefined4.Text.ToString) > 0 Then
 
@@ -537,7 +537,7 @@ Partial Public Class frmInventory
 
         Try
 
-            If e.KeyValue = 13 Then
+            If e.KeyValue = Keys.Enter Then
                 If Not txtInvDefined5.Text Is Nothing Then
                     If Len(txtInvDefined5.Text.ToString) > 0 Then
 
@@ -561,7 +561,7 @@ Partial Public Class frmInventory
 
         Try
 
-            If e.KeyValue = 13 Then
+            If e.KeyValue = Keys.Enter Then
                 If Not txtInvDefined6.Text Is Nothing Then
                     If Len(txtInvDefined6.Text.ToString) > 0 Then
 
@@ -583,7 +583,7 @@ Partial Public Class frmInventory
 
         Try
 
-            If e.KeyValue = 13 Then
+            If e.KeyValue = Keys.Enter Then
                 If Not txtInvDefined7.Text Is Nothing Then
                     If Len(txtInvDefined7.Text.ToString) > 0 Then
 
@@ -607,7 +607,7 @@ Partial Public Class frmInventory
 
         Try
 
-            If e.KeyValue = 13 Then
+            If e.KeyValue = Keys.Enter Then
                 If Not txtInvDefined8.Text Is Nothing Then
                     If Len(txtInvDefined8.Text.ToString) > 0 Then
 
@@ -631,7 +631,7 @@ Partial Public Class frmInventory
 
         Try
 
-            If e.KeyValue = 13 Then
+            If e.KeyValue = Keys.Enter Then
                 If Not txtInvDefined9.Text Is Nothing Then
                     If Len(txtInvDefined9.Text.ToString) > 0 Then
 
@@ -660,7 +660,7 @@ Partial Public Class frmInventory
 
         Try
 
-            If e.KeyValue = 13 Then
+            If e.KeyValue = Keys.Enter Then
                 If Not txtInvDefined10.Text Is Nothing Then
                     If Len(txtInvDefined10.Text.ToString) > 0 Then
 
@@ -688,7 +688,7 @@ Partial Public Class frmInventory
 
         Try
 
-            If e.KeyValue = 13 Then
+            If e.KeyValue = Keys.Enter Then
                 If Not txtInvDefined11.Text Is Nothing Then
                     If Len(txtInvDefined11.Text.ToString) > 0 Then
 
@@ -717,7 +717,7 @@ Partial Public Class frmInventory
 
         Try
 
-            If e.KeyValue = 13 Then
+            If e.KeyValue = Keys.Enter Then
                 If Not txtInvDefined12.Text Is Nothing Then
                     If Len(txtInvDefined12.Text.ToString) > 0 Then
 
@@ -746,7 +746,7 @@ Partial Public Class frmInventory
 
         Try
 
-            If e.KeyValue = 13 Then
+            If e.KeyValue = Keys.Enter Then
                 If Not txtInvDefined13.Text Is Nothing Then
                     If Len(txtInvDefined13.Text.ToString) > 0 Then
 
@@ -775,7 +775,7 @@ Partial Public Class frmInventory
 
         Try
 
-            If e.KeyValue = 13 Then
+            If e.KeyValue = Keys.Enter Then
                 If Not txtInvDefined14.Text Is Nothing Then
                     If Len(txtInvDefined14.Text.ToString) > 0 Then
 

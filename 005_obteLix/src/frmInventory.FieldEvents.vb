@@ -14,7 +14,7 @@ Partial Public Class frmInventory
     Private Sub txtInvDefined15_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtInvDefined15.KeyDown
         Try
             ' 13 is the Enter key code, so typing other characters never starts a search.
-            If e.KeyValue = 13 Then
+            If e.KeyValue = Keys.Enter Then
                 If Not txtInvDefined15.Text Is Nothing Then
                     ' An empty box runs no search, so the current filter stays as it is.
                     If Len(txtInvDefined15.Text.ToString) > 0 Then
@@ -43,7 +43,7 @@ Partial Public Class frmInventory
     ''' </summary>
     Private Sub txtInvDefined16_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtInvDefined16.KeyDown
         Try
-            If e.KeyValue = 13 Then
+            If e.KeyValue = Keys.Enter Then
                 If Not txtInvDefined16.Text Is Nothing Then
                     If Len(txtInvDefined16.Text.ToString) > 0 Then
                         ' Quotes are doubled and the text is wrapped in % as in the field 15
