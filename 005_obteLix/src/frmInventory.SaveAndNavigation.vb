@@ -204,7 +204,7 @@ Partial Public Class frmInventory
 
             ' Key value 9 is Tab. The arguments move forward, include controls without TabStop,
             ' search nested containers and do not wrap.
-            If nItemTriggerKey = 9 Then
+            If nItemTriggerKey = Keys.Tab Then
 
                 Me.SelectNextControl(Me.ActiveControl, True, False, True, False)
 
@@ -237,20 +237,20 @@ Partial Public Class frmInventory
 
         Try
 
-            If nItemTriggerKey = 33 Then ' User entered PageUp Key
+            If nItemTriggerKey = Keys.PageUp Then ' User entered PageUp Key
 
                 btnDetailPageUp()
 
             End If
 
-            If nItemTriggerKey = 34 Then ' User entered PageDown Key
+            If nItemTriggerKey = Keys.PageDown Then ' User entered PageDown Key
 
                 btnDetailPageDn()
 
             End If
 
             ' Key value 9 is Tab, handled as in InvTabKeyTrigger.
-            If nItemTriggerKey = 9 Then
+            If nItemTriggerKey = Keys.Tab Then
 
                 Me.SelectNextControl(Me.ActiveControl, True, False, True, False)
 
