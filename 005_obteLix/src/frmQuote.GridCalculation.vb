@@ -49,7 +49,7 @@ Partial Public Class frmQuote
             Try
                 ' The active form is sent back so the PDF viewer can come to the front. A failure
                 ' here, such as having no active form, is ignored.
-                CType(Form.ActiveForm, Form).SendToBack()
+                Form.ActiveForm.SendToBack()
             Catch ex As Exception
             End Try
 
@@ -112,9 +112,9 @@ Partial Public Class frmQuote
         Dim nTaxRate, nShipCost, nTotal, nQty, nPrice_AsIs, nPrice_I, nPurchaseCost, nDiscountRate As Double
         Dim nCalc As Integer
         nTaxRate = 0 : nShipCost = 0 : nCalc = 0 : nTotal = 0 : nQty = 0 : nPrice_AsIs = 0 : nPrice_I = 0 : nPurchaseCost = 0 : nDiscountRate = 0
-        Dim sMusic As String = ""
+        Dim sPriceModText As String = ""
         Dim bDiscount As Boolean = False
-        Dim bIsIvalid As Boolean = False
+        Dim bFound As Boolean = False
         Dim sSql As String = ""
         Dim ds As New DataSet
         Dim m_sMarginRate As String = ""
@@ -136,16 +136,16 @@ Partial Public Class frmQuote
             End If
 
             Try
-                ' The price-modifier table is searched by its key. If the search throws, sMusic
+                ' The price-modifier table is searched by its key. If the search throws, sPriceModText
                 ' stays empty and no modifier applies. If it finds nothing but the cell has text,
                 ' reading row throws below and the line is treated as undiscounted.
                 row = DataSet_QuotePriceMods1.Tables(0).Rows.Find(C1QuoteView2.Columns("nPriceModifier").Value)
-                sMusic = C1QuoteView2.Columns("nPriceModifier").Text
+                sPriceModText = C1QuoteView2.Columns("nPriceModifier").Text
             Catch ex As Exception
-                sMusic = ""
+                sPriceModText = ""
             End Try
 
-            If Len(sMusic) > 0 Then
+            If Len(sPriceModText) > 0 Then
                 Try
                     nDiscountRate = CDbl(row("nPriceDiscount"))
                     bDiscount = True
@@ -245,7 +245,7 @@ Partial Public Class frmQuote
                         m_Price_Column = "t1.price_as_is"
                     End If
 
-                    bIsIvalid = globalClass.GetUnitPrice(m_price_column_result, m_sMarginRate, m_nMarginRate)
+                    bFound = globalClass.GetUnitPrice(m_price_column_result, m_sMarginRate, m_nMarginRate)
                     ' Shipping is the line price times the margin percent. A price of 80 at a
                     ' margin of 5 gives 4.00. A negative result becomes 0.
                     nShipCost = nPrice_I * (m_nMarginRate / 100)
@@ -269,10 +269,10 @@ Partial Public Class frmQuote
                         End If
 
                         'LOOK UP PRICE BASED ON ID
-                        bIsIvalid = globalClass.GetUnitPrice(m_price_column_result, m_sMarginRate, m_nMarginRate)
+                        bFound = globalClass.GetUnitPrice(m_price_column_result, m_sMarginRate, m_nMarginRate)
                         sSql = "SELECT TOP 1 t1.quantity, t1.manufacturer, (" & m_price_column_result & ") AS nBasePrice  FROM tbInventory t1 WHERE t1.id = " & C1QuoteView2.Columns("inv_id").Value
-                        bIsIvalid = globalClass.GetDataIntoDataSet(sSql, "tbShipCost", ds, True)
-                        If bIsIvalid = True Then
+                        bFound = globalClass.GetDataIntoDataSet(sSql, "tbShipCost", ds, True)
+                        If bFound = True Then
                             ' This uses the inventory base price, not the grid price. If the
                             ' lookup fails, the grid's shipping cost is kept when it is positive
                             ' and set to 0 otherwise.
