@@ -242,7 +242,7 @@ Partial Public Class frmQuote
         Dim nRow As Integer = 0
         Dim N As Integer = 0
         Dim pt As Point
-        Dim aryTest, aryTest2 As Array
+        Dim aDraggedValues, aShiftedValues As Array
 
         Try
             bDRAG_DROP = True
@@ -258,7 +258,7 @@ Partial Public Class frmQuote
 
             ' Copy the dragged row's values first, because the loops below overwrite that row
             ' before the copy is written back.
-            aryTest = (DirectCast(DataSet_tbQuoteGrid21.Tables(0).Rows(_dragRow), Data.DataRow)).ItemArray
+            aDraggedValues = DataSet_tbQuoteGrid21.Tables(0).Rows(_dragRow).ItemArray
 
             N = _dragRow
 
@@ -273,10 +273,10 @@ Partial Public Class frmQuote
                     _dragRelease = _dragRelease - 1
                     For i_ = N To _dragRelease
                         If i_ = _dragRelease Then
-                            DataSet_tbQuoteGrid21.Tables(0).Rows(i_).ItemArray = aryTest
+                            DataSet_tbQuoteGrid21.Tables(0).Rows(i_).ItemArray = aDraggedValues
                         Else
-                            aryTest2 = (DirectCast(DataSet_tbQuoteGrid21.Tables(0).Rows(i_ + 1), Data.DataRow)).ItemArray
-                            DataSet_tbQuoteGrid21.Tables(0).Rows(i_).ItemArray = aryTest2
+                            aShiftedValues = DataSet_tbQuoteGrid21.Tables(0).Rows(i_ + 1).ItemArray
+                            DataSet_tbQuoteGrid21.Tables(0).Rows(i_).ItemArray = aShiftedValues
                         End If
                     Next
 
@@ -288,11 +288,11 @@ Partial Public Class frmQuote
 
                         If i_ = _dragRelease Then
                             With DataSet_tbQuoteGrid21.Tables(0)
-                                .Rows(i_).ItemArray = aryTest
+                                .Rows(i_).ItemArray = aDraggedValues
                             End With
                         Else
-                            aryTest2 = (DirectCast(DataSet_tbQuoteGrid21.Tables(0).Rows(i_ - 1), Data.DataRow)).ItemArray
-                            DataSet_tbQuoteGrid21.Tables(0).Rows(i_).ItemArray = aryTest2
+                            aShiftedValues = DataSet_tbQuoteGrid21.Tables(0).Rows(i_ - 1).ItemArray
+                            DataSet_tbQuoteGrid21.Tables(0).Rows(i_).ItemArray = aShiftedValues
                         End If
                     Next
                 End If
