@@ -349,8 +349,8 @@ Partial Public Class frmQuote
     Private Function fExtractOutlookEmbeddedImages(ByVal sSource As String, ByVal oApp As Outlook.Application, ByVal oNameSpace As Outlook.NameSpace) As String
         '   Redemption.SafeMailItem (use interop references)
         Dim oMsg As Object
-        Dim lBODY_ENCODING_TEXT_AND_HTML, lVal2, lVal1 As Object
-        Dim lVal3, lENCODING_PREFERENCE As Object
+        Dim lBODY_ENCODING_TEXT_AND_HTML, lEDITOR_FORMAT_HTML As Object
+        Dim lENCODING_MIME, lENCODING_PREFERENCE As Object
         Dim oNewMail As Outlook.MailItem
         Dim lPR_INETMAIL_OVERRIDE_FORMAT, lPR_MSG_EDITOR_FORMAT As Object
         Dim sEntryID As String = ""
@@ -370,14 +370,13 @@ Partial Public Class frmQuote
             lPR_INETMAIL_OVERRIDE_FORMAT = &H59020003
             lENCODING_PREFERENCE = &H20000
             lBODY_ENCODING_TEXT_AND_HTML = &H100000
-            lVal3 = &H40000
+            lENCODING_MIME = &H40000
             lPR_MSG_EDITOR_FORMAT = &H59090003
-            lVal1 = 1
-            lVal2 = 2
+            lEDITOR_FORMAT_HTML = 2
 
             ' The three flags are combined with Or: &H20000 Or &H40000 Or &H100000 = &H160000.
-            oMsg.Fields(lPR_INETMAIL_OVERRIDE_FORMAT) = lENCODING_PREFERENCE Or lVal3 Or lBODY_ENCODING_TEXT_AND_HTML
-            oMsg.Fields(lPR_MSG_EDITOR_FORMAT) = lVal2
+            oMsg.Fields(lPR_INETMAIL_OVERRIDE_FORMAT) = lENCODING_PREFERENCE Or lENCODING_MIME Or lBODY_ENCODING_TEXT_AND_HTML
+            oMsg.Fields(lPR_MSG_EDITOR_FORMAT) = lEDITOR_FORMAT_HTML
             ' EntryID is read only after Save, because MAPI assigns the ID when the item is saved.
             oMsg.Save()
             sEntryID = oMsg.EntryID
