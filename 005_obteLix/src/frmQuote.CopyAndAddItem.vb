@@ -397,7 +397,7 @@ Partial Public Class frmQuote
                     rowIndex("bTax") = 0
                 End If
                 Try
-                    rowIndex("nTax") = CDbl(nCustTax)
+                    rowIndex("nTax") = nCustTax
                 Catch ex As Exception
                     rowIndex("nTax") = 0.0#
                 End Try
@@ -445,7 +445,7 @@ Partial Public Class frmQuote
                     Else
                         ' A blank tax sub-item takes the customer's rate in nCustTax; unreadable
                         ' text gives 0.
-                        rowIndex("nTax") = CDbl(nCustTax)
+                        rowIndex("nTax") = nCustTax
                     End If
                 Catch ex As Exception
                     rowIndex("nTax") = 0.0#
