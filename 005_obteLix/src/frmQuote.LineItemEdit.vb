@@ -35,10 +35,8 @@ Partial Public Class frmQuote
     Private Sub edit_quote_item()
         Dim oForm As New frmEditQuote_Popup
         Dim nTax As Double
-        Dim sVendor As String = ""
-        Dim bVendor As Boolean = False
-        Dim nCnt As Integer = 0
-        Dim nVC As Integer = 0
+        Dim sFreightSql As String = ""
+        Dim bOk As Boolean = False
         Dim sCo_State As String = ""
         nTax = 0
         Try
@@ -140,11 +138,8 @@ Partial Public Class frmQuote
                         If Len(frmEditQuote_Popup.nQuote_Quantity) > 0 Then sInvQuote_Quantity = frmEditQuote_Popup.nQuote_Quantity
                         If Len(frmEditQuote_Popup.nQuote_PriceMod) > 0 Then sInvQuote_PriceMod = frmEditQuote_Popup.nQuote_PriceMod
                         If Len(frmEditQuote_Popup.nQuote_VendorPartNo) > 0 Then sInvQuote_VendorPartNo = frmEditQuote_Popup.nQuote_VendorPartNo
-                        ' This follows the same non-empty rule as the other fields, since nCnt is
-                        ' 0.
-                        nVC = Len(frmEditQuote_Popup.nQuote_Vendor)
-                        nCnt = 0
-                        If nVC > nCnt Then
+                        ' This follows the same non-empty rule as the other fields.
+                        If Len(frmEditQuote_Popup.nQuote_Vendor) > 0 Then
                             sInvQuote_Vendor = frmEditQuote_Popup.nQuote_Vendor
                         End If
                         If Len(frmEditQuote_Popup.nQuote_ManufPartNo) > 0 Then sInvQuote_ManufPartNo = frmEditQuote_Popup.nQuote_ManufPartNo
@@ -177,7 +172,7 @@ Partial Public Class frmQuote
                             Else
                                 sC = "t1.price_as_is"
                             End If
-                            bVendor = globalClass.GetUnitPrice(sSt, sCo_State, nTax)
+                            bOk = globalClass.GetUnitPrice(sSt, sCo_State, nTax)
                             ' The lookup runs only when arrInvQuote is non-empty, but the IN list
                             ' holds just the edited nQuoteIdx. Otherwise arrInvQuote and
                             ' gINV_FOR_QUOTE are cleared and freight becomes "0".
@@ -185,7 +180,7 @@ Partial Public Class frmQuote
                                 ' Freight is quantity times Max(sSt) times nTax/100. For example,
                                 ' with nTax 8 the factor is 0.08, so quantity 10 and Max(sSt) of 5
                                 ' give 4. The chosen price column is always aliased price_as_is.
-                                sVendor = "SELECT t1.id, t1.item_num, t1.[description], t1.[model], t1.ser_num AS serialnum, " & _
+                                sFreightSql = "SELECT t1.id, t1.item_num, t1.[description], t1.[model], t1.ser_num AS serialnum, " & _
                                 " t1.[detail], Max(" & sC & ") AS price_as_is, " & _
                                 " (Max(t1.quantity) * Max(" & sSt & ") * " & (nTax / 100) & ") AS nShipCost, " & _
                                 " Max(t1.id) AS id, 1.00 AS nQuantity " & _
@@ -194,13 +189,13 @@ Partial Public Class frmQuote
                                 " GROUP BY t1.id, t1.[description], t1.[model], t1.ser_num, t1.[detail]"
                                 gINV_FOR_QUOTE = globalClass.arrInvQuote.ToString
                             Else
-                                sVendor = ""
+                                sFreightSql = ""
                                 globalClass.arrInvQuote = ""
                                 gINV_FOR_QUOTE = ""
                             End If
-                            If Len(sVendor) > 0 Then
-                                bVendor = globalClass.GetDataIntoDataSet(sVendor, "tbQuoteFreight", oDs, True)
-                                If bVendor = True Then
+                            If Len(sFreightSql) > 0 Then
+                                bOk = globalClass.GetDataIntoDataSet(sFreightSql, "tbQuoteFreight", oDs, True)
+                                If bOk = True Then
                                     ' A successful query with no rows makes Rows(0) throw, which
                                     ' the outer handler reports. A failed query leaves freight at
                                     ' "0".
@@ -217,7 +212,6 @@ Partial Public Class frmQuote
                             ' Otherwise it is forced to "0", even if the grid or the popup held a
                             ' value.
                             If bSHIP_UPDATE = True And sInvQuote_ShipCost.Length > 0 Then
-                                sInvQuote_ShipCost = sInvQuote_ShipCost
                             Else
                                 sInvQuote_ShipCost = "0"
                             End If
@@ -253,7 +247,7 @@ Partial Public Class frmQuote
                             ' Finally block resets neither, so an exception between here and the
                             ' reset leaves them True.
                             bEDIT = True
-                            bVendor = AddItemToQuoteGrid(oItem, False, CStr(nQuoteIdx), False, -1, "")
+                            bOk = AddItemToQuoteGrid(oItem, False, CStr(nQuoteIdx), False, -1, "")
                             nQuoteIdx = 0
                             bSUCCESS = False
                             bLOAD = True
