@@ -420,7 +420,7 @@ Partial Public Class frmQuote
 
         Dim frm_Edit As frmEditQuoteMisc_Popup
         frm_Edit = New frmEditQuoteMisc_Popup
-        Dim s_qCat As String
+        Dim sDescription As String
         Try
             Dim sDescript As String
             Dim sPrice As String
@@ -430,8 +430,8 @@ Partial Public Class frmQuote
             sQ_id_old = Me.lblQuoteId.Text
             frm_Edit.ShowDialog()
 
-            s_qCat = frmEditQuoteMisc_Popup.nQuoteDescription_Misc
-            Dim nLEN As Integer = Len(s_qCat)
+            sDescription = frmEditQuoteMisc_Popup.nQuoteDescription_Misc
+            Dim nLEN As Integer = Len(sDescription)
 
             If nLEN > 0 Then
                 sDescript = frmEditQuoteMisc_Popup.nQuoteDescription_Misc
@@ -473,7 +473,6 @@ Partial Public Class frmQuote
             sQ_id = ""
             If Len(sDescript) > 0 Then
                 Dim oItm As System.Windows.Forms.ListViewItem
-                Dim olvItem_Cost As System.Windows.Forms.ListViewItem.ListViewSubItem
 
                 ' Positions in this item are 0 item number, 1 price, 2 description, 3 detail, 4
                 ' model, 5 serial, 6 quantity, 13 order date, and 21 and 22 preset to "0". The
@@ -482,8 +481,8 @@ Partial Public Class frmQuote
                 oItm.SubItems.Add(sPrice)
                 oItm.SubItems.Add(sDescript)
                 oItm.SubItems.Add(sDetail)
-                olvItem_Cost = oItm.SubItems.Add(sModel)
-                olvItem_Cost = oItm.SubItems.Add(sSerial)
+                oItm.SubItems.Add(sModel)
+                oItm.SubItems.Add(sSerial)
                 ' sInvQuote_Quantity and sInvQuote_OrderDate are shared values that this method
                 ' does not set.
                 oItm.SubItems.Add(sInvQuote_Quantity)
@@ -494,7 +493,7 @@ Partial Public Class frmQuote
                 oItm.SubItems.Add("")
                 oItm.SubItems.Add("")
                 oItm.SubItems.Add(sInvQuote_OrderDate)
-                olvItem_Cost = oItm.SubItems.Add("")
+                oItm.SubItems.Add("")
                 oItm.SubItems.Add("")
                 oItm.SubItems.Add("")
                 oItm.SubItems.Add("")
