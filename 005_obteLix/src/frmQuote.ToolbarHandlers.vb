@@ -312,7 +312,7 @@ Partial Public Class frmQuote
                 Else
                     'REVERSE INVOICE & REFRESH INVENTORY
                     Dim bOK As Boolean = False
-                    Dim lQUOTE_ID As Long = 0
+                    Dim lINV_ID As Long = 0
                     Dim sQUANTITY_COUNT As String = ""
                     Dim sCOUNT1 As String = ""
                     Dim sCOUNT2 As String = ""
@@ -339,18 +339,18 @@ Partial Public Class frmQuote
                         For idx = 0 To ret.Tables(0).Rows.Count - 1
                             bOK = False
                             If IsDBNull(ret.Tables(0).Rows(idx)("inv_id")) Then
-                                lQUOTE_ID = 0
+                                lINV_ID = 0
                             Else
-                                lQUOTE_ID = ret.Tables(0).Rows(idx)("inv_id")
+                                lINV_ID = ret.Tables(0).Rows(idx)("inv_id")
                             End If
                             If IsDBNull(ret.Tables(0).Rows(idx)("nQuantity")) Then
                                 sCOUNT2 = 0
                             Else
                                 sCOUNT2 = ret.Tables(0).Rows(idx)("nQuantity")
                             End If
-                            If lQUOTE_ID > 0 Then
+                            If lINV_ID > 0 Then
                                 'Get Original    'add from inv
-                                objCmd.CommandText = "SELECT [quantity] FROM tbInventory WHERE id = " & CStr(lQUOTE_ID)
+                                objCmd.CommandText = "SELECT [quantity] FROM tbInventory WHERE id = " & CStr(lINV_ID)
                                 sQUANTITY_COUNT = objCmd.ExecuteScalar
 
                                 Try
@@ -362,7 +362,7 @@ Partial Public Class frmQuote
 
                                 If bOK Then
                                     sCOUNT1 = CStr(CInt(sQUANTITY_COUNT) + CInt(sCOUNT2))
-                                    bSuccess = GetDataAndUpdate("UPDATE tbInventory SET [quantity] = " & CStr(CInt(sCOUNT1)) & " WHERE id = " & CStr(lQUOTE_ID), 0, "", "", False)
+                                    bSuccess = GetDataAndUpdate("UPDATE tbInventory SET [quantity] = " & CStr(CInt(sCOUNT1)) & " WHERE id = " & CStr(lINV_ID), 0, "", "", False)
                                 End If
                             End If
                         Next
