@@ -317,7 +317,7 @@ Partial Public Class frmQuote
     End Sub
 
     ''' <summary>
-    ''' Marks the current grid row for shipping edit (bShipEdit = 1) before acf is called for that
+    ''' Marks the current grid row for shipping edit (bShipEdit = 1) before Calculate_grid is called for that
     ''' row. Errors are ignored.
     ''' </summary>
     Private Sub MenuItem9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem9.Click
@@ -340,7 +340,7 @@ Partial Public Class frmQuote
     End Sub
 
     ''' <summary>
-    ''' Clears the shipping-edit mark (bShipEdit = 0) on the current row, then calls acf the same
+    ''' Clears the shipping-edit mark (bShipEdit = 0) on the current row, then calls Calculate_grid the same
     ''' way as MenuItem9.
     ''' </summary>
     Private Sub MenuItem6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem6.Click
