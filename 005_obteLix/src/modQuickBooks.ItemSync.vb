@@ -28,7 +28,7 @@ Partial Module modQuickBooks
         Dim db As New DataSet
         Dim nItemType As Integer = 1
         Dim responseMsgSet As IMsgSetResponse
-        Dim bWasError As Boolean = False
+        Dim bSucceeded As Boolean = False
         Try
 
             ' A QuickBooks session must be open before any request is appended to requestMsgSet,
@@ -41,8 +41,8 @@ Partial Module modQuickBooks
             ' The kind of QuickBooks item (an ap_ItemType id, 1 inventory to 5 other charge) is the
             ' one passed in (the item's item_type); without one, the first ap_ItemType row's. If
             ' the read fails, the item is treated as inventory.
-            bWasError = globalClass.GetDataIntoDataSet(sSQL, "ap_ItemType", db, True)
-            If Not bWasError Then
+            bSucceeded = globalClass.GetDataIntoDataSet(sSQL, "ap_ItemType", db, True)
+            If Not bSucceeded Then
                 nItemType = 1
             Else
                 If db.Tables(0).Rows(0)("id") Is Nothing Then
@@ -66,10 +66,10 @@ Partial Module modQuickBooks
                     sSQL = "SELECT quickbooks_id, description  FROM tbInventory WHERE id = " & nInvId.ToString
             End Select
 
-            ' GetDataSet_AP returns False when the read fails, and the function then exits
+            ' GetDataIntoDataSet returns False when the read fails, and the function then exits
             ' returning False.
-            bWasError = globalClass.GetDataIntoDataSet(sSQL, "refInventoryCategory", ds, True)
-            If Not bWasError Then
+            bSucceeded = globalClass.GetDataIntoDataSet(sSQL, "refInventoryCategory", ds, True)
+            If Not bSucceeded Then
                 ' Error 
                 GoTo qb_exit
             End If
@@ -145,7 +145,7 @@ Partial Module modQuickBooks
                     End If
                     ' The item's price and description are passed only for inventory items. The
                     ' other item kinds get just the name, IDs, quantity and reorder level.
-                    bWasError = QB_ItemModify_Inventory(requestMsgSet, responseMsgSet, nTYPE, bErrorOccurred, bItemFound, sItem_ListId, _
+                    bSucceeded = QB_ItemModify_Inventory(requestMsgSet, responseMsgSet, nTYPE, bErrorOccurred, bItemFound, sItem_ListId, _
                                        sItem_ListId_FullName, sListName, sListID, sQuantityOnHand, sPrice, sDesc, sReorderLevel)
 
                 Case 2      ' ITEM NON-INVENTORY
@@ -164,7 +164,7 @@ Partial Module modQuickBooks
                             itemNonInventoryQueryRq.ORListQuery.FullNameList.Add(sListName)
                         End If
                     End If
-                    bWasError = QB_ItemModify_InventoryNonPart(requestMsgSet, responseMsgSet, bErrorOccurred, bItemFound, sItem_ListId, _
+                    bSucceeded = QB_ItemModify_InventoryNonPart(requestMsgSet, responseMsgSet, bErrorOccurred, bItemFound, sItem_ListId, _
                                   sItem_ListId_FullName, sListName, sListID, sQuantityOnHand, sReorderLevel)
 
                 Case 3      ' ITEM ASSEMBLY
@@ -181,7 +181,7 @@ Partial Module modQuickBooks
                             itemInventoryAssemblyQueryRq.ORListQuery.FullNameList.Add(sListName)
                         End If
                     End If
-                    bWasError = QB_ItemModify_InventoryAssembly(requestMsgSet, responseMsgSet, bErrorOccurred, bItemFound, sItem_ListId, _
+                    bSucceeded = QB_ItemModify_InventoryAssembly(requestMsgSet, responseMsgSet, bErrorOccurred, bItemFound, sItem_ListId, _
                                    sItem_ListId_FullName, sListName, sListID, sQuantityOnHand, sReorderLevel)
 
                 Case 4  ' ITEM SERVICE
@@ -200,7 +200,7 @@ Partial Module modQuickBooks
                             itemServiceQueryRq.ORListQuery.FullNameList.Add(sListName)
                         End If
                     End If
-                    bWasError = QB_ItemModify_InventoryService(requestMsgSet, responseMsgSet, bErrorOccurred, bItemFound, sItem_ListId, _
+                    bSucceeded = QB_ItemModify_InventoryService(requestMsgSet, responseMsgSet, bErrorOccurred, bItemFound, sItem_ListId, _
                                        sItem_ListId_FullName, sListName, sListID, sQuantityOnHand, sReorderLevel)
 
                 Case 5  ' ITEM OTHER CHARGE
@@ -219,13 +219,13 @@ Partial Module modQuickBooks
                             itemOtherChargeQueryRq.ORListQuery.FullNameList.Add(sListName)
                         End If
                     End If
-                    bWasError = QB_ItemModify_InventoryOtherCharge(requestMsgSet, responseMsgSet, bErrorOccurred, bItemFound, sItem_ListId, _
+                    bSucceeded = QB_ItemModify_InventoryOtherCharge(requestMsgSet, responseMsgSet, bErrorOccurred, bItemFound, sItem_ListId, _
                                      sItem_ListId_FullName, sListName, sListID, sQuantityOnHand, sReorderLevel)
 
             End Select
             ' The result comes from the QuickBooks modify routine, not from the local database
             ' update below.
-            QB_ItemExists = bWasError
+            QB_ItemExists = bSucceeded
 
             ' The ListID is saved locally only when QuickBooks found or created the item. Single
             ' quotes are doubled so the ID stays inside the SQL string literal.
@@ -239,7 +239,7 @@ Partial Module modQuickBooks
                         sSQL = "UPDATE tbInventory SET quickbooks_id = '" & sItem_ListId.ToString.Replace("'", "''") & "'  WHERE id = " & nInvId.ToString
                 End Select
 
-                bWasError = globalClass.GetDataAndUpdate(sSQL, 0, "", "", False)
+                bSucceeded = globalClass.GetDataAndUpdate(sSQL, 0, "", "", False)
             End If
 
             If bErrorOccurred Then
