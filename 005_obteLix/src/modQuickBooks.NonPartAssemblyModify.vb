@@ -1,5 +1,4 @@
 Imports System.Data.SqlClient
-Imports QBFC4
 Imports QBFC4Lib
 Imports System.Security.Cryptography
 Imports csUser.clsUser
