@@ -29,9 +29,8 @@ Partial Module modQuickBooks
             msgSetResponse = qbSessionManager.DoRequests(requestMsgSet)
 
             Dim rs As IResponseList = msgSetResponse.ResponseList
-            Dim x As Integer = 0
 
-            iResponse = rs.GetAt(x)
+            iResponse = rs.GetAt(0)
 
             ' bERROR is only raised here, never cleared. It is reset to False only after a
             ' status-0 second reply.
