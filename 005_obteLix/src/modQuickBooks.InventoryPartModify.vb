@@ -200,13 +200,13 @@ Partial Module modQuickBooks
                         ' empty string sends 0.
                         itemInventoryMod.ReorderPoint.SetValue(CType(sReorderLevel, Double))
                     Else
-                        itemInventoryMod.ReorderPoint.SetValue(CType(0.0, Double))
+                        itemInventoryMod.ReorderPoint.SetValue(0.0)
                     End If
 
                     If (Len(sPrice) > 0) Then
                         itemInventoryMod.SalesPrice.SetValue(CType(sPrice, Double))
                     Else
-                        itemInventoryMod.SalesPrice.SetValue(CType(0.0, Double))
+                        itemInventoryMod.SalesPrice.SetValue(0.0)
                     End If
 
                     ' The call is late-bound through CObj; any failure, a non-numeric quantity
@@ -215,7 +215,7 @@ Partial Module modQuickBooks
                         If (Len(sQuantityOnHand) > 0) Then
                             CObj(itemInventoryMod).QuantityOnHand.SetValue(CType(sQuantityOnHand, Double))
                         Else
-                            CObj(itemInventoryMod).QuantityOnHand.SetValue(CType(0.0, Double))
+                            CObj(itemInventoryMod).QuantityOnHand.SetValue(0.0)
                         End If
                     Catch ex As Exception
                     End Try
@@ -358,20 +358,20 @@ Partial Module modQuickBooks
                 If (Len(sReorderLevel) > 0) Then
                     itemInventoryAdd.ReorderPoint.SetValue(CType(sReorderLevel, Double))
                 Else
-                    itemInventoryAdd.ReorderPoint.SetValue(CType(0.0, Double))
+                    itemInventoryAdd.ReorderPoint.SetValue(0.0)
                 End If
 
                 If (Len(sPrice) > 0) Then
                     itemInventoryAdd.SalesPrice.SetValue(CType(sPrice, Double))
                 Else
-                    itemInventoryAdd.SalesPrice.SetValue(CType(0.0, Double))
+                    itemInventoryAdd.SalesPrice.SetValue(0.0)
                 End If
 
                 Try
                     If (Len(sQuantityOnHand) > 0) Then
                         itemInventoryAdd.QuantityOnHand.SetValue(CType(sQuantityOnHand, Double))
                     Else
-                        itemInventoryAdd.QuantityOnHand.SetValue(CType(0.0, Double))
+                        itemInventoryAdd.QuantityOnHand.SetValue(0.0)
                     End If
                 Catch ex As Exception
                 End Try
