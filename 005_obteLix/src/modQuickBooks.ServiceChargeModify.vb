@@ -14,7 +14,7 @@ Partial Module modQuickBooks
         Dim oItemServiceRet As IItemServiceRet
         Dim oResponseMsgSet As IMsgSetResponse
         Dim oResponseDetail As IResponse
-        Dim InventoryAssemblyRetList As IItemServiceRetList
+        Dim itemServiceRetList As IItemServiceRetList
         Dim EditSequence As String
 
         Try
@@ -34,13 +34,13 @@ Partial Module modQuickBooks
 
                 'at this point the only thing that we must get back is the listID and EditSequence
                 EditSequence = ""
-                InventoryAssemblyRetList = oResponseDetail.Detail
-                With InventoryAssemblyRetList.GetAt(0)
+                itemServiceRetList = oResponseDetail.Detail
+                With itemServiceRetList.GetAt(0)
                     If Not .EditSequence Is Nothing Then
                         ' With no id passed in, the found item's own ListID is used, and bINSERT
                         ' is still reported as True.
                         If Len(sQuickBooks_Id) = 0 Then 'insert
-                            sQuickBooks_Id = InventoryAssemblyRetList.GetAt(0).ListID.GetValue.ToString
+                            sQuickBooks_Id = itemServiceRetList.GetAt(0).ListID.GetValue.ToString
                             bINSERT = True
                         Else 'modify
                             bINSERT = False
@@ -48,7 +48,7 @@ Partial Module modQuickBooks
                         End If
                         ' The edit sequence read here must be sent back with the modify request;
                         ' the accounting system rejects a modify carrying a stale one.
-                        EditSequence = InventoryAssemblyRetList.GetAt(0).EditSequence.GetValue.ToString
+                        EditSequence = itemServiceRetList.GetAt(0).EditSequence.GetValue.ToString
 
                         'get new response
                         'create/retrieve Item
@@ -75,8 +75,8 @@ Partial Module modQuickBooks
                     End If
                 End With
 
-                If Not InventoryAssemblyRetList Is Nothing Then
-                    InventoryAssemblyRetList = Nothing
+                If Not itemServiceRetList Is Nothing Then
+                    itemServiceRetList = Nothing
                 End If
 
             Else 'error handler
@@ -168,7 +168,7 @@ Partial Module modQuickBooks
 		Dim oItemOtherChargeRet As IItemOtherChargeRet
 		Dim oResponseMsgSet As IMsgSetResponse
 		Dim oResponseDetail As IResponse
-        Dim InventoryAssemblyRetList As IItemOtherChargeRetList
+        Dim itemOtherChargeRetList As IItemOtherChargeRetList
         Dim EditSequence As String
 
         ' Any exception is swallowed, so the function returns False and the outputs keep whatever
@@ -188,21 +188,21 @@ Partial Module modQuickBooks
 
                 'at this point the only thing that we must get back is the listID and EditSequence
                 EditSequence = ""
-                InventoryAssemblyRetList = oResponseDetail.Detail
-                With InventoryAssemblyRetList.GetAt(0)
+                itemOtherChargeRetList = oResponseDetail.Detail
+                With itemOtherChargeRetList.GetAt(0)
                     ' The modify request is built only when the found item has an edit sequence;
                     ' without one, nothing new is appended and the second send carries the
                     ' original requests.
                     If Not .EditSequence Is Nothing Then
                         If Len(sQuickBooks_Id) = 0 Then 'insert
-                            sQuickBooks_Id = InventoryAssemblyRetList.GetAt(0).ListID.GetValue.ToString
+                            sQuickBooks_Id = itemOtherChargeRetList.GetAt(0).ListID.GetValue.ToString
                             bINSERT = True
                         Else 'modify
                             bINSERT = False
 
                         End If
                         ' This edit sequence must go back unchanged with the modify request.
-                        EditSequence = InventoryAssemblyRetList.GetAt(0).EditSequence.GetValue.ToString
+                        EditSequence = itemOtherChargeRetList.GetAt(0).EditSequence.GetValue.ToString
 
                         'get new response
                         'create/retrieve Item
@@ -227,8 +227,8 @@ Partial Module modQuickBooks
                     End If
                 End With
 
-                If Not InventoryAssemblyRetList Is Nothing Then
-                    InventoryAssemblyRetList = Nothing
+                If Not itemOtherChargeRetList Is Nothing Then
+                    itemOtherChargeRetList = Nothing
                 End If
 
             Else
