@@ -18,7 +18,7 @@ Partial Module modQuickBooks
     Dim dMsgSetResponse As IMsgSetResponse
     Dim customRetList As New DataSet
     Dim FNameList As String = ""
-    Dim End_loop As Boolean = False
+    Dim bProblem As Boolean = False
     Dim end_loop_count As Long = 0
 
     Try
@@ -31,7 +31,7 @@ Partial Module modQuickBooks
         Dim responseMsgSet As IMsgSetResponse
         Dim qbResponse As IResponse
         Dim iCustomRetList As ISalesTaxCodeRetList
-        Dim dSubEnty1 As IQBIDType
+        Dim listId As IQBIDType
 
         Dim attrRqSet As IAttributesRqSet = requestMsgSet.Attributes
         ' With roeContinue, a failed request comes back as a non-zero status code that the code
@@ -47,7 +47,7 @@ Partial Module modQuickBooks
         ' Only one request was appended, so its reply is always at index 0.
         qbResponse = responseMsgSet.ResponseList.GetAt(0)
         If qbResponse Is Nothing Or qbResponse.Type Is Nothing Or qbResponse.Detail Is Nothing Then
-          End_loop = True
+          bProblem = True
         End If
 
         If qbResponse.StatusCode = CDbl("0") Then 'response is OK!
@@ -56,9 +56,9 @@ Partial Module modQuickBooks
           Dim StrL As String = ""
           iCustomRetList = qbResponse.Detail
 
-          dSubEnty1 = iCustomRetList.GetAt(0).ListID
+          listId = iCustomRetList.GetAt(0).ListID
 
-          If dSubEnty1 Is Nothing Then
+          If listId Is Nothing Then
             sTax_ListId = ""
           Else
             sTax_ListId = iCustomRetList.GetAt(0).ListID.GetValue().ToString
@@ -78,7 +78,7 @@ Partial Module modQuickBooks
 
         If Not responseMsgSet Is Nothing Then responseMsgSet = Nothing
 
-        If End_loop = True Then
+        If bProblem = True Then
           Dim answer As DialogResult = MessageBox.Show("Problem checking the Sales Tax Code information in order to Add Invoice record.", _
                                                                                   "QuickBooks - Sales Tax Code Exists Error", _
                                                                                   MessageBoxButtons.OK, _
@@ -116,7 +116,7 @@ Partial Module modQuickBooks
     Dim dMsgSetResponse As IMsgSetResponse
     Dim customRetList As New DataSet
     Dim FNameList As String = ""
-    Dim End_loop As Boolean = False
+    Dim bProblem As Boolean = False
     Dim end_loop_count As Long = 0
 
     Try
@@ -150,7 +150,7 @@ Partial Module modQuickBooks
         qbResponse = responseMsgSet.ResponseList.GetAt(0)
 
         If qbResponse Is Nothing Or qbResponse.Type Is Nothing Or qbResponse.Detail Is Nothing Then
-          End_loop = True
+          bProblem = True
         End If
 
         ' Any non-zero status, including no matching record, goes to the Else branch, which adds a
@@ -222,7 +222,7 @@ Partial Module modQuickBooks
           End Try
 
           If qbAddResponse Is Nothing Or qbAddResponse.Type Is Nothing Or qbAddResponse.Detail Is Nothing Then
-            End_loop = True
+            bProblem = True
           End If
 
           If qbAddResponse.StatusCode = CDbl("0") Then 'response is OK!
@@ -242,13 +242,13 @@ Partial Module modQuickBooks
 
             ' A successful add overrides a missing Type or Detail flag set above, so no warning is
             ' shown.
-            End_loop = False
+            bProblem = False
           End If
 
         End If
 
         ' On failure the user is warned, both outputs are cleared and the function exits.
-        If End_loop = True Then
+        If bProblem = True Then
           MessageBox.Show("Problem checking the Sales Tax Code information in order to Add Invoice record.", _
                           "QuickBooks - Sales Tax Code Exists Error {2001}", _
                           MessageBoxButtons.OK, _
@@ -284,7 +284,7 @@ Partial Module modQuickBooks
     Dim added2 As Boolean = False
     Dim dMsgSetResponse As IMsgSetResponse
     Dim FNameList As String = ""
-    Dim End_loop As Boolean = False
+    Dim bProblem As Boolean = False
     Dim end_loop_count As Long = 0
 
     Try
@@ -320,7 +320,7 @@ Partial Module modQuickBooks
           qbResponse = responseMsgSet.ResponseList.GetAt(0)
 
           If qbResponse Is Nothing Or qbResponse.Type Is Nothing Or qbResponse.Detail Is Nothing Then
-            End_loop = True
+            bProblem = True
           End If
 
           If qbResponse.StatusCode = CDbl("0") Then 'response is OK!
@@ -418,7 +418,7 @@ Partial Module modQuickBooks
             End Try
 
             If qbAddResponse Is Nothing Or qbAddResponse.Type Is Nothing Or qbAddResponse.Detail Is Nothing Then
-              End_loop = True
+              bProblem = True
             End If
 
             If qbAddResponse.StatusCode = CDbl("0") Then 'response is OK!
@@ -436,12 +436,12 @@ Partial Module modQuickBooks
                 sTax_Name = iCustomRet.Name.GetValue().ToString
               End If
 
-              End_loop = False
+              bProblem = False
             End If
 
           End If
 
-          If End_loop = True Then
+          If bProblem = True Then
             MessageBox.Show("Problem checking the Sales Tax Item information in order to Add Invoice record.", _
                             "QuickBooks - Sales Tax Code Exists Error {2002}", _
                             MessageBoxButtons.OK, _
