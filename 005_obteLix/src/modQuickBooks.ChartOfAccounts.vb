@@ -250,7 +250,7 @@ Partial Module modQuickBooks
         Dim sSQL As String = ""
         Dim bln As Boolean = False
         Dim ds As New DataSet
-        Dim dTaxRate As Double = 0.0
+        Dim dNewId As Double = 0.0
 
         Try
             sSQL = "SELECT * FROM ap_ChartOfAccounts_Type WHERE ap_QBMapName = '" & QuoteSqlText(sAcctTypeName.ToString) & "'"
@@ -270,11 +270,11 @@ Partial Module modQuickBooks
                 'setup new
                 sSQL = "INSERT INTO ap_ChartOfAccounts_Type (ap_AccountType, ap_QBMapName, ap_Active) " & _
                 " VALUES ('" & QuoteSqlText(Replace(sAcctTypeName.ToString, "at", "", 1, 1)) & "', '" & QuoteSqlText(sAcctTypeName.ToString) & "', 1)"
-                ' dTaxRate is read after Save as the new type id. It stays 0.0 unless Save changes
+                ' dNewId is read after Save as the new type id. It stays 0.0 unless Save changes
                 ' it.
-                bln = globalClass.GetDataAndUpdate(sSQL, dTaxRate, "INSERT", "ap_ChartOfAccounts_Type", False)
-                If Not IsNothing(dTaxRate) Then
-                    nAcctTypeId = dTaxRate.ToString
+                bln = globalClass.GetDataAndUpdate(sSQL, dNewId, "INSERT", "ap_ChartOfAccounts_Type", False)
+                If Not IsNothing(dNewId) Then
+                    nAcctTypeId = dNewId.ToString
                 Else
                     nAcctTypeId = 0
                 End If
@@ -291,7 +291,7 @@ Partial Module modQuickBooks
         Dim sSQL As String = ""
         Dim bln As Boolean = False
         Dim ds As New DataSet
-        Dim dTaxRate As Double = 0.0
+        Dim dNewId As Double = 0.0
 
         Try
             ' A tax line matches only when both its name and its id agree. The id is compared as
@@ -313,9 +313,9 @@ Partial Module modQuickBooks
                 'setup new
                 sSQL = "INSERT INTO ap_ChartOfAccounts_TaxLine (ap_TaxId, ap_TaxName, ap_Active) " & _
                 " VALUES ('" & QuoteSqlText(nAcctTaxId.ToString) & "', '" & QuoteSqlText(sAcctTaxName.ToString) & "', 1)"
-                bln = globalClass.GetDataAndUpdate(sSQL, dTaxRate, "INSERT", "ap_ChartOfAccounts_TaxLine", False)
-                If Not IsNothing(dTaxRate) Then
-                    nAcctTaxPrimaryId = dTaxRate.ToString
+                bln = globalClass.GetDataAndUpdate(sSQL, dNewId, "INSERT", "ap_ChartOfAccounts_TaxLine", False)
+                If Not IsNothing(dNewId) Then
+                    nAcctTaxPrimaryId = dNewId.ToString
                 Else
                     nAcctTaxPrimaryId = 0
                 End If
