@@ -36,7 +36,7 @@ Partial Module modQuickBooks
         Dim sSQL As String = ""
         Dim sListId As String = ""
         Dim dsCust As New DataSet
-        Dim bAdded As Boolean = False
+        Dim bFailed As Boolean = False
         Dim bUseTax As Boolean = False
         Dim sTaxRate As String = ""
         Dim sContactName As String = ""
@@ -177,7 +177,7 @@ Partial Module modQuickBooks
             customerResponse = customerResponseMsgSet.ResponseList.GetAt(0)
 
             If (customerResponse Is Nothing) Or (customerResponse.Type Is Nothing) Or (customerResponse.Detail Is Nothing) Then
-                bAdded = True
+                bFailed = True
                 sErrMsg = customerResponse.StatusMessage
             End If
 
@@ -211,7 +211,7 @@ Partial Module modQuickBooks
                 otherResponse = otherResponseMsgSet.ResponseList.GetAt(0)
 
                 If (otherResponse Is Nothing) Or (otherResponse.Type Is Nothing) Or (otherResponse.Detail Is Nothing) Then
-                    bAdded = True
+                    bFailed = True
                     sErrMsg = otherResponse.StatusMessage
                 End If
 
@@ -243,7 +243,7 @@ Partial Module modQuickBooks
                             "In order to add a valid Customer for the Invoice, you must delete the name in the 'Other Names' List." & vbCrLf & vbCrLf & _
                             "Then please try re-sending the Invoice over to QuickBooks." & vbCrLf & vbCrLf & _
                             "Thank you."
-                        bAdded = True
+                        bFailed = True
                         bProceed = False
                     End If
                 Else
@@ -337,7 +337,7 @@ Partial Module modQuickBooks
                 End Try
 
                 If (response Is Nothing) Or (response.Type Is Nothing) Or (response.Detail Is Nothing) Then
-                    bAdded = True
+                    bFailed = True
                     sErrMsg = response.StatusMessage
                 End If
 
@@ -348,19 +348,19 @@ Partial Module modQuickBooks
                     Else
                         sCust_ListId = ""
                     End If
-                    bAdded = False
+                    bFailed = False
                 Else
                     If response.StatusCode = 3100 Then
-                        bAdded = True
+                        bFailed = True
                     Else
-                        bAdded = True
+                        bFailed = True
                     End If
                 End If
             End If
 
-            ' bAdded is True after any failed response or an Other Names clash. The user is warned
+            ' bFailed is True after any failed response or an Other Names clash. The user is warned
             ' and sCust_ListId is cleared.
-            If bAdded Then
+            If bFailed Then
                 MessageBox.Show("Problem checking the Customer record in order to Add Invoice record - " & vbCrLf & sErrMsg, _
                     "QuickBooks - Customer Exists Error", MessageBoxButtons.OK, _
                         MessageBoxIcon.Warning)
