@@ -152,10 +152,10 @@ Partial Module modQuickBooks
     ''' back to tbEmployees. On return, sSalesRep_Name holds the rep's initial, not the full name.
     ''' </summary>
     Public Function QB_SalesRepExists(ByRef sSalesRep_ListId As String, ByRef sSalesRep_Name As String, ByVal nSalesRepId As Long, ByVal requestMsgSet As QBFC4Lib.IMsgSetRequest) As Boolean
-        Dim bTypeAdded As Boolean = False
+        Dim bSaveListId As Boolean = False
         Dim bProbl As Boolean = False
         Dim sSql As String = ""
-        Dim sOtherId As String = ""
+        Dim sEmployeeName As String = ""
         Dim sFind_ListId As String = ""
         Dim ds As New DataSet
         Dim sAlias As String = ""
@@ -180,7 +180,7 @@ Partial Module modQuickBooks
             If bResult Then
                 ' First and last name are joined by one space and cut to 30 characters, so a
                 ' 35-character full name loses its last 5.
-                sOtherId = Left(ds.Tables(0).Rows(0)("employee_firstname").ToString() & " " & ds.Tables(0).Rows(0)("employee_lastname").ToString(), 30)
+                sEmployeeName = Left(ds.Tables(0).Rows(0)("employee_firstname").ToString() & " " & ds.Tables(0).Rows(0)("employee_lastname").ToString(), 30)
                 ' The initials are the first letter of each name, so a first name starting with A
                 ' and a last name starting with L give "AL". Empty names give an empty alias.
                 sAlias = Left(ds.Tables(0).Rows(0)("employee_firstname").ToString(), 1) & Left(ds.Tables(0).Rows(0)("employee_lastname").ToString(), 1)
@@ -271,13 +271,13 @@ Partial Module modQuickBooks
                 ' The outputs are filled only when the first returned rep carries an EditSequence.
                 If (salesRepRetList.GetAt(0).EditSequence IsNot Nothing) Then
                     ' An empty sFind_ListId means the rep was found by initials and its ID is not
-                    ' stored yet. bTypeAdded triggers the write-back. A rep found by its stored ID
+                    ' stored yet. bSaveListId triggers the write-back. A rep found by its stored ID
                     ' is not written again.
                     If Len(sFind_ListId) = 0 Then
                         sFind_ListId = salesRepRetList.GetAt(0).ListID.GetValue().ToString()
-                        bTypeAdded = True
+                        bSaveListId = True
                     Else
-                        bTypeAdded = False
+                        bSaveListId = False
                     End If
                     sEditSequence = salesRepRetList.GetAt(0).EditSequence.GetValue().ToString()
                     '************************************************
@@ -330,11 +330,11 @@ Partial Module modQuickBooks
                     '***********************************************************************************
                     Dim salesRepAddRq As QBFC4Lib.ISalesRepAdd = requestMsgSet.AppendSalesRepAddRq
                     salesRepAddRq.SalesRepEntityRef.ListID.SetValue(sEmp_ListId.ToString())
-                    salesRepAddRq.SalesRepEntityRef.FullName.SetValue(sOtherId.ToString())
+                    salesRepAddRq.SalesRepEntityRef.FullName.SetValue(sEmployeeName.ToString())
                     ' The initials become the rep's Initial, so later lookups by initials can find
                     ' this rep.
                     salesRepAddRq.Initial.SetValue(sAlias.ToString())
-                    bTypeAdded = True
+                    bSaveListId = True
 
                     If (salesRepQueryRsp IsNot Nothing) Then
                         salesRepQueryRsp = Nothing
@@ -383,13 +383,13 @@ Partial Module modQuickBooks
                         bProbl = False
                     End If
                 Else
-                    bTypeAdded = False
+                    bSaveListId = False
                 End If
             End If
 
             ' The table is updated only for a new link that has a ListID. Single quotes are
             ' doubled so each value stays inside its SQL string literal.
-            If (Len(sSalesRep_ListId) > 0) And bTypeAdded Then
+            If (Len(sSalesRep_ListId) > 0) And bSaveListId Then
                 sSql = "UPDATE tbEmployees SET quickbooks_id = '" & sSalesRep_ListId.ToString().Replace("'", "''") & "',  quickbooks_name = '" & sSalesRep_Name.ToString().Replace("'", "''") & "',  quickbooks_shortname = '" & sShort.ToString().Replace("'", "''") & "',  quickbooks_type = '" & sTypeCode.ToString().Replace("'", "''") & "' WHERE employee_id = " & nSalesRepId.ToString
                 bResult = globalClass.GetDataAndUpdate(sSql, 0, "", "", False)
             End If
