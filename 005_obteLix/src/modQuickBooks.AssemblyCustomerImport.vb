@@ -29,7 +29,7 @@ Partial Module modQuickBooks
 
         Dim f As New frmStatus
         Dim j As Integer
-        Dim AssemblyId As Long
+        Dim nPageCount As Long
         vReturn = ""
 
         Dim vQuickBooks_Name As String
@@ -51,8 +51,8 @@ Partial Module modQuickBooks
 
         Try
             Dim response As QBFC4Lib.IResponse
-            Dim invoiceRet As QBFC4Lib.IItemInventoryAssemblyRet
-            Dim invoiceList As QBFC4Lib.IItemInventoryAssemblyRetList
+            Dim itemRet As QBFC4Lib.IItemInventoryAssemblyRet
+            Dim itemList As QBFC4Lib.IItemInventoryAssemblyRetList
 
             ' An absent or empty response list stops the batch with both flags set.
             If (msgSetResponse Is Nothing) Or (msgSetResponse.ResponseList Is Nothing) Or (msgSetResponse.ResponseList.Count <= 0) Then
@@ -95,7 +95,7 @@ Partial Module modQuickBooks
             ' A response of another type ends the sub with bDone and bError left as the caller
             ' passed them. The earlier checks set both.
             If (responseType = QBFC4Lib.ENResponseType.rtItemInventoryAssemblyQueryRs) And (returnedObjectType = QBFC4Lib.ENObjectType.otItemInventoryAssemblyRetList) Then
-                invoiceList = response.Detail
+                itemList = response.Detail
             Else
                 Exit Sub
             End If
@@ -110,10 +110,10 @@ Partial Module modQuickBooks
             nCounter = returnedCount
             nLocal_QuickBooks_RecCount = returnedCount
 
-            returnedCount = invoiceList.Count
-            ' AssemblyId is set to the number of records in this batch. It caps nCounter below and
+            returnedCount = itemList.Count
+            ' nPageCount is set to the number of records in this batch. It caps nCounter below and
             ' appears in the pack test further down.
-            AssemblyId = returnedCount
+            nPageCount = returnedCount
             ' A batch shorter than MAX_RETURNED is treated as the last one and sets bDone. A full
             ' batch leaves bDone as it was.
             If Not (returnedCount >= MAX_RETURNED) Then
@@ -122,8 +122,8 @@ Partial Module modQuickBooks
             ' nCounter is the batch size capped at 4: 10 records give 4, and 3 records give 3.
             ' When it reaches 0 the command, reader and connection are released, and it is reset
             ' at the top of the next record.
-            If AssemblyId < 4 Then
-                nCounter = CInt(AssemblyId)
+            If nPageCount < 4 Then
+                nCounter = CInt(nPageCount)
             Else
                 nCounter = 4
             End If
@@ -132,32 +132,32 @@ Partial Module modQuickBooks
             For i = 0 To (returnedCount - 1)
                 ' This pass only fills retCount, the total shown as "of N" in the status window.
                 ' Every non-null record is counted.
-                invoiceRet = invoiceList.GetAt(i)
-                If invoiceRet Is Nothing And invoiceRet.FullName Is Nothing And invoiceRet.ListID Is Nothing Then
+                itemRet = itemList.GetAt(i)
+                If itemRet Is Nothing And itemRet.FullName Is Nothing And itemRet.ListID Is Nothing Then
                     bDone = True
                     bError = True
                     Exit Sub
                 End If
 
-                Dim myCustomer As New QB_ItemClass
-                myCustomer.itemRet4 = invoiceRet
+                Dim myItem As New QB_ItemClass
+                myItem.itemRet4 = itemRet
 
-                If Not invoiceRet Is Nothing Then
+                If Not itemRet Is Nothing Then
                     retCount = retCount + 1
                 End If
             Next
 
             For i = 0 To (returnedCount - 1)
-                invoiceRet = invoiceList.GetAt(i)
-                If invoiceRet Is Nothing And invoiceRet.FullName Is Nothing And invoiceRet.ListID Is Nothing Then
+                itemRet = itemList.GetAt(i)
+                If itemRet Is Nothing And itemRet.FullName Is Nothing And itemRet.ListID Is Nothing Then
                     bDone = True
                     bError = True
                     Exit Sub
                 End If
 
                 If nCounter = 0 Then
-                    If AssemblyId < 4 Then
-                        nCounter = CInt(AssemblyId)
+                    If nPageCount < 4 Then
+                        nCounter = CInt(nPageCount)
                     Else
                         nCounter = 4
                     End If
@@ -194,12 +194,12 @@ Partial Module modQuickBooks
 
                 'Save Current Updating Stock Item Full Detail into Object'
                 Dim newItem_QBook4 As New QB_ItemClass
-                newItem_QBook4.FullName = invoiceRet.FullName.GetValue()
-                newItem_QBook4.ListID = invoiceRet.ListID.GetValue
+                newItem_QBook4.FullName = itemRet.FullName.GetValue()
+                newItem_QBook4.ListID = itemRet.ListID.GetValue
                 newItem_QBook4 = New QB_ItemClass
-                newItem_QBook4.itemRet4 = invoiceRet
+                newItem_QBook4.itemRet4 = itemRet
 
-                If Not invoiceRet Is Nothing Then
+                If Not itemRet Is Nothing Then
                     ' The status window is closed and recreated for every record, so it shows the
                     ' current name and its position, j of retCount.
                     If Not f Is Nothing Then
@@ -208,11 +208,11 @@ Partial Module modQuickBooks
                     End If
                     f = New frmStatus
                     With f
-                        .ShowMessage("Processing QuickBooks Inventory [Assembly] Item: " & vbCrLf & invoiceRet.Name.GetValue.ToString & vbCrLf & vbCrLf & "#" & j.ToString & " of " & retCount.ToString, False)
+                        .ShowMessage("Processing QuickBooks Inventory [Assembly] Item: " & vbCrLf & itemRet.Name.GetValue.ToString & vbCrLf & vbCrLf & "#" & j.ToString & " of " & retCount.ToString, False)
                     End With
 
                     'go to insert into local table
-                    vReturn = create_NewInventory_For_QuickBooks4(invoiceRet, nUserId)
+                    vReturn = create_NewInventory_For_QuickBooks4(itemRet, nUserId)
 
                     ' "Error!" is the failure marker returned by the insert routine. The remaining
                     ' records of the batch are skipped. lastFullName still names the previous
@@ -226,17 +226,17 @@ Partial Module modQuickBooks
 
                 ' Updated after each record, so after the loop it holds the FullName of the last
                 ' record handled in this batch.
-                lastFullName = invoiceRet.FullName.GetValue()
+                lastFullName = itemRet.FullName.GetValue()
 
                 vReturn = ""
                 nCounter = nCounter - 1
                 nLocal_QuickBooks_RecCount = nLocal_QuickBooks_RecCount - 1
-                If (nCounter = 0) Or nQuickBooks_RecCount = AssemblyId Then
+                If (nCounter = 0) Or nQuickBooks_RecCount = nPageCount Then
                     Try
                     Catch e As Exception
                     End Try
 
-                    If nQuickBooks_RecCount = AssemblyId Then
+                    If nQuickBooks_RecCount = nPageCount Then
                         loadingConnection = getADSReader(2, adsCmd, myReader, adsConn)
                         myReader.PackTable()
                     End If
@@ -320,7 +320,7 @@ gotDeposit2:
 
         Dim f As New frmStatus
         Dim j As Integer
-        Dim AssemblyId As Long
+        Dim nPageCount As Long
         vReturn = ""
 
         Dim vQuickBooks_Name As String
@@ -342,8 +342,8 @@ gotDeposit2:
 
         Try
             Dim response As QBFC4Lib.IResponse
-            Dim invoiceRet As QBFC4Lib.IItemOtherChargeRet
-            Dim invoiceList As QBFC4Lib.IItemOtherChargeRetList
+            Dim itemRet As QBFC4Lib.IItemOtherChargeRet
+            Dim itemList As QBFC4Lib.IItemOtherChargeRetList
 
             If (msgSetResponse Is Nothing) Or (msgSetResponse.ResponseList Is Nothing) Or (msgSetResponse.ResponseList.Count <= 0) Then
                 bDone = True
@@ -381,7 +381,7 @@ gotDeposit2:
             ' A response of another type ends the sub with bDone and bError left as the caller
             ' passed them.
             If (responseType = QBFC4Lib.ENResponseType.rtItemOtherChargeQueryRs) And (returnedObjectType = QBFC4Lib.ENObjectType.otItemOtherChargeRetList) Then
-                invoiceList = response.Detail
+                itemList = response.Detail
             Else
                 Exit Sub
             End If
@@ -394,47 +394,47 @@ gotDeposit2:
             nCounter = returnedCount
             nLocal_QuickBooks_RecCount = returnedCount
 
-            returnedCount = invoiceList.Count
-            AssemblyId = returnedCount
+            returnedCount = itemList.Count
+            nPageCount = returnedCount
             ' A batch shorter than MAX_RETURNED is treated as the last one and sets bDone.
             If Not (returnedCount >= MAX_RETURNED) Then
                 bDone = True
             End If
             ' nCounter is the batch size capped at 4, as in the assembly import.
-            If AssemblyId < 4 Then
-                nCounter = CInt(AssemblyId)
+            If nPageCount < 4 Then
+                nCounter = CInt(nPageCount)
             Else
                 nCounter = 4
             End If
 
             'Count the items that will be processed
             For i = 0 To (returnedCount - 1)
-                invoiceRet = invoiceList.GetAt(i)
-                If invoiceRet Is Nothing And invoiceRet.FullName Is Nothing And invoiceRet.ListID Is Nothing Then
+                itemRet = itemList.GetAt(i)
+                If itemRet Is Nothing And itemRet.FullName Is Nothing And itemRet.ListID Is Nothing Then
                     bDone = True
                     bError = True
                     Exit Sub
                 End If
 
-                Dim myCustomer As New QB_ItemClass
-                myCustomer.itemRet5 = invoiceRet
+                Dim myItem As New QB_ItemClass
+                myItem.itemRet5 = itemRet
 
-                If Not invoiceRet Is Nothing Then
+                If Not itemRet Is Nothing Then
                     retCount = retCount + 1
                 End If
             Next
 
             For i = 0 To (returnedCount - 1)
-                invoiceRet = invoiceList.GetAt(i)
-                If invoiceRet Is Nothing And invoiceRet.FullName Is Nothing And invoiceRet.ListID Is Nothing Then
+                itemRet = itemList.GetAt(i)
+                If itemRet Is Nothing And itemRet.FullName Is Nothing And itemRet.ListID Is Nothing Then
                     bDone = True
                     bError = True
                     Exit Sub
                 End If
 
                 If nCounter = 0 Then
-                    If AssemblyId < 4 Then
-                        nCounter = CInt(AssemblyId)
+                    If nPageCount < 4 Then
+                        nCounter = CInt(nPageCount)
                     Else
                         nCounter = 4
                     End If
@@ -467,23 +467,23 @@ gotDeposit2:
 
                 'Save Current Updating Stock Item Full Detail into Object'
                 Dim newItem_QBook5 As New QB_ItemClass
-                newItem_QBook5.FullName = invoiceRet.FullName.GetValue()
-                newItem_QBook5.ListID = invoiceRet.ListID.GetValue
+                newItem_QBook5.FullName = itemRet.FullName.GetValue()
+                newItem_QBook5.ListID = itemRet.ListID.GetValue
                 newItem_QBook5 = New QB_ItemClass
-                newItem_QBook5.itemRet5 = invoiceRet
+                newItem_QBook5.itemRet5 = itemRet
 
-                If Not invoiceRet Is Nothing Then
+                If Not itemRet Is Nothing Then
                     If Not f Is Nothing Then
                         f.Close()
                         f = Nothing
                     End If
                     f = New frmStatus
                     With f
-                        .ShowMessage("Processing QuickBooks Inventory [Other Charge] Item: " & vbCrLf & invoiceRet.Name.GetValue.ToString & vbCrLf & vbCrLf & "#" & j.ToString & " of " & retCount.ToString, False)
+                        .ShowMessage("Processing QuickBooks Inventory [Other Charge] Item: " & vbCrLf & itemRet.Name.GetValue.ToString & vbCrLf & vbCrLf & "#" & j.ToString & " of " & retCount.ToString, False)
                     End With
 
                     'go to insert into local table
-                    vReturn = create_NewInventory_For_QuickBooks5(invoiceRet, nUserId)
+                    vReturn = create_NewInventory_For_QuickBooks5(itemRet, nUserId)
 
                     ' On the failure marker the rest of the batch is skipped, and lastFullName
                     ' keeps the previous record's FullName.
@@ -494,17 +494,17 @@ gotDeposit2:
                     j = j + 1
                 End If
 
-                lastFullName = invoiceRet.FullName.GetValue()
+                lastFullName = itemRet.FullName.GetValue()
 
                 vReturn = ""
                 nCounter = nCounter - 1
                 nLocal_QuickBooks_RecCount = nLocal_QuickBooks_RecCount - 1
-                If (nCounter = 0) Or nQuickBooks_RecCount = AssemblyId Then
+                If (nCounter = 0) Or nQuickBooks_RecCount = nPageCount Then
                     Try
                     Catch e As Exception
                     End Try
 
-                    If nQuickBooks_RecCount = AssemblyId Then
+                    If nQuickBooks_RecCount = nPageCount Then
                         loadingConnection = getADSReader(2, adsCmd, myReader, adsConn)
                         myReader.PackTable()
                     End If
@@ -586,7 +586,7 @@ gotDeposit2:
         Dim f As New frmStatus
         Dim j As Integer
         j = 1
-        Dim CustomerId As Long
+        Dim nPageCount As Long
         vReturn = ""
 
         Dim nQuickBooks_RecCount As Integer
@@ -603,8 +603,8 @@ gotDeposit2:
 
         Try
             Dim response As QBFC4Lib.IResponse
-            Dim invoiceRet As QBFC4Lib.ICustomerRet
-            Dim invoiceList As QBFC4Lib.ICustomerRetList
+            Dim customerRet As QBFC4Lib.ICustomerRet
+            Dim customerList As QBFC4Lib.ICustomerRetList
 
             'Check the Response for an "error-type status code" before initializing our list
             If (msgSetResponse Is Nothing) Or (msgSetResponse.ResponseList Is Nothing) Or (msgSetResponse.ResponseList.Count <= 0) Then
@@ -640,7 +640,7 @@ gotDeposit2:
             returnedObjectType = response.Detail.Type.GetValue()
 
             If (responseType = QBFC4Lib.ENResponseType.rtCustomerQueryRs) And (returnedObjectType = QBFC4Lib.ENObjectType.otCustomerRetList) Then
-                invoiceList = response.Detail
+                customerList = response.Detail
             Else
                 ' Unlike the item imports, a response of another type here sets both flags.
                 bDone = True
@@ -657,25 +657,25 @@ gotDeposit2:
             nCounter = returnedCount
             nLocal_QuickBooks_RecCount = returnedCount
 
-            returnedCount = invoiceList.Count
-            CustomerId = returnedCount
+            returnedCount = customerList.Count
+            nPageCount = returnedCount
             ' A batch shorter than MAX_RETURNED is treated as the last one and sets bDone.
             If returnedCount < MAX_RETURNED Then
                 bDone = True
             End If
             ' nCounter is the batch size capped at 4: 2 customers give 2, and 50 give 4.
-            If CustomerId < 4 Then
-                nCounter = CInt(CustomerId)
+            If nPageCount < 4 Then
+                nCounter = CInt(nPageCount)
             Else
                 nCounter = 4
             End If
 
             'Count the top level customers that will be processed (the first one was already processed)
             For i = 0 To (returnedCount - 1)
-                invoiceRet = invoiceList.GetAt(i)
+                customerRet = customerList.GetAt(i)
                 ' Any record missing its FullName or ListID stops the whole batch with both flags
                 ' set.
-                If invoiceRet Is Nothing Or invoiceRet.FullName Is Nothing Or invoiceRet.ListID Is Nothing Then
+                If customerRet Is Nothing Or customerRet.FullName Is Nothing Or customerRet.ListID Is Nothing Then
                     bDone = True
                     bError = True
                     Exit Sub
@@ -684,26 +684,26 @@ gotDeposit2:
                 ' A page's first record is left out of the count as well as the import when it is
                 ' the customer the page starts from (lastFullName), already imported with the page
                 ' before, so "#j of retCount" covers only the new top-level customers.
-                If i <> 0 Or invoiceRet.FullName.GetValue() <> lastFullName Then
+                If i <> 0 Or customerRet.FullName.GetValue() <> lastFullName Then
                     myCustomer = New QB_CustomerClass
-                    myCustomer.customerRet = invoiceRet
-                    If invoiceRet.ParentRef Is Nothing Then
+                    myCustomer.customerRet = customerRet
+                    If customerRet.ParentRef Is Nothing Then
                         retCount = retCount + 1
                     End If
                 End If
             Next
 
             For i = 0 To (returnedCount - 1)
-                invoiceRet = invoiceList.GetAt(i)
-                If invoiceRet Is Nothing Or invoiceRet.FullName Is Nothing Or invoiceRet.ListID Is Nothing Then
+                customerRet = customerList.GetAt(i)
+                If customerRet Is Nothing Or customerRet.FullName Is Nothing Or customerRet.ListID Is Nothing Then
                     bDone = True
                     bError = True
                     Exit Sub
                 End If
 
                 If nCounter = 0 Then
-                    If CustomerId < 4 Then
-                        nCounter = CInt(CustomerId)
+                    If nPageCount < 4 Then
+                        nCounter = CInt(nPageCount)
                     Else
                         nCounter = 4
                     End If
@@ -737,13 +737,13 @@ gotDeposit2:
 
                 ' That first record still goes through gotDeposit, so lastFullName and both
                 ' counters advance for it.
-                If i = 0 And invoiceRet.FullName.GetValue() = lastFullName Then GoTo gotDeposit
+                If i = 0 And customerRet.FullName.GetValue() = lastFullName Then GoTo gotDeposit
 
                 myCustomer = New QB_CustomerClass
-                myCustomer.customerRet = invoiceRet
+                myCustomer.customerRet = customerRet
 
                 'Sub customers (jobs) are not imported
-                If Not (invoiceRet.ParentRef Is Nothing) Then GoTo gotDeposit
+                If Not (customerRet.ParentRef Is Nothing) Then GoTo gotDeposit
 
                 If Not f Is Nothing Then
                     f.Close()
@@ -751,11 +751,11 @@ gotDeposit2:
                 End If
                 f = New frmStatus
                 With f
-                    .ShowMessage("Processing QuickBooks Customer: " & vbCrLf & invoiceRet.Name.GetValue.ToString & vbCrLf & vbCrLf & "#" & j.ToString & " of " & retCount.ToString, False)
+                    .ShowMessage("Processing QuickBooks Customer: " & vbCrLf & customerRet.Name.GetValue.ToString & vbCrLf & vbCrLf & "#" & j.ToString & " of " & retCount.ToString, False)
                 End With
 
                 'go to insert into local table
-                vReturn = create_NewCustomer_For_QuickBooks(invoiceRet, nUserId, msgSetRequest)
+                vReturn = create_NewCustomer_For_QuickBooks(customerRet, nUserId, msgSetRequest)
 
                 ' On the failure marker the remaining customers are skipped, and lastFullName
                 ' keeps the previous record's FullName.
@@ -768,17 +768,17 @@ gotDeposit2:
 ' Skipped records (the page's starting customer and jobs) land here too, so lastFullName always names the last record
 ' read, imported or not.
 gotDeposit:
-                lastFullName = invoiceRet.FullName.GetValue()
+                lastFullName = customerRet.FullName.GetValue()
                 vReturn = ""
 
                 nCounter = nCounter - 1
                 nLocal_QuickBooks_RecCount = nLocal_QuickBooks_RecCount - 1
-                If (nCounter = 0) Or nQuickBooks_RecCount = CustomerId Then
+                If (nCounter = 0) Or nQuickBooks_RecCount = nPageCount Then
                     Try
                     Catch e As Exception
                     End Try
 
-                    If nQuickBooks_RecCount = CustomerId Then
+                    If nQuickBooks_RecCount = nPageCount Then
                         loadingConnection = getADSReader(1, adsCmd, myReader, adsConn)
                         myReader.PackTable()
                     End If
