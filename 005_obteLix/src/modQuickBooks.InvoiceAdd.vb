@@ -215,9 +215,9 @@ Partial Module modQuickBooks
             Dim sSubCat As String = ""
             nSubCat_Id = 0
             Dim sItemListId As String = ""
-            Dim sItemName As String = ""
+            Dim sParentListId As String = ""
             Dim sListId As String = ""
-            Dim sMSG As String = ""
+            Dim sFullName As String = ""
             sItemType = ""
             sItem = ""
             sQuantity = ""
@@ -230,7 +230,7 @@ Partial Module modQuickBooks
 
             ' Rows with a missing, NULL or zero inv_id are skipped and add no invoice line.
             For i = 0 To tmpDS_Inv.Tables(0).Rows.Count - 1
-                sItemName = ""
+                sParentListId = ""
 
                 'Need to loop all records here in the Invoice Detail
                 If Not tmpDS_Inv.Tables(0).Rows(i).Item("inv_id") Is Nothing Then
@@ -278,8 +278,8 @@ Partial Module modQuickBooks
 
                     ' Each detail row is resolved in three levels before its line is added:
                     ' category (level 1), subcategory (level 2), then the item itself (level 3).
-                    ' sItemName passes the ListID from the previous level into the next
-                    ' QB_ItemExists call as the parent. sMSG builds the colon-joined full name.
+                    ' sParentListId passes the ListID from the previous level into the next
+                    ' QB_ItemExists call as the parent. sFullName builds the colon-joined full name.
                     ' For example, category "Parts" and subcategory "Bolts" give "Parts:Bolts".
                     sSql = "SELECT * FROM refInventoryCategory WHERE id = " & nCat_Id.ToString
                     bExists = globalClass.GetDataIntoDataSet(sSql, "tbInv_Cat", rsItem, True)
@@ -293,21 +293,21 @@ Partial Module modQuickBooks
 
                         If Len(sInvCatListId) > 0 Then
                             sListId = sInvCatListId.ToString
-                            sMSG = sInvCat.ToString
+                            sFullName = sInvCat.ToString
                         Else
                             sListId = ""
-                            sMSG = ""
+                            sFullName = ""
                         End If
 
                         ' A failed check sets bERROR and leaves before DoRequests is called, so
                         ' nothing from this invoice reaches QuickBooks.
-                        bItem_Exists = QB_ItemExists(sItemName, sListId, sMSG, itemMsgSetRequest, CLng(rsItem.Tables(0).Rows(0).Item("id")), sItemType, sInvQuantity, sReorderLevel, sPrice, sDescription, 1)
+                        bItem_Exists = QB_ItemExists(sParentListId, sListId, sFullName, itemMsgSetRequest, CLng(rsItem.Tables(0).Rows(0).Item("id")), sItemType, sInvQuantity, sReorderLevel, sPrice, sDescription, 1)
                         If bItem_Exists = False Then
                             bERROR = True
                             Exit Sub
                         End If
                         ' The category's ListID becomes the parent for the subcategory check.
-                        sItemName = sListId
+                        sParentListId = sListId
 
                         If Not rsItem Is Nothing Then
                             rsItem = Nothing
@@ -328,23 +328,23 @@ Partial Module modQuickBooks
 
                             If Len(sInvSubCatListId) > 0 Then
                                 sListId = sInvSubCatListId.ToString
-                                ' When the category had no ListID, sMSG is still empty here, so
+                                ' When the category had no ListID, sFullName is still empty here, so
                                 ' the full name starts at the subcategory.
-                                If Len(sMSG) = 0 Then
-                                    sMSG = sSubCat.ToString
+                                If Len(sFullName) = 0 Then
+                                    sFullName = sSubCat.ToString
                                 Else
-                                    sMSG = sMSG & ":" & sSubCat
+                                    sFullName = sFullName & ":" & sSubCat
                                 End If
                             Else
                                 sListId = ""
-                                If Len(sMSG) = 0 Then
-                                    sMSG = ""
+                                If Len(sFullName) = 0 Then
+                                    sFullName = ""
                                 End If
                             End If
 
-                            bItem_Exists = QB_ItemExists(sItemName, sListId, sMSG, itemMsgSetRequest, CLng(rsItem.Tables(0).Rows(0).Item("id")), sItemType, sInvQuantity, sReorderLevel, sPrice, sDescription, 2)
+                            bItem_Exists = QB_ItemExists(sParentListId, sListId, sFullName, itemMsgSetRequest, CLng(rsItem.Tables(0).Rows(0).Item("id")), sItemType, sInvQuantity, sReorderLevel, sPrice, sDescription, 2)
                             ' The subcategory's ListID becomes the parent for the item check.
-                            sItemName = sListId
+                            sParentListId = sListId
                             If bItem_Exists = False Then
                                 bERROR = True
                                 Exit Sub
@@ -352,10 +352,10 @@ Partial Module modQuickBooks
                         End If
                     End If
 
-                    ' This level runs even when the category query finds nothing. sItemName was
+                    ' This level runs even when the category query finds nothing. sParentListId was
                     ' reset to empty at the top of the row, so the item is then checked without a
                     ' category parent.
-                    bItem_Exists = QB_ItemExists(sItemName, sListId, sMSG, itemMsgSetRequest, ntmpID, sItemType, sInvQuantity, sReorderLevel, sPrice, sDescription, 3)
+                    bItem_Exists = QB_ItemExists(sParentListId, sListId, sFullName, itemMsgSetRequest, ntmpID, sItemType, sInvQuantity, sReorderLevel, sPrice, sDescription, 3)
                     If bItem_Exists = False Then
                         bERROR = True
                         Exit Sub
