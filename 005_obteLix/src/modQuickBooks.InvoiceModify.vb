@@ -8,14 +8,14 @@ Partial Module modQuickBooks
     ''' raised to the caller.
     ''' </summary>
     Public Sub BuildInvoiceModRq(ByVal bERROR As Boolean, ByVal bINSERT As Boolean, ByVal sInv_InvoiceTxnId As String, ByVal sEditSeq As String, ByVal tmpDS_Inv As DataSet, ByVal invoiceMod As QBFC4Lib.IInvoiceMod, ByVal getInvoiceQuery As QBFC4Lib.IInvoiceRetList, ByVal nInvoiceId As Long, ByVal nCustId As Long, ByVal sSalesRep_Name As String, ByVal requestMsgSet As QBFC4Lib.IMsgSetRequest, ByVal sCust_ListId As String, ByVal sTerms_ListId As String, ByVal sShip_ListId As String, ByVal sSalesRep_ListId As String)
-        Dim x As QBFC4Lib.IMsgSetRequest
+        Dim itemMsgSetRequest As QBFC4Lib.IMsgSetRequest
 
         Try
             Dim bFound As Boolean = False
             Dim bIsError As Boolean = False
             Dim sSQL As String = ""
             Dim oRst As New DataSet
-            Dim sInvoiceNumber As String = ""
+            Dim sInvTxnId As String = ""
             Dim n As Integer = 0
 
             Dim i As Integer
@@ -297,7 +297,7 @@ Partial Module modQuickBooks
                     ' QB_ItemExists is called per level: 1 for the category, 2 for the
                     ' subcategory, 3 for the item itself. The list id resolved at one level is
                     ' passed as the first argument of the next.
-                    bItemExists = QB_ItemExists(sQB_Item_ListId, sQBiCat_ListId, sQBiCat_Name, x, CLng(oDs_item.Tables(0).Rows(0)("id")), sItem_Type, sDetQuantity, sDetReorder_Level, sDetPrice, sDetDescription, 1)
+                    bItemExists = QB_ItemExists(sQB_Item_ListId, sQBiCat_ListId, sQBiCat_Name, itemMsgSetRequest, CLng(oDs_item.Tables(0).Rows(0)("id")), sItem_Type, sDetQuantity, sDetReorder_Level, sDetPrice, sDetDescription, 1)
                     sQB_Item_ListId = sQBiCat_ListId
 
                     If Not oDs_item Is Nothing Then oDs_item = Nothing
@@ -320,13 +320,13 @@ Partial Module modQuickBooks
                         Else : sQBiCat_ListId = "" : sQBiCat_Name = ""
                         End If
 
-                        bItemExists = QB_ItemExists(sQB_Item_ListId, sQBiCat_ListId, sQBiCat_Name, x, CLng(oDs_item.Tables(0).Rows(0)("id")), sItem_Type, sDetQuantity, sDetReorder_Level, sDetPrice, sDetDescription, 2)
+                        bItemExists = QB_ItemExists(sQB_Item_ListId, sQBiCat_ListId, sQBiCat_Name, itemMsgSetRequest, CLng(oDs_item.Tables(0).Rows(0)("id")), sItem_Type, sDetQuantity, sDetReorder_Level, sDetPrice, sDetDescription, 2)
                         sQB_Item_ListId = sQBiCat_ListId
                     End If
                 End If
 
                 'Is this a good item to send?
-                bItemExists = QB_ItemExists(sQB_Item_ListId, sQBiCat_ListId, sQBiCat_Name, x, nInvId, sItem_Type, sDetQuantity, sDetReorder_Level, sDetPrice, sDetDescription, 3)
+                bItemExists = QB_ItemExists(sQB_Item_ListId, sQBiCat_ListId, sQBiCat_Name, itemMsgSetRequest, nInvId, sItem_Type, sDetQuantity, sDetReorder_Level, sDetPrice, sDetDescription, 3)
 
                 If bItemExists = True Then
                     sLineID = ""
@@ -444,15 +444,15 @@ Partial Module modQuickBooks
                 invoiceRet = CType(response.Detail, QBFC4Lib.IInvoiceRet)
 
                 If Not invoiceRet.TxnID Is Nothing Then
-                    sInvoiceNumber = invoiceRet.TxnID.GetValue().ToString
+                    sInvTxnId = invoiceRet.TxnID.GetValue().ToString
                 Else
-                    sInvoiceNumber = ""
+                    sInvTxnId = ""
                 End If
 
                 ' The returned TxnID is written back only when bINSERT is set. Single quotes are
                 ' doubled for the SQL literal, e.g. O'Brien becomes O''Brien.
-                If Len(sInvoiceNumber) > 0 And bINSERT Then
-                    sSQL = "UPDATE tbInvoices SET quickbooks_id = '" & Replace(sInvoiceNumber.ToString, "'", "''") & _
+                If Len(sInvTxnId) > 0 And bINSERT Then
+                    sSQL = "UPDATE tbInvoices SET quickbooks_id = '" & Replace(sInvTxnId.ToString, "'", "''") & _
                         "' WHERE id = " & nInvoiceId.ToString
 
                     bFound = globalClass.GetDataAndUpdate(sSQL, 0, "", "", False)    'Now set invoice txnId to table
@@ -465,7 +465,7 @@ Partial Module modQuickBooks
 
             If bERROR = True Then
                 MessageBox.Show("Problem adding Invoice record.", "QuickBooks - Adding Invoice Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-                sInvoiceNumber = ""
+                sInvTxnId = ""
                 Exit Sub
             End If
 
