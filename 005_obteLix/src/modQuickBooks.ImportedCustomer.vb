@@ -35,7 +35,7 @@ Partial Module modQuickBooks
         Dim strStaxPct As String
         Try
 
-            '#2.9 EmplyoeeId
+            ' Employee id
             tmpEmpId = nUserId.ToString
 
 
@@ -48,7 +48,7 @@ Partial Module modQuickBooks
                 strListId = ""
             End If
 
-            '#2 Get values from Contact
+            ' Get values from the contact
             Try
                 With tmpContact
                     If Not .FirstName Is Nothing Then
@@ -116,7 +116,7 @@ Partial Module modQuickBooks
 
             ' Address3 & 4
             Try
-                Dim strAddr3 As String = ""
+                Dim strAddr4 As String = ""
                 If Not tmpContact.BillAddress.Addr3 Is Nothing Then
                     With tmpContact.BillAddress
                         tmpBillAddr3 = .Addr3.GetValue.ToString
@@ -127,15 +127,15 @@ Partial Module modQuickBooks
 
                 If Not (tmpContact.BillAddress.Addr4 Is Nothing) Then
                     With tmpContact.BillAddress
-                        strAddr3 = .Addr4.GetValue.ToString
+                        strAddr4 = .Addr4.GetValue.ToString
                     End With
                 Else
 
-                    strAddr3 = ""
+                    strAddr4 = ""
                 End If
 
-                If Len(strAddr3) > 0 Then
-                    tmpBillAddr3 += " " & strAddr3
+                If Len(strAddr4) > 0 Then
+                    tmpBillAddr3 += " " & strAddr4
                 End If
 
                 'Trim, truncate & validate
