@@ -19,7 +19,7 @@ Partial Module modQuickBooks
     Public Function OpenConnectionBeginSession(ByRef msgSetRequest As IMsgSetRequest) As Boolean
         OpenConnectionBeginSession = False
 
-        Dim booVersion21 As Boolean
+        Dim bVersionFound As Boolean
         Dim sVersionList() As String
         Dim lLoop As Long
 
@@ -44,25 +44,25 @@ Partial Module modQuickBooks
         sVersionList = qbSessionManager.QBXMLVersionsForSession
 
 
-        booVersion21 = False
+        bVersionFound = False
 
         ' Each match overwrites msgSetRequest, so whichever supported version comes last in the
         ' list is the one used.
         For lLoop = LBound(sVersionList) To UBound(sVersionList)
             If sVersionList(lLoop) = "4.0" Then
-                booVersion21 = True
+                bVersionFound = True
                 ' The country is fixed at "US" and the version numbers follow the matched string.
                 msgSetRequest = qbSessionManager.CreateMsgSetRequest("US", 4, 0)
             ElseIf sVersionList(lLoop) = "3.0" Then
-                booVersion21 = True
+                bVersionFound = True
                 msgSetRequest = qbSessionManager.CreateMsgSetRequest("US", 3, 0)
             ElseIf sVersionList(lLoop) = "2.1" Then
-                booVersion21 = True
+                bVersionFound = True
                 msgSetRequest = qbSessionManager.CreateMsgSetRequest("US", 2, 1)
             End If
         Next
 
-        If Not booVersion21 Then
+        If Not bVersionFound Then
             MsgBox("This program only runs against QuickBooks installations " & _
             "which support the 3.0 qbXML specification and above.  Your " & _
             "version of QuickBooks does not support qbXML 3.0 and above")
