@@ -179,11 +179,11 @@ Partial Public Class TScheduler
 
             ' ThreadStart takes no argument, so the task travels to the new thread inside this
             ' wrapper.
-            Dim refConst As New ThreadWithParameter()
-            refConst.RefConst = t
-            refConst.WorkProc = New ThreadWithParameter.ThreadProc(AddressOf StartTask)
+            Dim oStarter As New ThreadWithParameter()
+            oStarter.RefConst = t
+            oStarter.WorkProc = New ThreadWithParameter.ThreadProc(AddressOf StartTask)
 
-            Dim thread As New Threading.Thread(New Threading.ThreadStart(AddressOf refConst.StartPoint))
+            Dim thread As New Threading.Thread(New Threading.ThreadStart(AddressOf oStarter.StartPoint))
             thread.Name = t.Name
 
             ' The instance is registered before Start so that IsTaskRunning already sees the task,
