@@ -20,7 +20,6 @@ Public Class QB_CustomerClass
     End Property
 
     Public Overrides Function ToString() As String
-        Dim customer As String = m_customerRet.FullName.GetValue()
-        Return customer
+        Return m_customerRet.FullName.GetValue()
     End Function
 End Class

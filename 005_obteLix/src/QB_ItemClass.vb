@@ -24,8 +24,7 @@ Public Class QB_ItemClass
         End Set
     End Property
     Public Overrides Function ToString() As String
-        Dim item As String = m_sFullName
-        Return item
+        Return m_sFullName
     End Function
     Public Property itemRet() As QBFC4Lib.IItemInventoryRet
         Get
