@@ -7,7 +7,7 @@ Imports System.IO
 Partial Public Class frmAdminSettings
     Inherits System.Windows.Forms.Form
 
-    Private Sub Button9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClose.Click
+    Private Sub cmdClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClose.Click
         Me.Close()
     End Sub
 
