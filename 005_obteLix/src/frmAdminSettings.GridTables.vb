@@ -17,7 +17,7 @@ Partial Public Class frmAdminSettings
   ''' picks the table and column that hold references. For example, deleting inventory status 3 is
   ''' refused while any tbInventory row has [status] = 3.
   ''' </summary>
-  Private Function ApplyRowFilter(ByVal ItemID As Integer, ByRef ErrMsg As String, Optional ByVal item2 As String = "") As Boolean
+  Private Function IsLookupRowInUse(ByVal ItemID As Integer, ByRef ErrMsg As String, Optional ByVal item2 As String = "") As Boolean
 
     Dim tmp_ds As New DataSet
     Dim sTable2, sCommand2 As String
@@ -100,9 +100,9 @@ Partial Public Class frmAdminSettings
         If CDbl(sLookup_itemValue) = 11 Then
           ' A deleted row has only its Original version, so the key and the state text must be
           ' read from it. Column 0 is passed as the Id and column 1 as the state text.
-          isrowInUse = ApplyRowFilter(e.Row(0, DataRowVersion.Original), strErrorMsg, e.Row(1, DataRowVersion.Original))
+          isrowInUse = IsLookupRowInUse(e.Row(0, DataRowVersion.Original), strErrorMsg, e.Row(1, DataRowVersion.Original))
         Else
-          isrowInUse = ApplyRowFilter(e.Row(0, DataRowVersion.Original), strErrorMsg)
+          isrowInUse = IsLookupRowInUse(e.Row(0, DataRowVersion.Original), strErrorMsg)
         End If
       Else
         Exit Sub
@@ -111,7 +111,7 @@ Partial Public Class frmAdminSettings
       If isrowInUse = True Then
         'NOTE, set skip current row to true so any other updates/deletes/inserts go through
         e.Status = UpdateStatus.SkipCurrentRow
-        ' ApplyRowFilter never fills strErrorMsg, so this default text is what the user sees.
+        ' IsLookupRowInUse never fills strErrorMsg, so this default text is what the user sees.
         If Len(strErrorMsg) = 0 Then strErrorMsg = "Cannot delete row with reference data that is already being used in the system."
         Dim msgResult As DialogResult = MessageBox.Show(strErrorMsg, "Admin Settings - Lookup data cannot be deleted", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Exit Sub
@@ -331,7 +331,7 @@ Partial Public Class frmAdminSettings
 
         Call BuildTableStyle("Quote Status Codes", idxsDisplay, idxsColumn, dsLookup)
 
-      ' Lists 16 to 19 have no case in ApplyRowFilter, so their rows fall to Case Else and
+      ' Lists 16 to 19 have no case in IsLookupRowInUse, so their rows fall to Case Else and
       ' cannot be deleted.
       Case 16 'employees
         idxsDisplay = New String() {"Id", "[Initials]", "[First Name]", "[Last Name]", "[Active]"}
