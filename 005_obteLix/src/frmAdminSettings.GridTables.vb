@@ -90,7 +90,7 @@ Partial Public Class frmAdminSettings
 
 
   End Function
-  Private Sub adsDA2_RowUpdating(ByVal sender As Object, ByVal e As Advantage.Data.Provider.AdsRowUpdatingEventArgs)
+  Private Sub daLookup_RowUpdating(ByVal sender As Object, ByVal e As Advantage.Data.Provider.AdsRowUpdatingEventArgs)
     Dim isrowInUse As Boolean
     Dim strErrorMsg As String
     Try
@@ -265,7 +265,7 @@ Partial Public Class frmAdminSettings
       If Not dataset1 Is Nothing Then
         ' The handler is attached only while Update runs and is removed in Finally, so the
         ' in-use check applies only to saves made here.
-        AddHandler daLookup.RowUpdating, AddressOf adsDA2_RowUpdating
+        AddHandler daLookup.RowUpdating, AddressOf daLookup_RowUpdating
         recordUpdate = daLookup.Update(dataset1, sLookup_itemText)
       End If
 
@@ -281,7 +281,7 @@ Partial Public Class frmAdminSettings
       moveForward = False
       skeyid = ""
       strsql = ""
-      RemoveHandler daLookup.RowUpdating, AddressOf adsDA2_RowUpdating
+      RemoveHandler daLookup.RowUpdating, AddressOf daLookup_RowUpdating
       dataset1 = Nothing
       ' Runs even after a failed Update. Whenever Set_Dynamic_SQL returns True the grid is rebuilt
       ' from the database, so skipped deletes reappear and unsaved edits are discarded.
