@@ -435,19 +435,19 @@ Partial Public Class frmAdminSettings
     End Sub
 
     Private Sub pictEmailProfileEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pictEmailProfileEdit.Click
-        Dim intOrderOp As Integer
-        Dim sOrderOp As String = ""
-        intOrderOp = 0
+        Dim nProfileId As Integer
+        Dim sProfileDesc As String = ""
+        nProfileId = 0
 
         Try
-            sOrderOp = cboEmailProfiles.Text.ToString
-            Select Case sOrderOp
+            sProfileDesc = cboEmailProfiles.Text.ToString
+            Select Case sProfileDesc
                 ' An empty profile name falls out of the Select to the message below. Every other
                 ' path leaves through Exit Sub first.
                 Case ""
 
                 Case Else
-                    intOrderOp = cboEmailProfiles.SelectedValue
+                    nProfileId = cboEmailProfiles.SelectedValue
 
                     txtPOP.Enabled = True
                     txtSMTP.Enabled = True
