@@ -381,7 +381,6 @@ Partial Public Class frmAdminSettings
         Try
 
             With Me
-                Dim sValue As Boolean
 
                 txtPOP.Text = ""
                 txtSMTP.Text = ""
@@ -395,11 +394,9 @@ Partial Public Class frmAdminSettings
                 cboEmailProfiles.Tag = 0
                 cboEmailProfiles.Text = ""
 
-                sValue = True
-
                 ' All fields are enabled for a new profile, including the POP3 fields, whatever
                 ' the Outlook option is.
-                txtPOP.Enabled = sValue
+                txtPOP.Enabled = True
                 txtSMTP.Enabled = True
                 txtEmailUser.Enabled = True
                 txtEmailPassword.Enabled = True
