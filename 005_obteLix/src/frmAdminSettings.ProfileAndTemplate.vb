@@ -140,7 +140,7 @@ Partial Public Class frmAdminSettings
     End Sub
 
     Private Sub cboEmailProfiles_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboEmailProfiles.SelectedValueChanged
-        Dim bLicenseOK As Boolean = False
+        Dim bProfileFound As Boolean = False
         Dim ds As New DataSet
         Dim n As Integer = 0
         Dim i As Integer = 0
@@ -152,8 +152,8 @@ Partial Public Class frmAdminSettings
             i = CInt(sUserId)
             'choose a profile to change  data and config
             sSQL = "SELECT TOP 1 t1.*  FROM zOptions t1 WHERE t1.user_id = " & i & " AND t1.profile_desc = '" & Trim(Replace(cboEmailProfiles.Text.ToString, "'", "''")) & "'"
-            bLicenseOK = GetDataIntoDataSet(sSQL, "tbzOptions", ds, True)
-            If bLicenseOK = True Then
+            bProfileFound = GetDataIntoDataSet(sSQL, "tbzOptions", ds, True)
+            If bProfileFound = True Then
                 If ds.Tables(0).Rows.Count > 0 Then
                     For n = 0 To ds.Tables(0).Rows.Count - 1
                         txtPOP.Text = ds.Tables(0).Rows(n).Item("email_POP").ToString
