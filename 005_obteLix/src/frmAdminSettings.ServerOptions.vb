@@ -32,15 +32,15 @@ Partial Public Class frmAdminSettings
 
     Private Sub cmdEmailTest_Click(sender As Object, e As EventArgs) Handles cmdEmailTest.Click
         Dim boolTestSuccess As Boolean = Nothing
-        Dim tmpBool As Boolean = Nothing
-        Dim tmpBool2 As Boolean = Nothing
+        Dim bHasSmtpUser As Boolean = Nothing
+        Dim bHasSmtpPassword As Boolean = Nothing
 
         Dim oMailman As New Chilkat.MailMan
         Dim oEmail As New Chilkat.Email
 
         boolTestSuccess = False
-        tmpBool = False
-        tmpBool2 = False
+        bHasSmtpUser = False
+        bHasSmtpPassword = False
 
         Try
             Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
@@ -55,32 +55,32 @@ Partial Public Class frmAdminSettings
 
             If Not txtEmailUser.Text Is Nothing Then
                 If Len(txtEmailUser.Text) = 0 Then
-                    tmpBool = False
+                    bHasSmtpUser = False
                 Else
-                    tmpBool = True
+                    bHasSmtpUser = True
                 End If
             Else
-                tmpBool = False
+                bHasSmtpUser = False
             End If
 
             If Not txtEmailPassword.Text Is Nothing Then
                 If Len(txtEmailPassword.Text) = 0 Then
-                    tmpBool2 = False
+                    bHasSmtpPassword = False
                 Else
-                    tmpBool2 = True
+                    bHasSmtpPassword = True
                 End If
             Else
-                tmpBool2 = False
+                bHasSmtpPassword = False
             End If
 
-            If tmpBool = False Then
+            If bHasSmtpUser = False Then
                 MessageBox.Show("The SMTP user name cannot be blank.  Please enter SMTP user and try again." _
                                 & vbNewLine & vbNewLine & "Please recheck your settings.", "Admin SMTP User {1101} - Cannot be empty", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 txtEmailUser.Select()
                 Exit Sub
             End If
 
-            If tmpBool2 = False Then
+            If bHasSmtpPassword = False Then
                 MessageBox.Show("The SMTP password cannot be blank.  Please enter SMTP password and try again." _
                                 & vbNewLine & vbNewLine & "Please recheck your settings.", "Admin SMTP password {1102} - Cannot be empty", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 txtEmailPassword.Select()
