@@ -164,7 +164,7 @@ Partial Public Class frmInbox
             End Select
 
             ' A size of zero shows as a blank cell rather than "0".
-            Select Case CType(olMail.Size, Integer)
+            Select Case olMail.Size
                 Case 0
                     drRow("Size") = ""
                 Case Else
@@ -210,7 +210,7 @@ Partial Public Class frmInbox
         ' The row's table must have the columns Name, Company, Bus. Phone, Mobile Phone, Home
         ' Phone, Email, EntryID and bNEW, or the first missing one ends the fill with Nothing.
         Try
-            With CType(olContact, Outlook.ContactItem)
+            With olContact
                 If .FullName Is Nothing Then
                     drRow.Item("Name") = ""
                 Else
@@ -533,7 +533,7 @@ lblBypassNoSender:
                         ' EmailDate is converted to local time and written in the culture's full
                         ' date and time format. This differs from the short format used for
                         ' Outlook mail.
-                        .Item("Received") = CDate(CDate(popEmail.EmailDate).ToLocalTime).ToString
+                        .Item("Received") = popEmail.EmailDate.ToLocalTime.ToString
                     End With
             End Select
 
