@@ -67,7 +67,7 @@ Partial Public Class frmInbox
                 lstViewInbox.Columns.Add("From", 150, HorizontalAlignment.Left)
                 lstViewInbox.Columns.Add("Subject", 300, HorizontalAlignment.Left)
                 lstViewInbox.Columns.Add("Received", 150, HorizontalAlignment.Left)
-                Dim colSenderHeader As ColumnHeader = lstViewInbox.Columns.Add("Size", 75, HorizontalAlignment.Left)
+                lstViewInbox.Columns.Add("Size", 75, HorizontalAlignment.Left)
             End If
 
         Catch ex As Exception
@@ -109,7 +109,7 @@ Partial Public Class frmInbox
                 dtTasks.Columns.Add("% Complete", GetType(System.String))
                 ' EntryID and bNEW are stored in the table but not shown in the list. LoadTaskList
                 ' uses them for the item Tag and for bold text.
-                Dim col As DataColumn = dtTasks.Columns.Add("EntryID", GetType(System.String))
+                dtTasks.Columns.Add("EntryID", GetType(System.String))
                 dtTasks.Columns.Add("bNEW", GetType(System.String))
             End If
 
