@@ -374,7 +374,7 @@ Partial Public Class frmInbox
                         filterSpliterArray = sX.Split(vbTab)
 
                         dRow = dt.NewRow
-                        dRow = subAddItemToOutlookListArray(dRow, filterSpliterArray, filterSpliterArray(0), "0")
+                        dRow = FillFlagsLineRow(dRow, filterSpliterArray, filterSpliterArray(0), "0")
 
                         If dRow IsNot Nothing Then
                             dt.Rows.Add(dRow)

@@ -16,49 +16,49 @@ Partial Public Class frmInbox
 #Region "Functions"
 
     ''' <summary>
-    ''' Copies fields 1 to 6 of objOutlookItem into drInbox; element 0 is never read. The array
+    ''' Copies fields 1 to 6 of fields into drInbox; element 0 is never read. The array
     ''' needs at least 7 elements. A short array or a Nothing element throws, and the function then
     ''' returns Nothing, possibly with drInbox already part filled, so callers must check for
     ''' Nothing.
     ''' </summary>
-    Private Function subAddItemToOutlookListArray(ByVal drInbox As DataRow, ByVal objOutlookItem() As String, ByVal strFileName As String, ByVal strIsNew As String) As DataRow
+    Private Function FillFlagsLineRow(ByVal drInbox As DataRow, ByVal fields() As String, ByVal strFileName As String, ByVal strIsNew As String) As DataRow
 
         'Add new item to arraylist passed in - default state in VBPP forms are not thread safe ... so use 'drInbox' to pass values!
 
         Try
 
             '"From"
-            If objOutlookItem(1).Length = 0 Then
+            If fields(1).Length = 0 Then
                 drInbox.Item("From") = ""                                                       'just set to empty if length is zero
             Else
-                drInbox.Item("From") = objOutlookItem(1).ToString
+                drInbox.Item("From") = fields(1).ToString
             End If
 
             '"Subject" line
-            If objOutlookItem(2).Length = 0 Then                                                'Then just set to empty if length is zero
+            If fields(2).Length = 0 Then                                                        'Then just set to empty if length is zero
                 drInbox.Item("Subject") = ""
             Else
-                drInbox.Item("Subject") = objOutlookItem(2).ToString
+                drInbox.Item("Subject") = fields(2).ToString
             End If
 
             'Received Date
-            If Len(objOutlookItem(3).ToString) = 0 Then
+            If Len(fields(3).ToString) = 0 Then
                 drInbox.Item("Received") = ""
             Else
-                drInbox.Item("Received") = objOutlookItem(3).ToString
+                drInbox.Item("Received") = fields(3).ToString
             End If
 
-            If objOutlookItem(4).Length = 0 Then
+            If fields(4).Length = 0 Then
                 drInbox.Item("Size") = ""
             Else
-                drInbox.Item("Size") = objOutlookItem(4).ToString
+                drInbox.Item("Size") = fields(4).ToString
             End If
 
             drInbox.Item("FileName") = strFileName.ToString
 
             ' Only an exact "Y" counts as an attachment; "y", "Yes" or an empty value all store
             ' "N".
-            If objOutlookItem(5).ToString = "Y" Then
+            If fields(5).ToString = "Y" Then
                 drInbox.Item("bATTACH") = "Y"
             Else
                 drInbox.Item("bATTACH") = "N"
@@ -66,7 +66,7 @@ Partial Public Class frmInbox
 
             ' A "1" from the item always wins; any other value falls back to strIsNew, so the
             ' caller's flag only matters for items not already marked new.
-            If objOutlookItem(6).ToString = "1" Then
+            If fields(6).ToString = "1" Then
                 drInbox.Item("bNEW") = "1"
             Else
                 drInbox.Item("bNEW") = strIsNew.ToString
