@@ -417,7 +417,7 @@ Partial Public Class frmInbox
 
   End Sub
 
-  Private Sub btnInboxRefresh_Click(ByVal sender As Object, ByVal e As C1.Win.C1Command.ClickEventArgs) Handles C1Command9.Click
+  Private Sub btnInboxAttachToCustomer_Click(ByVal sender As Object, ByVal e As C1.Win.C1Command.ClickEventArgs) Handles C1Command9.Click
     Try
       goAttachTo_Customer()
     Catch ex As Exception
