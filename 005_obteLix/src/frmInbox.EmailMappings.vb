@@ -33,7 +33,7 @@ Partial Public Class frmInbox
     Dim sMess As String
     Dim sReceivedTime As String
     Dim sEntryID As String
-    Dim sSenderName As String
+    Dim sSubject As String
     Dim sField4 As String
 
     Dim lvis As ListView.SelectedListViewItemCollection
@@ -61,7 +61,7 @@ Partial Public Class frmInbox
     Dim objItem As Outlook.MailItem
 
     sEntryID = ""
-    sSenderName = ""
+    sSubject = ""
     sReceivedTime = ""
     ssql = ""
     sField4 = ""
@@ -129,7 +129,7 @@ Partial Public Class frmInbox
 
         sEntryID = lvis.Item(nItem).Tag.ToString()
 
-        sSenderName = lvis.Item(nItem).SubItems(1).Text.ToString()
+        sSubject = lvis.Item(nItem).SubItems(1).Text.ToString()
 
         sReceivedTime = lvis.Item(nItem).SubItems(2).Text.ToString()
 
@@ -383,7 +383,7 @@ Partial Public Class frmInbox
 
         Else
 
-          dlgResult = System.Windows.Forms.MessageBox.Show("Error retreiving email to Create New Customer - " & vbCrLf & "Email Subject: " & sSenderName.ToString() & vbCrLf & "Date: " & sReceivedTime.ToString() & vbCrLf & vbCrLf & "Please try again.", "Inbox - Create New Customer {1002}", MessageBoxButtons.OK, MessageBoxIcon.Information)
+          dlgResult = System.Windows.Forms.MessageBox.Show("Error retreiving email to Create New Customer - " & vbCrLf & "Email Subject: " & sSubject.ToString() & vbCrLf & "Date: " & sReceivedTime.ToString() & vbCrLf & vbCrLf & "Please try again.", "Inbox - Create New Customer {1002}", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
         End If
 
