@@ -474,7 +474,7 @@ Partial Public Class frmInbox
         Dim i As Boolean
         Dim n As Integer
         Dim nnR As ListViewItem
-        Dim hh66 As Font
+        Dim boldFont As Font
         Dim ex As Exception
 
         i = False
@@ -488,16 +488,16 @@ Partial Public Class frmInbox
                 Me.lstViewInbox.Items.AddRange(New ListViewItem() {nnR})
 
                 ' A new bold font is built for every row and used only when bNEW is "1".
-                hh66 = New Font(Me.lstViewInbox.Font, FontStyle.Bold)
+                boldFont = New Font(Me.lstViewInbox.Font, FontStyle.Bold)
 
                 ' A DBNull bNEW makes this comparison throw. The Catch below swallows it, so the
                 ' remaining rows are not listed.
                 If dt.Rows(n).Item("bNEW") = "1" Then
-                    nnR.Font = hh66
+                    nnR.Font = boldFont
                 End If
 
-                If hh66 IsNot Nothing Then
-                    hh66 = Nothing
+                If boldFont IsNot Nothing Then
+                    boldFont = Nothing
                 End If
 
                 If IsDBNull(dt.Rows(n).Item("bATTACH")) = False Then
@@ -527,7 +527,7 @@ Partial Public Class frmInbox
     Private Sub setAddressData(ByVal dt As DataTable)
         Dim n As Integer
         Dim nnR As ListViewItem
-        Dim hh66 As Font
+        Dim boldFont As Font
         Dim ex As Exception
 
         Try
@@ -543,14 +543,14 @@ Partial Public Class frmInbox
 
                 Me.lstViewInbox.Items.AddRange(New ListViewItem() {nnR})
 
-                hh66 = New Font(Me.lstViewInbox.Font, FontStyle.Bold)
+                boldFont = New Font(Me.lstViewInbox.Font, FontStyle.Bold)
 
                 If dt.Rows(n).Item("bNEW") = "1" Then
-                    nnR.Font = hh66
+                    nnR.Font = boldFont
                 End If
 
-                If hh66 IsNot Nothing Then
-                    hh66 = Nothing
+                If boldFont IsNot Nothing Then
+                    boldFont = Nothing
                 End If
             Next
         Catch ex1 As System.Exception
@@ -565,7 +565,7 @@ Partial Public Class frmInbox
     Private Sub setCalendarData(ByVal dt As DataTable)
         Dim n As Integer
         Dim nnR As ListViewItem
-        Dim hh66 As Font
+        Dim boldFont As Font
         Dim ex As Exception
 
         Try
@@ -580,14 +580,14 @@ Partial Public Class frmInbox
 
                 Me.lstViewInbox.Items.AddRange(New ListViewItem() {nnR})
 
-                hh66 = New Font(Me.lstViewInbox.Font, FontStyle.Bold)
+                boldFont = New Font(Me.lstViewInbox.Font, FontStyle.Bold)
 
                 If dt.Rows(n).Item("bNEW") = "1" Then
-                    nnR.Font = hh66
+                    nnR.Font = boldFont
                 End If
 
-                If hh66 IsNot Nothing Then
-                    hh66 = Nothing
+                If boldFont IsNot Nothing Then
+                    boldFont = Nothing
                 End If
             Next
             Me.lstViewInbox.Sorting = SortOrder.Descending
