@@ -471,13 +471,13 @@ Partial Public Class frmInbox
     ''' including DBNull, selects 11.
     ''' </summary>
     Private Sub setTheData(ByVal dt As DataTable)
-        Dim i As Boolean
+        Dim bHasAttachment As Boolean
         Dim n As Integer
         Dim nnR As ListViewItem
         Dim boldFont As Font
         Dim ex As Exception
 
-        i = False
+        bHasAttachment = False
         Try
             For n = 0 To dt.Rows.Count - 1
                 nnR = New ListViewItem(dt.Rows(n).Item("From").ToString, 0)
@@ -502,15 +502,15 @@ Partial Public Class frmInbox
 
                 If IsDBNull(dt.Rows(n).Item("bATTACH")) = False Then
                     If dt.Rows(n).Item("bATTACH") = "Y" Then
-                        i = True
+                        bHasAttachment = True
                     Else
-                        i = False
+                        bHasAttachment = False
                     End If
                 Else
-                    i = False
+                    bHasAttachment = False
                 End If
 
-                If i = True Then
+                If bHasAttachment = True Then
                     nnR.ImageIndex = 10
                 Else
                     nnR.ImageIndex = 11
