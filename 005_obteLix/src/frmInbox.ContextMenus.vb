@@ -144,7 +144,7 @@ Partial Public Class frmInbox
 
     Private Sub OpenItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem3.Click
         Try
-            LoadListView("")
+            OpenSelectedEmail("")
         Catch ex As Exception
             ' do nothing
         End Try
@@ -152,7 +152,7 @@ Partial Public Class frmInbox
 
     Private Sub ViewOutlookItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem6.Click
         Try
-            LoadListView("")
+            OpenSelectedEmail("")
         Catch ex As Exception
             MessageBox.Show("Problem opening item from Outlook - " & ex.Message.ToString & vbCrLf & vbCrLf & "Please try again or contact Support.", "Outlook - View item in SING", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try

@@ -356,7 +356,7 @@ Partial Public Class frmInbox
     ''' "FORWARD" forwards it. In local mode the item Tag is the .eml file path. In Outlook mode it
     ''' is handed to OpenOutlookEmail with the active tree path.
     ''' </summary>
-    Private Sub LoadListView(Optional ByVal sFLAG As String = "")
+    Private Sub OpenSelectedEmail(Optional ByVal sFLAG As String = "")
 
         ' Every field on frmEmail is assigned on each path before i.Show(), so nothing carries
         ' over from a previously opened message.

@@ -156,7 +156,7 @@ Partial Public Class frmInbox
     ''' <summary>
     ''' Shows the Outlook item sEntryID of the tree folder sFolder. A message is previewed in the
     ''' mail tabs and marked read, or, with bOpen, opened in the e-mail window: viewed (sFLAG ""),
-    ''' answered ("REPLY") or forwarded ("FORWARD"), filled as LoadListView fills it for a local
+    ''' answered ("REPLY") or forwarded ("FORWARD"), filled as OpenSelectedEmail fills it for a local
     ''' message. A contact, appointment or task shows its detail. False when the item is missing.
     ''' </summary>
     Private Function OpenOutlookEmail(ByVal sFolder As String, ByVal sEntryID As String, ByVal bOpen As Boolean, ByVal sFLAG As String) As Boolean

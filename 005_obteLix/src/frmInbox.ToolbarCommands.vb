@@ -292,7 +292,7 @@ Partial Public Class frmInbox
         Try
 
             If bOUTLOOK = "0" Then
-                LoadListView("REPLY")
+                OpenSelectedEmail("REPLY")
                 Exit Sub
             End If
 
@@ -345,7 +345,7 @@ Partial Public Class frmInbox
         Try
 
             If bOUTLOOK = "0" Then
-                Me.LoadListView("FORWARD")
+                Me.OpenSelectedEmail("FORWARD")
                 Exit Sub
             End If
 

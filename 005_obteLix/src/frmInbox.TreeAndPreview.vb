@@ -320,7 +320,7 @@ Partial Public Class frmInbox
 
     Private Sub lstViewInbox_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstViewInbox.DoubleClick
         Try
-            LoadListView("")
+            OpenSelectedEmail("")
         Catch ex As Exception
 
         End Try
