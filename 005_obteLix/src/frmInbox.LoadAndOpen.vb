@@ -423,8 +423,7 @@ Partial Public Class frmInbox
                         frmEmail.gTO_NAME = ""
                         frmEmail.gTO_EMAIL = ""
                         frmEmail.gFROM_NAME = ""
-                        Dim sFROM_EMAIL As String = ""
-                        frmEmail.gFROM_EMAIL = sFROM_EMAIL
+                        frmEmail.gFROM_EMAIL = ""
 
                     ElseIf sFLAG = "REPLY" Then
 
@@ -505,9 +504,7 @@ Partial Public Class frmInbox
                     ' and plain fields.
                     If ne.HasHtmlBody Then
 
-                        Dim msgTEST As String = ne.GetHtmlBody.ToString
-
-                        frmEmail.gHTML = msgTEST
+                        frmEmail.gHTML = ne.GetHtmlBody.ToString
                         If ne.HasPlainTextBody Then
 
                             frmEmail.gBODY = ne.GetPlainTextBody.ToString
