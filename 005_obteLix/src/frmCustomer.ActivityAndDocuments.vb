@@ -24,7 +24,7 @@ Partial Public Class frmCustomer
         End Try
     End Sub
 
-    Private Sub Toolbar1_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem6.Click
+    Private Sub MenuItem6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem6.Click
 
         ToolBar_Select_Remove()
     End Sub
@@ -36,8 +36,7 @@ Partial Public Class frmCustomer
     Private Sub MenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem3.Click
         Try
 
-            Dim _colUDF1 As C1.Win.C1TrueDBGrid.C1DataColumn = Me.C1True_FlexActivity.Columns(0)
-            _colUDF1.FilterText = ""
+            Me.C1True_FlexActivity.Columns(0).FilterText = ""
 
             Me.C1True_FlexActivity.Columns(1).FilterText = ""
             Me.C1True_FlexActivity.Columns(2).FilterText = ""
@@ -46,8 +45,7 @@ Partial Public Class frmCustomer
             Me.C1True_FlexActivity.Columns(5).FilterText = ""
             Me.C1True_FlexActivity.Columns(6).FilterText = ""
 
-            Dim _colUDF2 As C1.Win.C1TrueDBGrid.C1DataColumn = Me.C1True_FlexActivity.Columns(7)
-            _colUDF2.FilterText = ""
+            Me.C1True_FlexActivity.Columns(7).FilterText = ""
 
         Catch ex As Exception
 
@@ -150,10 +148,9 @@ Partial Public Class frmCustomer
                               "' , '" & frmMain.oGLOBAL_CLASS.FormatDBDate(Now()) & " " & _
                               frmMain.oGLOBAL_CLASS.FormatDBTime(Now()) & "')"
 
-            Dim pk_sSQLinseret2 As String = result
             Dim sSQLLastID As Double = 0
 
-            bINSERT_Result = globalClass.GetDataAndUpdate(pk_sSQLinseret2, sSQLLastID, "", "", False)
+            bINSERT_Result = globalClass.GetDataAndUpdate(result, sSQLLastID, "", "", False)
 
             If bINSERT_Result = True Then
 
