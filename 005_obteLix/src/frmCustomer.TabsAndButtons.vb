@@ -32,18 +32,17 @@ Partial Public Class frmCustomer
     Private Sub remove_Selected_Document()
         'Detail Item Listview - single item remove selection, delete from database
         Dim bREMOVE_ITEM As Boolean = False
-        Dim msgbox_info As String = ""
+        Dim sFileId As String = ""
         Dim dele_value As String = ""
 
         Try
 
             ' With nothing selected, SelectedItems(0) throws, and the catch below reports it as a
             ' delete problem.
-            msgbox_info = lstCustFiles.Items(lstCustFiles.SelectedItems(0).Index).Tag
+            sFileId = lstCustFiles.Items(lstCustFiles.SelectedItems(0).Index).Tag
 
-            dele_value = "DELETE FROM tbClientFiles WHERE id = " & msgbox_info.ToString
-            Dim SQL As String = dele_value
-            bREMOVE_ITEM = GetDataAndUpdate(SQL, 0, "", "", False)
+            dele_value = "DELETE FROM tbClientFiles WHERE id = " & sFileId.ToString
+            bREMOVE_ITEM = GetDataAndUpdate(dele_value, 0, "", "", False)
 
             ' The item leaves the list only after the database reports success, so the list never
             ' drops a file that is still stored.
@@ -143,7 +142,7 @@ Partial Public Class frmCustomer
 
     End Sub
 
-    Private Sub add_items_changed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles C1cboCustGrouping.TextChanged       '(CATEGORY GROUPINGS) CUSTOMER
+    Private Sub C1cboCustGrouping_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles C1cboCustGrouping.TextChanged       '(CATEGORY GROUPINGS) CUSTOMER
         ' Changes raised while the form is still loading are not marked as user edits.
         If bLOAD = True Then
             bCHANGE_Value_CustGrouping = True          'Variable used to indicate which index value from dropdown combo ws changed
@@ -420,7 +419,7 @@ Partial Public Class frmCustomer
 
 #Region " CUSTOMER EMAILS"
     Private Sub pictEmailHistory_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pictEmailSelect.Click
-        ' add_contact_email_address reads bADD_EMAIL to choose its action, so the mode must be set
+        ' subAddEmail reads bADD_EMAIL to choose its action, so the mode must be set
         ' before the call.
         bADD_EMAIL = "SELECT"
 
@@ -446,7 +445,7 @@ Partial Public Class frmCustomer
     End Sub
 #End Region
     Private Sub pictWebsiteMaintain_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pictWebsiteMaintain.Click
-        ' maintain_client_website reads bADD_WEBSITE to choose its action, so the mode must be set
+        ' subAddWebsite reads bADD_WEBSITE to choose its action, so the mode must be set
         ' before the call.
         bADD_WEBSITE = "UPDATE"        'update information button
         Call subAddWebsite()
