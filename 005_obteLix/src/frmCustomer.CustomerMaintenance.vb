@@ -449,7 +449,7 @@ Partial Public Class frmCustomer
 				nResult = MessageBox.Show("Would you like to Delete Customer selected?", "Delete Customer Data", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
 				' 6 and 7 are DialogResult.Yes and DialogResult.No. Cancel falls through to the
 				' final Else.
-				If nResult = 6 Then
+				If nResult = DialogResult.Yes Then
 					stmt = "DELETE FROM tbClientInfo WHERE id =" & nClientId
 					If Not globalClass.gCHECK_ONLINE Then
 						' Offline, no SQL runs. The row is marked "D" and flagged as changed so a
@@ -476,7 +476,7 @@ Partial Public Class frmCustomer
 					' Runs whether the delete went ahead, was deferred offline, or failed.
 					Update_Record_Display()
 					Exit Sub
-				ElseIf nResult = 7 Then
+				ElseIf nResult = DialogResult.No Then
 					Exit Sub
 				Else
 					Exit Sub
