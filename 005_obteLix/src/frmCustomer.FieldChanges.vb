@@ -159,7 +159,7 @@ Partial Public Class frmCustomer
         Try
             ' KeyValue 13 is Enter. Searching runs only when the box holds text, so pressing
             ' Enter in an empty box does nothing.
-            If eventArgs.KeyValue = 13 AndAlso Me.txtRefNum.Text Is Nothing = False AndAlso Len(Me.txtRefNum.Text.ToString) > 0 Then
+            If eventArgs.KeyValue = Keys.Enter AndAlso Me.txtRefNum.Text Is Nothing = False AndAlso Len(Me.txtRefNum.Text.ToString) > 0 Then
 
                 'filters only those records that are matched by the Customer Id given
                 Call FillCustomerInfo(99, " orig_client_id LIKE '%" & Replace(Me.txtRefNum.Text.ToString, "'", "''") & "%'", "", False)
@@ -181,7 +181,7 @@ Partial Public Class frmCustomer
     Private Sub txtUserDefined1_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles txtUserDefined1.KeyDown
 
         Try
-            If eventArgs.KeyValue = 13 AndAlso Me.txtUserDefined1.Text Is Nothing = False AndAlso Len(Me.txtUserDefined1.Text.ToString) > 0 Then
+            If eventArgs.KeyValue = Keys.Enter AndAlso Me.txtUserDefined1.Text Is Nothing = False AndAlso Len(Me.txtUserDefined1.Text.ToString) > 0 Then
 
                 ' Same as the reference search, but against ud1. Quotes are doubled so the
                 ' typed text stays inside the literal.
@@ -202,7 +202,7 @@ Partial Public Class frmCustomer
     Private Sub txtUserDefined2_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles txtUserDefined2.KeyDown
 
         Try
-            If eventArgs.KeyValue = 13 AndAlso Me.txtUserDefined2.Text Is Nothing = False AndAlso Len(Me.txtUserDefined2.Text.ToString) > 0 Then
+            If eventArgs.KeyValue = Keys.Enter AndAlso Me.txtUserDefined2.Text Is Nothing = False AndAlso Len(Me.txtUserDefined2.Text.ToString) > 0 Then
 
                 ' Same as the reference search, but against ud2.
                 Call FillCustomerInfo(99, " ud2 LIKE '%" & Replace(Me.txtUserDefined2.Text.ToString, "'", "''") & "%'", "", False)
