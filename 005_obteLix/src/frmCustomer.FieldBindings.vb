@@ -62,7 +62,7 @@ Partial Public Class frmCustomer
 
             txtClientName.DataBindings.Add("Text", DataSet_Cust461, "tbClientInfo.contact_name")
 
-            Dim txtGrouping1Bind As System.Windows.Forms.Binding = Me.txtGrouping1.DataBindings.Add("Text", DataSet_Cust461, "tbClientInfo.parent_ref")
+            Me.txtGrouping1.DataBindings.Add("Text", DataSet_Cust461, "tbClientInfo.parent_ref")
 
             txtRefNum.DataBindings.Add("Text", DataSet_Cust461, "tbClientInfo.orig_client_id")
 
@@ -76,18 +76,18 @@ Partial Public Class frmCustomer
 
             txtCompany1.DataBindings.Add("Text", DataSet_Cust461, "tbClientInfo.client_name")
 
-            Dim txtAddress1Bind As System.Windows.Forms.Binding = Me.txtAddress1.DataBindings.Add("Text", DataSet_Cust461, "tbClientInfo.address_line_a")
+            Me.txtAddress1.DataBindings.Add("Text", DataSet_Cust461, "tbClientInfo.address_line_a")
 
             txtAddress2.DataBindings.Add("Text", DataSet_Cust461, "tbClientInfo.address_line_b")
             txtCity.DataBindings.Add("Text", DataSet_Cust461, "tbClientInfo.address_city")
             C1cboState.DataBindings.Add("Text", DataSet_Cust461, "tbClientInfo.address_state")
 
             mskZip.DataBindings.Add("Text", DataSet_Cust461, "tbClientInfo.address_PostalCode")
-            Dim txtCountryBind As System.Windows.Forms.Binding = Me.txtCountry.DataBindings.Add("Text", DataSet_Cust461, "tbClientInfo.address_country")
+            Me.txtCountry.DataBindings.Add("Text", DataSet_Cust461, "tbClientInfo.address_country")
 
             txtPhone.DataBindings.Add("Text", DataSet_Cust461, "tbClientInfo.contact_phoneNumber")
             txtFax.DataBindings.Add("Text", DataSet_Cust461, "tbClientInfo.contact_faxNumber")
-            Dim txtPhoneMobileBind As System.Windows.Forms.Binding = Me.txtPhoneMobile.DataBindings.Add("Text", DataSet_Cust461, "tbClientInfo.contact_phoneMobile")
+            Me.txtPhoneMobile.DataBindings.Add("Text", DataSet_Cust461, "tbClientInfo.contact_phoneMobile")
             txtPager.DataBindings.Add("Text", DataSet_Cust461, "tbClientInfo.contact_phonePager")
             txtPhoneOther.DataBindings.Add("Text", DataSet_Cust461, "tbClientInfo.contact_othernumber")
 
