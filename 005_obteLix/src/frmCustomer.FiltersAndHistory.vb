@@ -308,9 +308,8 @@ Partial Public Class frmCustomer
                 Exit Sub
             End If
 
-            Dim sQuoteId As String = C1True_FlexActivity.Columns("quote_id").CellValue(i).ToString
             Dim sLetterId As String = ""
-            sLetterId = sQuoteId.ToString
+            sLetterId = C1True_FlexActivity.Columns("quote_id").CellValue(i).ToString
 
             ' Outlook is used only when both settings are "1". Any other pair, including one "1"
             ' and one "0", falls back to the built-in email form.
