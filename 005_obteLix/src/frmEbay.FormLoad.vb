@@ -94,7 +94,7 @@ Partial Public Class frmEbay
             Try
 
                 ' The DataSet created above is dropped here. The binding below uses whatever
-                ' iReturnDataSet leaves in data_1.
+                ' GetDataIntoDataSet leaves in data_1.
                 If Not data_1 Is Nothing Then data_1 = Nothing
 
                 ' DISTINCT applies to all three columns, id included, so two states with the same
@@ -119,7 +119,7 @@ Partial Public Class frmEbay
 
                 .DataSource = data_1.Tables(0)
 
-                ' The "refStates." prefix is the table name given to iReturnDataSet; keep the two
+                ' The "refStates." prefix is the table name given to GetDataIntoDataSet; keep the two
                 ' the same if either changes. The value is id, so SelectedValue holds the row id,
                 ' not the abbreviation.
                 .DisplayMember = "refStates.address_state"
