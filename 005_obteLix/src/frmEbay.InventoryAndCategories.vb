@@ -508,7 +508,7 @@ Partial Public Class frmEbay
 
             ' When the given site has no such category, the lookup is retried with site id 100.
             ' The result can still be empty.
-            categories = LoadCategory(CType(100, SiteIdEnum), categoryId)
+            categories = LoadCategory(SiteIdEnum.eBayMotors, categoryId)
 
         End If
 
