@@ -25,7 +25,7 @@ Partial Public Class frmEmail
 
         Dim ByPassSearch As Boolean = False
         Dim sSql, sArr, strTable, sEmail As String
-        Dim bCaseSyncResult As Boolean
+        Dim bFound As Boolean
         Dim crsrWait As Cursor
         Dim sCustSearch_ITEMS As String
         ' Saved so the Finally block restores it on every exit, including the early Exit Sub
@@ -50,8 +50,8 @@ Partial Public Class frmEmail
                       " WHERE t1.id = " & CLng(Trim(sArr)).ToString()
 
                 strTable = "tbCustEmail"
-                bCaseSyncResult = globalClass.GetDataIntoDataSet(sSql, strTable, ds, True)
-                If bCaseSyncResult = True Then
+                bFound = globalClass.GetDataIntoDataSet(sSql, strTable, ds, True)
+                If bFound = True Then
                     If ds.Tables(0).Rows.Count > 0 Then
 
                         sEmail = Trim(ds.Tables(0).Rows(0).Item("contact_email").ToString) 'contact email
@@ -117,11 +117,11 @@ Partial Public Class frmEmail
                     Else
                         ' A query that finds no customer is reported the same way as a failed
                         ' load.
-                        bCaseSyncResult = False
+                        bFound = False
                     End If
                 End If
 
-                If bCaseSyncResult Then
+                If bFound Then
                     ByPassSearch = True
                 Else
                     MessageBox.Show("Error assigning customer selected for quote.  Please contact your administrator.", _
