@@ -77,7 +77,7 @@ Partial Public Class frmEmailMappings
         Dim sud14 As String
 
         Dim sCi_Name As String = ""
-        Dim ds_CustomerContacts As DataSet
+        Dim ds_States As DataSet
 
         Try
             If chkMap_ContactName.Checked = True Then
@@ -134,16 +134,16 @@ Partial Public Class frmEmailMappings
                 sAddress_state = ""
             End If
 
-            ds_CustomerContacts = New DataSet
+            ds_States = New DataSet
             sql_SELECT_States = "SELECT address_state, long_description FROM refStates WHERE long_description = '" & sAddress_state.ToString & "' OR address_state = '" & sAddress_state.ToString & "'"
-            bSuccess = globalClass.GetDataIntoDataSet(sql_SELECT_States, "refStates", ds_CustomerContacts, True)
+            bSuccess = globalClass.GetDataIntoDataSet(sql_SELECT_States, "refStates", ds_States, True)
             If bSuccess = True Then
-                If ds_CustomerContacts.Tables(0).Rows.Count > 0 AndAlso ds_CustomerContacts.Tables(0).Rows(0).Item("address_state") IsNot Nothing Then
-                    sAddress_state = Replace(ds_CustomerContacts.Tables(0).Rows(0).Item("address_state").ToString, "'", "''")
+                If ds_States.Tables(0).Rows.Count > 0 AndAlso ds_States.Tables(0).Rows(0).Item("address_state") IsNot Nothing Then
+                    sAddress_state = Replace(ds_States.Tables(0).Rows(0).Item("address_state").ToString, "'", "''")
                 End If
             End If
-            If Not ds_CustomerContacts Is Nothing Then
-                ds_CustomerContacts = Nothing
+            If Not ds_States Is Nothing Then
+                ds_States = Nothing
             End If
 
             If chkMap_PostalCode.Checked = True Then
