@@ -93,7 +93,7 @@ Partial Public Class frmReportPreview
             Case ChartRegionEnum.Footer
               Me.ShowBarValueLabel(-1, -1, False)
               Me.HighlightObject(C1Chart1.Footer)
-            Case ChartRegionEnum.PlotArea, CType(9, ChartRegionEnum), CType(10, ChartRegionEnum)
+            Case ChartRegionEnum.PlotArea, ChartRegionEnum.AxisX, ChartRegionEnum.AxisY
               ' a chart label is attached to the data point under the mouse.
               Me.HighlightObject(Nothing)
               Me.ShowBarValueLabel(e.X, e.Y, e.Button = MouseButtons.Left)
@@ -125,7 +125,7 @@ Partial Public Class frmReportPreview
               Dim distance As Integer = -1
               Dim barGroup As ChartGroup = C1Chart1.ChartGroups(0)
 
-              If Not barGroup.CoordToDataIndex(xPos, yPos, CType(0, CoordinateFocusEnum), seriesIndex, pointIndex, distance) OrElse seriesIndex < 0 Then
+              If Not barGroup.CoordToDataIndex(xPos, yPos, CoordinateFocusEnum.XandYCoord, seriesIndex, pointIndex, distance) OrElse seriesIndex < 0 Then
                   Me.ShowBarValueLabel(-1, -1, False)
                   Return
               End If
@@ -153,10 +153,10 @@ Partial Public Class frmReportPreview
                   n = C1Chart1.ChartLabels.LabelsCollection.AddNewLabel()
                   n.Name = "barValueLabel"
 
-                  n.Style.Border.BorderStyle = CType(1, BorderStyleEnum)
+                  n.Style.Border.BorderStyle = BorderStyleEnum.Solid
 
                   n.Style.BackColor = Color.Transparent
-                  n.Compass = CType(6, LabelCompassEnum)
+                  n.Compass = LabelCompassEnum.NorthWest
                   n.Connected = False
                   n.Offset = 10
 
@@ -216,7 +216,7 @@ Partial Public Class frmReportPreview
           Dim pos As System.Drawing.Point = System.Drawing.Point.Empty
 
           Dim compass As LabelCompassEnum
-          compass = CType(7, LabelCompassEnum)
+          compass = LabelCompassEnum.SouthEast
 
           If Not (TypeOf chartObject Is Legend) AndAlso TypeOf chartObject Is C1.Win.C1Chart.Title Then
               Dim t As C1.Win.C1Chart.Title = CType(chartObject, C1.Win.C1Chart.Title)
@@ -234,10 +234,10 @@ Partial Public Class frmReportPreview
           x.AttachMethodData.X = pos.X
           x.AttachMethodData.Y = pos.Y
           x.Style.BackColor = Color.RosyBrown
-          x.Style.Border.BorderStyle = CType(3, BorderStyleEnum)
+          x.Style.Border.BorderStyle = BorderStyleEnum.Raised
           x.Style.Border.Thickness = 2
           x.Style.Font = New Font(x.Style.Font.Name, CSng(10), FontStyle.Bold)
-          x.Style.HorizontalAlignment = CType(2, AlignHorzEnum)
+          x.Style.HorizontalAlignment = AlignHorzEnum.Center
           x.Text = n
           x.Visible = True
           Me.objectBackColor = Me.highlightedObjectStyle.BackColor
@@ -249,7 +249,7 @@ Partial Public Class frmReportPreview
 
     Private Sub cmdPrintChart_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdPrintChart.Click
       Try
-          C1Chart1.PrintChart(CType(1, PrintScaleEnum))
+          C1Chart1.PrintChart(PrintScaleEnum.Zoom)
 
       Catch ex As Exception
           MessageBox.Show("Problem printing Chart - " + ex.Message.ToString() + vbCrLf + vbCrLf + "Please try again or contact Support.", "Reports - Print Chart", MessageBoxButtons.OK, MessageBoxIcon.Information)
