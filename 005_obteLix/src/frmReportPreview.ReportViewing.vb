@@ -5,11 +5,9 @@ Partial Public Class frmReportPreview
 
 
     Private Sub c1pBtnFileSave1_Click(ByVal sender As System.Object, ByVal e As C1.Win.C1PrintPreview.PreviewToolBarButtonClickEventArgs)
-        Dim sSAVEMSG As String
-        sSAVEMSG = ""
         ' The button's ImageIndex is passed as the case number. Only 1 saves anything, so every
         ' other preview toolbar button returns an empty string here.
-        sSAVEMSG = fn_SAVE_REPORT_TO_DISK(e.Button.ImageIndex)
+        fn_SAVE_REPORT_TO_DISK(e.Button.ImageIndex)
     End Sub
     Private Function fn_SAVE_REPORT_TO_DISK(ByVal iCase As Integer) As String
         Dim rptTEMP As C1.Win.C1Report.C1Report
@@ -451,8 +449,6 @@ Partial Public Class frmReportPreview
             ' Only child nodes open a report; clicking a group node (no parent) just sets the flag
             ' to True.
             If node.Parent IsNot Nothing Then
-                'Get the selected Index
-                Dim iIndex As Integer = node.Index
                 ' Get the selected Value
                 sReportName = node.Tag.ToString()
 
@@ -521,10 +517,10 @@ Partial Public Class frmReportPreview
 
                     Cursor.Current = Cursors.WaitCursor
 
-                    Dim curlFRMMAIL As frmEmail
+                    Dim frmMAIL As frmEmail
 
-                    curlFRMMAIL = New frmEmail
-                    ' These are shared fields set on the class, not on curlFRMMAIL. They are
+                    frmMAIL = New frmEmail
+                    ' These are shared fields set on the class, not on frmMAIL. They are
                     ' cleared first so values from an earlier e-mail are not carried over.
                     frmEmail.gSUBJECT = ""
                     frmEmail.gBODY = ""
@@ -546,7 +542,7 @@ Partial Public Class frmReportPreview
 
                     frmEmail.bBULK = False
 
-                    curlFRMMAIL.Show()
+                    frmMAIL.Show()
 
                     Try
                         ' Errors while reflowing the preview are ignored so the opened mail form
@@ -558,8 +554,8 @@ Partial Public Class frmReportPreview
 
                     Cursor.Current = Cursors.Default
 
-                    If curlFRMMAIL IsNot Nothing Then
-                        curlFRMMAIL = Nothing
+                    If frmMAIL IsNot Nothing Then
+                        frmMAIL = Nothing
                     End If
 
                 End If
