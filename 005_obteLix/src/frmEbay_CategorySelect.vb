@@ -189,16 +189,16 @@ Public Class frmEbay_CategorySelect
             ' and a branch 1 (IMG_FOLDER).
             If (Not ((cat.CS) Is Nothing)) Then
                 If (Not ((cat.CS.CSId) = 0)) Then
-                    i = 0
+                    i = IMG_ATTR
                 Else
-                    i = 2
+                    i = IMG_CAT
                 End If
             Else
-                i = 2
+                i = IMG_CAT
             End If
         Else
             node = New TreeNode(cat.CategoryName, children)
-            i = 1
+            i = IMG_FOLDER
         End If
         node.ImageIndex = i
         node.SelectedImageIndex = i
