@@ -678,7 +678,7 @@ Public Class TApp
             user = Nothing
             siteId = eBay.SDK.Model.SiteIdEnum.eBayUS
             poolId = 0
-            IT.AppSettings.GetInt("Pool", poolId, -1, -1, CType(-1, eBay.SDK.Model.SiteIdEnum))
+            IT.AppSettings.GetInt("Pool", poolId, -1, -1, eBay.SDK.Model.SiteIdEnum.Unknown)
             env = IT.DataStore.LoadEnvironment(poolId)
             ' Both a missing environment and one with an empty Application value send the user
             ' through the startup wizard.
@@ -693,7 +693,7 @@ Public Class TApp
             lastUserId = 0
             ' Last User is read keyed by the pool, and Last Site below is keyed by both the
             ' pool and the user.
-            IT.AppSettings.GetInt("Last User", lastUserId, poolId, -1, CType(-1, eBay.SDK.Model.SiteIdEnum))
+            IT.AppSettings.GetInt("Last User", lastUserId, poolId, -1, eBay.SDK.Model.SiteIdEnum.Unknown)
             user = env.UserManager.LoadUser(lastUserId)
             If user Is Nothing Then
                 users = env.UserManager.LoadUsers()
@@ -707,11 +707,11 @@ Public Class TApp
                 ' When the remembered user no longer loads, the first stored user is used
                 ' instead. It is saved as Last User so the next start finds it directly.
                 user = users(0)
-                IT.AppSettings.SetString("Last User", user.AppUserId.ToString(), poolId, -1, CType(-1, eBay.SDK.Model.SiteIdEnum))
+                IT.AppSettings.SetString("Last User", user.AppUserId.ToString(), poolId, -1, eBay.SDK.Model.SiteIdEnum.Unknown)
             End If
 
             lastSite = 0
-            IT.AppSettings.GetInt(LAST_SITE_ID, lastSite, poolId, user.AppUserId, CType(-1, eBay.SDK.Model.SiteIdEnum))
+            IT.AppSettings.GetInt(LAST_SITE_ID, lastSite, poolId, user.AppUserId, eBay.SDK.Model.SiteIdEnum.Unknown)
             siteId = CType(lastSite, eBay.SDK.Model.SiteIdEnum)
             retValue = True
         Catch ex As System.Exception

@@ -68,8 +68,6 @@ Public Class frmEbay_StartupWizard
     End Function
 
     Private Function SaveConfiguration() As Boolean
-        Dim siteAll As eBay.SDK.Model.SiteIdEnum = CType(-1, eBay.SDK.Model.SiteIdEnum)
-
         Try
             Dim store As eBay.SDK.Integration.DataStore = CType(TApp.IT.DataStore, eBay.SDK.Integration.DataStore)
             Dim env As New eBay.SDK.Integration.EnvironmentImpl(store, POOL_ID)
@@ -84,7 +82,7 @@ Public Class frmEbay_StartupWizard
             user.Token = Trim(txtToken.Text)
             env.UserManager.SaveUser(user)
 
-            TApp.IT.AppSettings.SetString("Pool", POOL_ID.ToString(), -1, -1, siteAll)
+            TApp.IT.AppSettings.SetString("Pool", POOL_ID.ToString(), -1, -1, eBay.SDK.Model.SiteIdEnum.Unknown)
             Return True
         Catch ex As Exception
             globalClass.LogError("Problem saving eBay configuration data - " & ex.Message.ToString())
