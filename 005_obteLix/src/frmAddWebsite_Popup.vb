@@ -6,7 +6,7 @@ Public Class frmAddWebsite_Popup
 
     Private Sub fcnDoWebsiteEntry()
 
-        Dim db As Long
+        Dim lClientId As Long
         Dim sNewText As String
         Dim sCurText As String
         Dim sNewWebsite As String
@@ -33,7 +33,7 @@ Public Class frmAddWebsite_Popup
 
         Dim dsWebsite As New DataSet
         Dim oGlobal As New globalClass
-        db = CLng(globalClass.sClientId)
+        lClientId = CLng(globalClass.sClientId)
         Dim existsWebsite As Boolean = False
         sAction = globalClass.bADD_WEBSITE
 
@@ -48,10 +48,10 @@ Public Class frmAddWebsite_Popup
             End If
 
             strSQL = "SELECT id, client_id, website_address from tbClientWebsites t1 " & _
-                " WHERE t1.client_id = " & CStr(db) & " AND " & sCurWebsite
+                " WHERE t1.client_id = " & CStr(lClientId) & " AND " & sCurWebsite
         Else
             strSQL = "SELECT id, client_id, website_address from tbClientWebsites t1 " & _
-                " WHERE t1.client_id = " & CStr(db) & " AND t1.website_address = '" & sNewWebsite & "'"
+                " WHERE t1.client_id = " & CStr(lClientId) & " AND t1.website_address = '" & sNewWebsite & "'"
         End If
 
         Dim bResults As Boolean
@@ -66,9 +66,7 @@ Public Class frmAddWebsite_Popup
             Exit For
         Next
 
-        Dim insertNewWebsite As Boolean = Not existsWebsite And sAction = "UPDATE"
-
-        If insertNewWebsite Then
+        If Not existsWebsite And sAction = "UPDATE" Then
             MessageBox.Show("Website address: " & sCurWebsite & " does not exist.  Cannot update website address contact.", "Updating Website Address", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
             GoTo EventExitSub
@@ -98,7 +96,7 @@ Public Class frmAddWebsite_Popup
             strSQL = "INSERT INTO tbClientWebsites (" & _
             "client_id, " & _
             "website_address" & _
-            ") VALUES (" & CStr(CInt(db)) & " , '" & sNewWebsite & "')"
+            ") VALUES (" & CStr(CInt(lClientId)) & " , '" & sNewWebsite & "')"
 
             bResults = globalClass.GetDataAndUpdate(strSQL, 0, "", "", False)
             If bResults Then
@@ -152,11 +150,11 @@ EventExitSub:
         Dim bResults As Boolean
         Dim oGlobal As New globalClass
 
-        Dim dbTmp As Long
-        dbTmp = CLng(globalClass.sClientId)
+        Dim lClientId As Long
+        lClientId = CLng(globalClass.sClientId)
 
         Dim strSQL As String = "SELECT id, client_id, website_address from tbClientWebsites " & _
-            " WHERE client_id = " & CStr(dbTmp)
+            " WHERE client_id = " & CStr(lClientId)
 
         bResults = globalClass.GetDataIntoDataSet(strSQL, "tbWebsite", ds, True)
 
@@ -225,7 +223,7 @@ EventExitSub:
 
 	Private Sub txtAdd_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles txtAdd.KeyDown
 
-        If eventArgs.KeyValue = 13 Then
+        If eventArgs.KeyValue = Keys.Enter Then
             fcnDoWebsiteEntry()
         End If
 
