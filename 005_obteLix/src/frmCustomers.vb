@@ -421,9 +421,7 @@ Partial Public Class frmCustomer
             'reset total # of records for statistics field
             '---------------------------------------------
             With Me
-                Dim ds As System.Data.DataTableCollection = DataSet_Cust461.Tables
-                Dim FullCount As Integer = 0
-                .nCustRecords_Total = ds.Item(FullCount).Rows.Count
+                .nCustRecords_Total = DataSet_Cust461.Tables(0).Rows.Count
             End With
 
             ' When the table is empty and the preference is "1", the total shows as 1 rather than
@@ -563,12 +561,12 @@ Partial Public Class frmCustomer
             If iItemsSelected1.Count > 0 Then
                 Dim nRow As Integer = iItemsSelected_Index1(0)  'retrieve index value of first row selected
 
-                Dim sWay1 As String = iItemsSelected1(0).Text   'grab value from first column of LV
+                Dim sWantedId As String = iItemsSelected1(0).Text   'grab value from first column of LV
                 ' This overwrites the first-column value, so only the fifth column reaches
                 ' sINV_WANTED.
-                sWay1 = iItemsSelected1(0).SubItems(4).Text     'grab value from 5th column of LV
+                sWantedId = iItemsSelected1(0).SubItems(4).Text     'grab value from 5th column of LV
 
-                globalClass.sINV_WANTED = sWay1
+                globalClass.sINV_WANTED = sWantedId
                 ' Only the first selected row is used, and its index is stored as text.
                 globalClass.sINV_WANTED_SELINDEX = CStr(nRow)
 
