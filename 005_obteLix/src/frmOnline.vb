@@ -468,7 +468,7 @@ Public Class frmOnline
     End Sub
 
     Private Sub frmOnline_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim donotalter As Boolean = False, filepath As String = Nothing
+        Dim bCheckPath As Boolean = False, filepath As String = Nothing
 
         Try
 
@@ -476,16 +476,16 @@ Public Class frmOnline
             ' path. If it is not there, the full upload is preselected; other types keep the
             ' designer default.
             If globalClass.gCONN_SERVER_TYPE_GLOBAL = "1" Then
-                donotalter = True
+                bCheckPath = True
                 filepath = globalClass.FilePathCheck(globalClass.gNETWORK_PATH) & globalClass.gDB_NAME
             ElseIf globalClass.gCONN_SERVER_TYPE_GLOBAL = "2" Then
-                donotalter = True
+                bCheckPath = True
                 filepath = globalClass.FilePathCheck(globalClass.gNETWORK_MAPPED) & globalClass.gDB_NAME
             Else
-                donotalter = False
+                bCheckPath = False
             End If
 
-            If donotalter Then
+            If bCheckPath Then
                 If Not globalClass.FilePathExists(filepath, False) Then
                     btnOnline.Checked = False
                     btnOnline2.Checked = False
