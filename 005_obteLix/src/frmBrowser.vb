@@ -231,7 +231,7 @@ Public Class frmBrowser
         Dim bSQL_VALUEB As Boolean = False
         Dim bEMAIL_ERROR As Boolean = False
         Dim bResult As Boolean = False
-        Dim sSQL1 As String = ""
+        Dim sEmailFile As String = ""
         Dim sSQL2 As String = ""
         Dim sSQL As String = ""
         Dim oFORM7 As New frmStatus
@@ -341,11 +341,11 @@ Public Class frmBrowser
                 End If
                 '*** END:  CREATE PDF
 
-                sSQL1 = "q-" & gQUOTE_OPEN_ID2.ToString & "_Email.HTM"
+                sEmailFile = "q-" & gQUOTE_OPEN_ID2.ToString & "_Email.HTM"
 
                 Try
 
-                    Kill(frmQuote.gPATH & sSQL1)
+                    Kill(frmQuote.gPATH & sEmailFile)
                     System.Windows.Forms.Application.DoEvents()
 
                     bEMAIL_ERROR = False
@@ -356,13 +356,13 @@ Public Class frmBrowser
 
                 End Try
 
-                If File.Exists(frmQuote.gPATH & sSQL1) = True Then
+                If File.Exists(frmQuote.gPATH & sEmailFile) = True Then
                     MessageBox.Show("Problem creating revision email file." & vbCrLf & vbCrLf & "Please try again or contact Support.", "Quote/Proposal - Custom Edit {4}", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Exit Sub
                 End If
 
                 sSTRING = ""
-                writerEmail = New StreamWriter(frmQuote.gPATH & sSQL1)
+                writerEmail = New StreamWriter(frmQuote.gPATH & sEmailFile)
                 nFOUND1 = 1
 
                 sSTRING = sSQL
