@@ -50,13 +50,13 @@ Public Class frmEditHistory
             'CHECK DATA
             Dim rs As New DataSet
             Dim sSQL As String
-            Dim sTempSQL As String
+            Dim sDetail As String
             Dim GP As globalClass
             Dim lCuID As Long
             Dim iX As Integer
             Dim lQuoID As Long
             Dim iType, iEmpID, iDetailLength As Integer
-            Dim sCode, sDescription, sTime, sType As String
+            Dim sRemindDate, sDescription, sTime, sType As String
             Dim dblRet As Double
 
             bAns = False
@@ -90,19 +90,19 @@ Public Class frmEditHistory
 
             lQuoID = 0
 
-            sCode = dtCustActivity.Text.ToString
-            sTime = dtCustActivityTime.Text.ToString
+            sRemindDate = dtCustActivity.Text
+            sTime = dtCustActivityTime.Text
             sDescription = Trim(Replace(txtDescription.Text, "'", "''"))
 
             iDetailLength = Len(txtDetail.Text)
             If iDetailLength > 0 Then
-                sTempSQL = Trim(Replace(txtDetail.Text, "'", "''"))
+                sDetail = Trim(Replace(txtDetail.Text, "'", "''"))
             Else
-                sTempSQL = ""
+                sDetail = ""
             End If
 
             sSQL = "INSERT INTO tbClientHistory (client_id, employee_id, quote_id, type_id, history_title, history_details, remind_date, remind_time, admin_datecreated) VALUES(" & _
-                CInt(lCuID) & " , " & iEmpID & " , " & lQuoID & " , " & iType & " , '" & sDescription & "', '" & sTempSQL & "', '" & sCode & "' , '" & sTime & "' , '" & Now & "')"
+                CInt(lCuID) & " , " & iEmpID & " , " & lQuoID & " , " & iType & " , '" & sDescription & "', '" & sDetail & "', '" & sRemindDate & "' , '" & sTime & "' , '" & Now & "')"
 
             dblRet = 0
             bRet = globalClass.GetDataAndUpdate(sSQL, dblRet, "", "", False)
