@@ -677,7 +677,7 @@ cleanup:
     Private Sub Calculate_Extended()
 
         Dim nExtended, nPriceMod As Double
-        Dim nCalc As Integer = 0
+        Dim nRows As Integer = 0
         Dim nExt_Shipping As Double
         Dim nExt_Adjust As Double = 0.0
 
@@ -737,8 +737,8 @@ cleanup:
                 dt1 = New DataSet
                 Adapt1.Fill(dt1, "refPriceMods")
 
-                nCalc = dt1.Tables(0).Rows.Count
-                If nCalc > 0 Then
+                nRows = dt1.Tables(0).Rows.Count
+                If nRows > 0 Then
                     bMARK = dt1.Tables(0).Rows(0).Item("nCalc")
                 Else
                     bMARK = 0
