@@ -79,9 +79,8 @@ Public Class frmAddAddress_Popup
             AdsConnection1.ConnectionString = globalClass.gCONN
             Data_tbClientAddresses2 = New DataSet
 
-            Dim tcId As Long = CStr(tmpAddress_ClientId)
-            Dim tcCompanyName As String = CStr(tmpAddress_CompanyName)
-            Label1.Text = tcCompanyName
+            Dim tcId As Long = tmpAddress_ClientId
+            Label1.Text = tmpAddress_CompanyName
 
             AdsDataAdapter1.SelectCommand.Connection = AdsConnection1
             SqlDataAdapter_refAddress_States.SelectCommand.Connection = AdsConnection1
@@ -337,7 +336,7 @@ Public Class frmAddAddress_Popup
             lAddressId = 0
         End Try
 
-        Dim lClientId As Long = CStr(tmpAddress_ClientId)
+        Dim lClientId As Long = tmpAddress_ClientId
 
         Select Case e.Button.ImageIndex
 
@@ -406,15 +405,15 @@ Public Class frmAddAddress_Popup
                 Data_tbClientAddresses2.Clear()
             End If
 
-            lClientId = CStr(tmpAddress_ClientId)
+            lClientId = tmpAddress_ClientId
 
-            Dim ourSQLjobsInsert As String
+            Dim sSQL As String
             ' Only line A, country 'US' and type 1 are given. The other columns are left out of
             ' the insert and set to empty text below.
-            ourSQLjobsInsert = "INSERT into tbClientAddresses2 (client_id, address_line_a, address_country, nType) " & _
+            sSQL = "INSERT into tbClientAddresses2 (client_id, address_line_a, address_country, nType) " & _
                  " VALUES (" & lClientId & ",'','US',1)"
 
-            bReturn = globalClass.GetDataAndUpdate(ourSQLjobsInsert, 0, "", "", False)
+            bReturn = globalClass.GetDataAndUpdate(sSQL, 0, "", "", False)
 
             If bReturn = True Then
 
