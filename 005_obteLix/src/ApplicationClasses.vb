@@ -626,8 +626,7 @@ Public Class TApp
         ' and returns an empty string.
         ms.Seek(0, System.IO.SeekOrigin.Begin)
         Dim rdr As New System.IO.StreamReader(ms)
-        Dim xmlText As String = rdr.ReadToEnd()
-        Return xmlText
+        Return rdr.ReadToEnd()
     End Function
 
     Friend Shared Function DeSerializeFromXml(ByVal xmlText As String) As Object
@@ -640,8 +639,7 @@ Public Class TApp
         ms.Write(buffer, 0, buffer.Length)
         ms.Seek(0, System.IO.SeekOrigin.Begin)
         formatter = New System.Runtime.Serialization.Formatters.Soap.SoapFormatter
-        Dim obj As Object = formatter.Deserialize(ms)
-        Return obj
+        Return formatter.Deserialize(ms)
     End Function
 
     Public Shared Function GetResourceText(ByVal name As String) As String
