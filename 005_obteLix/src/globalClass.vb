@@ -522,15 +522,13 @@ Partial Public Class globalClass
         Dim strTime As String = ""
 
         Try
-            Dim ftime As String = FormatDateTime(CDate(cmptime), DateFormat.ShortTime)
-            strTime = ftime
+            strTime = FormatDateTime(CDate(cmptime), DateFormat.ShortTime)
             If Len(Mid(strTime, 1, InStr(strTime, ":", CompareMethod.Text) - 1)) < 2 Then
                 strTime = "0" & strTime
             End If
             If InStr(strTime, "AM", CompareMethod.Text) > 0 Then strTime = Replace(strTime, "AM", "", , , CompareMethod.Text)
             If InStr(strTime, "PM", CompareMethod.Text) > 0 Then
-                Dim nuTime As String = Replace(strTime, "PM", "", , , CompareMethod.Text)
-                strTime = nuTime
+                strTime = Replace(strTime, "PM", "", , , CompareMethod.Text)
             End If
             strTime = Trim(strTime) & ":00"
             Return strTime
@@ -941,9 +939,7 @@ Partial Public Class globalClass
             bUPDATE.ExecuteNonQuery()
 
             If UCase(sType) = "INSERT" Then
-                Dim OrigCatID As Integer
-                OrigCatID = CInt(tmpCMD.ExecuteScalar)
-                nReturnVal = OrigCatID
+                nReturnVal = CInt(tmpCMD.ExecuteScalar)
 
                 Try
                     If nReturnVal < 1 Then
