@@ -16,13 +16,13 @@ Public Class frmReminder
                 _dtCustReminders.Columns.Add("Time", GetType(String))
                 _dtCustReminders.Columns.Add("id", GetType(String))
             End If
-            Dim sFilter, sTempMSg As String
+            Dim sSQL, sTempMSg As String
             Dim iCnt As Integer = 0
             Dim bNewData As Boolean = False
             Dim dtRemindDate As Date
             Dim sRemindDate, sRemindTime As String
             Dim sCurrRemindTime As String = FormatDateTime(Now(), vbLongTime)
-            sFilter = "SELECT t2.sType, " & _
+            sSQL = "SELECT t2.sType, " & _
                         "t1.client_id, " & _
                         "t1.employee_id, " & _
                         "t1.quote_id, " & _
@@ -37,7 +37,7 @@ Public Class frmReminder
             "WHERE t1.remind_date <= #" & Now() & "# AND t1.remind_time <= #" & sCurrRemindTime & "#" & _
             " AND t1.remind_done = 0"
 
-			bNewData = oGETDATA.GetDataIntoDataSet(sFilter, "tbCustReminders", oDS, True)
+			bNewData = oGETDATA.GetDataIntoDataSet(sSQL, "tbCustReminders", oDS, True)
 
 			_dtCustReminders.Clear()
 			For iCnt = 0 To oDS.Tables(0).Rows.Count - 1
