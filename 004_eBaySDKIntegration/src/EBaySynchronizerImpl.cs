@@ -956,20 +956,20 @@ namespace eBay.SDK.Integration
 
         internal ICategoryCollection GetAllParentCategoriesBySite(SiteIdEnum siteId, int categoryId)
 		{
-			ICategoryCollection blah = new CategoryCollection();
+			ICategoryCollection parents = new CategoryCollection();
 			ICategory cat = mEBS.Environment.LoadCategory(siteId, categoryId);
 			if (cat != null)
 			{
-				blah.Add(cat);
+				parents.Add(cat);
 				// Walks up the parent chain to level 1. The list starts with the category itself,
 				// followed by its ancestors.
 				while (cat.CategoryLevel > 1)
 				{
 					cat = mEBS.Environment.LoadCategory(cat.SiteId, cat.CategoryParentId);
-					blah.Add(cat);
+					parents.Add(cat);
 				}
 			}
-			return blah;
+			return parents;
 		}
 
 		private static bool ContainsInt(int[] ids, int val)
@@ -988,19 +988,19 @@ namespace eBay.SDK.Integration
 
 		internal bool IsCategoryChildOf(SiteIdEnum siteId, int categoryId, int[] parentIds)
 		{
-			bool isMotor = false;
+			bool isChild = false;
 
 			ICategoryCollection cats = GetAllParentCategoriesBySite(siteId, categoryId);
 			foreach (ICategory cat in cats)
 			{
 				if (ContainsInt(parentIds, cat.CategoryId))
 				{
-					isMotor = true;
+					isChild = true;
 					break;
 				}
 			}
 
-			return isMotor;
+			return isChild;
 		}
 
 		public void ListItemsToEBay()
@@ -1580,7 +1580,7 @@ namespace eBay.SDK.Integration
 					userId,
 					mAppEnvId,
 					mAppUserId,
-					(int)0);
+					0);
 
 				if (dr.Read())
 				{
@@ -1612,7 +1612,7 @@ namespace eBay.SDK.Integration
 					buyer.UserId,
 					mAppEnvId,
 					mAppUserId,
-					(int)0);
+					0);
 			}
 			else
 			{
@@ -1622,7 +1622,7 @@ namespace eBay.SDK.Integration
 					buyer.UserId,
 					mAppEnvId,
 					mAppUserId,
-					(int)0);
+					0);
 			}
 
 			// we have updated an item
@@ -2214,20 +2214,20 @@ namespace eBay.SDK.Integration
 			api.ItemsPerPage = 25;
 			api.Timeout = mTimeoutGetFeedbacks;
 
-			DateTime lastFlashFileTime;
+			DateTime lastFeedbackTime;
 			string val;
 			if ( mAppSettings.GetString(LastFeedbackTime, out val, mAppEnvId, mAppUserId, siteId) )
 			{
-				lastFlashFileTime = DateTime.Parse(val).AddSeconds(1);
+				lastFeedbackTime = DateTime.Parse(val).AddSeconds(1);
 			}
 			else
 			{
 				// With no saved mark, the first run reaches back 29.95 days.
-				lastFlashFileTime = DateTime.UtcNow.AddDays(GET_FEEDBACK_FROM_DAYS);
+				lastFeedbackTime = DateTime.UtcNow.AddDays(GET_FEEDBACK_FROM_DAYS);
 			}
 
 			// do not save new update time unless we get any
-			DateTime newLastFlashFileTime = SDKUtil.NULL_TIME;
+			DateTime newLastFeedbackTime = SDKUtil.NULL_TIME;
 
 			int page = 1;
 			int received = 0;
@@ -2246,14 +2246,14 @@ namespace eBay.SDK.Integration
 						{
 							// The first record seen (the newest) becomes the next mark. The mark
 							// is kept even if processing that record fails.
-							if (newLastFlashFileTime == SDKUtil.NULL_TIME)
+							if (newLastFeedbackTime == SDKUtil.NULL_TIME)
 							{
-								newLastFlashFileTime = f.TimeOfComment;
+								newLastFeedbackTime = f.TimeOfComment;
 							}
 
 							// Feedback arrives newest first. The first entry older than the saved
 							// mark ends the whole run, including any later pages.
-							if (f.TimeOfComment.CompareTo(lastFlashFileTime) < 0)
+							if (f.TimeOfComment.CompareTo(lastFeedbackTime) < 0)
 							{
 								done = true;
 								break;
@@ -2334,9 +2334,9 @@ namespace eBay.SDK.Integration
 				}
 			}while (!done);
 
-			if (newLastFlashFileTime != SDKUtil.NULL_TIME)
+			if (newLastFeedbackTime != SDKUtil.NULL_TIME)
 			{
-				mAppSettings.SetString(LastFeedbackTime, newLastFlashFileTime.ToString(), mAppEnvId, mAppUserId, siteId);
+				mAppSettings.SetString(LastFeedbackTime, newLastFeedbackTime.ToString(), mAppEnvId, mAppUserId, siteId);
 			}
 			UpdateStatus("Finished getting feedback.", 100);
 		}
@@ -2562,7 +2562,7 @@ namespace eBay.SDK.Integration
 					// already be changed while ItemsPerPage keeps 200.
 					string[] configKeyVal = val.Split(new char[]{','});
 					try{
-						((APICall)api).DetailLevel = Int32.Parse(configKeyVal[0]);
+						api.DetailLevel = Int32.Parse(configKeyVal[0]);
 						api.ItemsPerPage = Int32.Parse(configKeyVal[1]);
 					}
 					catch(Exception ex)
@@ -2717,9 +2717,9 @@ namespace eBay.SDK.Integration
 					mEBS.AppUser.StoreCategories = api2.GetStoreDetails();
 					
 					// ignore setups warnning - Store Doesn't have categories defined
-					if (((IAPICall)api2).Errors != null)
+					if (api2.Errors != null)
 					{
-						UpdateStatus("Warnning: " + ((APIException)((IAPICall)api2).Errors).Message, 100);
+						UpdateStatus("Warnning: " + api2.Errors.Message, 100);
 					}
 					
 				}
@@ -2997,7 +2997,7 @@ FROM Items WHERE AppStatus=? AND AppEnvId=? AND AppUserId=?",
 			ICheckoutStatusData checkoutStatus = sale.Checkout.Status;
 
 			IGetItemShippingCall api = new GetItemShippingCall();
-            ((IAPICall)api).ApiCallSession = mEBS.ApiCallSession;
+            api.ApiCallSession = mEBS.ApiCallSession;
 			api.ItemId = sale.ItemId;
 			api.QuantitySold = sale.QuantityPurchased;
 			api.ShipToZipcode = checkoutStatus.ShippingAddress.Zip;

@@ -626,8 +626,7 @@ Public Class TApp
         ' and returns an empty string.
         ms.Seek(0, System.IO.SeekOrigin.Begin)
         Dim rdr As New System.IO.StreamReader(ms)
-        Dim xmlText As String = rdr.ReadToEnd()
-        Return xmlText
+        Return rdr.ReadToEnd()
     End Function
 
     Friend Shared Function DeSerializeFromXml(ByVal xmlText As String) As Object
@@ -640,8 +639,7 @@ Public Class TApp
         ms.Write(buffer, 0, buffer.Length)
         ms.Seek(0, System.IO.SeekOrigin.Begin)
         formatter = New System.Runtime.Serialization.Formatters.Soap.SoapFormatter
-        Dim obj As Object = formatter.Deserialize(ms)
-        Return obj
+        Return formatter.Deserialize(ms)
     End Function
 
     Public Shared Function GetResourceText(ByVal name As String) As String
@@ -678,7 +676,7 @@ Public Class TApp
             user = Nothing
             siteId = eBay.SDK.Model.SiteIdEnum.eBayUS
             poolId = 0
-            IT.AppSettings.GetInt("Pool", poolId, -1, -1, CType(-1, eBay.SDK.Model.SiteIdEnum))
+            IT.AppSettings.GetInt("Pool", poolId, -1, -1, eBay.SDK.Model.SiteIdEnum.Unknown)
             env = IT.DataStore.LoadEnvironment(poolId)
             ' Both a missing environment and one with an empty Application value send the user
             ' through the startup wizard.
@@ -693,7 +691,7 @@ Public Class TApp
             lastUserId = 0
             ' Last User is read keyed by the pool, and Last Site below is keyed by both the
             ' pool and the user.
-            IT.AppSettings.GetInt("Last User", lastUserId, poolId, -1, CType(-1, eBay.SDK.Model.SiteIdEnum))
+            IT.AppSettings.GetInt("Last User", lastUserId, poolId, -1, eBay.SDK.Model.SiteIdEnum.Unknown)
             user = env.UserManager.LoadUser(lastUserId)
             If user Is Nothing Then
                 users = env.UserManager.LoadUsers()
@@ -707,11 +705,11 @@ Public Class TApp
                 ' When the remembered user no longer loads, the first stored user is used
                 ' instead. It is saved as Last User so the next start finds it directly.
                 user = users(0)
-                IT.AppSettings.SetString("Last User", user.AppUserId.ToString(), poolId, -1, CType(-1, eBay.SDK.Model.SiteIdEnum))
+                IT.AppSettings.SetString("Last User", user.AppUserId.ToString(), poolId, -1, eBay.SDK.Model.SiteIdEnum.Unknown)
             End If
 
             lastSite = 0
-            IT.AppSettings.GetInt(LAST_SITE_ID, lastSite, poolId, user.AppUserId, CType(-1, eBay.SDK.Model.SiteIdEnum))
+            IT.AppSettings.GetInt(LAST_SITE_ID, lastSite, poolId, user.AppUserId, eBay.SDK.Model.SiteIdEnum.Unknown)
             siteId = CType(lastSite, eBay.SDK.Model.SiteIdEnum)
             retValue = True
         Catch ex As System.Exception

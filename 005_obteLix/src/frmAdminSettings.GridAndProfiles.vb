@@ -381,7 +381,6 @@ Partial Public Class frmAdminSettings
         Try
 
             With Me
-                Dim sValue As Boolean
 
                 txtPOP.Text = ""
                 txtSMTP.Text = ""
@@ -395,11 +394,9 @@ Partial Public Class frmAdminSettings
                 cboEmailProfiles.Tag = 0
                 cboEmailProfiles.Text = ""
 
-                sValue = True
-
                 ' All fields are enabled for a new profile, including the POP3 fields, whatever
                 ' the Outlook option is.
-                txtPOP.Enabled = sValue
+                txtPOP.Enabled = True
                 txtSMTP.Enabled = True
                 txtEmailUser.Enabled = True
                 txtEmailPassword.Enabled = True
@@ -435,19 +432,19 @@ Partial Public Class frmAdminSettings
     End Sub
 
     Private Sub pictEmailProfileEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pictEmailProfileEdit.Click
-        Dim intOrderOp As Integer
-        Dim sOrderOp As String = ""
-        intOrderOp = 0
+        Dim nProfileId As Integer
+        Dim sProfileDesc As String = ""
+        nProfileId = 0
 
         Try
-            sOrderOp = cboEmailProfiles.Text.ToString
-            Select Case sOrderOp
+            sProfileDesc = cboEmailProfiles.Text.ToString
+            Select Case sProfileDesc
                 ' An empty profile name falls out of the Select to the message below. Every other
                 ' path leaves through Exit Sub first.
                 Case ""
 
                 Case Else
-                    intOrderOp = cboEmailProfiles.SelectedValue
+                    nProfileId = cboEmailProfiles.SelectedValue
 
                     txtPOP.Enabled = True
                     txtSMTP.Enabled = True

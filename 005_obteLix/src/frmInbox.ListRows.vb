@@ -67,7 +67,7 @@ Partial Public Class frmInbox
                 lstViewInbox.Columns.Add("From", 150, HorizontalAlignment.Left)
                 lstViewInbox.Columns.Add("Subject", 300, HorizontalAlignment.Left)
                 lstViewInbox.Columns.Add("Received", 150, HorizontalAlignment.Left)
-                Dim colSenderHeader As ColumnHeader = lstViewInbox.Columns.Add("Size", 75, HorizontalAlignment.Left)
+                lstViewInbox.Columns.Add("Size", 75, HorizontalAlignment.Left)
             End If
 
         Catch ex As Exception
@@ -109,7 +109,7 @@ Partial Public Class frmInbox
                 dtTasks.Columns.Add("% Complete", GetType(System.String))
                 ' EntryID and bNEW are stored in the table but not shown in the list. LoadTaskList
                 ' uses them for the item Tag and for bold text.
-                Dim col As DataColumn = dtTasks.Columns.Add("EntryID", GetType(System.String))
+                dtTasks.Columns.Add("EntryID", GetType(System.String))
                 dtTasks.Columns.Add("bNEW", GetType(System.String))
             End If
 
@@ -164,7 +164,7 @@ Partial Public Class frmInbox
             End Select
 
             ' A size of zero shows as a blank cell rather than "0".
-            Select Case CType(olMail.Size, Integer)
+            Select Case olMail.Size
                 Case 0
                     drRow("Size") = ""
                 Case Else
@@ -210,7 +210,7 @@ Partial Public Class frmInbox
         ' The row's table must have the columns Name, Company, Bus. Phone, Mobile Phone, Home
         ' Phone, Email, EntryID and bNEW, or the first missing one ends the fill with Nothing.
         Try
-            With CType(olContact, Outlook.ContactItem)
+            With olContact
                 If .FullName Is Nothing Then
                     drRow.Item("Name") = ""
                 Else
@@ -533,7 +533,7 @@ lblBypassNoSender:
                         ' EmailDate is converted to local time and written in the culture's full
                         ' date and time format. This differs from the short format used for
                         ' Outlook mail.
-                        .Item("Received") = CDate(CDate(popEmail.EmailDate).ToLocalTime).ToString
+                        .Item("Received") = popEmail.EmailDate.ToLocalTime.ToString
                     End With
             End Select
 

@@ -356,7 +356,7 @@ Partial Public Class frmInbox
     ''' "FORWARD" forwards it. In local mode the item Tag is the .eml file path. In Outlook mode it
     ''' is handed to OpenOutlookEmail with the active tree path.
     ''' </summary>
-    Private Sub LoadListView(Optional ByVal sFLAG As String = "")
+    Private Sub OpenSelectedEmail(Optional ByVal sFLAG As String = "")
 
         ' Every field on frmEmail is assigned on each path before i.Show(), so nothing carries
         ' over from a previously opened message.
@@ -423,8 +423,7 @@ Partial Public Class frmInbox
                         frmEmail.gTO_NAME = ""
                         frmEmail.gTO_EMAIL = ""
                         frmEmail.gFROM_NAME = ""
-                        Dim sFROM_EMAIL As String = ""
-                        frmEmail.gFROM_EMAIL = sFROM_EMAIL
+                        frmEmail.gFROM_EMAIL = ""
 
                     ElseIf sFLAG = "REPLY" Then
 
@@ -505,9 +504,7 @@ Partial Public Class frmInbox
                     ' and plain fields.
                     If ne.HasHtmlBody Then
 
-                        Dim msgTEST As String = ne.GetHtmlBody.ToString
-
-                        frmEmail.gHTML = msgTEST
+                        frmEmail.gHTML = ne.GetHtmlBody.ToString
                         If ne.HasPlainTextBody Then
 
                             frmEmail.gBODY = ne.GetPlainTextBody.ToString

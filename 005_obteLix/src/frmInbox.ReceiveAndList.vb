@@ -374,7 +374,7 @@ Partial Public Class frmInbox
                         filterSpliterArray = sX.Split(vbTab)
 
                         dRow = dt.NewRow
-                        dRow = subAddItemToOutlookListArray(dRow, filterSpliterArray, filterSpliterArray(0), "0")
+                        dRow = FillFlagsLineRow(dRow, filterSpliterArray, filterSpliterArray(0), "0")
 
                         If dRow IsNot Nothing Then
                             dt.Rows.Add(dRow)
@@ -471,13 +471,13 @@ Partial Public Class frmInbox
     ''' including DBNull, selects 11.
     ''' </summary>
     Private Sub setTheData(ByVal dt As DataTable)
-        Dim i As Boolean
+        Dim bHasAttachment As Boolean
         Dim n As Integer
         Dim nnR As ListViewItem
-        Dim hh66 As Font
+        Dim boldFont As Font
         Dim ex As Exception
 
-        i = False
+        bHasAttachment = False
         Try
             For n = 0 To dt.Rows.Count - 1
                 nnR = New ListViewItem(dt.Rows(n).Item("From").ToString, 0)
@@ -488,29 +488,29 @@ Partial Public Class frmInbox
                 Me.lstViewInbox.Items.AddRange(New ListViewItem() {nnR})
 
                 ' A new bold font is built for every row and used only when bNEW is "1".
-                hh66 = New Font(Me.lstViewInbox.Font, FontStyle.Bold)
+                boldFont = New Font(Me.lstViewInbox.Font, FontStyle.Bold)
 
                 ' A DBNull bNEW makes this comparison throw. The Catch below swallows it, so the
                 ' remaining rows are not listed.
                 If dt.Rows(n).Item("bNEW") = "1" Then
-                    nnR.Font = hh66
+                    nnR.Font = boldFont
                 End If
 
-                If hh66 IsNot Nothing Then
-                    hh66 = Nothing
+                If boldFont IsNot Nothing Then
+                    boldFont = Nothing
                 End If
 
                 If IsDBNull(dt.Rows(n).Item("bATTACH")) = False Then
                     If dt.Rows(n).Item("bATTACH") = "Y" Then
-                        i = True
+                        bHasAttachment = True
                     Else
-                        i = False
+                        bHasAttachment = False
                     End If
                 Else
-                    i = False
+                    bHasAttachment = False
                 End If
 
-                If i = True Then
+                If bHasAttachment = True Then
                     nnR.ImageIndex = 10
                 Else
                     nnR.ImageIndex = 11
@@ -527,7 +527,7 @@ Partial Public Class frmInbox
     Private Sub setAddressData(ByVal dt As DataTable)
         Dim n As Integer
         Dim nnR As ListViewItem
-        Dim hh66 As Font
+        Dim boldFont As Font
         Dim ex As Exception
 
         Try
@@ -543,14 +543,14 @@ Partial Public Class frmInbox
 
                 Me.lstViewInbox.Items.AddRange(New ListViewItem() {nnR})
 
-                hh66 = New Font(Me.lstViewInbox.Font, FontStyle.Bold)
+                boldFont = New Font(Me.lstViewInbox.Font, FontStyle.Bold)
 
                 If dt.Rows(n).Item("bNEW") = "1" Then
-                    nnR.Font = hh66
+                    nnR.Font = boldFont
                 End If
 
-                If hh66 IsNot Nothing Then
-                    hh66 = Nothing
+                If boldFont IsNot Nothing Then
+                    boldFont = Nothing
                 End If
             Next
         Catch ex1 As System.Exception
@@ -565,7 +565,7 @@ Partial Public Class frmInbox
     Private Sub setCalendarData(ByVal dt As DataTable)
         Dim n As Integer
         Dim nnR As ListViewItem
-        Dim hh66 As Font
+        Dim boldFont As Font
         Dim ex As Exception
 
         Try
@@ -580,14 +580,14 @@ Partial Public Class frmInbox
 
                 Me.lstViewInbox.Items.AddRange(New ListViewItem() {nnR})
 
-                hh66 = New Font(Me.lstViewInbox.Font, FontStyle.Bold)
+                boldFont = New Font(Me.lstViewInbox.Font, FontStyle.Bold)
 
                 If dt.Rows(n).Item("bNEW") = "1" Then
-                    nnR.Font = hh66
+                    nnR.Font = boldFont
                 End If
 
-                If hh66 IsNot Nothing Then
-                    hh66 = Nothing
+                If boldFont IsNot Nothing Then
+                    boldFont = Nothing
                 End If
             Next
             Me.lstViewInbox.Sorting = SortOrder.Descending

@@ -74,7 +74,7 @@ Partial Public Class frmInventory
         Dim rFINDROW As DataRow = Nothing
         Dim nTARGETROW As Integer
         Dim i As Integer = 0
-        Dim aX As Integer = 0
+        Dim nAnswer As Integer = 0
 
         'INITIALIZE
         nTARGETROW = 0
@@ -84,9 +84,9 @@ Partial Public Class frmInventory
             Dim sCAP As String = "Delete Inventory Component"
             Dim nSTYLE As MessageBoxButtons = MessageBoxButtons.YesNoCancel
 
-            aX = MessageBox.Show(sMSG, sCAP, nSTYLE, MessageBoxIcon.Information)
+            nAnswer = MessageBox.Show(sMSG, sCAP, nSTYLE, MessageBoxIcon.Information)
 
-            If aX = vbYes Then
+            If nAnswer = vbYes Then
                 If bGRIDDELETE = False Then
                     nTARGETROW = Me.C1FlexInvBOM.Row
                     ' Rows.Find needs a primary key on _dtInvComponents. The grid's uniqueId cell
@@ -104,7 +104,7 @@ Partial Public Class frmInventory
                 bTABBOM_CLICK = True
                 Me.C1FlexInvBOM.Refresh()
                 Return True
-            ElseIf aX = vbNo Then
+            ElseIf nAnswer = vbNo Then
                 Return False
             Else
                 Return False
@@ -121,8 +121,8 @@ Partial Public Class frmInventory
 
     End Function
 #End Region
-#Region "CachedDetailsDeleteRows"
-    Private Sub CachedDetailsDeleteRows(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox5.Click
+#Region "PictureBox5_Click"
+    Private Sub PictureBox5_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox5.Click
         Dim bDELETE As Boolean = False
         ' The result is ignored, so costs are recalculated even when the user declines the delete.
         bDELETE = InvComponentsDelete(False)

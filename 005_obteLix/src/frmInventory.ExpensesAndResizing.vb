@@ -30,15 +30,12 @@ Partial Public Class frmInventory
             If myItems.Count > 0 Then
 
                 ' The quote number comes from the fifth column (SubItems index 4) of the first
-                ' selected row. The row's own text is overwritten with it.
-                Dim item2 As Integer = myIndices(0)
-                Dim cItemText As String = myItems(0).Text
+                ' selected row.
                 Dim cQuoteText As String = myItems(0).SubItems(4).Text
-                cItemText = cQuoteText
 
                 ' Non-numeric or empty text makes CInt throw, and the outer Catch ends the handler
                 ' without a message. A value of 0 is rejected below.
-                Dim nByValue As Long = CInt(Trim(cItemText))
+                Dim nByValue As Long = CInt(Trim(cQuoteText))
                 Dim cQuoteNum As String
                 ' For example, quote 1042 gives "q-1042_Print.HTM".
                 cQuoteNum = "q-" & nByValue & "_Print.HTM"
@@ -96,7 +93,7 @@ Partial Public Class frmInventory
 
 #Region "Expense Grid"
 
-    Private Sub vbpp_Load()
+    Private Sub SetExpenseGridStyle()
 
         With grdExpense
             .TableStyles.Clear()
@@ -260,7 +257,7 @@ Partial Public Class frmInventory
                 Dim cExpTotal As String
                 ' With comma grouping, a total of 1234.5 shows as 1,234.50. Expense_NetProfit
                 ' parses this text back with CDbl.
-                cExpTotal = Format(CDbl(dTotalExpense), "##,##0.00").ToString
+                cExpTotal = Format(dTotalExpense, "##,##0.00").ToString
                 txtExpenseTotal.Text = cExpTotal.ToString
             Else
                 txtExpenseTotal.Text = "0.00"
@@ -311,7 +308,7 @@ Partial Public Class frmInventory
             ' A Double used as a condition is True when nonzero, so only an exact zero takes the
             ' "0.00" branch. A loss such as -80 is nonzero and is formatted with its minus sign.
             If dNetProfit Then
-                cNetProfit = Format(CDbl(dNetProfit), "##,##0.00").ToString
+                cNetProfit = Format(dNetProfit, "##,##0.00").ToString
                 txtExpenseNetProfit.Text = cNetProfit.ToString
             Else
                 txtExpenseNetProfit.Text = "0.00"
@@ -367,7 +364,7 @@ Partial Public Class frmInventory
     End Sub
 
 
-    Private Sub frmInventory_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lstInventoryHistory.ColumnClick
+    Private Sub lstInventoryHistory_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles lstInventoryHistory.ColumnClick
         'DESCRIPTION: ORDER LISTING BY ASC/DESC ORDER
 
         Try
@@ -406,8 +403,8 @@ Partial Public Class frmInventory
                 sbGetInvPicture(False, 0)
                 ' These full-size dimensions are the base for the 75%, 50% and 25% buttons. Being
                 ' Shared, they are common to every open frmInventory.
-                imgWidth = CInt(pictureInventory.Image.Width)
-                imgHeight = CInt(pictureInventory.Image.Height)
+                imgWidth = pictureInventory.Image.Width
+                imgHeight = pictureInventory.Image.Height
             End If
 
         Catch excError As Exception

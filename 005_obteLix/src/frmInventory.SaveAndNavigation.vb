@@ -132,7 +132,7 @@ Partial Public Class frmInventory
 
                     Try
 
-                        Me.checkNewHistoryLogEntry()
+                        Me.CheckHtmlChanges()
 
                     Catch exFirstTime As Exception
                     End Try
@@ -204,7 +204,7 @@ Partial Public Class frmInventory
 
             ' Key value 9 is Tab. The arguments move forward, include controls without TabStop,
             ' search nested containers and do not wrap.
-            If nItemTriggerKey = 9 Then
+            If nItemTriggerKey = Keys.Tab Then
 
                 Me.SelectNextControl(Me.ActiveControl, True, False, True, False)
 
@@ -237,20 +237,20 @@ Partial Public Class frmInventory
 
         Try
 
-            If nItemTriggerKey = 33 Then ' User entered PageUp Key
+            If nItemTriggerKey = Keys.PageUp Then ' User entered PageUp Key
 
                 btnDetailPageUp()
 
             End If
 
-            If nItemTriggerKey = 34 Then ' User entered PageDown Key
+            If nItemTriggerKey = Keys.PageDown Then ' User entered PageDown Key
 
                 btnDetailPageDn()
 
             End If
 
             ' Key value 9 is Tab, handled as in InvTabKeyTrigger.
-            If nItemTriggerKey = 9 Then
+            If nItemTriggerKey = Keys.Tab Then
 
                 Me.SelectNextControl(Me.ActiveControl, True, False, True, False)
 
@@ -287,7 +287,7 @@ Partial Public Class frmInventory
                 Try
                     ' Runs before the move, so it applies to the record being left. Its failures
                     ' are ignored.
-                    Me.checkNewHistoryLogEntry()
+                    Me.CheckHtmlChanges()
                 Catch exUpdate As Exception
                 End Try
 
@@ -335,7 +335,7 @@ Partial Public Class frmInventory
             Me.BindingContext(Data_tbInventory11, "tbInventory").Position < Data_tbInventory11.Tables(0).Rows.Count - 1 Then
 
                 Try
-                    checkNewHistoryLogEntry()
+                    CheckHtmlChanges()
                 Catch exUpdate As Exception
                 End Try
 
@@ -377,7 +377,7 @@ Partial Public Class frmInventory
                 Me.BindingContext(Data_tbInventory11, "tbInventory") Is Nothing = False Then
 
                 Try
-                    checkNewHistoryLogEntry()
+                    CheckHtmlChanges()
                 Catch exUpdate As Exception
                 End Try
 
@@ -419,7 +419,7 @@ Partial Public Class frmInventory
             txtDetail.Text = HtmlEditorControl_InvDetail.InnerHtml
 
             Try
-                checkNewHistoryLogEntry()
+                CheckHtmlChanges()
             Catch exUpdate As Exception
             End Try
 

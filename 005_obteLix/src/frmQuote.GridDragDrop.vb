@@ -242,7 +242,7 @@ Partial Public Class frmQuote
         Dim nRow As Integer = 0
         Dim N As Integer = 0
         Dim pt As Point
-        Dim aryTest, aryTest2 As Array
+        Dim aDraggedValues, aShiftedValues As Array
 
         Try
             bDRAG_DROP = True
@@ -258,7 +258,7 @@ Partial Public Class frmQuote
 
             ' Copy the dragged row's values first, because the loops below overwrite that row
             ' before the copy is written back.
-            aryTest = (DirectCast(DataSet_tbQuoteGrid21.Tables(0).Rows(_dragRow), Data.DataRow)).ItemArray
+            aDraggedValues = DataSet_tbQuoteGrid21.Tables(0).Rows(_dragRow).ItemArray
 
             N = _dragRow
 
@@ -273,10 +273,10 @@ Partial Public Class frmQuote
                     _dragRelease = _dragRelease - 1
                     For i_ = N To _dragRelease
                         If i_ = _dragRelease Then
-                            DataSet_tbQuoteGrid21.Tables(0).Rows(i_).ItemArray = aryTest
+                            DataSet_tbQuoteGrid21.Tables(0).Rows(i_).ItemArray = aDraggedValues
                         Else
-                            aryTest2 = (DirectCast(DataSet_tbQuoteGrid21.Tables(0).Rows(i_ + 1), Data.DataRow)).ItemArray
-                            DataSet_tbQuoteGrid21.Tables(0).Rows(i_).ItemArray = aryTest2
+                            aShiftedValues = DataSet_tbQuoteGrid21.Tables(0).Rows(i_ + 1).ItemArray
+                            DataSet_tbQuoteGrid21.Tables(0).Rows(i_).ItemArray = aShiftedValues
                         End If
                     Next
 
@@ -288,11 +288,11 @@ Partial Public Class frmQuote
 
                         If i_ = _dragRelease Then
                             With DataSet_tbQuoteGrid21.Tables(0)
-                                .Rows(i_).ItemArray = aryTest
+                                .Rows(i_).ItemArray = aDraggedValues
                             End With
                         Else
-                            aryTest2 = (DirectCast(DataSet_tbQuoteGrid21.Tables(0).Rows(i_ - 1), Data.DataRow)).ItemArray
-                            DataSet_tbQuoteGrid21.Tables(0).Rows(i_).ItemArray = aryTest2
+                            aShiftedValues = DataSet_tbQuoteGrid21.Tables(0).Rows(i_ - 1).ItemArray
+                            DataSet_tbQuoteGrid21.Tables(0).Rows(i_).ItemArray = aShiftedValues
                         End If
                     Next
                 End If
@@ -349,8 +349,8 @@ Partial Public Class frmQuote
     Private Function fExtractOutlookEmbeddedImages(ByVal sSource As String, ByVal oApp As Outlook.Application, ByVal oNameSpace As Outlook.NameSpace) As String
         '   Redemption.SafeMailItem (use interop references)
         Dim oMsg As Object
-        Dim lBODY_ENCODING_TEXT_AND_HTML, lVal2, lVal1 As Object
-        Dim lVal3, lENCODING_PREFERENCE As Object
+        Dim lBODY_ENCODING_TEXT_AND_HTML, lEDITOR_FORMAT_HTML As Object
+        Dim lENCODING_MIME, lENCODING_PREFERENCE As Object
         Dim oNewMail As Outlook.MailItem
         Dim lPR_INETMAIL_OVERRIDE_FORMAT, lPR_MSG_EDITOR_FORMAT As Object
         Dim sEntryID As String = ""
@@ -370,14 +370,13 @@ Partial Public Class frmQuote
             lPR_INETMAIL_OVERRIDE_FORMAT = &H59020003
             lENCODING_PREFERENCE = &H20000
             lBODY_ENCODING_TEXT_AND_HTML = &H100000
-            lVal3 = &H40000
+            lENCODING_MIME = &H40000
             lPR_MSG_EDITOR_FORMAT = &H59090003
-            lVal1 = 1
-            lVal2 = 2
+            lEDITOR_FORMAT_HTML = 2
 
             ' The three flags are combined with Or: &H20000 Or &H40000 Or &H100000 = &H160000.
-            oMsg.Fields(lPR_INETMAIL_OVERRIDE_FORMAT) = lENCODING_PREFERENCE Or lVal3 Or lBODY_ENCODING_TEXT_AND_HTML
-            oMsg.Fields(lPR_MSG_EDITOR_FORMAT) = lVal2
+            oMsg.Fields(lPR_INETMAIL_OVERRIDE_FORMAT) = lENCODING_PREFERENCE Or lENCODING_MIME Or lBODY_ENCODING_TEXT_AND_HTML
+            oMsg.Fields(lPR_MSG_EDITOR_FORMAT) = lEDITOR_FORMAT_HTML
             ' EntryID is read only after Save, because MAPI assigns the ID when the item is saved.
             oMsg.Save()
             sEntryID = oMsg.EntryID

@@ -27,7 +27,7 @@ namespace C1.C1Flash
             // A shape can be a pie or a chord, but not both. Neither flag gives an open arc.
             if (pie && chord)
             {
-                throw new ArgumentException(global::C1.Util.Localization.cc.pk("At most only one can be True among the parameters pie and chord."));
+                throw new ArgumentException(global::C1.Util.Localization.Localizer.GetString("At most only one can be True among the parameters pie and chord."));
             }
             this.isPie = pie;
             this.isChord = chord;
@@ -40,8 +40,8 @@ namespace C1.C1Flash
                 ShapeBuilder builder = new ShapeBuilder(this.Geometry);
                 base.SetID(builder.ID);
                 base.WriteFillStyle(writer, builder);
-                int centerX = this.Geometry.wd + (this.Geometry.alf / 2);
-                int centerY = this.Geometry.we + (this.Geometry.alg / 2);
+                int centerX = this.Geometry.Left + (this.Geometry.Width / 2);
+                int centerY = this.Geometry.Top + (this.Geometry.Height / 2);
                 // The modulo keeps the sign, so a start of -30 stays -30. A sweep that is a
                 // non-zero multiple of 360, such as 720, reduces to 0 and is set back to a full
                 // turn instead of vanishing.
@@ -64,8 +64,8 @@ namespace C1.C1Flash
                 }
                 float start = (float) (this.startAngle * 0.017453292519943295);
                 float sweep = (float) (this.sweepAngle * 0.017453292519943295);
-                this.WriteArc(writer, builder, centerX, centerY, this.Geometry.alf / 2, this.Geometry.alg / 2, start, sweep);
-                writer.A0(builder);
+                this.WriteArc(writer, builder, centerX, centerY, this.Geometry.Width / 2, this.Geometry.Height / 2, start, sweep);
+                writer.WriteCharacter(builder);
                 base._defineWritten = true;
             }
             if (!base._embedded)
@@ -78,7 +78,7 @@ namespace C1.C1Flash
         {
             // Uses about 7 curves per full turn, plus one: 360 degrees gives 8 segments and 90
             // degrees gives 2. Each segment therefore spans no more than about 51 degrees.
-            int segments = (int) (1.0 + Math.Floor((double) ((7f * Math.Abs(sweep)) / 6.2831853071795862)));
+            int segments = (int) (1.0 + Math.Floor((7f * Math.Abs(sweep)) / 6.2831853071795862));
             float step = sweep / ((float) segments);
             float angle = start;
             int startX = (int) (centerX + (radiusX * Math.Cos((double) angle)));
@@ -87,11 +87,11 @@ namespace C1.C1Flash
             // open arc is drawn with the line style alone.
             if (this.isPie || this.isChord || (Math.Abs(sweep) >= 6.2831853071795862))
             {
-                builder.ajx.kj(new StyleChangeRecord(false, true, true, false, true, startX, startY, this._fillStyleID0, this._fillStyleID1, this._lineStyleID, null, null));
+                builder.Records.AddRecord(new StyleChangeRecord(false, true, true, false, true, startX, startY, this._fillStyleID0, this._fillStyleID1, this._lineStyleID, null, null));
             }
             else
             {
-                builder.ajx.kj(new StyleChangeRecord(false, true, true, false, true, startX, startY, 0u, 0u, this._lineStyleID, null, null));
+                builder.Records.AddRecord(new StyleChangeRecord(false, true, true, false, true, startX, startY, 0u, 0u, this._lineStyleID, null, null));
             }
             int lastX = startX;
             int lastY = startY;
@@ -105,7 +105,7 @@ namespace C1.C1Flash
                 angle += step / 2f;
                 int anchorX = (int) (centerX + (radiusX * Math.Cos((double) angle)));
                 int anchorY = (int) (centerY + (radiusY * Math.Sin((double) angle)));
-                builder.ajx.kj(new CurveRecord(controlX - lastX, controlY - lastY, anchorX - controlX, anchorY - controlY));
+                builder.Records.AddRecord(new CurveRecord(controlX - lastX, controlY - lastY, anchorX - controlX, anchorY - controlY));
                 lastX = anchorX;
                 lastY = anchorY;
             }
@@ -113,14 +113,14 @@ namespace C1.C1Flash
             // line back to the start.
             if (this.isPie)
             {
-                builder.ajx.kj(new LineRecord(centerX - lastX, centerY - lastY));
-                builder.ajx.kj(new LineRecord(startX - centerX, startY - centerY));
+                builder.Records.AddRecord(new LineRecord(centerX - lastX, centerY - lastY));
+                builder.Records.AddRecord(new LineRecord(startX - centerX, startY - centerY));
             }
             else if (this.isChord)
             {
-                builder.ajx.kj(new LineRecord(startX - lastX, startY - lastY));
+                builder.Records.AddRecord(new LineRecord(startX - lastX, startY - lastY));
             }
-            builder.ajx.kj(new EndShapeRecord());
+            builder.Records.AddRecord(new EndShapeRecord());
         }
     }
 }

@@ -19,17 +19,17 @@ namespace C1.C1Flash
             // such as 3, 5 or 7.
             if ((points.Length < 3) || ((points.Length - 1) % 2 != 0))
             {
-                throw new ArgumentException(cc.pk("Invalid number of Points"));
+                throw new ArgumentException(Localizer.GetString("Invalid number of Points"));
             }
             this.points = points;
         }
 
         internal static Point Lerp(Point from, Point to, float amount)
         {
-            Point empty = Point.Empty;
-            empty.X = (int) (from.X + ((to.X - from.X) * amount));
-            empty.Y = (int) (from.Y + ((to.Y - from.Y) * amount));
-            return empty;
+            Point result = Point.Empty;
+            result.X = (int) (from.X + ((to.X - from.X) * amount));
+            result.Y = (int) (from.Y + ((to.Y - from.Y) * amount));
+            return result;
         }
 
         internal static Point Midpoint(Point from, Point to)
@@ -47,7 +47,7 @@ namespace C1.C1Flash
         {
             if ((cubic.Length < 4) || ((cubic.Length - 1) % 3 != 0))
             {
-                throw new ArgumentException(cc.pk("Invalid number of Points"));
+                throw new ArgumentException(Localizer.GetString("Invalid number of Points"));
             }
             int segmentCount = (cubic.Length - 1) / 3;
             Point[] pointArray = new Point[((segmentCount * 4) * 2) + 1];
@@ -99,11 +99,11 @@ namespace C1.C1Flash
                 // the line style alone.
                 if (this.points[0] == this.points[this.points.Length - 1])
                 {
-                    builder.ajx.kj(new StyleChangeRecord(false, true, true, false, true, this.points[0].X, this.points[0].Y, this._fillStyleID0, this._fillStyleID1, this._lineStyleID, null, null));
+                    builder.Records.AddRecord(new StyleChangeRecord(false, true, true, false, true, this.points[0].X, this.points[0].Y, this._fillStyleID0, this._fillStyleID1, this._lineStyleID, null, null));
                 }
                 else
                 {
-                    builder.ajx.kj(new StyleChangeRecord(false, true, true, false, true, this.points[0].X, this.points[0].Y, 0u, 0u, this._lineStyleID, null, null));
+                    builder.Records.AddRecord(new StyleChangeRecord(false, true, true, false, true, this.points[0].X, this.points[0].Y, 0u, 0u, this._lineStyleID, null, null));
                 }
                 Point point = this.points[0];
                 int index = 1;
@@ -116,13 +116,13 @@ namespace C1.C1Flash
                     // Curves where both deltas are zero are skipped.
                     if (((controlDeltaX != 0) || (controlDeltaY != 0)) || ((anchorDeltaX != 0) || (anchorDeltaY != 0)))
                     {
-                        builder.ajx.kj(new CurveRecord(controlDeltaX, controlDeltaY, anchorDeltaX, anchorDeltaY));
+                        builder.Records.AddRecord(new CurveRecord(controlDeltaX, controlDeltaY, anchorDeltaX, anchorDeltaY));
                     }
                     point = this.points[index + 1];
                     index += 2;
                 }
-                builder.ajx.kj(new EndShapeRecord());
-                writer.A0(builder);
+                builder.Records.AddRecord(new EndShapeRecord());
+                writer.WriteCharacter(builder);
                 base._defineWritten = true;
             }
             if (!base._embedded)

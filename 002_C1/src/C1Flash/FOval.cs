@@ -17,8 +17,8 @@ namespace C1.C1Flash
             base.SetGradientFillMatrix(linear);
             if (!linear && (this.GradientMatrix != null))
             {
-                this.GradientMatrix.vk = (int) (this.GradientMatrix.vk * 0.7);
-                this.GradientMatrix.vl = (int) (this.GradientMatrix.vl * 0.7);
+                this.GradientMatrix.ScaleX = (int) (this.GradientMatrix.ScaleX * 0.7);
+                this.GradientMatrix.ScaleY = (int) (this.GradientMatrix.ScaleY * 0.7);
             }
         }
 
@@ -35,22 +35,22 @@ namespace C1.C1Flash
                 // tangents. The 8 curves return to the start.
                 double near = 0.1465;
                 double far = 0.207;
-                int width = this.Geometry.alf;
-                int height = this.Geometry.alg;
+                int width = this.Geometry.Width;
+                int height = this.Geometry.Height;
                 double startRatio = 0.8535;
-                int startX = (int) (this.Geometry.wd + (startRatio * width));
-                int startY = (int) (this.Geometry.we + (startRatio * height));
-                builder.ajx.kj(new StyleChangeRecord(false, true, true, false, true, startX, startY, this._fillStyleID0, this._fillStyleID1, this._lineStyleID, null, null));
-                builder.ajx.kj(new CurveRecord((int) (-near * width), (int) (near * height), (int) (-far * width), 0));
-                builder.ajx.kj(new CurveRecord((int) (-far * width), 0, (int) (-near * width), (int) (-near * height)));
-                builder.ajx.kj(new CurveRecord((int) (-near * width), (int) (-near * height), 0, (int) (-far * height)));
-                builder.ajx.kj(new CurveRecord(0, (int) (-far * height), (int) (near * width), (int) (-near * height)));
-                builder.ajx.kj(new CurveRecord((int) (near * width), (int) (-near * height), (int) (far * width), 0));
-                builder.ajx.kj(new CurveRecord((int) (far * width), 0, (int) (near * width), (int) (near * height)));
-                builder.ajx.kj(new CurveRecord((int) (near * width), (int) (near * height), 0, (int) (far * height)));
-                builder.ajx.kj(new CurveRecord(0, (int) (far * height), (int) (-near * width), (int) (near * height)));
-                builder.ajx.kj(new EndShapeRecord());
-                writer.A0(builder);
+                int startX = (int) (this.Geometry.Left + (startRatio * width));
+                int startY = (int) (this.Geometry.Top + (startRatio * height));
+                builder.Records.AddRecord(new StyleChangeRecord(false, true, true, false, true, startX, startY, this._fillStyleID0, this._fillStyleID1, this._lineStyleID, null, null));
+                builder.Records.AddRecord(new CurveRecord((int) (-near * width), (int) (near * height), (int) (-far * width), 0));
+                builder.Records.AddRecord(new CurveRecord((int) (-far * width), 0, (int) (-near * width), (int) (-near * height)));
+                builder.Records.AddRecord(new CurveRecord((int) (-near * width), (int) (-near * height), 0, (int) (-far * height)));
+                builder.Records.AddRecord(new CurveRecord(0, (int) (-far * height), (int) (near * width), (int) (-near * height)));
+                builder.Records.AddRecord(new CurveRecord((int) (near * width), (int) (-near * height), (int) (far * width), 0));
+                builder.Records.AddRecord(new CurveRecord((int) (far * width), 0, (int) (near * width), (int) (near * height)));
+                builder.Records.AddRecord(new CurveRecord((int) (near * width), (int) (near * height), 0, (int) (far * height)));
+                builder.Records.AddRecord(new CurveRecord(0, (int) (far * height), (int) (-near * width), (int) (near * height)));
+                builder.Records.AddRecord(new EndShapeRecord());
+                writer.WriteCharacter(builder);
                 base._defineWritten = true;
             }
             if (!base._embedded)

@@ -9,8 +9,8 @@ namespace C1.C1Flash
     public abstract partial class FShape : FObject
     {
         /// <summary>
-        /// Geometry fields are used this way by the shape classes: wd/we are the left/top corner,
-        /// and alf/alg are the width and height, as FOval shows. wf/wg are averaged with wd/we to
+        /// Geometry fields are used this way by the shape classes: Left/Top are the left/top corner,
+        /// and Width/Height are the width and height, as FOval shows. Right/Bottom are averaged with Left/Top to
         /// find the centre.
         /// </summary>
         internal ShapeGeometry Geometry;
@@ -82,7 +82,7 @@ namespace C1.C1Flash
         {
             get
             {
-                return this.Geometry.AP();
+                return this.Geometry.ToRectangle();
             }
         }
 
@@ -198,20 +198,20 @@ namespace C1.C1Flash
         protected virtual void SetGradientFillMatrix(bool linear)
         {
             this.FillKind = linear ? FillStyleKind.LinearGradient : FillStyleKind.RadialGradient;
-            int centerX = (this.Geometry.wd + this.Geometry.wf) / 2;
-            int centerY = (this.Geometry.we + this.Geometry.wg) / 2;
+            int centerX = (this.Geometry.Left + this.Geometry.Right) / 2;
+            int centerY = (this.Geometry.Top + this.Geometry.Bottom) / 2;
             int scaleX;
             int scaleY;
             if (!linear)
             {
-                float scale = (float) Math.Sqrt((double) ((this.Geometry.alf * this.Geometry.alf) + (this.Geometry.alg * this.Geometry.alg))) / 32768f;
+                float scale = (float) Math.Sqrt((double) ((this.Geometry.Width * this.Geometry.Width) + (this.Geometry.Height * this.Geometry.Height))) / 32768f;
                 scaleX = Constants.FloatToFixed(scale);
                 scaleY = Constants.FloatToFixed(scale);
             }
             else
             {
-                float horizontal = this.Geometry.alf / 32768f;
-                float vertical = this.Geometry.alg / 32768f;
+                float horizontal = this.Geometry.Width / 32768f;
+                float vertical = this.Geometry.Height / 32768f;
                 scaleX = Constants.FloatToFixed(horizontal);
                 scaleY = Constants.FloatToFixed(vertical);
             }
@@ -231,7 +231,7 @@ namespace C1.C1Flash
             {
                 this.GradientRamp = new GradientRamp();
             }
-            this.GradientRamp.A5(new GradientStop(ratio, color));
+            this.GradientRamp.AddStop(new GradientStop(ratio, color));
             this._defineWritten = false;
         }
 
@@ -267,27 +267,27 @@ namespace C1.C1Flash
                 case PixelFormat.Format16bppRgb555:
                 case PixelFormat.Format16bppRgb565:
                 case PixelFormat.Format16bppArgb1555:
-                    format = BitmapFormat.XU;
+                    format = BitmapFormat.Rgb15;
                     break;
 
                 case PixelFormat.Format24bppRgb:
-                    format = BitmapFormat.XV;
+                    format = BitmapFormat.Rgb24;
                     pixels = this.ReadColorPixels(data, 3, false);
                     break;
 
                 case PixelFormat.Format32bppRgb:
                 case PixelFormat.Format32bppPArgb:
-                    format = BitmapFormat.XV;
+                    format = BitmapFormat.Rgb24;
                     pixels = this.ReadColorPixels(data, 4, false);
                     break;
 
                 case PixelFormat.Format32bppArgb:
-                    format = BitmapFormat.XV;
+                    format = BitmapFormat.Rgb24;
                     pixels = this.ReadColorPixels(data, 4, true);
                     break;
 
                 case PixelFormat.Format8bppIndexed:
-                    format = BitmapFormat.XT;
+                    format = BitmapFormat.ColorMapped8;
                     pixels = this.CopyRawPixels(data);
                     break;
             }
@@ -357,7 +357,7 @@ namespace C1.C1Flash
                 Bitmap bitmap = img as Bitmap;
                 if (bitmap != null)
                 {
-                    BitmapFormat format = BitmapFormat.XV;
+                    BitmapFormat format = BitmapFormat.Rgb24;
                     byte[] pixels = null;
                     byte[] palette = null;
                     bool supported;
@@ -437,28 +437,28 @@ namespace C1.C1Flash
         {
             this._defineWritten = false;
             this.FillKind = FillStyleKind.Bitmap;
-            this.FillData.ua = BitmapFillKind.Jpeg;
-            this.FillData.ub = width;
-            this.FillData.uc = height;
-            this.FillData.ud = jpegData.Length;
+            this.FillData.Kind = BitmapFillKind.Jpeg;
+            this.FillData.Width = width;
+            this.FillData.Height = height;
+            this.FillData.DataLength = jpegData.Length;
             // Whether the fill tiles is read from ImageFillType at this moment. Changing
             // ImageFillType later does not update an image that is already set.
-            this.FillData.ue = this.ImageFill == FImageFillType.Tile;
-            this.FillData.uf = new JpegImage(jpegData);
-            return this.FillData.uf.ID;
+            this.FillData.Tiled = this.ImageFill == FImageFillType.Tile;
+            this.FillData.Image = new JpegImage(jpegData);
+            return this.FillData.Image.ID;
         }
 
         internal int SetLosslessFill(BitmapFormat format, int width, int height, bool hasAlpha, byte[] pixels, byte[] palette)
         {
             this._defineWritten = false;
             this.FillKind = FillStyleKind.Bitmap;
-            this.FillData.ua = BitmapFillKind.Lossless;
-            this.FillData.ub = width;
-            this.FillData.uc = height;
-            this.FillData.ue = this.ImageFill == FImageFillType.Tile;
+            this.FillData.Kind = BitmapFillKind.Lossless;
+            this.FillData.Width = width;
+            this.FillData.Height = height;
+            this.FillData.Tiled = this.ImageFill == FImageFillType.Tile;
             // The width and height are narrowed to ushort, so sizes above 65535 wrap around.
-            this.FillData.uf = new LosslessImage(format, (ushort) width, (ushort) height, palette, pixels, hasAlpha);
-            return this.FillData.uf.ID;
+            this.FillData.Image = new LosslessImage(format, (ushort) width, (ushort) height, palette, pixels, hasAlpha);
+            return this.FillData.Image.ID;
         }
 
         /// <summary>
@@ -476,8 +476,8 @@ namespace C1.C1Flash
 
         internal override Matrix GetBaseCharacter()
         {
-            int centerX = (this.Geometry.wd + this.Geometry.wf) / 2;
-            int centerY = (this.Geometry.we + this.Geometry.wg) / 2;
+            int centerX = (this.Geometry.Left + this.Geometry.Right) / 2;
+            int centerY = (this.Geometry.Top + this.Geometry.Bottom) / 2;
             float scaleX = Constants.FixedToFloat(this._scaleX);
             float scaleY = Constants.FixedToFloat(this._scaleY);
             float rotation = Constants.FixedToFloat(this._rotation);
@@ -501,25 +501,25 @@ namespace C1.C1Flash
             {
                 case FillStyleKind.Bitmap:
                 {
-                    writer.A0(this.FillData.uf);
+                    writer.WriteCharacter(this.FillData.Image);
                     Matrix matrix;
-                    if (this.FillData.ue)
+                    if (this.FillData.Tiled)
                     {
                         // 1310720 is 20 in 16.16 fixed point, so a tiled bitmap is drawn at 20
                         // units per pixel. The origin is moved back by 20 from the shape's corner.
-                        matrix = new Matrix(1310720, 1310720, 0, 0, this.Geometry.wd - 20, this.Geometry.we - 20);
+                        matrix = new Matrix(1310720, 1310720, 0, 0, this.Geometry.Left - 20, this.Geometry.Top - 20);
                     }
                     else
                     {
                         // Stretches the image over the shape: 65536 * width / image width. A
                         // 2000-wide shape with a 100-pixel image gives a scale of 20.0 (1310720).
-                        matrix = new Matrix((65536 * this.Geometry.alf) / this.FillData.ub, (65536 * this.Geometry.alg) / this.FillData.uc, 0, 0, this.Geometry.wd - 20, this.Geometry.we - 20);
+                        matrix = new Matrix((65536 * this.Geometry.Width) / this.FillData.Width, (65536 * this.Geometry.Height) / this.FillData.Height, 0, 0, this.Geometry.Left - 20, this.Geometry.Top - 20);
                     }
-                    fillStyle = new BitmapFillStyle(this.FillData.ue, true, this.FillData.uf.ID, matrix);
+                    fillStyle = new BitmapFillStyle(this.FillData.Tiled, true, this.FillData.Image.ID, matrix);
                     FillStyle placeholderStyle = new BitmapFillStyle(false, (ushort) 65535, matrix);
-                    // The placeholder style is registered before the real one, so the ID taken at
-                    // 462 follows it.
-                    builder.ajx.kf(placeholderStyle);
+                    // The placeholder style is registered before the real one, so the index that
+                    // _fillStyleID0 takes from AddFillStyle below follows it.
+                    builder.Records.AddFillStyle(placeholderStyle);
                     break;
                 }
                 case FillStyleKind.Solid:
@@ -536,7 +536,7 @@ namespace C1.C1Flash
             }
             if (fillStyle != null)
             {
-                this._fillStyleID0 = (uint) builder.ajx.kf(fillStyle);
+                this._fillStyleID0 = (uint) builder.Records.AddFillStyle(fillStyle);
                 // With Winding fill mode both sides of each edge get the same style, so
                 // overlapping areas stay filled instead of alternating.
                 if (this._fillMode == System.Drawing.Drawing2D.FillMode.Winding)
@@ -546,7 +546,7 @@ namespace C1.C1Flash
             }
             if (this._lineWidth > 0)
             {
-                this._lineStyleID = (uint) builder.ajx.ki(this._lineWidth, new FColor(this._lineColor));
+                this._lineStyleID = (uint) builder.Records.AddLineStyle(this._lineWidth, new FColor(this._lineColor));
             }
         }
     }

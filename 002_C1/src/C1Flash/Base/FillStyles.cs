@@ -72,11 +72,11 @@ namespace C1.C1Flash.Base
         /// <summary>
         /// Appends a stop.
         /// </summary>
-        internal void A5(GradientStop stop)
+        internal void AddStop(GradientStop stop)
         {
             if (this._stops.Count == 8)
             {
-                throw new ArgumentException(cc.pk("No more gradient record could be added, limitation is 8."));
+                throw new ArgumentException(Localizer.GetString("No more gradient record could be added, limitation is 8."));
             }
             this._stops.Add(stop);
         }
