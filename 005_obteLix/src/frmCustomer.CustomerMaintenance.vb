@@ -447,8 +447,7 @@ Partial Public Class frmCustomer
 				' Non-numeric text raises here and ends in the same Catch.
 				nClientId = CLng(Me.txtClientId.Text)
 				nResult = MessageBox.Show("Would you like to Delete Customer selected?", "Delete Customer Data", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
-				' 6 and 7 are DialogResult.Yes and DialogResult.No. Cancel falls through to the
-				' final Else.
+				' Cancel falls through to the final Else.
 				If nResult = DialogResult.Yes Then
 					stmt = "DELETE FROM tbClientInfo WHERE id =" & nClientId
 					If Not globalClass.gCHECK_ONLINE Then

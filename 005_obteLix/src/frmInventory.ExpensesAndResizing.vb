@@ -25,7 +25,6 @@ Partial Public Class frmInventory
             Cursor.Current = Cursors.WaitCursor
 
             Dim myItems As ListView.SelectedListViewItemCollection = lstInventoryHistory.SelectedItems
-            Dim myIndices As ListView.SelectedIndexCollection = lstInventoryHistory.SelectedIndices
 
             If myItems.Count > 0 Then
 
