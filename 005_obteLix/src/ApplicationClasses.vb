@@ -508,9 +508,7 @@ Public Class TApp
                 Throw New eBay.SDK.SdkException("Problem loading configuration information [Load Config]")
             End If
 
-            ' The environment is closed only after configuration has loaded. On an exception,
-            ' the catch blocks below skip it.
-            IT.CloseEnvironments()
+            ' The environment is closed in the Finally block, on success and on error alike.
         Catch exp As eBay.SDK.SdkException
             ' An exception with an empty message has already been reported, or is deliberately
             ' silent, so no dialog is shown for it.
@@ -521,6 +519,8 @@ Public Class TApp
             If (ex.Message <> "") Then
                 ShowError(ex.Message)
             End If
+        Finally
+            IT.CloseEnvironments()
         End Try
     End Sub
 #End Region
@@ -633,9 +633,8 @@ Public Class TApp
         Dim buffer As Byte()
         Dim formatter As System.Runtime.Serialization.Formatters.Soap.SoapFormatter
         Dim ms As New System.IO.MemoryStream
-        ' The text is turned into ASCII bytes, so it must be pure ASCII to deserialize as
-        ' written. Any other character becomes '?'.
-        buffer = System.Text.Encoding.ASCII.GetBytes(xmlText)
+        ' The text is turned into UTF-8 bytes, so every character is kept as written.
+        buffer = System.Text.Encoding.UTF8.GetBytes(xmlText)
         ms.Write(buffer, 0, buffer.Length)
         ms.Seek(0, System.IO.SeekOrigin.Begin)
         formatter = New System.Runtime.Serialization.Formatters.Soap.SoapFormatter
@@ -648,7 +647,11 @@ Public Class TApp
         ' Nothing stream, and the StreamReader constructor then throws ArgumentNullException.
         Dim strm As System.IO.Stream = GetType(TApp).Assembly.GetManifestResourceStream("Resources." & name)
         rdr = New System.IO.StreamReader(strm)
-        Return rdr.ReadToEnd()
+        Try
+            Return rdr.ReadToEnd()
+        Finally
+            rdr.Close()
+        End Try
     End Function
 
 #End Region
