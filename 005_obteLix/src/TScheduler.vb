@@ -205,13 +205,13 @@ Partial Public Class TScheduler
         Dim retStatus As Boolean = False
 
         ' A name that is running or already queued is refused, and False is returned.
-        If IsTaskRunning(taq.Name) = False Then     'check task is already running
-            SyncLock mTaskQueue
+        SyncLock mTaskQueue
+            If IsTaskRunning(taq.Name) = False Then     'check task is already running
                 mTaskQueue.Enqueue(taq)
-            End SyncLock
 
-            retStatus = True
-        End If
+                retStatus = True
+            End If
+        End SyncLock
 
         Return retStatus
     End Function
