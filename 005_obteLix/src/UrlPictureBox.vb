@@ -34,8 +34,19 @@ Public Class UrlPictureBox
         Try
 
             Dim webrequest As System.Net.HttpWebRequest = DirectCast(System.Net.HttpWebRequest.Create(url), System.Net.HttpWebRequest)
-            Dim stream As System.IO.Stream = webrequest.GetResponse().GetResponseStream()
-            image = System.Drawing.Image.FromStream(stream)
+            Using response As System.Net.WebResponse = webrequest.GetResponse()
+                Dim stream As System.IO.Stream = response.GetResponseStream()
+                ' The image keeps reading from its stream, so it gets a copy that outlives the response.
+                Dim memory As New System.IO.MemoryStream()
+                Dim buffer(4095) As Byte
+                Dim count As Integer = stream.Read(buffer, 0, buffer.Length)
+                Do While count > 0
+                    memory.Write(buffer, 0, count)
+                    count = stream.Read(buffer, 0, buffer.Length)
+                Loop
+                memory.Position = 0
+                image = System.Drawing.Image.FromStream(memory)
+            End Using
         Catch e As System.Exception
         End Try
 
@@ -53,6 +64,12 @@ Public Class UrlPictureBox
         Else
             pic.Image = Nothing
         End If
+
+        Do While parent.Controls.ContainsKey("label88")
+            Dim oldCover As Control = parent.Controls("label88")
+            parent.Controls.Remove(oldCover)
+            oldCover.Dispose()
+        Loop
 
         If pic.Image Is Nothing Then
             Dim lbl As Label
