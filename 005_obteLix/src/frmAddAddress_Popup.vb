@@ -223,7 +223,7 @@ Public Class frmAddAddress_Popup
 
                 SaveRecordChanges()
 
-                ' Exceptions from the update are caught inside SaveRecordChanges, so only row
+                ' Exceptions from the update are passed on to the Catch below, so only row
                 ' errors are reported here.
                 If Data_tbClientAddresses2.HasErrors Then
                     Dim s As New StringWriter
@@ -300,6 +300,7 @@ Public Class frmAddAddress_Popup
             End If
 
         Catch exp As System.Exception
+            Throw
 
         Finally
 
@@ -342,7 +343,10 @@ Public Class frmAddAddress_Popup
 
             Case 0 'Add
 
-                addClientAddress()
+                SaveAllChanges()
+                If Not dataSetHasChanges Then
+                    addClientAddress()
+                End If
 
             Case 1 'Save
 
