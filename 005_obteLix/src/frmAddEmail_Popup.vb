@@ -174,7 +174,7 @@ Public Class frmAddEmail_Popup
 
                 'SEARCH FOR THE EMAIL ADDRESS SELECTED IN THE LISTBOX
                 If Len(sOldEmail) = 0 Then
-                    sOldEmail = "t1.email_address = '' or t1.email_address is NULL"
+                    sOldEmail = "(t1.email_address = '' or t1.email_address is NULL)"
                 Else
                     sOldEmail = "t1.email_address = '" & sOldEmail & "'"
                 End If
@@ -199,7 +199,7 @@ Public Class frmAddEmail_Popup
             If Not bFound And globalClass.bADD_EMAIL = "UPDATE" Then
 
                 'DISPLAY MESSAGE
-                MessageBox.Show("Email address: " & sOldEmail & " does not exist.  Cannot update email address contact.", "Updating Email Address", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show("Email address: " & Trim(Me.ListBox1.Text) & " does not exist.  Cannot update email address contact.", "Updating Email Address", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
             ElseIf bFound And globalClass.bADD_EMAIL = "UPDATE" Then
 
@@ -213,7 +213,9 @@ Public Class frmAddEmail_Popup
                 If b_Return = True Then
 
                     'REMOVE AND RE-INSERT EMAIL ADDRESS INTO LISTBOX
-                    ListBox1.Items.RemoveAt(ListBox1.SelectedIndex)
+                    If ListBox1.SelectedIndex >= 0 Then
+                        ListBox1.Items.RemoveAt(ListBox1.SelectedIndex)
+                    End If
                     ListBox1.Items.Insert(0, sEmailGroup)
 
                 Else
@@ -246,7 +248,7 @@ Public Class frmAddEmail_Popup
 
                 End If
 
-            ElseIf globalClass.bADD_EMAIL = "DELETE" Then
+            ElseIf bFound And globalClass.bADD_EMAIL = "DELETE" Then
 
                 'SET DELETE SQL STATEMENT
                 sSql = "DELETE FROM tbClientEmails WHERE id = " & CInt(lRecordId)
