@@ -95,7 +95,7 @@ Public Class frmAddWanted_Popup
 
                         sCategory = ds.Tables(0).Rows(i).Item("cat_id").ToString & " - " & ds.Tables(0).Rows(i).Item("cat_name").ToString
 
-                        If IsDBNull(ds.Tables(0).Rows(i).Item("cat_name").ToString) Then
+                        If IsDBNull(ds.Tables(0).Rows(i).Item("cat_name")) Then
 
                             sCategory = ""
 
@@ -106,7 +106,7 @@ Public Class frmAddWanted_Popup
                         'Start SubCategory
                         sPartialCatId = ds.Tables(0).Rows(i).Item("subcat_id").ToString & " - " & ds.Tables(0).Rows(i).Item("invsubcat_name").ToString
 
-                        If IsDBNull(ds.Tables(0).Rows(i).Item("invsubcat_name").ToString) Then
+                        If IsDBNull(ds.Tables(0).Rows(i).Item("invsubcat_name")) Then
 
                             sPartialCatId = ""
 
@@ -114,12 +114,12 @@ Public Class frmAddWanted_Popup
 
                         cboWantedSubCategory.Text = sPartialCatId
 
-                        sDateNeeded = ds.Tables(0).Rows(i).Item("date_needed").ToString
-
-                        If IsDBNull(ds.Tables(0).Rows(i).Item("date_needed").ToString) Then
+                        If IsDBNull(ds.Tables(0).Rows(i).Item("date_needed")) Then
 
                             sDateNeeded = "1/1/1800"
 
+                        Else
+                            sDateNeeded = ds.Tables(0).Rows(i).Item("date_needed").ToString
                         End If
                         DateTimePicker1.Value = sDateNeeded
 
@@ -147,7 +147,7 @@ Public Class frmAddWanted_Popup
             End Select
 
         Catch ex As Exception
-
+            MessageBox.Show("Problem loading Wanted Inventory." & vbCrLf & vbCrLf & ex.Message, "Wanted Inventory", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
 
     End Sub
@@ -224,7 +224,7 @@ Public Class frmAddWanted_Popup
 
                 bSuccess = globalClass.GetDataAndUpdate(ssqlb, dDoNothing, "INSERT", "tbClientWanted", False)
 
-                If bSuccess And (Len(dDoNothing)) > 0 Then
+                If bSuccess And dDoNothing > 0 Then
 
                     bFlag = True
                     txtId.Text = CStr(dDoNothing)
@@ -236,7 +236,7 @@ Public Class frmAddWanted_Popup
 
                 sSQL = "UPDATE tbClientWanted" _
                        & " SET cat_id = " & iWantedCatId & ", subcat_id = " & iWantedSubCatId _
-                            & ", date_needed='" & sDateNeeded & "', [description]='" & sDescription & "'," _
+                            & ", date_needed='" & frmMain.oGLOBAL_CLASS.FormatDBDate(sDateNeeded) & "', [description]='" & sDescription & "'," _
                             & " lastupdated_userid=" & lLastModUpdate _
                        & " WHERE id = " & CInt(lWantedInventoryId)
 
