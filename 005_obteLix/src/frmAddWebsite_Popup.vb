@@ -67,7 +67,7 @@ Public Class frmAddWebsite_Popup
         Next
 
         If Not existsWebsite And sAction = "UPDATE" Then
-            MessageBox.Show("Website address: " & sCurWebsite & " does not exist.  Cannot update website address contact.", "Updating Website Address", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show("Website address: " & sCurText & " does not exist.  Cannot update website address contact.", "Updating Website Address", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
             GoTo EventExitSub
 
