@@ -48,6 +48,7 @@ Partial Public Class frmAdminSettings
             End If
 
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         Finally
             If Not da Is Nothing Then
                 da = Nothing
@@ -139,11 +140,12 @@ Partial Public Class frmAdminSettings
         dgtextboxc.Width = 200
         dgTableStyle.GridColumnStyles.Add(dgtextboxc)
 
-        dgtextboxc = New DataGridTextBoxColumn
+        dgtextboxc = New PasswordTextBoxColumn
         'column for users admin grid
         dgtextboxc.MappingName = "login_password"
         dgtextboxc.HeaderText = "Password"
         dgtextboxc.Format = "*"
+        dgtextboxc.TextBox.PasswordChar = "*"c
         dgtextboxc.Width = 75
         dgTableStyle.GridColumnStyles.Add(dgtextboxc)
 
@@ -164,5 +166,17 @@ Partial Public Class frmAdminSettings
     Handles da2.RowUpdating
 
     End Sub
+
+    Private Class PasswordTextBoxColumn
+        Inherits DataGridTextBoxColumn
+
+        Protected Overrides Sub Paint(ByVal g As System.Drawing.Graphics, ByVal bounds As System.Drawing.Rectangle, ByVal source As CurrencyManager, ByVal rowNum As Integer, ByVal backBrush As System.Drawing.Brush, ByVal foreBrush As System.Drawing.Brush, ByVal alignToRight As Boolean)
+            Dim masked As String = ""
+            If Not IsDBNull(Me.GetColumnValueAtRow(source, rowNum)) Then
+                masked = New String("*"c, 8)
+            End If
+            Me.PaintText(g, bounds, masked, backBrush, foreBrush, alignToRight)
+        End Sub
+    End Class
 
 End Class
