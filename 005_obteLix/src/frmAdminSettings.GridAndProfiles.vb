@@ -57,6 +57,7 @@ Partial Public Class frmAdminSettings
                 char_wdth = Convert.ToInt32(Math.Ceiling(sz.Width))
 
                 sz = grx.MeasureString(captions(i), Me.grdLookup.Font)
+                grx.Dispose()
                 hold_len = Convert.ToInt32(Math.Ceiling(sz.Width))
                 If hold_len > imax_width_pic Then
                     imax_width_pic = hold_len
@@ -118,6 +119,7 @@ Partial Public Class frmAdminSettings
         ' Returns the widest cell text in pixels plus one space width as padding. For example, a
         ' widest cell of 80 and a space of 4 gives 84. An empty table returns just the space
         ' width. DBNull cells convert to "" and so measure 0.
+        grx.Dispose()
         Return imax_width_pic + char_wdth
 
 
@@ -507,8 +509,8 @@ Partial Public Class frmAdminSettings
 
                 If optionSelected = DialogResult.Yes Then
                     ' Single quotes in the name are doubled for the SQL literal. The WHERE clause
-                    ' also removes this user's rows whose profile_desc is null.
-                    sql = "DELETE FROM zOptions  WHERE user_id = " & globalClass.sUserId & " AND (profile_desc IS null OR profile_desc = '" & Replace(Trim(sProfileDesc.ToString), "'", "''") & "')"
+                    ' only matches this user's rows for the named profile.
+                    sql = "DELETE FROM zOptions  WHERE user_id = " & globalClass.sUserId & " AND (profile_desc = '" & Replace(Trim(sProfileDesc.ToString), "'", "''") & "')"
 
                     bDeleted = globalClass.GetDataAndUpdate(sql, 0, "", "", False)
 

@@ -240,6 +240,18 @@ Public Class AdminSettingsJobTests
                                      Assert.Equal("Work", Find(frm, "cboEmailProfiles").Text)
                                      Assert.Equal("smtp.example.test", Find(frm, "txtSMTP").Text)
                                  End Sub)
+
+                      ' Deleting the profile keeps the user's other rows, such as the unnamed one a new user gets.
+                      globalClass.ExecuteParameterSQL("INSERT INTO zOptions (user_id, offlineTableNumber) VALUES (1, 100)")
+                      WhileShown("frmAdminSettings", Sub() ClickMenu(frmM, "Admin", "Settings..."),
+                                 Sub(frm)
+                                     CType(Find(frm, "TabControl1"), TabControl).SelectedTab = CType(Find(frm, "TabPage2"), TabPage)
+                                     Find(frm, "cboEmailProfiles").Text = "Work"
+                                     Click(Find(frm, "pictEmailProfileDelete"))
+                                     Assert.Equal("Delete was successful for the Email ProfileWork.", Messages.Last())
+                                     Messages.Clear()
+                                 End Sub)
+                      Assert.Equal(New Object() {"Default", DBNull.Value}, Rows("SELECT profile_desc FROM zOptions WHERE user_id = 1 ORDER BY id").Cast(Of DataRow)().Select(Function(r) r(0)))
                   End Sub)
     End Sub
 
