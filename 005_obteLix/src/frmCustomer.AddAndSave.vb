@@ -30,6 +30,7 @@ Partial Public Class frmCustomer
             txtEmail.Text = Trim(frm.ListBox1.Text)
             dataSetHasChangesCust = True
         End If
+        frm.Dispose()
         frm = Nothing
         Cursor.Current = cs
 
@@ -111,6 +112,7 @@ Partial Public Class frmCustomer
 
 
             ' Runs even when an error was swallowed, so the caller's cursor is always restored.
+            frm.Dispose()
             Cursor.Current = cs
         End Try
 
@@ -130,6 +132,7 @@ Partial Public Class frmCustomer
             txtWebsite.Text = Trim(frm.ListBox1.Text)
             dataSetHasChangesCust = True
         End If
+        frm.Dispose()
         frm = Nothing
         Cursor.Current = cs
 
