@@ -38,9 +38,12 @@ Partial Public Class frmCustomer
             frmSearch_Customer.gFRM_CUSTSEARCH_MODE = ""
             sCustSearch_TEXT = ""
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, "Customer - Search", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
+            System.Windows.Forms.Cursor.Current = Cursors.Default
+            frmSearch_Customer.gFRM_CUSTSEARCH_MODE = ""
             If Not Frm Is Nothing Then
+                Frm.Dispose()
                 Frm = Nothing
             End If
         End Try
@@ -66,6 +69,7 @@ Partial Public Class frmCustomer
 
         Finally
             If Not Frm Is Nothing Then
+                Frm.Dispose()
                 Frm = Nothing
             End If
         End Try
@@ -97,7 +101,7 @@ Partial Public Class frmCustomer
                 objFrmStatus.ShowMessage("Loading Customer Data." & vbNewLine & "Please wait...", False)
                 objFrmStatus.BringToFront()
             End If
-            If Not DataSet_Cust461 Is Nothing Then
+            If Not DataSet_Cust461 Is Nothing AndAlso Not (iMode = 0 AndAlso Len(sSearchMode) = 0) Then
                 DataSet_Cust461.Clear()
             End If
 
@@ -112,6 +116,7 @@ Partial Public Class frmCustomer
                                 sClientIDs = sClientIDs & "," & DataSet_Cust461.Tables(0).Rows(iRow)("id").ToString
                             End If
                         Next iRow
+                        DataSet_Cust461.Clear()
                         If Len(sClientIDs) > 0 Then
                             If InStr(sClientIDs, ",", CompareMethod.Text) > 0 Then
                                 sCustFilter = " AND id IN (" & sClientIDs & ") " & sORDER_BY
@@ -222,6 +227,7 @@ Partial Public Class frmCustomer
                 C1cboCustGrouping.Text = ""
             End If
         Catch objException
+            MessageBox.Show(objException.Message, sCust_TitleBar, MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             If (Len(txtLastContactDate.Text) = 0 Or txtLastContactDate.Text = "12/30/1899") Then
                 txtLastContactDate.Text = FormatDateTime(Now, DateFormat.ShortDate)
