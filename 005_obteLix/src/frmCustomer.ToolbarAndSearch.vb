@@ -474,6 +474,7 @@ Partial Public Class frmCustomer
 
         Finally
             If Not frm_CustEmail Is Nothing Then
+                frm_CustEmail.Dispose()
                 frm_CustEmail = Nothing
             End If
         End Try
