@@ -341,6 +341,7 @@ Partial Public Class frmCustomer
                     Call frmMain.Check_BackOrder_SO_Status()
 
                 Catch ex As Exception
+                    Throw
                 Finally
                     Cursor.Current = Cursors.Default
                     ' Only the local reference is dropped. The quote window opened through
