@@ -130,6 +130,7 @@ Partial Public Class frmCustomer
             End If
 
         Catch ex As Exception
+            MessageBox.Show("Problem loading document files for Customer - " & ex.Message.ToString & vbNewLine & vbNewLine & "Please try again or contact Support.", "Customer - Load Files", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Exit Sub
         Finally
             If Not (ds Is Nothing) Then
@@ -410,7 +411,7 @@ Partial Public Class frmCustomer
             End If            '(txtClientId.Text)
 
         Catch ex As Exception
-            'DO NOTHING
+            MessageBox.Show("Problem loading Customer tab data - " & ex.Message.ToString & vbNewLine & vbNewLine & "The data shown may be incomplete. Please try again or contact Support.", "Customer - Load Tab Data", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
             ' The cursor is reset here so an error cannot leave the wait cursor showing.
             Cursor.Current = Cursors.Default
