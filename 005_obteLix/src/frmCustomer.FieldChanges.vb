@@ -147,6 +147,7 @@ Partial Public Class frmCustomer
             End If
 
             If varSubWindow Is Nothing = False Then
+                varSubWindow.Dispose()
                 varSubWindow = Nothing
             End If
 
