@@ -97,19 +97,20 @@ Partial Public Class frmCustomer
     End Sub
 
     ''' <summary>
-    ''' The commit and layout save run on every call, whether disposing is True or False; only the
-    ''' components cleanup checks the flag.
+    ''' The commit and layout save run only when disposing is True, as does the components cleanup.
     ''' </summary>
     Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
 
         ' EndCurrentEdit pushes any pending edit in the bound controls into the current
         ' tbClientInfo row, so it is kept in DataSet_Cust461 rather than lost. This and the layout
         ' save run before MyBase.Dispose, while the child controls still exist.
-        Me.BindingContext _
-            (DataSet_Cust461, "tbClientInfo").EndCurrentEdit()
+        If disposing Then
+            Me.BindingContext _
+                (DataSet_Cust461, "tbClientInfo").EndCurrentEdit()
 
-        'SAVE USER's SCREEN CONFIGURATION
-        SaveUserScreenSettings()
+            'SAVE USER's SCREEN CONFIGURATION
+            SaveUserScreenSettings()
+        End If
 
         ' Components are released only when disposing is True.
         If disposing Then
