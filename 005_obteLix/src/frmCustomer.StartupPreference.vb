@@ -42,7 +42,7 @@ Partial Public Class frmCustomer
             End If
 
         Catch ex As Exception
-
+            System.Windows.Forms.MessageBox.Show(ex.Message)
         End Try
     End Sub
 
