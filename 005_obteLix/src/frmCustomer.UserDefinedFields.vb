@@ -277,11 +277,12 @@ Partial Public Class frmCustomer
 
         Try
 
-            ' A non-numeric id is swallowed here and leaves lClientId at 0, and the lookup and the
-            ' save below then use 0.
+            ' A blank or non-numeric id ends the save here, so nothing is looked up or written
+            ' without a customer id.
             Try
                 lClientId = CLng(txtClientId.Text)
             Catch A_Exp As Exception
+                Exit Sub
             End Try
 
             ' Only runs while the flag is set. The flag is cleared after the command, so later
