@@ -120,11 +120,11 @@ Partial Public Class frmCustomer
 
             ' Collapsed before EndUpdate so the tree repaints once, in its collapsed state.
             treeCustomer.CollapseAll()
-            treeCustomer.EndUpdate()
-            bPROCESS_TREE_CLICKS = True
 
         Catch ex As Exception
         Finally
+            treeCustomer.EndUpdate()
+            bPROCESS_TREE_CLICKS = True
             If Not ds Is Nothing Then
                 ds = Nothing
             End If
