@@ -267,11 +267,13 @@ Partial Public Class frmCustomer
                 cboContact_LeadSource.Text = ""
             End If
 
-            ' A null last-contact date leaves txtLastContactDate unchanged rather than blank. A
+            ' A null last-contact date leaves txtLastContactDate blank. A
             ' value is shown as a short date in the current culture, for example 3/7/2024 under
             ' en-US.
             If Not IsDBNull(Me.BindingContext(DataSet_Cust461, "tbClientInfo.lastContactDate").Current) Then
                 txtLastContactDate.Text = FormatDateTime(CDate(Me.BindingContext(DataSet_Cust461, "tbClientInfo.lastContactDate").Current), DateFormat.ShortDate)
+            Else
+                txtLastContactDate.Text = ""
             End If
 
             ' This keeps the global id from ever being an empty string, even if the id column
@@ -281,7 +283,8 @@ Partial Public Class frmCustomer
             End If
 
             Dim nClientId As Long = CLng(txtClientId.Text)
-        Catch
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
