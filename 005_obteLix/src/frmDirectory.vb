@@ -23,6 +23,10 @@ Public Class frmDirectory
     Private Sub DriveListBox1_SelectedValueChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles DriveListBox1.SelectedValueChanged
         ' Points the folder list at the newly chosen drive, so the shown folders follow the drive
         ' selection.
-        DirListBox1.Path = DriveListBox1.Drive
+        Try
+            DirListBox1.Path = DriveListBox1.Drive
+        Catch ex As System.IO.IOException
+            DriveListBox1.Drive = DirListBox1.Path
+        End Try
     End Sub
 End Class
