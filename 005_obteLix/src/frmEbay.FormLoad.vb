@@ -69,7 +69,8 @@ Partial Public Class frmEbay
     End Sub
     ''' <summary>
     ''' Fills each lookup combo from its reference table. Each query has its own Try, but the
-    ''' bindings do not. If a query leaves its DataSet as Nothing, reading Tables(0) throws, and the
+    ''' bindings do not; the states and sales tax bindings are skipped when the states query returns
+    ''' no table. If any other query leaves its DataSet as Nothing, reading Tables(0) throws, and the
     ''' outer Catch skips every combo bound after that point. The binding order is states, sales
     ''' tax, region, country, duration, counter, shipping insurance, picture services, gallery
     ''' picture.
@@ -115,6 +116,7 @@ Partial Public Class frmEbay
 
             End Try
 
+            If Not data_1 Is Nothing AndAlso data_1.Tables.Count > 0 Then
             With cboState
 
                 .DataSource = data_1.Tables(0)
@@ -173,6 +175,7 @@ Partial Public Class frmEbay
                 .Splits(0).DisplayColumns(2).Visible = False
 
             End With
+            End If
 
             Try
 
