@@ -302,6 +302,7 @@ Partial Public Class frmEbay
         Catch ex As Exception
         Finally
             If Not ofdMain Is Nothing Then
+                ofdMain.Dispose()
                 ofdMain = Nothing
             End If
 
