@@ -138,8 +138,12 @@ Partial Public Class frmEmail
             Exit Sub
 
         Catch ex As System.Exception
+            MessageBox.Show("Error assigning customer selected for quote.  Please contact your administrator." & vbCrLf & ex.Message, _
+                "Quote - error selecting customer", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Exit Sub
         Finally
+            frmSearch_Customer.gFRM_CUSTSEARCH_MODE = ""
+            frm.Dispose()
             Cursor.Current = crsrWait
         End Try
     End Sub
