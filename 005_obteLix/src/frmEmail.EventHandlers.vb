@@ -142,6 +142,7 @@ Partial Public Class frmEmail
                     rdoTypeBulk2.ForeColor = Color.Maroon
                 Finally
                     If Not frm1 Is Nothing Then
+                        frm1.Dispose()
                         frm1 = Nothing
                     End If
                 End Try
@@ -164,14 +165,15 @@ Partial Public Class frmEmail
                     Else
                         bBULK_SELECT = False
                     End If
-                    frmSearch_Customer.gFRM_CUSTSEARCH_MODE = ""
-                    frmSearch_Customer.bBULK = False
                 Catch ex As Exception
                     bBULK_SELECT = False
                     rdoTypeBulk1.ForeColor = Color.Maroon
                     rdoTypeBulk2.ForeColor = Color.Maroon
                 Finally
+                    frmSearch_Customer.gFRM_CUSTSEARCH_MODE = ""
+                    frmSearch_Customer.bBULK = False
                     If Not frm2 Is Nothing Then
+                        frm2.Dispose()
                         frm2 = Nothing
                     End If
                 End Try
@@ -187,8 +189,8 @@ Partial Public Class frmEmail
     End Sub
     ''' <summary>
     ''' Loads the bulk recipients into the shared table. icase 1 takes customer ids and icase 2
-    ''' takes category ids. Only rows with a non-null contact_email are kept. Errors are swallowed,
-    ''' so on failure the table keeps whatever rows it already had.
+    ''' takes category ids. Only rows with a non-null contact_email are kept. Errors are passed to
+    ''' the caller, and on failure the table keeps whatever rows it already had.
     ''' </summary>
     Private Sub bGetKeyIds(ByVal icase As Integer, ByVal e As String)
         Dim sSql As String = ""
@@ -213,11 +215,13 @@ Partial Public Class frmEmail
                 ' into bulk mode, so several selections in one bulk session add up.
                 AdsDataAdapter1.Fill(_dt_BULK_DataTable)
             Catch mye As Exception
+                Throw
             End Try
             If Not AdsConnection Is Nothing Then
                 AdsConnection = Nothing
             End If
         Catch ex As Exception
+            Throw
         End Try
 
     End Sub
