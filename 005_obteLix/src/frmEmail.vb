@@ -375,7 +375,7 @@ Partial Public Class frmEmail
                     sSql_OPTIONS = "SELECT t1.email_Signature FROM zOptions t1 WHERE (t1.nActive=1 AND t1.user_id = " & sUserId & ")"
                     ID = "tbzOptions"
                     b_UseRegister = GetDataIntoDataSet(sSql_OPTIONS, ID, rsTemp2, True)
-                    If b_UseRegister Then
+                    If b_UseRegister AndAlso rsTemp2.Tables(0).Rows.Count > 0 Then
                         ' A DBNull signature leaves the editor empty.
                         If Not IsDBNull(rsTemp2.Tables(0).Rows(0)("email_Signature")) Then
                             Me.HtmlEditor_BulkEmail.InnerHtml = "<P>&nbsp;</P>" & rsTemp2.Tables(0).Rows(0)("email_Signature") & "<BR>" & Me.HtmlEditor_BulkEmail.InnerHtml
@@ -474,6 +474,9 @@ Partial Public Class frmEmail
                 s = sArr(iCount)
                 If InStr(s, vbCrLf) > 0 Then
                     s = Replace(s, vbCrLf, "")
+                End If
+                If Len(s) = 0 Then
+                    Continue For
                 End If
 
                 item.Text = s
