@@ -47,7 +47,7 @@ Partial Public Class frmEmailMappings
             If Not bHasRows Then
                 ' Used only when the user has no saved mappings: every active field is listed with
                 ' no free-form text and marked inactive.
-                ssql = "SELECT t2.id, t2.field_name, t2.field_desc, 1 AS free_form_text, 0 as nActive FROM refEmailMappings AS t2 WHERE (t2.nActive = 1)"
+                ssql = "SELECT t2.id, t2.field_name, t2.field_desc, 1 AS free_form_text, NULL AS search_data, 0 as nActive FROM refEmailMappings AS t2 WHERE (t2.nActive = 1)"
                 bHasRows = globalClass.GetDataIntoDataSet(ssql, "tbClientMappings", tmpDS, True)
             End If
             ' With no rows the list stays empty; Finally still runs.
