@@ -33,6 +33,7 @@ Partial Public Class frmInbox
                 End If
 
                 If fontStyleBold IsNot Nothing Then
+                    If itm.Font IsNot fontStyleBold Then fontStyleBold.Dispose()
                     fontStyleBold = Nothing
                 End If
             Next
@@ -370,15 +371,15 @@ Partial Public Class frmInbox
                     drRow.Item("End Time") = ""
             End Select
 
-            ' The Location column takes the appointment's Categories text.
-            If olAppointment.Categories Is Nothing Then
+            ' The Location column takes the appointment's Location text.
+            If olAppointment.Location Is Nothing Then
                 drRow.Item("Location") = ""
             Else
-                Select Case Len(olAppointment.Categories)
+                Select Case Len(olAppointment.Location)
                     Case 0
                         drRow.Item("Location") = ""
                     Case Else
-                        drRow.Item("Location") = olAppointment.Categories.ToString
+                        drRow.Item("Location") = olAppointment.Location.ToString
                 End Select
             End If
 

@@ -265,6 +265,7 @@ namespace Microsoft.Office.Interop.Outlook
     {
         public string Subject { get => Get<string>(); set => Set(value); }
         public string Categories { get => Get<string>(); set => Set(value); }
+        public string Location { get => Get<string>(); set => Set(value); }
         public DateTime Start { get => Get<DateTime>(); set => Set(value); }
         public DateTime End { get => Get<DateTime>(); set => Set(value); }
     }
