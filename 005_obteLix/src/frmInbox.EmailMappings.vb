@@ -156,6 +156,8 @@ Partial Public Class frmInbox
           sMessageBody2 = Replace(sMessageBody2.ToString(), "'", "''", 1, -1, CompareMethod.Text)
           sMessageBody = Replace(sMessageBody.ToString(), "'", "''", 1, -1, CompareMethod.Text)
 
+          If sMessageBody Is Nothing Then sMessageBody = ""
+
           If sMessageBody2 Is Nothing Then sMessageBody2 = ""
 
           If sMessageBody2.Length > 0 Then
