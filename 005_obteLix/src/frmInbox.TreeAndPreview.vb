@@ -56,7 +56,10 @@ Partial Public Class frmInbox
 
             End With
         Catch ex As Exception
-
+            MessageBox.Show("Problem opening folder - " & ex.Message.ToString() & vbCrLf & vbCrLf & "Please try again or contact Support.", "Inbox - Open Folder", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            HtmlPreview.InnerHtml = ""
+            rtfViewer.Text = ""
+            rtfPlainText.Text = ""
         Finally
             Cursor.Current = Cursors.Default
             treeInbox.EndUpdate()
@@ -124,6 +127,7 @@ Partial Public Class frmInbox
                         sFileName = lvItem.Tag.ToString()
                         If File.Exists(sFileName) Then
                             iFile = InStr(strFlagsLine, sFileName, CompareMethod.Text)
+                            If iFile > 0 Then
                             nEnd = InStr(iFile, strFlagsLine, vbCrLf, CompareMethod.Text)
                             sFileName = Mid(strFlagsLine, iFile, nEnd - iFile)
                             onStreamWriter = New StreamWriter(strDelFlags.ToString())
@@ -132,6 +136,7 @@ Partial Public Class frmInbox
                             onStreamWriter.Flush()
                             onStreamWriter.WriteLine(strFlagsLine.ToString())
                             onStreamWriter.Close()
+                            End If
                         End If
                         File.Move(lvItem.Tag, Application.StartupPath.ToString() & "\Email\" & nodeDest.FullPath.ToString() & Path.DirectorySeparatorChar & strMoveName.ToString())
                         lvItem.Remove()
@@ -413,7 +418,7 @@ Partial Public Class frmInbox
                 flagsWriter.NewLine = vbCrLf
                 strFlags = Replace(strFlags, strFile.ToString() & "1", strFile.ToString() & "0", 1, 1, CompareMethod.Text)
                 flagsWriter.Flush()
-                flagsWriter.WriteLine(strFlags.ToString())
+                flagsWriter.Write(strFlags.ToString())
                 flagsWriter.Close()
 
                 Dim fnt As Font
