@@ -131,6 +131,7 @@ Partial Public Class frmInventory
             gOwnerId = ""
         Finally
             Cursor.Current = Cursors.Default
+            frmS.Dispose()
         End Try
     End Sub
 
@@ -333,6 +334,7 @@ Partial Public Class frmInventory
             gOwnerSoldToId = ""
         Finally
             Cursor.Current = Cursors.Default
+            frmS.Dispose()
         End Try
     End Sub
 
@@ -428,6 +430,7 @@ Partial Public Class frmInventory
 
         Finally
             Cursor.Current = Cursors.Default
+            If Not frmS Is Nothing Then frmS.Dispose()
             If Not frmS Is Nothing Then frmS = Nothing
         End Try
     End Sub
