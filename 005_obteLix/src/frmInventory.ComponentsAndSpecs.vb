@@ -168,9 +168,9 @@ Partial Public Class frmInventory
 
             bRESULT = globalClass.GetDataIntoDataSet(sSQL, "tbInventory_UD", tbUDF, True)
 
-            ' A failed query clears every user-defined field so values from a previous item do not
-            ' remain on screen.
-            If bRESULT = False Then
+            ' A failed query or one with no rows clears every user-defined field so values from a
+            ' previous item do not remain on screen.
+            If bRESULT = False OrElse tbUDF.Tables(0).Rows.Count = 0 Then
                 Me.txtInvDefined3.Text = ""
                 Me.txtInvDefined4.Text = ""
                 Me.txtInvDefined5.Text = ""
@@ -188,8 +188,7 @@ Partial Public Class frmInventory
                 Exit Sub
             End If
 
-            ' If the query returns no rows, Rows(0) throws, and the catch leaves the fields as
-            ' they were.
+            ' At least one row is present here, so Rows(0) is read directly.
             If bMULTIPLE = True Then
 
                 Me.txtInvDefined3.Text = IIf(IsDBNull(tbUDF.Tables(0).Rows(0).Item("ud3")) = True, "", tbUDF.Tables(0).Rows(0).Item("ud3"))
@@ -245,15 +244,18 @@ Partial Public Class frmInventory
             If bRESULT = True Then
 
                 sHTML = tbSPECIFICATION.Tables(0).Rows(0).Item("inv_spec").ToString
-                ' An empty spec or a failed query returns without touching the editor, so the
-                ' previous content stays visible.
+                ' An empty spec clears both panes. A failed query returns without touching the
+                ' editor, so the previous content stays visible.
                 If Len(sHTML) > 0 Then
                     ' Each pair of single quotes becomes a double quote before the text is shown
                     ' as HTML.
                     sHTML = Replace(sHTML.ToString, "''", """")
                     Me.Html_InvSpecs.InnerHtml = sHTML.ToString
+                    Me.RichEditHTML.Text = sHTML.ToString
                     Return
                 Else
+                    Me.Html_InvSpecs.InnerHtml = ""
+                    Me.RichEditHTML.Text = ""
                     Return
                 End If
 
@@ -412,6 +414,7 @@ Partial Public Class frmInventory
         Finally
             Cursor.Current = Cursors.Default
             If fTEMPLATE IsNot Nothing Then
+                fTEMPLATE.Dispose()
                 fTEMPLATE = Nothing
             End If
         End Try
