@@ -299,6 +299,7 @@ Partial Public Class frmInventory
                 bInvSubCat_CHANGE = False
             End If
         Catch ex As Exception
+        Finally
             If Not bLOAD Then dataInvHasChanges = True
         End Try
     End Sub
