@@ -83,14 +83,16 @@ Partial Public Class frmInventory
 
 	'Form overrides dispose to clean up the component list.
 	Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
-		'commit changes to BindingManagerBase
-		Me.BindingContext(Me.Data_tbInventory11, "tbInventory").EndCurrentEdit()
+		If disposing Then
+			'commit changes to BindingManagerBase
+			Me.BindingContext(Me.Data_tbInventory11, "tbInventory").EndCurrentEdit()
 
-		'Save any dataset/table changes on Form closing
-		SaveInvTableChange()
+			'Save any dataset/table changes on Form closing
+			SaveInvTableChange()
+		End If
 
-        ' Child components are released only on an explicit Dispose. The commit and save above run
-        ' whatever the disposing value is.
+        ' Child components are released only on an explicit Dispose. The commit and save above also
+        ' run only on an explicit Dispose.
         If disposing Then
             If Not (components Is Nothing) Then
                 components.Dispose()
