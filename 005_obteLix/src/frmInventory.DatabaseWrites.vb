@@ -61,7 +61,7 @@ Partial Public Class frmInventory
                     Else
                         bResult = False
                     End If
-                    If _dtInvComponents.Rows(nRow)("Date") Is Nothing Then
+                    If _dtInvComponents.Rows(nRow)("Date") Is Nothing OrElse IsDBNull(_dtInvComponents.Rows(nRow)("Date")) Then
                         sDate = FormatDateTime(Now, DateFormat.ShortDate)
                     Else
                         sDate = FormatDateTime(CDate(_dtInvComponents.Rows(nRow)("Date")), DateFormat.ShortDate)
@@ -93,8 +93,8 @@ Partial Public Class frmInventory
 
     ''' <summary>
     ''' Runs one parameterized statement on its own connection. Names and values are paired by
-    ''' index, so arrValues needs at least as many entries as arrNames. Any failure returns False
-    ''' and the exception is discarded.
+    ''' index, so arrValues needs at least as many entries as arrNames. Any failure is passed on
+    ''' to the caller.
     ''' </summary>
     Private Function ExecuteComponentSQL(ByVal sSQL As String, ByVal arrNames() As String, ByVal arrValues() As Object) As Boolean
         Dim cnn As New AdsConnection(globalClass.gCONN)
@@ -117,7 +117,7 @@ Partial Public Class frmInventory
             cmd.ExecuteNonQuery()
             Return True
         Catch ex As Exception
-            Return False
+            Throw
         Finally
             cnn.Close()
         End Try
@@ -202,7 +202,7 @@ Partial Public Class frmInventory
                     nPictId = 0
                     pictureInvList.SelectedIndex = nPict
                     sPictName = pictureInvList.Text
-                    sPictDescription = Replace(pictureInvDescription.Text, "'", "''", 1, -1, CompareMethod.Text)
+                    sPictDescription = pictureInvDescription.Text
                     ' The image saved below is whatever pictureInventory holds after this call, so
                     ' it must stay ahead of the Save.
                     sbGetInvPicture(False, nPict)
@@ -237,14 +237,14 @@ Partial Public Class frmInventory
                                     Else
                                         bResult = False
                                     End If
-                                    If bResult Then
+                                    If bResult AndAlso Not bChanged Then
                                         bChanged = False
                                         nPictId = 0
                                     Else
                                         bChanged = True
                                     End If
-                                    ' nPictId ends nonzero only when the stored image differs or
-                                    ' resend is checked.
+                                    ' nPictId ends nonzero only when the stored image or description
+                                    ' differs or resend is checked.
                                     If bChanged Then
                                         nPictId = CLng(dsPictures.Tables(0).Rows(nRow)("id"))
                                     End If
@@ -326,6 +326,7 @@ Partial Public Class frmInventory
                         sError = ex.ToString
                         MessageBox.Show("Error saving one or more of the pictures for inventory item# " & nInvId.ToString & " - " & ex.Message.ToString & ".  " & vbCrLf & vbCrLf & "Please try again.", "Inventory - Error saving pictures [1]", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Finally
+                        cnn.Close()
                     End Try
                 Next
                 ' Resend is cleared after one pass, so it applies to a single save.
@@ -348,7 +349,7 @@ Partial Public Class frmInventory
 
     ''' <summary>
     ''' Offline, CheckOfflineTable must return an empty message before a record can be added.
-    ''' Online, the check is skipped. Exceptions here are silently ignored.
+    ''' Online, the check is skipped. Exceptions here are shown to the user.
     ''' </summary>
     Public Sub AddInventory()
         Try
@@ -363,6 +364,7 @@ Partial Public Class frmInventory
                 System.Windows.Forms.Cursor.Current = Cursors.Default
             End If
         Catch ex As Exception
+            MessageBox.Show("Error adding a new inventory record - " & ex.Message.ToString & ".  Please try again.", "Inventory - Error adding record", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
         End Try
     End Sub
