@@ -137,10 +137,16 @@ Partial Public Class frmInventory
             Catch ex As Exception
             End Try
 
+            Dim bSaving As Boolean = False
             Try
                 globalClass.sInvId = CStr(Me.BindingContext(Data_tbInventory11, "tbInventory.id").Current)
+                bSaving = True
                 Call subDataSave(True)
             Catch ex As Exception
+                If bSaving Then
+                    System.Windows.Forms.MessageBox.Show(ex.Message, sMsgTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Exit Sub
+                End If
             End Try
 
             Data_tbInventory11.Clear()
@@ -342,7 +348,6 @@ Partial Public Class frmInventory
             nCount = Me.tabInvMain2.Controls.Count
             For nIndex = 0 To nCount - 1
                 If UCase(Me.tabInvMain2.TabPages(nIndex).Name) = UCase(ctlTab.Name) Then
-                    MsgBox(Me.tabInvMain2.TabPages(nIndex).Name & " : " & ctlTab.Name)
                     Me.tabInvMain2.Controls(nIndex).Enabled = bEnable
                 End If
             Next
