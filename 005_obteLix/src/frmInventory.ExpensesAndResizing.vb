@@ -57,7 +57,7 @@ Partial Public Class frmInventory
                             frmMain.RefreshModuleGrid()
 
                         Catch ex As Exception
-
+                            Throw
                         Finally
 
                             Cursor.Current = Cursors.Default
@@ -146,6 +146,8 @@ Partial Public Class frmInventory
     Private Sub Expense_Commit_Data()
 
         Try
+            ' Nothing to commit while the costs have not been loaded.
+            If dsExpenseGrid.Tables.Count = 0 Then Exit Sub
 
             ' Ends any cell edit still open in the grid so that GetChanges sees it.
             BindingContext.Item(dsExpenseGrid.Tables(0)).EndCurrentEdit()
@@ -176,7 +178,8 @@ Partial Public Class frmInventory
 
                     'CONFIRM EXPENSE TOTAL CONTAINS NUMERIC VALUES.  REJECT ROWS WITH NON-NUMERIC VALUES
                     bNumericOk = True
-                    For y = 0 To dsExpenseChanges.Tables(0).Rows.Count - 1
+                    For y = dsExpenseChanges.Tables(0).Rows.Count - 1 To 0 Step -1
+                        If dsExpenseChanges.Tables(0).Rows(y).RowState = DataRowState.Deleted Then Continue For
 
                         Dim nLen As Integer
                         nLen = Len(dsExpenseChanges.Tables(0).Rows(y).Item("inventory_id").ToString)
@@ -227,7 +230,7 @@ Partial Public Class frmInventory
 
 
         Catch excError As Exception
-
+            MessageBox.Show("Error saving the Cost of Goods Sold expense grid to the database [Inventory]." & vbCrLf & excError.Message, "Inventory: Expense Grid", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
 
         End Try
@@ -247,9 +250,11 @@ Partial Public Class frmInventory
 
                 For ctr = y To dsExpenseGrid.Tables(0).Rows.Count - 1
 
-                    ' A DBNull or non-numeric expense_total throws here, and the empty Catch then
-                    ' leaves txtExpenseTotal showing its previous text.
-                    dTotalExpense += dsExpenseGrid.Tables(0).Rows(ctr).Item("expense_total")
+                    ' A DBNull or non-numeric expense_total is skipped and adds nothing to the
+                    ' total.
+                    If IsNumeric(dsExpenseGrid.Tables(0).Rows(ctr).Item("expense_total")) Then
+                        dTotalExpense += CDbl(dsExpenseGrid.Tables(0).Rows(ctr).Item("expense_total"))
+                    End If
 
                 Next
 
