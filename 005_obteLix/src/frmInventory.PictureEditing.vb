@@ -6,6 +6,7 @@ Imports System.Data.OleDb
 Partial Public Class frmInventory
     Inherits System.Windows.Forms.Form
 
+    Private bPictureChangesBeforeSharpen As Boolean
 
     Private Sub pictSharpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pictSharpen.Click
         Dim redValue As Integer
@@ -40,8 +41,6 @@ Partial Public Class frmInventory
 
             Catch ex As Exception
 
-                'reload the original picture when this error arises
-                Me.pictureInventory.Image = tmpImage
 
                 ' This path is the image folder plus the picture currently selected in the list.
                 ' If nothing is selected, SelectedIndex is -1, the outer Catch takes over, and the
@@ -50,25 +49,27 @@ Partial Public Class frmInventory
 
                 If System.IO.File.Exists(y_filepath) = True Then
                     tmpImage = New Bitmap(y_filepath)
+
+                    'reload the original picture when this error arises
+                    Me.pictureInventory.Image = tmpImage
                     undoImage = New Bitmap(tmpImage)
 
                     If Not (tmpImage Is Nothing) Then
                         tmpImage = Nothing
                     End If
                 End If
-
-                If Not (undoImage Is Nothing) Then
-                    undoImage.Dispose()
-                End If
             End Try
 
 
             pictUndo.Enabled = True
+            bPictureChangesBeforeSharpen = globalClass.bPICTURE_CHANGES
 
             ' The displayed image is swapped for a copy before the scan. Each Refresh then shows
             ' the rows finished so far.
+            Dim prevImage As Image = pictureInventory.Image
             nextImage = New Bitmap(pictureInventory.Image)
             Me.pictureInventory.Image = nextImage
+            prevImage.Dispose()
 
             bm = New Bitmap(pictureInventory.Image) 'sets the image to the new bitmap image
 
@@ -110,12 +111,16 @@ Partial Public Class frmInventory
                     Me.pictureInventory.Refresh()
 
                     Dim g As Graphics
+                    Dim f As New Font("Verdana", 12, FontStyle.Bold)
                     g = pictureInventory.CreateGraphics
-                    g.DrawString("Now Processing... " & Int((100 * y) / (pictureInventory.Image.Height - 2)).ToString & "%", New Font("Verdana", 12, FontStyle.Bold), Brushes.White, 10, 25)
+                    g.DrawString("Now Processing... " & Int((100 * y) / (pictureInventory.Image.Height - 2)).ToString & "%", f, Brushes.White, 10, 25)
+                    g.Dispose()
+                    f.Dispose()
                 End If
 
             Next y
 
+            bm.Dispose()
             firstImage = Nothing
 
             pictureInventory.Refresh()
@@ -235,10 +240,11 @@ Partial Public Class frmInventory
 
             ' The stored copy itself becomes the displayed image.
             Me.pictureInventory.Image = undoImage
+            undoImage = Nothing
             Me.pictureInventory.Refresh()
 
-            ' Restoring the copy clears the pending-change flag that every edit sets.
-            globalClass.bPICTURE_CHANGES = False
+            ' Restoring the copy puts back the pending-change flag as it was before the sharpen.
+            globalClass.bPICTURE_CHANGES = bPictureChangesBeforeSharpen
 
 
         Catch ex As Exception
