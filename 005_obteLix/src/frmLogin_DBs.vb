@@ -67,6 +67,7 @@ Public Class frmLogin_DBs
                 End Try
             End If
         Catch ex As Exception
+            sDB = ""
             MessageBox.Show("Problem loading data ( user: " & tmpUSERNAME & " ) - " & vbCrLf & ex.Message.ToString, "Loading DB Choices {2}", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
             ' The combo keeps its own reference to the bound table, so the list still works. A
