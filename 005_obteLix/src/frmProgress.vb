@@ -43,11 +43,15 @@ Public Class frmProgress
             Dim lKBToTransfer As Double
             Dim iRemaining As Integer
             lKBToTransfer = (ioBytesTotal - ioByteRead) / 1024
-            iRemaining = CInt(lKBToTransfer / lKBTransfered)
-            If iRemaining >= 60 Then
-                Me.lblEstimate.Text = CStr(CInt(iRemaining / 60)) + " minute(s) "
+            If lKBTransfered <= 0 Then
+                Me.lblEstimate.Text = ""
             Else
-                Me.lblEstimate.Text = iRemaining.ToString + " second(s) "
+                iRemaining = CInt(lKBToTransfer / lKBTransfered)
+                If iRemaining >= 60 Then
+                    Me.lblEstimate.Text = CStr(CInt(iRemaining / 60)) + " minute(s) "
+                Else
+                    Me.lblEstimate.Text = iRemaining.ToString + " second(s) "
+                End If
             End If
 
         Else
