@@ -47,6 +47,7 @@ Partial Public Class frmQuote
                 Case 6
             End Select
         Catch ex As Exception
+            MessageBox.Show("There is a problem with this quote action.  Please try again or call us for Support." & vbCrLf & vbCrLf & ex.Message.ToString, "Quote", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         Finally
             Cursor.Current = TempCursor
         End Try
@@ -78,7 +79,7 @@ Partial Public Class frmQuote
                     MessageBox.Show("You must have Adobe Acrobat Reader 5.0 or greater in order to view Pdf files." & vbCrLf & vbCrLf & "Cannot find the AcroRd32.exe or Acrobat.exe application in order to launch Adobe Reader." & vbCrLf & vbCrLf & "Please locate the folder where the .EXE application resides on your computer and try again.", "Pdf Viewer {1}", MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
                     Exit Sub
                 End If
-                System.Diagnostics.Process.Start(strPDF_Exe.ToString, document.ToString)
+                System.Diagnostics.Process.Start(strPDF_Exe.ToString, """" & document.ToString & """")
             Else
                 ' Shown modally. Whatever folder DirListBox1 holds when the dialog closes is taken
                 ' as the choice.
@@ -100,12 +101,13 @@ Partial Public Class frmQuote
                         MessageBox.Show("You must have Adobe Acrobat Reader 5.0 or greater in order to view Pdf files." & vbCrLf & vbCrLf & "Cannot find the AcroRd32.exe or Acrobat.exe application in order to launch Adobe Reader." & vbCrLf & vbCrLf & "Please locate the folder where the .EXE application resides on your computer and try again.", "Pdf Viewer {1}", MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
                         Exit Sub
                     End If
-                    System.Diagnostics.Process.Start(strPDF_Exe.ToString, document.ToString)
+                    System.Diagnostics.Process.Start(strPDF_Exe.ToString, """" & document.ToString & """")
                 Else
                     SaveSetting("CEWApp", "Startup", "PDF_Path", "")
                     MessageBox.Show("You must have Adobe Acrobat Reader 5.0 or greater in order to view Pdf files." & vbCrLf & vbCrLf & "Please download for free from http://www.Adobe.com/Reader", "Pdf Viewer {2}", MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
                 End If
                 If f IsNot Nothing Then
+                    f.Dispose()
                     f = Nothing
                 End If
             End If
@@ -133,6 +135,7 @@ Partial Public Class frmQuote
             nCntr = C1QuoteView2.Splits(0).Rows.Count
             globalClass.arrCustQuote = lblCustId.Text.ToString
 
+            gINV_FOR_QUOTE = ""
             If nCntr = 0 Then
                 gINV_FOR_QUOTE = ""
             Else
