@@ -25,6 +25,7 @@ Partial Public Class frmQuote
                 Call send_quote_email()
             End If
         Catch ex As Exception
+            MessageBox.Show("Error attempting to e-mail document - " & ex.Message.ToString, "Quote - Email", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
     End Sub
     ''' <summary>
@@ -269,6 +270,7 @@ Partial Public Class frmQuote
         Finally
             ' Cleared on every exit so the next edit starts without a pending shipping flag.
             bSHIP_UPDATE = False
+            oForm.Dispose()
             System.Windows.Forms.Cursor.Current = Cursors.Default
         End Try
     End Sub
