@@ -367,7 +367,7 @@ Partial Public Class frmQuote
                                     nTax = CDbl(C1QuoteView2(k, "nTax"))
                                     If nTax > 0 Then nTax = nTax / 100
                                     Try
-                                        nTaxAmt = CDbl(C1QuoteView2(k, "price_as_is") * C1QuoteView2(k, "quantity") * nTax)
+                                        nTaxAmt = (nLineTotal - nShip) * nTax / (1 + nTax)
                                     Catch ex As Exception
                                         nTaxAmt = 0
                                     End Try

@@ -478,8 +478,8 @@ Public Class QuoteJobTests
                       Assert.Equal({11.11, 131.11}, {Amount(frm, 1, "nShipCost"), Amount(frm, 1, "nExtendPrice")})
                       Assert.Equal({3.0, 13.8}, {Amount(frm, 2, "nShipCost"), Amount(frm, 2, "nExtendPrice")})
                       Assert.Equal("Total: $251.11", Find(frm, "lblQuoteTotal").Text)
-                      ' Cost 104 against 251.11 - (23.11 S&H + 16.80 tax on the unmodified prices).
-                      Assert.Equal("Margin: $107.20", Find(frm, "lblNetProfit").Text)
+                      ' Cost 104 against 251.11 - (23.11 S&H + 16.89 tax on the modified prices).
+                      Assert.Equal("Margin: $107.11", Find(frm, "lblNetProfit").Text)
 
                       ClickTool(frm, "Save")
                       Dim sId As String = Find(frm, "lblQuoteId").Text
