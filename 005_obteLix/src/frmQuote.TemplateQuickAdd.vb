@@ -358,7 +358,7 @@ Partial Public Class frmQuote
                  ", '" & _model & "'" & _
                  ", '" & _serNum & "'" & _
                  ", '" & _desc & "'" & _
-                 ", " & _baseprice & _
+                 ", " & _baseprice.ToString(System.Globalization.CultureInfo.InvariantCulture) & _
                  ", '" & oGLOBAL_QUOTE.FormatDBDate(Now()) & "')"
 
             bInsertOk = globalClass.GetDataAndUpdate(strInsert, rtnCurrItemId, "INSERT", "tbInventory", False)
