@@ -109,6 +109,9 @@ Partial Public Class frmQuote
             ' happen.
             MessageBox.Show("Problem Saving quick picture - " & ex.Message.ToString & vbNewLine & vbNewLine & "Please try again.", "Quote - Saving quick picture", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
+            If Not AdsConnection1 Is Nothing Then
+                AdsConnection1.Close()
+            End If
             If Not fileImage Is Nothing Then
                 fileImage = Nothing
             End If
@@ -309,6 +312,7 @@ Partial Public Class frmQuote
         Finally
 
             'for drag-and-drop
+            bDRAG_DROP = False
             Call uSub_Grid_DragDrop_Reset()
 
         End Try
