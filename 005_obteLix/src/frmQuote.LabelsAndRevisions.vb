@@ -104,7 +104,7 @@ Partial Public Class frmQuote
                 ' SQL literal intact.
                 strSQL = "SELECT TOP 1 quote_id, last_updated FROM tbQuotes WHERE quote_id LIKE '" & Replace(Microsoft.VisualBasic.Left(strQuoteID, InStr(1, strQuoteID, ".", vbTextCompare)), "'", "''") & "%' ORDER BY quote_id DESC "
             Else
-                strSQL = "SELECT TOP 1 quote_id, last_updated FROM tbQuotes WHERE quote_id LIKE '" & Replace(strQuoteID, "'", "''") & "%' ORDER BY quote_id DESC "
+                strSQL = "SELECT TOP 1 quote_id, last_updated FROM tbQuotes WHERE quote_id = '" & Replace(strQuoteID, "'", "''") & "' OR quote_id LIKE '" & Replace(strQuoteID, "'", "''") & ".%' ORDER BY quote_id DESC "
             End If
             ' The highest quote_id as text is taken as the latest revision. When the lookup
             ' reports no match, the passed ID is used as is.
@@ -273,14 +273,14 @@ Partial Public Class frmQuote
                     ' The folder is remembered so the next dialog opens there.
                     gIMAGE_DEFAULT_PATH = objParentInfo.FullName.ToString
 
+                    ' The add and remove buttons are toggled so that only one of them shows.
+                    pictQuickAddPicture.Visible = False
+                    pictQuickRemovePicture.Visible = True
+
+                    pictQuickRemovePicture.BringToFront()
+
                 End If
             End If
-
-            ' The add and remove buttons are toggled so that only one of them shows.
-            pictQuickAddPicture.Visible = False
-            pictQuickRemovePicture.Visible = True
-
-            pictQuickRemovePicture.BringToFront()
 
         Catch ex As Exception
             MessageBox.Show("Problem Adding quick picture - " & ex.Message.ToString & vbNewLine & vbNewLine & "Please try again.", "Quote - quick add picture", MessageBoxButtons.OK, MessageBoxIcon.Information)
