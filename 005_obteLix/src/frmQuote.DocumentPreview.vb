@@ -62,6 +62,7 @@ Partial Public Class frmQuote
                 'RELOAD QUOTE SNAPSHOT
                 frmBrowser.gQUOTE_OPEN_ID2 = 0
 
+                frmPREVIEW.Dispose()
                 frmPREVIEW = Nothing
             Else
                 'NEED TO SAVE ORIGINAL
@@ -71,7 +72,7 @@ Partial Public Class frmQuote
                     'SHOW HOURGLASS
                     Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
 
-                    ' The retry below always previews the HTML version, whatever PDF_ was. If
+                    ' The retry below previews the same version that was requested. If
                     ' the save leaves bSUCCESS false, the retry prompts again.
                     pub_SaveQuote(True, True)
 
@@ -80,7 +81,7 @@ Partial Public Class frmQuote
                     Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
 
                     'CALL ONE MORE TIME TO PREVIEW AFTER SAVING
-                    viewQUOTE(False)
+                    viewQUOTE(PDF_)
                 Else
                     ' Both No and Cancel end here, with no save and no preview.
                     Cursor.Current = System.Windows.Forms.Cursors.Default
@@ -88,13 +89,16 @@ Partial Public Class frmQuote
 
             End If
         Catch ex As Exception
+            Cursor.Current = System.Windows.Forms.Cursors.Default
+            MessageBox.Show(ex.Message, "SING: Document Preview", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
     Private Sub CREATE_PDF_FOR_USER_SUB(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
         Try
-            ' Exceptions are caught and dropped, so a failure shows nothing to the user.
+            ' Exceptions are caught and shown to the user.
             createPDF()
         Catch ex As Exception
+            MessageBox.Show(ex.Message, "SING: Create PDF", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
