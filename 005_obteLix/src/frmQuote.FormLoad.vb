@@ -97,7 +97,9 @@ Partial Public Class frmQuote
 			If C1QuoteView2.DataSource Is Nothing Then
 				'Set grid data source
 				C1QuoteView2.DataSource = DataSet_tbQuoteGrid21.Tables(0)
-				C1QuoteView2.LoadLayout(Application.StartupPath.ToString & "\QuoteGrid.xml")
+				If File.Exists(Application.StartupPath.ToString & "\QuoteGrid.xml") Then
+					C1QuoteView2.LoadLayout(Application.StartupPath.ToString & "\QuoteGrid.xml")
+				End If
 			End If
 			' Stays True for the whole load. The Finally block at the end clears it, including
 			' after an early Return or an error.
@@ -122,6 +124,7 @@ Partial Public Class frmQuote
 			ContentIdCol.DataType = System.Type.GetType("System.String")
 			dtIMGSRC.Columns.Add(ContentIdCol)
 		Catch ex As Exception
+			MessageBox.Show("Error opening document window - " & ex.Message.ToString & ".  Please try again.", "Quote - Loading window", MessageBoxButtons.OK, MessageBoxIcon.Error)
 		End Try
 
 		Try
@@ -138,7 +141,7 @@ Partial Public Class frmQuote
 			' Stops the load if the quote folder is missing. The Finally block below still runs.
 			bOk = globalClass.CheckPathExists(gPATH)
 			If bOk = False Then
-				MessageBox.Show("Error - Cannot find specified path for documents - " & tmpPATH & " .  Please verify that your path information is setup correctly in Options/Settings. ", "Quote: Cannot find path", MessageBoxButtons.OK, MessageBoxIcon.Error)
+				MessageBox.Show("Error - Cannot find specified path for documents - " & gPATH & " .  Please verify that your path information is setup correctly in Options/Settings. ", "Quote: Cannot find path", MessageBoxButtons.OK, MessageBoxIcon.Error)
 				Return
 			End If
 			tmpPATH = gPATH
@@ -290,8 +293,8 @@ Partial Public Class frmQuote
 				bOk = globalClass.GetDataIntoDataSet(sSQLCombo, "tbSalesPersons", dsSalesPersons, True)
 				If bOk Then
 					C1cboSalesPerson.DataSource = dsSalesPersons.Tables(0)
-					C1cboSalesPerson.DisplayMember = "tbEmployees.sInitials"
-					C1cboSalesPerson.ValueMember = "tbEmployees.id"
+					C1cboSalesPerson.DisplayMember = "tbSalesPersons.sInitials"
+					C1cboSalesPerson.ValueMember = "tbSalesPersons.id"
 					C1cboSalesPerson.Columns(0).Caption = "Initials"
 					C1cboSalesPerson.Columns(1).Caption = "First name"
 					C1cboSalesPerson.Columns(2).Caption = "Last name"
@@ -314,9 +317,11 @@ Partial Public Class frmQuote
 				End If
 			Catch ex As Exception
 			Finally
-				Dim pkSalesPersons(0) As DataColumn
-				pkSalesPersons(0) = dsSalesPersons.Tables(0).Columns("id")
-				dsSalesPersons.Tables(0).PrimaryKey = pkSalesPersons
+				If Not dsSalesPersons Is Nothing AndAlso dsSalesPersons.Tables.Count > 0 Then
+					Dim pkSalesPersons(0) As DataColumn
+					pkSalesPersons(0) = dsSalesPersons.Tables(0).Columns("id")
+					dsSalesPersons.Tables(0).PrimaryKey = pkSalesPersons
+				End If
 				If Not dsSalesPersons Is Nothing Then
 					dsSalesPersons = Nothing
 				End If
@@ -349,13 +354,14 @@ Partial Public Class frmQuote
 				End If
 			End Try
 
+			dsQuoteStatus = New DataSet
 			Try
 				sSQLCombo = "SELECT DISTINCT desc_percent AS sDescription, id FROM refQuoteForecastPercent ORDER BY id DESC "
 				bOk = globalClass.GetDataIntoDataSet(sSQLCombo, "refQuoteForcastPercent", dsQuoteStatus, True)
 				If bOk Then
 					C1cbo_ClosePercentage.DataSource = dsQuoteStatus.Tables(0)
-					C1cbo_ClosePercentage.DisplayMember = "refQuoteStatus.sDescription"
-					C1cbo_ClosePercentage.ValueMember = "refQuoteStatus.id"
+					C1cbo_ClosePercentage.DisplayMember = "refQuoteForcastPercent.sDescription"
+					C1cbo_ClosePercentage.ValueMember = "refQuoteForcastPercent.id"
 					C1cbo_ClosePercentage.Columns(0).Caption = "Close %"
 					C1cbo_ClosePercentage.Columns(1).Caption = "Id"
 					With C1cbo_ClosePercentage
