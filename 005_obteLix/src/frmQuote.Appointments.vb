@@ -24,9 +24,9 @@ Partial Public Class frmQuote
             If chkReminder.Checked Then
                 dsReminder = New DataSet
                 ' The part of the quote id before the first dot, matched with LIKE, finds a
-                ' reminder for any id sharing that prefix. Quotes are doubled for the literal.
+                ' reminder for any id with that same part followed by a dot. Quotes are doubled for the literal.
                 ' An id with no dot makes Mid raise, and the outer handler then returns "".
-                SQL = "SELECT * FROM Appointment WHERE quote_id LIKE '" & Replace(Mid(bQUOTE_OPEN_ID2, 1, InStr(bQUOTE_OPEN_ID2, ".", CompareMethod.Text) - 1), "'", "''") & "%' AND cust_id = " & custId.ToString
+                SQL = "SELECT * FROM Appointment WHERE quote_id LIKE '" & Replace(Mid(bQUOTE_OPEN_ID2, 1, InStr(bQUOTE_OPEN_ID2, ".", CompareMethod.Text) - 1), "'", "''") & ".%' AND cust_id = " & custId.ToString
                 recFound = globalClass.GetDataIntoDataSet(SQL, "tbCalendarReminder", dsReminder, True)
 
                 If recFound Then
