@@ -34,7 +34,7 @@ Public Class frmReminder
             "t1.admin_datecreated, " & _
                         "t1.history_id from tbClientHistory t1 " & _
                                             " LEFT JOIN refHistory t2 ON t1.type_id = t2.id " & _
-            "WHERE t1.remind_date <= #" & Now() & "# AND t1.remind_time <= #" & sCurrRemindTime & "#" & _
+            "WHERE (t1.remind_date < #" & Today() & "# OR (t1.remind_date <= #" & Now() & "# AND t1.remind_time <= #" & sCurrRemindTime & "#))" & _
             " AND t1.remind_done = 0"
 
 			bNewData = oGETDATA.GetDataIntoDataSet(sSQL, "tbCustReminders", oDS, True)
@@ -71,7 +71,7 @@ Public Class frmReminder
 			C1FlexReminder.Cols(6).Visible = False
 			C1FlexReminder.Redraw = True
         Catch ex As Exception
-
+            MessageBox.Show("Error loading system reminders: " & ex.Message, "Loading Reminders", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
     Private Sub cmdDone_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDone.Click

@@ -387,10 +387,13 @@ Public Class CustomerJobTests
                       ClickModule(globalClass.frm_Main, "Calendar")
                       Dim lvwDay As ListView = CType(Find(ShownForm("frmCalendar1"), "lvwDay"), ListView)
                       Assert.Equal("Call about the lamps Sample Company", lvwDay.Items.Cast(Of ListViewItem)().Single().SubItems(1).Text)
+                      ' Due yesterday at a later clock time than now, so overdue as well.
+                      Sql("INSERT INTO tbClientHistory (client_id, type_id, history_title, remind_date, remind_time, remind_done) VALUES (1, 1, 'Send the price list', ?, '11:59:00 PM', 0)", Format(Today.AddDays(-1), "M/dd/yyyy"))
                       InDialog("frmReminder", Sub() ClickMenu(globalClass.frm_Main, "Modules", "Reminders"),
                                Sub(dlg)
                                    Dim grd As DataGridView = CType(Find(dlg, "C1FlexReminder"), DataGridView)
                                    Assert.Equal("Call about the lamps", grd.Rows(0).Cells(1).FormattedValue)
+                                   Assert.Equal("Send the price list", grd.Rows(1).Cells(1).FormattedValue)
                                    Using bmp As New Drawing.Bitmap(grd.Width, grd.Height)
                                        grd.DrawToBitmap(bmp, New Drawing.Rectangle(0, 0, grd.Width, grd.Height))
                                        Dim rect As Drawing.Rectangle = grd.GetCellDisplayRectangle(1, 0, False)
@@ -399,7 +402,7 @@ Public Class CustomerJobTests
                                    grd.Rows(0).Cells(0).Value = True
                                    Click(dlg, "cmdDone")
                                End Sub)
-                      Assert.Equal(1L, Rows("SELECT remind_done FROM tbClientHistory").Single()(0))
+                      Assert.Equal(1L, Rows("SELECT remind_done FROM tbClientHistory WHERE history_title = 'Call about the lamps'").Single()(0))
                   End Sub)
     End Sub
 
