@@ -109,6 +109,7 @@ Partial Public Class frmReportPreview
                     End If
 
                     If SaveD IsNot Nothing Then
+                        SaveD.Dispose()
                         SaveD = Nothing
                     End If
 
@@ -121,8 +122,16 @@ Partial Public Class frmReportPreview
         Catch ex As Exception
             ' Any failure yields an empty path, so EmailReport skips opening the mail form.
             strFilePath = ""
+            MessageBox.Show(ex.Message, "SING: Reports - Save file", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
         Finally
+            ' The report created above is released unless it was replaced by the form's control.
+            If rptSAVE IsNot Nothing AndAlso rptSAVE IsNot rptTEMP Then
+                rptSAVE.Dispose()
+            End If
+            If SaveD IsNot Nothing Then
+                SaveD.Dispose()
+            End If
             ' Only the local reference is dropped; the form's report control is left as it was.
             If rptTEMP IsNot Nothing Then
                 rptTEMP = Nothing
@@ -247,6 +256,7 @@ Partial Public Class frmReportPreview
             treeReportViewer.EndUpdate()
 
         Catch ex As Exception
+            treeReportViewer.EndUpdate()
             MessageBox.Show(ex.Message.ToString(), "Error, failed to load report information into Tree control", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
         End Try
@@ -400,7 +410,7 @@ Partial Public Class frmReportPreview
             position = InStr(sTEXT, "'", CompareMethod.Text)
 
             newString = Replace(sTEXT, "'", "'*")
-            newString = Replace(newString, "'", "*'", position + 1)
+            newString = newString.Substring(0, position) & Replace(newString, "'", "*'", position + 1)
             If (Len(newString) > 0) Then
                 c1510_ReplaceApostrophe2 = newString
 
@@ -578,9 +588,12 @@ Partial Public Class frmReportPreview
 
         Try
 
-            ' Set before processing so that the AfterSelect raised by this click sequence is
-            ' ignored.
-            bDOUBLECLICK_TREE = True
+            ' The first click of a double-click on a node not yet selected has already raised
+            ' AfterSelect, which processed it and set the flag, so it is not processed again.
+            If bDOUBLECLICK_TREE Then
+                bDOUBLECLICK_TREE = False
+                Exit Try
+            End If
 
             Dim tr As TreeView = CType(sender, TreeView)
 
@@ -597,20 +610,14 @@ Partial Public Class frmReportPreview
     End Sub
 
     ''' <summary>
-    ''' The next AfterSelect after a double-click is skipped once and the flag is cleared, so one
-    ''' double-click opens the report a single time.
+    ''' Every selection is processed and sets the flag, so a double-click that follows the
+    ''' selecting click opens the report a single time.
     ''' </summary>
     Private Sub treeReportViewer_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles treeReportViewer.AfterSelect
         '** handles the double click event as well as the single click event, KEY UP, DOWN, LEFT, RIGHT
 
-        If bDOUBLECLICK_TREE = False Then
-
-            PROCESS_TREE_REPORTS(e.Node)
-
-        Else
-            bDOUBLECLICK_TREE = False
-
-        End If
+        PROCESS_TREE_REPORTS(e.Node)
+        bDOUBLECLICK_TREE = True
     End Sub
 
     Private Sub cmdClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClose.Click
