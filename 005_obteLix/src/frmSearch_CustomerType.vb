@@ -104,6 +104,8 @@ Public Class frmSearch_CustomerType
             bPROCESS_TREE_CLICKS = True
 
         Catch ex As Exception
+            treeCustomerSearch.EndUpdate()
+            bPROCESS_TREE_CLICKS = True
             MessageBox.Show(ex.Message.ToString, "Error, failed to load customer categories into Tree control", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
