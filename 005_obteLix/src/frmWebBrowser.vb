@@ -94,7 +94,7 @@ Public Class frmWebBrowser
             If Len(Trim(txtAddress.Text.ToString)) > 0 Then
 
                 browserWeb.Navigate2(Trim(txtAddress.Text.ToString), vEMPTY, vEMPTY, vEMPTY, vEMPTY)
-                txtAddress.Text = browserWeb.LocationURL.ToString
+                txtAddress.Text = Trim(txtAddress.Text.ToString)
 
             End If
 
