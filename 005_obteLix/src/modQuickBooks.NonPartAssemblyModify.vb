@@ -140,7 +140,7 @@ Partial Module modQuickBooks
             End Try
 
             'get result
-            If (nResponse Is Nothing Or nResponse.Type Is Nothing Or nResponse.Detail Is Nothing) Then
+            If (nResponse Is Nothing OrElse nResponse.Type Is Nothing OrElse nResponse.Detail Is Nothing) Then
                 bERROR = True
             End If
 
@@ -349,7 +349,7 @@ Partial Module modQuickBooks
 
             ' bERROR is only raised here, never cleared. It is reset to False only after a
             ' status-0 reply.
-            If (nResponse Is Nothing Or nResponse.Type Is Nothing Or nResponse.Detail Is Nothing) Then
+            If (nResponse Is Nothing OrElse nResponse.Type Is Nothing OrElse nResponse.Detail Is Nothing) Then
                 bERROR = True
             End If
 
