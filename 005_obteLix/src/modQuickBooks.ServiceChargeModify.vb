@@ -24,8 +24,9 @@ Partial Module modQuickBooks
             oResponseDetail = oResponseMsgSet.ResponseList.GetAt(0) ' returns single response
 
             'at least one fields in the Response is in error or has an unexpected value
-            If oResponseDetail Is Nothing Or oResponseDetail.Type Is Nothing Or oResponseDetail.Detail Is Nothing Then
+            If oResponseDetail Is Nothing OrElse oResponseDetail.Type Is Nothing OrElse oResponseDetail.Detail Is Nothing Then
                 bERROR = True
+                Exit Function
             End If
 
             ' Status 0 means the item was found. Any other status, including not found, leads to
@@ -125,8 +126,9 @@ Partial Module modQuickBooks
             End Try
 
             'at least one fields in the Response is in error or has an unexpected value
-            If oResponse Is Nothing Or oResponse.Type Is Nothing Or oResponse.Detail Is Nothing Then
+            If oResponse Is Nothing OrElse oResponse.Type Is Nothing OrElse oResponse.Detail Is Nothing Then
                 bERROR = True
+                Exit Function
             End If
 
             If oResponse.StatusCode = 0 Then
@@ -155,6 +157,7 @@ Partial Module modQuickBooks
             End If
 
         Catch ex As Exception
+            bERROR = True
         End Try
 
     End Function
@@ -171,7 +174,7 @@ Partial Module modQuickBooks
         Dim itemOtherChargeRetList As IItemOtherChargeRetList
         Dim EditSequence As String
 
-        ' Any exception is swallowed, so the function returns False and the outputs keep whatever
+        ' Any exception sets bERROR, so the function returns False and the outputs keep whatever
         ' values they held when it was thrown.
         Try
             ' The request set supplied by the caller is sent as is. Its first response decides the
@@ -270,8 +273,9 @@ Partial Module modQuickBooks
             End Try
 
             'at least one fields in the Response is in error or has an unexpected value
-            If oResponse Is Nothing Or oResponse.Type Is Nothing Or oResponse.Detail Is Nothing Then
+            If oResponse Is Nothing OrElse oResponse.Type Is Nothing OrElse oResponse.Detail Is Nothing Then
                 bERROR = True
+                Exit Function
             End If
 
             ' A status of 0 clears bERROR below, even if no ListID was returned.
@@ -297,6 +301,7 @@ Partial Module modQuickBooks
             End If
 
         Catch ex As Exception
+            bERROR = True
         End Try
 
     End Function
