@@ -65,9 +65,9 @@ Partial Module modQuickBooks
                 bFlag = False
             End If
 
-            ' QuickBooks is queried only when no list ID is stored locally. Status "0" counts as
-            ' found; any other status falls through to the add branch.
-            If Not bFlag Then
+            ' QuickBooks is queried by the stored list ID when there is one, otherwise by name.
+            ' Status "0" counts as found; any other status falls through to the add branch.
+            If (Not bFlag) Or (Len(sNewID) > 0) Then
                 requestMsgSet.ClearRequests()
                 requestMsgSet.Attributes.OnError = ENRqOnError.roeContinue
                 getEmp = requestMsgSet.AppendEmployeeQueryRq()
@@ -76,6 +76,7 @@ Partial Module modQuickBooks
                     getEmp.ORListQuery.ListIDList.Add(sNewID.ToString())
                 Else
                     ''EMPLOYEE REF.
+                    sName = Ds.Tables(0).Rows(0)("employee_firstname").ToString() & " " & Ds.Tables(0).Rows(0)("employee_lastname").ToString() & If(nCOUNT > 1, " " & nCOUNT.ToString(), "")
                     getEmp.ORListQuery.FullNameList.Add(sName.ToString())
                 End If
                 msgSetResponse = qbSessionManager.DoRequests(requestMsgSet)
@@ -135,9 +136,10 @@ Partial Module modQuickBooks
                 EmpAdd.FirstName.SetValue(Left(Ds.Tables(0).Rows(0)("employee_firstname").ToString(), 1))
                 EmpAdd.LastName.SetValue(Ds.Tables(0).Rows(0)("employee_lastname").ToString())
                 EmpAdd.MiddleName.SetValue(nCOUNT.ToString())
-                ' The display name is the full first and last name, for example "Jane Doe". The
-                ' add request sends it, but the mod request never does.
-                EmpAdd.Name.SetValue(Ds.Tables(0).Rows(0)("employee_firstname").ToString() & " " & Ds.Tables(0).Rows(0)("employee_lastname").ToString())
+                ' The display name is the full first and last name, for example "Jane Doe", with the
+                ' retry counter appended on retries ("Jane Doe 2"). The add request sends it, but the
+                ' mod request never does.
+                EmpAdd.Name.SetValue(Ds.Tables(0).Rows(0)("employee_firstname").ToString() & " " & Ds.Tables(0).Rows(0)("employee_lastname").ToString() & If(nCOUNT > 1, " " & nCOUNT.ToString(), ""))
                 EmpAdd.Email.SetValue(Ds.Tables(0).Rows(0)("employee_email").ToString())
                 bNeedsUpdate = True
 
@@ -153,15 +155,15 @@ Partial Module modQuickBooks
                     resp = Nothing
                 End Try
 
-                If (resp Is Nothing) Or (resp.Type Is Nothing) Or (resp.Detail Is Nothing) Then
+                If (resp Is Nothing) OrElse (resp.Type Is Nothing) OrElse (resp.Detail Is Nothing) Then
                     ErrFlag = True
                 End If
 
-                Select Case resp.StatusCode
+                Select Case If(resp Is Nothing, -1, resp.StatusCode)
                     Case Is = "3100"
                         ' Status 3100 retries the add through this same function with nCOUNT + 1,
-                        ' so only MiddleName changes ("1", then "2", ...). Retries continue for as
-                        ' long as 3100 keeps coming back.
+                        ' so MiddleName and the display name suffix change ("1", then "2", ...).
+                        ' Retries continue for as long as 3100 keeps coming back.
                         If QB_EmployeeExists(sEmp_ListId, requestMsgSet, nEmpId, (nCOUNT + 1)) Then
                             If Not (sEmp_ListId Is Nothing) Then
                                 QB_EmployeeExists = True
@@ -203,7 +205,7 @@ Partial Module modQuickBooks
             ' On an error the list ID is cleared, but the return value keeps whatever the status
             ' branch set.
             If ErrFlag = True Then
-                Dim eMsg As String = "Problem checking the Employee information in order to create Sales Rep record" & " - " & vbCrLf & resp.StatusMessage
+                Dim eMsg As String = "Problem checking the Employee information in order to create Sales Rep record" & " - " & vbCrLf & If(resp Is Nothing, "", resp.StatusMessage)
                 MessageBox.Show(eMsg, "QuickBooks - Employee Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 sEmp_ListId = ""
                 Exit Function
@@ -312,6 +314,7 @@ Partial Module modQuickBooks
                         IAcctRL = resp.Detail
                         If Not (IAcctRL.GetAt(0).ListID Is Nothing) Then
                             sAccount_ListId = IAcctRL.GetAt(0).ListID.GetValue().ToString()
+                            QB_AccountExists = True
                         Else
                             sAccount_ListId = ""
                         End If
@@ -354,17 +357,18 @@ Partial Module modQuickBooks
                             resp1 = Nothing
                         End Try
 
-                        If (resp1 Is Nothing) Or (resp1.Type Is Nothing) Or (resp1.Detail Is Nothing) Then
+                        If (resp1 Is Nothing) OrElse (resp1.Type Is Nothing) OrElse (resp1.Detail Is Nothing) Then
                             ErrFlag = True
                         End If
 
-                        Select Case resp1.StatusCode
+                        Select Case If(resp1 Is Nothing, -1, resp1.StatusCode)
                             Case Is = "0"
                                 Dim AcctRet As IAccountRet = resp1.Detail
 
                                 With AcctRet
                                     If Not (.ListID Is Nothing) Then
                                         sAccount_ListId = .ListID.GetValue().ToString()
+                                        QB_AccountExists = True
                                     Else
                                         sAccount_ListId = ""
                                     End If
@@ -401,6 +405,7 @@ Partial Module modQuickBooks
                     MessageBox.Show(eMsg, "QuickBooks - Account Exists Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     sAccount_ListId = ""
                     sAccount_Name = ""
+                    QB_AccountExists = False
                 End If
             Else
                 sAccount_ListId = ""
@@ -408,8 +413,10 @@ Partial Module modQuickBooks
             End If
 
         Catch ex As Exception
+            MessageBox.Show("Problem checking the Chart of Accounts information in order to Add Invoice record." & " - " & vbCrLf & ex.Message, "QuickBooks - Account Exists Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             sAccount_ListId = ""
             sAccount_Name = ""
+            QB_AccountExists = False
         Finally
             If Not (Ds Is Nothing) Then Ds = Nothing
         End Try
