@@ -38,12 +38,7 @@ Public Class UrlPictureBox
                 Dim stream As System.IO.Stream = response.GetResponseStream()
                 ' The image keeps reading from its stream, so it gets a copy that outlives the response.
                 Dim memory As New System.IO.MemoryStream()
-                Dim buffer(4095) As Byte
-                Dim count As Integer = stream.Read(buffer, 0, buffer.Length)
-                Do While count > 0
-                    memory.Write(buffer, 0, count)
-                    count = stream.Read(buffer, 0, buffer.Length)
-                Loop
+                stream.CopyTo(memory)
                 memory.Position = 0
                 image = System.Drawing.Image.FromStream(memory)
             End Using
