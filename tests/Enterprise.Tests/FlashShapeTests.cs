@@ -148,7 +148,8 @@ namespace Enterprise.Tests
 			button.AddAction( FButtonEvent.RELEASE, new FActionRecord( 0x83, url ) );
 			button.AddAction( FButtonEvent.ROLL_OVER, new FActionRecord( 0x06, null ) );
 
-			List<SwfTag> tags = Write( button, new C1FlashMovie() );
+			C1FlashMovie movie = new C1FlashMovie();
+			List<SwfTag> tags = Write( button, movie );
 
 			Assert.Equal( new[] { DefineShape3, DefineShape3, DefineShape3, DefineShape3, DefineButton2, PlaceObject2 }, Codes( tags ) );
 			ButtonInfo info = ButtonInfo.Read( tags[4] );
@@ -161,17 +162,22 @@ namespace Enterprise.Tests
 			PlaceInfo place = PlaceInfo.Read( tags[5] );
 			Assert.Equal( button.ID, place.CharacterId );
 			Assert.Equal( 7, place.Depth );
+			// Removed and written again for the same movie record, the button is only placed again.
+			button.RemoveFromTimeline( new ShapeWriter( new MemoryStream() ), movie );
+			Assert.Equal( new[] { PlaceObject2 }, Codes( Write( button, movie ) ) );
 		}
 
 		[Theory]
 		[InlineData( "24bpp" )]
 		[InlineData( "32bppArgb" )]
+		[InlineData( "32bppPArgb" )]
 		[InlineData( "png" )]
 		public void ImageFill_WritesItsBitmapBeforeTheShape( string kind )
 		{
 			FOval oval = new FOval( new Rectangle( 0, 0, 2000, 1000 ) );
-			Bitmap bitmap = new Bitmap( 4, 1, kind == "32bppArgb" ? PixelFormat.Format32bppArgb : PixelFormat.Format24bppRgb );
-			bitmap.SetPixel( 0, 0, Color.FromArgb( 128, 200, 100, 50 ) );
+			Bitmap bitmap = new Bitmap( 4, 1, kind == "32bppArgb" ? PixelFormat.Format32bppArgb : kind == "32bppPArgb" ? PixelFormat.Format32bppPArgb : PixelFormat.Format24bppRgb );
+			// The premultiplied bitmap's pixel is opaque (Mono keeps such pixels premultiplied however they are read).
+			bitmap.SetPixel( 0, 0, Color.FromArgb( kind == "32bppPArgb" ? 255 : 128, 200, 100, 50 ) );
 			Image image = bitmap;
 			if( kind == "png" ) {
 				MemoryStream png = new MemoryStream();
@@ -194,7 +200,7 @@ namespace Enterprise.Tests
 				byte[] pixels = Inflate( body.Rest() );
 				Assert.Equal( 16, pixels.Length );
 				// A 24-bit pixel keeps its colour; a 32-bit one is premultiplied by its alpha.
-				byte[] first = kind == "24bpp" ? new byte[] { 0, 200, 100, 50 } : new byte[] { 128, 100, 50, 25 };
+				byte[] first = kind == "24bpp" ? new byte[] { 0, 200, 100, 50 } : kind == "32bppPArgb" ? new byte[] { 255, 200, 100, 50 } : new byte[] { 128, 100, 50, 25 };
 				Assert.Equal( first, new[] { pixels[0], pixels[1], pixels[2], pixels[3] } );
 			}
 			ShapeInfo shape = ShapeInfo.Read( tags[1] );

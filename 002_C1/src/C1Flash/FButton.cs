@@ -56,6 +56,7 @@ namespace C1.C1Flash
                     definition.AddActions(actions);
                 }
                 writer.WriteCharacter(definition);
+                base._defineWritten = true;
             }
             base.PlaceOnTimeline(writer, movie);
         }

@@ -242,7 +242,8 @@ namespace C1.C1Flash
         /// </summary>
         private void ReadBitmapData(Bitmap bitmap, ref byte[] pixels, ref byte[] palette, ref BitmapFormat format)
         {
-            BitmapData data = bitmap.LockBits(new Rectangle(Point.Empty, bitmap.Size), ImageLockMode.ReadOnly, bitmap.PixelFormat);
+            // Premultiplied pixels are read as plain ARGB: the lossless image multiplies by alpha itself.
+            BitmapData data = bitmap.LockBits(new Rectangle(Point.Empty, bitmap.Size), ImageLockMode.ReadOnly, bitmap.PixelFormat == PixelFormat.Format32bppPArgb ? PixelFormat.Format32bppArgb : bitmap.PixelFormat);
             bool hasAlpha = Image.IsAlphaPixelFormat(bitmap.PixelFormat);
             palette = null;
             if ((bitmap.Palette != null) && (bitmap.Palette.Entries.Length == 256))
@@ -276,11 +277,11 @@ namespace C1.C1Flash
                     break;
 
                 case PixelFormat.Format32bppRgb:
-                case PixelFormat.Format32bppPArgb:
                     format = BitmapFormat.Rgb24;
                     pixels = this.ReadColorPixels(data, 4, false);
                     break;
 
+                case PixelFormat.Format32bppPArgb:
                 case PixelFormat.Format32bppArgb:
                     format = BitmapFormat.Rgb24;
                     pixels = this.ReadColorPixels(data, 4, true);
