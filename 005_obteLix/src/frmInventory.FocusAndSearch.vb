@@ -159,13 +159,19 @@ Partial Public Class frmInventory
 
                 Case 0
                     'New item num
+                    ' Each number of the typed list goes in as a parameter.
+                    Dim arrIds() As String = Split(SearchText, ",")
+                    Me.AdsDataAdapter1.SelectCommand.Parameters.Clear()
+                    For Each sId As String In arrIds
+                        Me.AdsDataAdapter1.SelectCommand.Parameters.Add(New Advantage.Data.Provider.AdsParameter("p" & (Me.AdsDataAdapter1.SelectCommand.Parameters.Count + 1), Trim(sId)))
+                    Next
                     If InStr(SearchText, ",", CompareMethod.Text) > 0 Then
                         With Me.AdsDataAdapter1.SelectCommand
-                            .CommandText = sSQLInv_ORIG & " AND id IN (" & SearchText & ") " & sORDER_BY
+                            .CommandText = sSQLInv_ORIG & " AND id IN (" & String.Join(",", Enumerable.Repeat("?", arrIds.Length)) & ") " & sORDER_BY
                         End With
                     Else
                         With Me.AdsDataAdapter1.SelectCommand
-                            .CommandText = sSQLInv_ORIG & " AND id = (" & SearchText & ") " & sORDER_BY
+                            .CommandText = sSQLInv_ORIG & " AND id = (?) " & sORDER_BY
                         End With
                     End If
                     Try

@@ -58,6 +58,13 @@ Public Class InventoryJobTests
                       Assert.Equal(New String() {"", ""}, {Find(frm, "txtItemNum").Text, Find(frm, "txtDescription").Text})
                       Assert.EndsWith(" of 0", Find(frm, "txtResults").Text)
                       Assert.Equal("Brass desk lamp", Rows("SELECT [description] FROM tbInventory WHERE id = 1").Single()(0))
+                      ' The typed item number is looked up as it is, not worked out (2-1 is not item 1).
+                      TypeIn(frm, "txtItemNum", "2-1")
+                      Click(frm, "pictItemNumFind")
+                      Assert.Equal(New String() {"", ""}, {Find(frm, "txtItemNum").Text, Find(frm, "txtDescription").Text})
+                      TypeIn(frm, "txtItemNum", "12")
+                      Click(frm, "pictItemNumFind")
+                      Assert.Equal(New String() {"12", "Oak table", "Results: 1 of 1"}, Shown(frm))
                   End Sub)
     End Sub
 
