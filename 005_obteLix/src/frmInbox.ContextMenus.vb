@@ -314,8 +314,8 @@ Partial Public Class frmInbox
             If selItems IsNot Nothing Then
                 selItems = Nothing
             End If
-            srFlags.Close()
-            swFlags.Close()
+            If srFlags IsNot Nothing Then srFlags.Close()
+            If swFlags IsNot Nothing Then swFlags.Close()
             If srFlags IsNot Nothing Then
                 srFlags = Nothing
             End If

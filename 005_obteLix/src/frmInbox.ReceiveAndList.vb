@@ -165,6 +165,8 @@ Partial Public Class frmInbox
                                 mm.MailHost = sMailHost
                                 mm.PopUsername = sMailPOPUser                                      'this username
                                 mm.PopPassword = sMailPOPPass                                        'this password
+                                ' A secure profile logs in only over an encrypted (STLS) connection.
+                                mm.Pop3Stls = (secureConnect = 1)
 
                                 mm.ConnectTimeout = 60
                                 mm.ReadTimeout = 120
@@ -226,6 +228,8 @@ Partial Public Class frmInbox
                                     End If
 
                                     If filterArray IsNot Nothing Then
+                                        ' Only this profile's unseen messages, not an earlier profile's.
+                                        bundle = New EmailBundle()
                                         y = 0
                                         z = 0
                                         bFetch = False

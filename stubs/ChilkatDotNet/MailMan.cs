@@ -25,6 +25,8 @@ namespace Chilkat
         public int MailPort { get; set; } = 110;
         public string PopUsername { get; set; } = "";
         public string PopPassword { get; set; } = "";
+        // True: the POP3 connection is upgraded with STLS before the login, or fails.
+        public bool Pop3Stls { get; set; }
         // Seconds.
         public int ConnectTimeout { get; set; } = 30;
         public int ReadTimeout { get; set; } = 30;
@@ -155,7 +157,7 @@ namespace Chilkat
                 using (var client = new Pop3Client())
                 {
                     client.Timeout = ConnectTimeout * 1000;
-                    client.Connect(MailHost, MailPort, SecureSocketOptions.Auto);
+                    client.Connect(MailHost, MailPort, Pop3Stls ? SecureSocketOptions.StartTls : SecureSocketOptions.Auto);
                     client.Timeout = ReadTimeout * 1000;
                     if (login)
                         client.Authenticate(PopUsername, PopPassword);

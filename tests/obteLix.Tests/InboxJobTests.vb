@@ -85,6 +85,12 @@ Public Class InboxJobTests
                               Assert.Equal("Price request", arrFiles.Select(Function(f) MimeMessage.Load(f)).Single(Function(m) m.From.Mailboxes.Single().Address = "carol@buyer.test").Subject)
                               Assert.Equal(2, FlagLines("Inbox").Length)
                               Assert.Empty(oServer.Messages())
+
+                              ' A second profile of the user on the same server leaves mail there; it finds nothing new.
+                              globalClass.ExecuteParameterSQL("INSERT INTO zOptions (user_id, nActive, profile_desc, email_POP, email_POP_User, email_POP_Pass, email_Secure, email_LeavePOP) VALUES (1, 0, 'Copy', ?, ?, ?, 0, 1)", oServer.Host, MailTestServer.User, MailTestServer.Password)
+                              oServer.Deliver(Greeting())
+                              ClickTool(frm, "Receive Email")
+                              Assert.Equal(3, FlagLines("Inbox").Length)
                           Finally
                               MailFolders.Clear()
                           End Try
@@ -115,6 +121,12 @@ Public Class InboxJobTests
                               globalClass.ExecuteParameterSQL("UPDATE zOptions SET email_POP_Pass = ? WHERE user_id = 1", "wrong")
                               ClickTool(frm, "Receive Email")
                               Assert.Equal("Could not verify username and password.  Please contact your administrator.", Messages.Single())
+                              Messages.Clear()
+
+                              ' A secure profile does not log in over this server's plain connection.
+                              globalClass.ExecuteParameterSQL("UPDATE zOptions SET email_POP_Pass = ?, email_Secure = 1 WHERE user_id = 1", MailTestServer.Password)
+                              ClickTool(frm, "Receive Email")
+                              Assert.Equal("Could not connect to email server.  Please contact your administrator.", Messages.Single())
                               Messages.Clear()
 
                               Assert.Equal(0, InboxList(frm).Items.Count)
