@@ -120,6 +120,8 @@ Partial Public Class frmInventory
                     ' Show the error report
 
                     MessageBox.Show(sMsg, "Inventory Save Failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    ' Nothing was saved: the screen keeps its changes.
+                    Return False
 
                 Else
 
@@ -154,8 +156,7 @@ Partial Public Class frmInventory
 
             End If
 
-            ' The picture list is reloaded even when nothing was changed or the save found row
-            ' errors.
+            ' The picture list is reloaded even when nothing was changed.
             LoadInventoryPictures()
 
             ' return the user to the first picture of the item
@@ -168,8 +169,8 @@ Partial Public Class frmInventory
 
             End If
 
-            ' True is returned even when there was nothing to save. Only the category check and an
-            ' exception return False.
+            ' True is returned even when there was nothing to save. Only the category check, row
+            ' errors and an exception return False.
             SaveInventory = True
             dataInvHasChanges = False
 
