@@ -153,10 +153,10 @@ Public Class frmOnline
                     errcode = True
                 Case 2
                     bret = sb_CreateInfoTables(onlinetype)
-                    errcode = True
+                    errcode = bret
                 Case 3
                     bret = sb_CreateInfoTables(onlinetype)
-                    errcode = True
+                    errcode = bret
                 Case Else
                     errcode = False
 

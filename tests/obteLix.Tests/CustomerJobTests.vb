@@ -585,6 +585,16 @@ Public Class CustomerJobTests
                       ClickTool(frm, "Save")
                       CType(Find(frm, "DateTimePicker2"), DateTimePicker).Value = Today.AddDays(3)
                       Click(frm, "pictNextContact_Calendar")
+                      ' Declined, the upload leaves the program offline.
+                      AnswerNo = "Are you sure that you want to force upload this offline database copy?"
+                      InDialog("frmOnline", Sub() ClickMenu(globalClass.frm_Main, "Admin", "Go Online / Offline..."),
+                               Sub(dlg)
+                                   CType(Find(dlg, "btnOnline3"), RadioButton).Checked = True
+                                   Click(dlg, "cmdApply")
+                               End Sub)
+                      Assert.Equal(AnswerNo, TakeMessage())
+                      AnswerNo = Nothing
+                      Assert.False(globalClass.gCHECK_ONLINE)
                       GoOnline("btnOnline3")
                       Assert.Equal("Are you sure that you want to force upload this offline database copy?", TakeMessage())
                       Assert.Equal("Dana White", Rows("SELECT contact_name FROM tbClientInfo WHERE id = 2").Single()(0))

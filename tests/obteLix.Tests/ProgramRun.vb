@@ -34,6 +34,9 @@ Public Module ProgramRun
     ''' <summary>The texts of the message boxes shown so far, oldest first.</summary>
     Public ReadOnly Messages As New List(Of String)
 
+    ''' <summary>A message box of this text is answered with its second button (No).</summary>
+    Public AnswerNo As String
+
     ''' <summary>The test's own temporary folder (its database and settings).</summary>
     Public ReadOnly Property Folder As String
         Get
@@ -152,7 +155,7 @@ Public Module ProgramRun
             For Each frm As Form In OpenForms()
                 If frm.GetType().FullName = "System.Windows.Forms.MessageBox+MessageBoxForm" AndAlso frm.Visible Then
                     Messages.Add(CStr(frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm)))
-                    CType(frm.GetType().GetField("buttons", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm), Button())(0).PerformClick()
+                    CType(frm.GetType().GetField("buttons", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm), Button())(If(Messages.Last() = AnswerNo, 1, 0)).PerformClick()
                     bAnswered = True
                 End If
             Next
