@@ -1586,7 +1586,7 @@ Partial Public Class frmQuote
                 End If
 
                 ' another product description section in the template?
-                If InStr(iEndPos + 1, sHtmlAfter, sBeginTag, CompareMethod.Text) = 0 Then
+                If InStr(sHtmlAfter, sBeginTag, CompareMethod.Text) = 0 Then
                     Exit Do
                 End If
 

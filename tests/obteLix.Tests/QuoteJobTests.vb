@@ -173,6 +173,8 @@ Public Class QuoteJobTests
         InProgram(Sub()
                       Dim frmM As frmMain = Begin()
                       AddItem(1, "W-100", "Widget", 100, 5, 60)
+                      ' The template lists the lines a second time, in a section of its own.
+                      globalClass.ExecuteParameterSQL("UPDATE refQuoteTemplate SET sHTML = REPLACE(sHTML, '[END_PRODUCTS]</table>', '[END_PRODUCTS]</table><table>[BEGIN_PRODUCTS]<tr><td>Also: [QUOTE_INV_DESCRIPTION]</td></tr>[END_PRODUCTS]</table>')")
                       Dim frm As Form = NewQuote(frmM, 41000, "W-100")
                       Assert.Equal("Sample Company", Find(frm, "lblCompany").Text)
                       Assert.Equal("Total: $100.00", Find(frm, "lblQuoteTotal").Text)
@@ -189,6 +191,7 @@ Public Class QuoteJobTests
                       Dim sPrint As String = File.ReadAllText(QuoteFile("q-41001.1.01_Print.HTM"))
                       Assert.Contains("Document # 41001.1.01", sPrint)
                       Assert.Contains("<b>Widget</b>", sPrint)
+                      Assert.Contains("Also: Widget", sPrint)
                       Assert.True(File.Exists(QuoteFile("q-41001.1.01_Email.HTM")))
                   End Sub)
     End Sub
