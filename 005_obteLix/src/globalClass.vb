@@ -1413,15 +1413,15 @@ Partial Public Class globalClass
                         dsChanges = dsOnline.GetChanges()
                     Else
                         nCol = 0
-                        If bAddNew Then
-                            drNew = dsOnline.Tables(0).NewRow()
-                        End If
                         For i = 0 To dsNew.Tables(sTable).Rows.Count - 1
                             Try
                                 If bAddNew Then
+                                    ' Each offline row gets its own new row.
+                                    drNew = dsOnline.Tables(0).NewRow()
                                     For nCol = 0 To dsNew.Tables(0).Columns.Count - 1
                                         drNew(dsNew.Tables(0).Columns(nCol).ColumnName.ToString) = dsNew.Tables(0).Rows(i)(nCol)
                                     Next
+                                    dsOnline.Tables(0).Rows.Add(drNew)
                                 ElseIf i < dsOnline.Tables(sTable).Rows.Count Then
                                     dsOnline.Tables(sTable).Rows(i).ItemArray = dsNew.Tables(sTable).Rows(i).ItemArray
                                 Else
@@ -1432,9 +1432,6 @@ Partial Public Class globalClass
                             Catch ex As Exception
                             End Try
                         Next
-                        If bAddNew Then
-                            dsOnline.Tables(0).Rows.Add(drNew)
-                        End If
                         dsOnline.Tables(0).EndLoadData()
                         dsChanges = dsOnline.GetChanges()
                         If Not drNew Is Nothing Then

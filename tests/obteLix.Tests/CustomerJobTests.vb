@@ -552,7 +552,10 @@ Public Class CustomerJobTests
                                                                  AddCustomer(3, "Zenith Supply", "Carla Diaz")
                                                                  AddCustomer(4, "Oak Hall", "Dana White")
                                                                  Sql("INSERT INTO tbInventory (id, [description], nActive) VALUES (1, 'Desk lamp', 1), (2, 'Wall lamp', 1)")
+                                                                 ' A customer's history is synchronised with the customer.
+                                                                 Sql("INSERT INTO refOffline (id, sTableName, sOnline_Description, sOnline_Key, sForeign_Key, nParent, nChild, sOnline) VALUES (3, 'tbClientHistory', 'History', 'history_id', '', 0, 2, 1)")
                                                              End Sub)
+                      Sql("INSERT INTO tbClientHistory (history_id, client_id, history_title) VALUES (1, 4, 'Called'), (2, 4, 'Quoted')")
                       Click(frm, "Button3")
                       ClickMenu(globalClass.frm_Main, "Customer", "Delete Customer")
                       Assert.Equal("Would you like to Delete Customer selected?", TakeMessage())
@@ -572,6 +575,7 @@ Public Class CustomerJobTests
                       GoOnline("btnOnline2")
                       Assert.Equal(New Object() {"Sample Contact", "Dana White"}, Rows("SELECT contact_name FROM tbClientInfo ORDER BY id").Select(Function(r) r(0)))
                       Assert.Equal("Buyer", Rows("SELECT contact_title FROM tbClientInfo WHERE id = 4").Single()(0))
+                      Assert.Equal(New Object() {"Called", "Quoted"}, Rows("SELECT history_title FROM tbClientHistory ORDER BY history_id").Select(Function(r) r(0)))
                       Assert.Equal("Wall lamp", Rows("SELECT [description] FROM tbInventory").Single()(0))
                   End Sub)
     End Sub
