@@ -231,8 +231,10 @@ Partial Module modQuickBooks
                 bProbl = False
             End If
 
-            ' The stored ListID did not match, so the query is repeated with the initials.
+            ' The stored ListID did not match, so the query is repeated with the initials, and a rep
+            ' found by them is linked anew.
             If (salesRepQueryRsp.StatusCode <> 0) And (Len(sFind_ListId.ToString()) > 0) Then
+                sFind_ListId = ""
                 '************************************************
                 'Clear the message set request
                 '************************************************

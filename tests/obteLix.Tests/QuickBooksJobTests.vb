@@ -158,8 +158,10 @@ Public Class QuickBooksJobTests
     <Fact>
     Public Sub SendInvoice_FromTheInvoicePromptAddsItToQuickBooks()
         InProgram(Sub()
-                      Dim sCompany As String = CompanyFile(Accounts)
+                      ' The user's stored sales rep link is stale; the rep is found again by initials.
+                      Dim sCompany As String = CompanyFile(Accounts & "<SalesRep><ListID>R1</ListID><EditSequence>1</EditSequence><Initial>AU</Initial><FullName>AU</FullName><SalesRepEntityRef><FullName>Admin User</FullName></SalesRepEntityRef></SalesRep>")
                       Dim frmM As frmMain = MainWindowWithAccounts()
+                      globalClass.ExecuteParameterSQL("UPDATE tbEmployees SET quickbooks_id = 'OLD' WHERE employee_id = 1")
                       globalClass.ExecuteParameterSQL("INSERT INTO tbInventory (id, item_num, [description], item_type, quantity, price_as_is) VALUES (5, 'D-1', 'Drill', 1, 10, 25)")
                       globalClass.ExecuteParameterSQL("INSERT INTO tbQuotes (inv_id, quote_id, client_id, item_num, [description], price_as_is, nQuantity, nExtendPrice) VALUES (5, '10001', 1, 'D-1', 'Drill', 25, 2, 50)")
                       SendInvoiceOfQuote(frmM)
@@ -168,6 +170,8 @@ Public Class QuickBooksJobTests
                       Assert.Equal("10001", CStr(xInvoice.Element("RefNumber")))
                       Assert.Equal("Sample Contact", CStr(xInvoice.Element("CustomerRef").Element("FullName")))
                       Assert.Equal("Net 30", CStr(xInvoice.Element("TermsRef").Element("FullName")))
+                      Assert.Equal("R1", CStr(xInvoice.Element("SalesRepRef").Element("ListID")))
+                      Assert.Equal("R1", Rows("SELECT quickbooks_id FROM tbEmployees WHERE employee_id = 1")(0)(0))
                       Dim xLine As XElement = xInvoice.Element("InvoiceLines").Elements("InvoiceLine").Single()
                       Assert.Equal(New String() {"Drill", "2", "25"}, {CStr(xLine.Element("ItemRef").Element("FullName")), CStr(xLine.Element("Quantity")), CStr(xLine.Element("Rate"))})
                       Assert.Equal(CStr(xInvoice.Element("TxnID")), Rows("SELECT quickbooks_id FROM tbInvoices WHERE id = 1")(0)(0))
