@@ -289,9 +289,8 @@ Public Class frmEditQuote_Popup
                     ' moves between them.
                     lstItmX.ImageIndex = fileImages.Images.Count - 1
 
-                    ' This is a case-insensitive substring test against the saved tag list, not an
-                    ' exact match on each entry.
-                    If InStr(nQuotePics, sCurImg.ToString(), CompareMethod.Text) > 0 Then
+                    ' A case-insensitive match on a whole entry of the comma-separated tag list.
+                    If InStr("," & nQuotePics & ",", "," & sCurImg.ToString() & ",", CompareMethod.Text) > 0 Then
                         Me.lstSelected.Items.Add(lstItmX)
                     Else
                         Me.lstAvailable.Items.Add(lstItmX)

@@ -423,10 +423,18 @@ Public Class QuoteJobTests
                       AddItem(1, "W-100", "Widget", 100, 5, 60)
                       AddItem(2, "G-200", "Gadget", 50, 5, 20)
                       Dim frm As Form = NewQuote(frmM, 45000, "W-100", "G-200")
+                      ' Of the item's pictures 1 and 11, only 11 is on the line.
+                      Dim msPicture As New MemoryStream()
+                      Call New Drawing.Bitmap(8, 8).Save(msPicture, Drawing.Imaging.ImageFormat.Jpeg)
+                      For Each nPicture As Integer In {1, 11}
+                          globalClass.ExecuteParameterSQL("INSERT INTO tbInventoryPictures (id, inventory_id, picture_name, pic_image) VALUES (?, 1, 'front.jpg', ?)", nPicture, msPicture.ToArray())
+                      Next
+                      Grid(frm).Rows(0).Cells(CType(Grid(frm), DataGridView).Columns.Cast(Of DataGridViewColumn)().First(Function(c) c.DataPropertyName = "sInvPics").Index).Value = "11.jpg"
 
                       Grid(frm).CurrentCell = Grid(frm).Rows(0).Cells(0)
                       WhileShown("frmEditQuote_Popup", Sub() Click(Find(frm, "pictQuoteMaintain")),
                                  Sub(dlg)
+                                     Assert.Equal({"11.jpg"}, CType(Find(dlg, "lstSelected"), ListView).Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
                                      Assert.Equal({"Widget", "100", "1", "", "$100.00"}, {Find(dlg, "txtDescription").Text, Find(dlg, "txtPrice").Text, Find(dlg, "C1Quantity").Text, Find(dlg, "cboPriceMods").Text, Find(dlg, "txtExtendPrice").Text})
                                      Find(dlg, "txtPrice").Text = "80"
                                      Find(dlg, "C1Quantity").Text = "3"
