@@ -144,7 +144,7 @@ Partial Module modQuickBooks
                 bERROR = True
             End If
 
-            If (nResponse.StatusCode = "0") Then 'ok
+            If (nResponse IsNot Nothing AndAlso nResponse.StatusCode = "0") Then 'ok
 
                 pOItemNonInventoryRet = nResponse.Detail
                 If Not pOItemNonInventoryRet.ListID Is Nothing Then
@@ -353,7 +353,7 @@ Partial Module modQuickBooks
                 bERROR = True
             End If
 
-            If (nResponse.StatusCode = "0") Then 'ok
+            If (nResponse IsNot Nothing AndAlso nResponse.StatusCode = "0") Then 'ok
 
                 pOItemInvAssemblyRet = nResponse.Detail
                 If Not pOItemInvAssemblyRet.ListID Is Nothing Then
