@@ -67,8 +67,7 @@ Partial Public Class frmAdminSettings
                 Dim lngCounter As Integer
                 For lngCounter = 0 To UBound(find)
                     ' File.Copy does not overwrite. If any destination file already exists it
-                    ' throws, the empty Catch ends the loop there, and the later files are not
-                    ' copied.
+                    ' throws, the Catch shows it, and the later files are not copied.
                     File.Copy(find(lngCounter), DestinationPath & System.IO.Path.GetFileName(find(lngCounter)))
                 Next lngCounter
 
@@ -76,6 +75,7 @@ Partial Public Class frmAdminSettings
             End If
 
         Catch ex As Exception
+            MessageBox.Show("Problem copying the database files - " & ex.Message.ToString & vbCrLf & vbCrLf & "Please try again or contact Support.", "Admin - Local database path", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
             ' The Finally block restores the cursor on every exit, including the Exit Try taken
             ' when the database already exists.
