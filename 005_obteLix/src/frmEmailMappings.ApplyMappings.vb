@@ -372,7 +372,8 @@ Partial Public Class frmEmailMappings
                             "'" & sud6 & "', '" & sud7 & "', '" & sud8 & "', '" & sud9 & "', " & _
                             "'" & sud10 & "', '" & sud11 & "', '" & sud12 & "', '" & sud13 & "', '" & sud14 & "')"
 
-                bSuccess = globalClass.GetDataAndUpdate(sql_INSERT, 0, "", "", False)
+                ' A failed insert of the extra fields shows its error before the customer's success.
+                bSuccess = globalClass.GetDataAndUpdate(sql_INSERT, 0, "", "", True)
 
                 MessageBox.Show("Success!  The email mapped to a New Customer." & vbCrLf & _
                                               vbCrLf, "Email mappings - Create Customer Successful", MessageBoxButtons.OK, MessageBoxIcon.Information)
