@@ -492,12 +492,12 @@ Partial Module modQuickBooks
                 Else
                     sTerm_ListId = ""
                 End If
+                ' The added term's ListID replaces the stored one.
+                bNeedsList = True
                 bError = False
             End If
 
-            ' Only a ListID found by description is written back. When a stored ListID no longer
-            ' matches and a new term is added, the new ListID is returned to the caller but not
-            ' stored.
+            ' A ListID found by description, or of a term just added, is written back.
             If Len(sTerm_ListId) > 0 And bNeedsList Then
 
                 sSQL = "UPDATE refInvoiceTerms SET quickbooks_id = '" & _
@@ -638,6 +638,8 @@ Partial Module modQuickBooks
                 Else
                     sShip_ListId = ""
                 End If
+                ' The added method's ListID replaces the stored one.
+                bNeedsList = True
             End If
 
             bError = False

@@ -371,12 +371,12 @@ Partial Module modQuickBooks
                                 ' check.
                                 mInvoiceLineAdd.InvoiceLineAdd.ItemRef.ListID.SetValue(sListId.ToString)
                                 ' Quantity, Amount and Rate come from text columns via CDbl, so an
-                                ' empty or non-numeric value throws into the outer Catch. Amount
-                                ' and Rate both come from sPRICE rounded to 2 places, so 12.346
-                                ' becomes 12.35.
+                                ' empty or non-numeric value throws into the outer Catch. Rate is
+                                ' sPRICE and Amount is sPRICE times the quantity, each rounded to 2
+                                ' places, so 12.346 becomes 12.35.
                                 mInvoiceLineAdd.InvoiceLineAdd.Quantity.SetValue(CDbl(sQuantity))
                                 'Determine if a Discount, Extended Price or Regular Price
-                                mInvoiceLineAdd.InvoiceLineAdd.Amount.SetValue(Math.Round(CDbl(sPrice), 2))
+                                mInvoiceLineAdd.InvoiceLineAdd.Amount.SetValue(Math.Round(CDbl(sPrice) * CDbl(sQuantity), 2))
 
                                 ' A line Rate is set only when country is "US".
                                 If country = "US" Then

@@ -367,7 +367,7 @@ Partial Module modQuickBooks
                         ORLine.InvoiceLineMod.Quantity.SetValue(CDbl(sQty))
                         ' Rounded to two places with .NET's default to-even rule, e.g. 0.125
                         ' becomes 0.12.
-                        ORLine.InvoiceLineMod.Amount.SetValue(System.Math.Round(CDbl(sDetPrice), 2))
+                        ORLine.InvoiceLineMod.Amount.SetValue(System.Math.Round(CDbl(sDetPrice) * CDbl(sQty), 2))
 
                         ' The rate is only sent for US. sRateType is fixed to "Rate", so only the
                         ' first branch runs.
