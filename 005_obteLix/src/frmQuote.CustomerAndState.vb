@@ -105,7 +105,8 @@ Partial Public Class frmQuote
 
                                 Me.txtEmail.Text = s_cust_email1
                             Else
-                                Me.txtEmail.Text = ""
+                                ' An account without an address leaves the box's addresses.
+                                Me.txtEmail.Text = s_cust_email1
                             End If
                         ElseIf UCase(e) = "EMAIL2" Then
                             s_cust_email2 = Trim(Me.txtEmail2.Text.ToString)
@@ -118,7 +119,7 @@ Partial Public Class frmQuote
 
                                 Me.txtEmail2.Text = s_cust_email2
                             Else
-                                Me.txtEmail2.Text = ""
+                                Me.txtEmail2.Text = s_cust_email2
                             End If
                         Else
                             Me.lblCustId.Text = ds.Tables(0).Rows(0)("id").ToString

@@ -786,6 +786,12 @@ Partial Public Class frmQuote
             ' split the template around the product description section
             iBeginPos = InStr(sHtmlPreview, sBeginTag, CompareMethod.Text)
             iEndPos = InStr(sHtmlPreview, sEndTag, CompareMethod.Text)
+            ' A template without both markers in order is split as one whose tags are not listed,
+            ' so it gets the question below.
+            If iBeginPos = 0 Or iEndPos < iBeginPos Then
+                iBeginPos = 1
+                iEndPos = 1
+            End If
             sHtmlBefore = Mid(sHtmlPreview, 1, iBeginPos - 1)
             sProductTemplate = Mid(sHtmlPreview, iBeginPos, iEndPos - iBeginPos)
             sHtmlAfter = Mid(sHtmlPreview, iEndPos)

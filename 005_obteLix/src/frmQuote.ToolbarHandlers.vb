@@ -351,9 +351,10 @@ Partial Public Class frmQuote
                             If lINV_ID > 0 Then
                                 'Get Original    'add from inv
                                 objCmd.CommandText = "SELECT [quantity] FROM tbInventory WHERE id = " & CStr(lINV_ID)
-                                sQUANTITY_COUNT = objCmd.ExecuteScalar
 
+                                ' A failed lookup or a null quantity skips this line only.
                                 Try
+                                    sQUANTITY_COUNT = objCmd.ExecuteScalar
                                     bOK = True
                                 Catch ex As Exception
                                     sQUANTITY_COUNT = -1

@@ -178,6 +178,10 @@ Public Class QuoteJobTests
                       Dim frm As Form = NewQuote(frmM, 41000, "W-100")
                       Assert.Equal("Sample Company", Find(frm, "lblCompany").Text)
                       Assert.Equal("Total: $100.00", Find(frm, "lblQuoteTotal").Text)
+                      ' The address of an account without one, added to the typed address, leaves that.
+                      Find(frm, "txtEmail").Text = "buyer@example.com"
+                      WhileShown("frmSearch_Customer", Sub() Click(Find(frm, "PictureBox2")), Sub(dlg) Pick(dlg, "Sample Company"))
+                      Assert.Equal("buyer@example.com", Find(frm, "txtEmail").Text)
 
                       ClickTool(frm, "Save")
 
@@ -534,15 +538,20 @@ Public Class QuoteJobTests
     End Sub
 
     ''' <summary>
-    ''' The preview button of a saved document shows its print file in the preview window.
+    ''' The preview button of a saved document shows its print file in the preview window. A chosen
+    ''' template without its lines' end marker offers the default template, which then makes it.
     ''' </summary>
     <Fact>
     Public Sub Preview_ShowsThePrintFile()
         InProgram(Sub()
                       Dim frmM As frmMain = Begin()
                       AddItem(1, "W-100", "Widget", 100, 5, 60)
+                      globalClass.ExecuteParameterSQL("INSERT INTO refQuoteTemplate (id, sDescription, nActive, bDEFAULT, bLocked, sHTML) SELECT 2, 'Letter', 1, 0, 0, REPLACE(sHTML, '[END_PRODUCTS]', '') FROM refQuoteTemplate WHERE id = 1")
                       Dim frm As Form = NewQuote(frmM, 47000, "W-100")
+                      CType(Find(frm, "cboQuoteTemplate"), ComboBox).SelectedValue = 2L
                       ClickTool(frm, "Save")
+                      Assert.StartsWith("The system cannot find the '<--Begin Product Description-->' or the '<--End Product Description-->' tag", Messages(0))
+                      Messages.Clear()
                       WhileShown("frmBrowser", Sub() ClickTool(frm, "Preview"),
                                  Sub(dlg)
                                      Dim sShown As String = CType(Find(dlg, "HtmlEditorControl1"), Microsoft.ConsultingServices.HtmlEditor.HtmlEditorControl).InnerText
@@ -673,11 +682,14 @@ Public Class QuoteJobTests
                       BeforeLogin("UPDATE tbPermissions SET can_quickbooks = 0")
                       Dim frmM As frmMain = Begin("EmailReminder=0")
                       AddItem(1, "W-100", "Widget", 100, 5, 60)
-                      Dim frm As Form = NewQuote(frmM, 51000, "W-100")
+                      AddItem(2, "G-200", "Gadget", 50, 5, 20)
+                      Dim frm As Form = NewQuote(frmM, 51000, "W-100", "G-200")
                       TypeInCell(frm, 0, "quantity_quote", "3")
                       ClickTool(frm, "Save")
                       frmM.AddInvoice(True, True, "")
                       Dim frmInvoice As Form = ShownForm("frmQuote")
+                      ' A line whose item has no stock count left is passed over.
+                      globalClass.ExecuteParameterSQL("UPDATE tbInventory SET [quantity] = NULL WHERE id = 2")
                       Assert.Equal(2.0, CDbl(Rows("SELECT [quantity] FROM tbInventory WHERE id = 1").Single()(0)))
 
                       ClickTool(frmInvoice, "Delete / Reverse")
