@@ -263,15 +263,15 @@ Partial Public Class frmQuote
             Else
                 Try
                     If C1QuoteView2.Bookmark > 0 Then
-                        ' In edit mode the grid Bookmark is used directly as an index into
-                        ' Tables(0).Rows, or Row when Bookmark is 0 or cannot be read. The row
-                        ' changed is the one at that position in the table.
-                        rowIndex = DataSet_tbQuoteGrid21.Tables(0).Rows.Item(C1QuoteView2.Bookmark)
+                        ' In edit mode the grid Bookmark is used as an index into the table's
+                        ' view, which the grid shows (sorted as it shows it), or Row when Bookmark
+                        ' is 0 or cannot be read. The row changed is the one at that position.
+                        rowIndex = DataSet_tbQuoteGrid21.Tables(0).DefaultView(C1QuoteView2.Bookmark).Row
                     Else
-                        rowIndex = DataSet_tbQuoteGrid21.Tables(0).Rows.Item(C1QuoteView2.Row)
+                        rowIndex = DataSet_tbQuoteGrid21.Tables(0).DefaultView(C1QuoteView2.Row).Row
                     End If
                 Catch ex As Exception
-                    rowIndex = DataSet_tbQuoteGrid21.Tables(0).Rows.Item(C1QuoteView2.Row)
+                    rowIndex = DataSet_tbQuoteGrid21.Tables(0).DefaultView(C1QuoteView2.Row).Row
                 End Try
                 Try
                     If Not bShip Then

@@ -43,7 +43,7 @@ Partial Public Class frmQuote
                         ' A negative bookmark means there is no current row, so nothing is
                         ' removed.
                         If lngR >= 0 Then
-                            Me.DataSet_tbQuoteGrid21.Tables(0).Rows.RemoveAt(lngR)
+                            Me.DataSet_tbQuoteGrid21.Tables(0).Rows.Remove(Me.DataSet_tbQuoteGrid21.Tables(0).DefaultView(lngR).Row)
                             bDIRTY = True
                         End If
                     End With
@@ -70,10 +70,10 @@ Partial Public Class frmQuote
                     For j = UBound(sAry) To 0 Step -1
                         lngR = CInt(sAry(j))
                         If lngR >= 0 Then
-                            ' Grid bookmarks are used directly as positions in the table, so this
-                            ' relies on the grid showing the table rows in their own order.
+                            ' Grid bookmarks are positions in the table's view, which the grid
+                            ' shows, sorted or not.
                             With Me.DataSet_tbQuoteGrid21.Tables(0)
-                                .Rows.RemoveAt(lngR)
+                                .Rows.Remove(.DefaultView(lngR).Row)
                             End With
                             bDIRTY = True
                         End If

@@ -412,6 +412,14 @@ Public Class QuoteJobTests
                       Messages.Clear()
                       Assert.Equal(New String() {"", "Drill"}, {Cell(frm, 0, "description"), Cell(frm, 1, "description")})
                       Assert.Equal("Total: $40.00", Find(frm, "lblQuoteTotal").Text)
+
+                      ' In the grid sorted by description (descending), the line deleted is the one selected.
+                      Grid(frm).Sort(CType(Grid(frm), DataGridView).Columns.Cast(Of DataGridViewColumn)().First(Function(c) c.DataPropertyName = "description"), System.ComponentModel.ListSortDirection.Descending)
+                      Grid(frm).CurrentCell = Grid(frm).Rows(0).Cells(0)
+                      Grid(frm).Rows(0).Selected = True
+                      Click(Find(frm, "pictQuoteDelete"))
+                      Messages.Clear()
+                      Assert.Equal("", Cell(frm, 0, "description"))
                   End Sub)
     End Sub
 
@@ -457,6 +465,12 @@ Public Class QuoteJobTests
                                  End Sub)
                       Assert.Equal({"50", "2", "10% Discount", "90"}, {Cell(frm, 1, "price_as_is"), Cell(frm, 1, "quantity_quote"), Cell(frm, 1, "nPriceModifier"), Cell(frm, 1, "nExtendPrice")})
                       Assert.Equal("Total: $330.00", Find(frm, "lblQuoteTotal").Text)
+
+                      ' In the grid sorted by description, the first line shown (Gadget) is the one edited.
+                      Grid(frm).Sort(CType(Grid(frm), DataGridView).Columns.Cast(Of DataGridViewColumn)().First(Function(c) c.DataPropertyName = "description"), System.ComponentModel.ListSortDirection.Ascending)
+                      Grid(frm).CurrentCell = Grid(frm).Rows(0).Cells(0)
+                      WhileShown("frmEditQuote_Popup", Sub() Click(Find(frm, "pictQuoteMaintain")), Sub(dlg) CType(Find(dlg, "cmdOK"), Button).PerformClick())
+                      Assert.Equal({"Gadget", "2", "Widget", "3"}, {Cell(frm, 0, "description"), Cell(frm, 0, "quantity_quote"), Cell(frm, 1, "description"), Cell(frm, 1, "quantity_quote")})
                   End Sub)
     End Sub
 
