@@ -135,12 +135,13 @@ Partial Public Class frmQuote
                             globalClass.gQUOTE_MAX_ID = ""
                         End If
                     Else
-                        globalClass.gQUOTE_MAX_ID = ""
+                        ' With no last number stored, the numbers start at 10000 (stored below).
+                        globalClass.gQUOTE_MAX_ID = "10000"
                         globalClass.gQUOTE_MASK = ""
                     End If
 
                     If Len(globalClass.gQUOTE_MASK) = 0 Then
-                        sMask = "." & globalClass.sUserId
+                        sMask = "NNNNN." & globalClass.sUserId & ".RR"
                     Else
                         Dim sMaskType As String = sMask
                         If sMaskType = "NNNNN-UU-RR" Then

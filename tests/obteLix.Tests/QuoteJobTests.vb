@@ -577,14 +577,15 @@ Public Class QuoteJobTests
 
     ''' <summary>
     ''' Copy opens a new, unsaved document with the customer and lines of the saved one; its save
-    ''' gives it a number of its own and leaves the first document as it was.
+    ''' gives it a number of its own and leaves the first document as it was. With no last number
+    ''' stored, the numbers start at 10000.
     ''' </summary>
     <Fact>
     Public Sub Copy_OpensAnUnsavedCopyThatSavesUnderANewNumber()
         InProgram(Sub()
                       Dim frmM As frmMain = Begin("EmailReminder=0")
                       AddItem(1, "W-100", "Widget", 100, 5, 60)
-                      Dim frm As Form = NewQuote(frmM, 48000, "W-100")
+                      Dim frm As Form = NewQuote(frmM, 0, "W-100")
                       TypeInCell(frm, 0, "quantity_quote", "2")
                       ClickTool(frm, "Save")
 
@@ -597,8 +598,8 @@ Public Class QuoteJobTests
                       Assert.Equal("Total: $200.00", Find(frmCopy, "lblQuoteTotal").Text)
 
                       ClickTool(frmCopy, "Save")
-                      Assert.Equal("48002.1.01", Find(frmCopy, "lblQuoteId").Text)
-                      Assert.Equal(New String() {"48001.1.01", "48002.1.01"}, Rows("SELECT quote_id FROM tbQuotes WHERE [description] = 'Widget' AND nQuantity = 2 ORDER BY quote_id").Select(Function(r) r(0).ToString()))
+                      Assert.Equal("10001.1.01", Find(frmCopy, "lblQuoteId").Text)
+                      Assert.Equal(New String() {"10000.1.01", "10001.1.01"}, Rows("SELECT quote_id FROM tbQuotes WHERE [description] = 'Widget' AND nQuantity = 2 ORDER BY quote_id").Select(Function(r) r(0).ToString()))
                   End Sub)
     End Sub
 
