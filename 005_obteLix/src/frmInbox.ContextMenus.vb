@@ -277,9 +277,10 @@ Partial Public Class frmInbox
                         arrDeleted(i) = strFile
                         ' The flag entry runs from where the message path first appears in
                         ' flags.dat up to the next CRLF. That whole line, plus its CRLF, is what
-                        ' gets removed.
+                        ' gets removed. A message without such a line leaves flags.dat as it is.
                         intStart = InStr(strFlags, strFile)
-                        intEnd = InStr(intStart, strFlags, vbCrLf)
+                        intEnd = If(intStart > 0, InStr(intStart, strFlags, vbCrLf), 0)
+                        If intEnd > 0 Then
                         strFile = Mid(strFlags, intStart, intEnd - intStart)
                         ' The writer opens without append, so it truncates flags.dat. The full
                         ' remaining flag text is rewritten after each deleted message.
@@ -294,6 +295,7 @@ Partial Public Class frmInbox
                         ' with a line break.
                         swFlags.WriteLine(strFlags.ToString)
                         swFlags.Close()
+                        End If
                         ReDim Preserve arrDeleted(UBound(arrDeleted) + 1)
                     End If
                 Next

@@ -285,6 +285,14 @@ Public Class InboxJobTests
                           ClickTool(frm, "Delete")
                           Assert.StartsWith("An email has not been selected.", Messages.Single())
                           Messages.Clear()
+
+                          ' A message without its line in the index is deleted all the same.
+                          File.WriteAllText(Path.Combine(EmailFolder, "Inbox", "flags.dat"), "")
+                          SelectMessage(frm, "Price request")
+                          ClickTool(frm, "Delete")
+                          Assert.StartsWith("Are you sure that you want to delete e-mail?", Messages.Single())
+                          Messages.Clear()
+                          Assert.Empty(Directory.GetFiles(Path.Combine(EmailFolder, "Inbox"), "*.eml"))
                       Finally
                           MailFolders.Clear()
                       End Try
