@@ -132,11 +132,11 @@ Partial Public Class frmCustomer
                 ' ***************************************
                 For iCnt = 0 To (globalClass._CUST_LABELS.Rows.Count - 1)
 
-                    ' A null id or description makes CInt or CStr throw, which jumps to the empty
-                    ' Catch and skips the remaining labels and the three loads below.
+                    ' A null id makes CInt throw, which jumps to the Catch and skips the remaining
+                    ' labels and the three loads below. A null description reads as empty.
                     lFldNum = CInt(globalClass._CUST_LABELS.Rows(iCnt)("id"))
 
-                    sFieldName = CStr(globalClass._CUST_LABELS.Rows(iCnt)("description"))
+                    sFieldName = globalClass._CUST_LABELS.Rows(iCnt)("description").ToString
 
                     ' Ids without a case are ignored, and an empty description falls back to the
                     ' built-in caption. If an id appears twice, the later row wins. Fields that
@@ -324,7 +324,7 @@ Partial Public Class frmCustomer
             End With
 
         Catch ex As Exception
-
+            MessageBox.Show("Problem loading the Customer window - " & ex.Message.ToString, "Customer - Loading", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
 
             ' The Finally block runs whether or not loading failed, so the selection and change

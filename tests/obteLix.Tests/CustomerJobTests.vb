@@ -41,6 +41,8 @@ Public Class CustomerJobTests
     <Fact>
     Public Sub SecondWindow_HasItsListsAndSavesTheCustomersType()
         InProgram(Sub()
+                      ' A field label without a text of its own leaves the window's lists loading.
+                      QuoteJobTests.BeforeLogin("INSERT INTO refUserDefined_General (id, [description], active) VALUES (2, NULL, 1)")
                       Dim frmM As frmMain = MainWindow()
                       Sql("INSERT INTO refContactType (id, [description]) VALUES (1, 'Dealer'), (2, 'School')")
                       ClickModule(frmM, "Customers")
