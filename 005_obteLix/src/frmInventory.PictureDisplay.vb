@@ -207,14 +207,14 @@ Partial Public Class frmInventory
                     End If
 
                     '...................................Store image file in permanent repository
-                    s2 = sPictureName
-                    ' The copy is named after the source file with _ORIG before the extension, so
-                    ' "front.jpg" is stored as "front_ORIG.jpg".
+                    s2 = s3 & "_" & sPictureName
+                    ' The copy is named after the item and the source file with _ORIG before the
+                    ' extension, so "front.jpg" of item 12 is stored as "12_front_ORIG.jpg".
                     If InStr(sPictureName, ".jpg", CompareMethod.Text) > 0 Then
-                        s2 = Replace(sPictureName.ToString, ".jpg", "_ORIG.jpg", 1, -1, CompareMethod.Text)
+                        s2 = Replace(s2.ToString, ".jpg", "_ORIG.jpg", 1, -1, CompareMethod.Text)
                     End If
                     If InStr(sPictureName, ".gif", CompareMethod.Text) > 0 Then
-                        s2 = Replace(sPictureName.ToString, ".gif", "_ORIG.gif", 1, -1, CompareMethod.Text)
+                        s2 = Replace(s2.ToString, ".gif", "_ORIG.gif", 1, -1, CompareMethod.Text)
                     End If
 
                     Try
@@ -396,8 +396,9 @@ Partial Public Class frmInventory
     End Sub
 
     ''' <summary>
-    ''' Shows the selected list item and keeps the description combo on the same index. _ORIG is
-    ''' inserted only before the first .jpg or .gif in the item name. If that file exists it is
+    ''' Shows the selected list item and keeps the description combo on the same index. The file
+    ''' looked for is the item's copy (the inventory id, "_", the name), with _ORIG inserted only
+    ''' before the first .jpg or .gif in the name. If that file exists it is
     ''' shown directly. Otherwise the empty name makes sbDisplayInvPicture look the picture up in
     ''' the database.
     ''' </summary>
@@ -407,7 +408,7 @@ Partial Public Class frmInventory
             Dim sItem As String
             j = Me.pictureInvList.Items.Count
             If j > 0 AndAlso Me.pictureInvList.SelectedIndex >= 0 Then
-                sItem = globalClass.FilePathCheck(globalClass.gIMAGE_PATH.ToString) & Me.pictureInvList.Items(Me.pictureInvList.SelectedIndex).ToString
+                sItem = globalClass.FilePathCheck(globalClass.gIMAGE_PATH.ToString) & globalClass.sInvId & "_" & Me.pictureInvList.Items(Me.pictureInvList.SelectedIndex).ToString
                 If InStr(sItem, ".jpg", CompareMethod.Text) > 0 Then
                     sItem = Replace(sItem, ".jpg", "_ORIG.jpg", 1, 1, CompareMethod.Text)
                 ElseIf InStr(sItem, ".gif", CompareMethod.Text) > 0 Then
@@ -438,7 +439,7 @@ Partial Public Class frmInventory
                 Dim sPath As String
                 Dim sItem As String
                 If Me.pictureInvList.SelectedIndex >= 0 Then
-                    sPath = globalClass.FilePathCheck(globalClass.gIMAGE_PATH.ToString) & Me.pictureInvList.Items(Me.pictureInvList.SelectedIndex).ToString
+                    sPath = globalClass.FilePathCheck(globalClass.gIMAGE_PATH.ToString) & globalClass.sInvId & "_" & Me.pictureInvList.Items(Me.pictureInvList.SelectedIndex).ToString
                     If bDelete = True Then
                         ' txtInvId must hold a whole number; otherwise CInt throws and nothing is
                         ' shown.

@@ -616,7 +616,7 @@ Partial Public Class frmInventory
                 Dim sImagePath As String
 
                 sFileName = pictureInvList.Items(pictureInvList.SelectedIndex).ToString
-                sImagePath = globalClass.FilePathCheck(globalClass.gIMAGE_PATH.ToString)
+                sImagePath = globalClass.FilePathCheck(globalClass.gIMAGE_PATH.ToString) & globalClass.sInvId & "_"
 
                 ' The list entry is removed before the file is checked, so a missing file still
                 ' drops the picture from the list.
@@ -628,7 +628,7 @@ Partial Public Class frmInventory
 
                 'the original picture file is kept with an _ORIG suffix
                 If InStr(sFileName, ".jpg", CompareMethod.Text) > 0 Then
-                    ' Deletion targets the _ORIG copy: Part.jpg becomes Part_ORIG.jpg. The -1
+                    ' Deletion targets the item's _ORIG copy: Part.jpg becomes 12_Part_ORIG.jpg. The -1
                     ' count replaces every ".jpg" in the name.
                     sFileName = Replace(sFileName.ToString, ".jpg", "_ORIG.jpg", 1, -1, CompareMethod.Text)
                 End If

@@ -195,6 +195,20 @@ Public Class InventoryJobTests
                               Assert.Equal(New Size(40, 30), bmp.Size)
                           End Using
                       End Using
+
+                      ' Another item's picture of the same file name leaves this item's own.
+                      Dim sOther As String = Path.Combine(Folder, "other", sName)
+                      Directory.CreateDirectory(Path.GetDirectoryName(sOther))
+                      Call New Bitmap(20, 10).Save(sOther, Imaging.ImageFormat.Jpeg)
+                      ClickTab(frm, "tabInvMain2", "tabDetail2")
+                      Click(frm, "Button3")
+                      ClickTab(frm, "tabInvMain2", "tabPictures2")
+                      AddPicture(frm, sOther)
+                      ClickTool(frm, "Save")
+                      ClickTab(frm, "tabInvMain2", "tabDetail2")
+                      Click(frm, "Button1")
+                      ClickTab(frm, "tabInvMain2", "tabPictures2")
+                      Assert.Equal(New Size(40, 30), CType(Find(frm, "pictureInventory"), PictureBox).Image.Size)
                   End Sub)
     End Sub
 
