@@ -141,6 +141,7 @@ Partial Public Class frmAdminSettings
             End If
 
         Catch ex As Exception
+            MessageBox.Show("Problem copying the database files - " & ex.Message.ToString & vbCrLf & vbCrLf & "Please try again or contact Support.", "Admin - Network database path", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
             Cursor.Current = myCursor
         End Try
