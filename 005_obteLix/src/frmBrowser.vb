@@ -372,12 +372,14 @@ Public Class frmBrowser
                 Do Until InStr(UCase(sSQL), "SRC=", CompareMethod.Text) <= 0
 
                     nFOUND1 = InStr(UCase(sSQL), "SRC=", CompareMethod.Text) '*** FIND BEGINNING OF STRING
-                    nFOUND2 = InStr(nFOUND1, sSQL, ".", CompareMethod.Text) '*** FIND THE END OF THE GRAPHIC'S FILE NAME
-                    sIMG_NAME = Mid(sSQL, nFOUND1, (nFOUND2 - nFOUND1) + 5)
+                    '*** FIND THE END OF THE GRAPHIC'S FILE NAME: the last dot before the quote that closes it
+                    nFOUND2 = InStrRev(sSQL, ".", InStr(nFOUND1 + 5, sSQL, """") - 1, CompareMethod.Text)
+                    sIMG_NAME = ""
+                    If nFOUND2 > nFOUND1 Then sIMG_NAME = Mid(sSQL, nFOUND1, (nFOUND2 - nFOUND1) + 5)
                     sSQL = Strings.Right(sSQL, Len(sSQL) - (nFOUND1 + 5))
 
-                    '*** Content-ID images stay as they are
-                    If InStr(1, UCase(sIMG_NAME), "CID:", CompareMethod.Text) = 0 Then
+                    '*** Content-ID images, and sources without a file name, stay as they are
+                    If Len(sIMG_NAME) > 0 AndAlso InStr(1, UCase(sIMG_NAME), "CID:", CompareMethod.Text) = 0 Then
                         sIMG_CONVERTED = globalClass.GetImageSource(sIMG_NAME, frmQuote.bEMBEDLOGO, frmQuote.sEmbedLogo, frmQuote.dtIMGSRC)
                         sSTRING = Replace(sSTRING, sIMG_NAME, sIMG_CONVERTED, 1, -1, CompareMethod.Text)
                     End If

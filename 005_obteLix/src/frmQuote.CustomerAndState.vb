@@ -371,7 +371,10 @@ Partial Public Class frmQuote
                 If System.IO.File.Exists(tmpPATH & sFILE) Then
                     bDIRTY = True ' this will prompt user even thought no change, but if someone opens again within same session (not updated) and then closes (no save), the same file name will be applied to the quote's html document ( we added a second quote so they can have a new html file for the second quote) and this throws an error if open because we are not allowed to delete
                     'or re-create a file while open
-                    Kill(tmpPATH & sFILE)
+                    Try
+                        Kill(tmpPATH & sFILE)
+                    Catch exKill As Exception
+                    End Try
                     Application.DoEvents()
                 End If
             End If

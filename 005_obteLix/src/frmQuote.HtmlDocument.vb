@@ -252,11 +252,12 @@ Partial Public Class frmQuote
                         ReDim Preserve sQuoteLineIds(UBound(sQuoteLineIds) + 1)
                     End If
                 Next
-                ' This removes the spare slot, so 3 matching rows leave UBound 2.
+                ' This removes the spare slot, so 3 matching rows leave UBound 2, and none leave
+                ' an empty array.
                 ReDim Preserve sQuoteLineIds(UBound(sQuoteLineIds) - 1)
             End If
 
-            If sQuoteLineIds(0) = vbNullString Then
+            If UBound(sQuoteLineIds) < 0 OrElse sQuoteLineIds(0) = vbNullString Then
                 MessageBox.Show("Did not retrieve inventory information for document.  Please contact your administrator.", "Quote - error writing file for document", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 bResult = False
                 If Len(sPreviewFile) > 0 AndAlso Not swPreview Is Nothing Then
@@ -271,7 +272,10 @@ Partial Public Class frmQuote
             End If
 
         Catch ex As Exception
-
+            ' A number or file that fails here ends the document, so the caller shows its message.
+            If Not swPreview Is Nothing Then swPreview.Close()
+            If Not swOutput Is Nothing Then swOutput.Close()
+            Return False
         Finally
             If Not dsQuoteIds Is Nothing Then
                 dsQuoteIds = Nothing
@@ -1708,20 +1712,21 @@ Partial Public Class frmQuote
             sScanHtml = sHtmlOutput
             Do While InStr(UCase(sScanHtml), "SRC=", CompareMethod.Text) > 0
                 iSrcPos = InStr(UCase(sScanHtml), "SRC=", CompareMethod.Text)
-                iDotPos = InStr(iSrcPos, sScanHtml, ".", CompareMethod.Text)
-                ' The src text is taken from "SRC=" up to the first "." plus four more characters,
-                ' which covers a three-letter extension and the closing quote. Example:
-                ' SRC="logo.gif" has its dot at offset 10, so 10 − 1 + 5 = 14 characters, which is
-                ' the whole attribute. Longer extensions or sources without a dot do not fit this
-                ' rule.
-                sSrcAttr = Mid(sScanHtml, iSrcPos, iDotPos - iSrcPos + 5)
+                iDotPos = InStrRev(sScanHtml, ".", InStr(iSrcPos + 5, sScanHtml, """") - 1, CompareMethod.Text)
+                ' The src text is taken from "SRC=" up to the last "." before the closing quote
+                ' plus four more characters, which covers a three-letter extension and that quote.
+                ' Example: SRC="logo.gif" has its dot at offset 10, so 10 − 1 + 5 = 14 characters,
+                ' which is the whole attribute. Longer extensions do not fit this rule, and a source
+                ' without a dot is left as it is.
+                sSrcAttr = ""
+                If iDotPos > iSrcPos Then sSrcAttr = Mid(sScanHtml, iSrcPos, iDotPos - iSrcPos + 5)
                 ' The scan moves forward on a separate copy, so the replacements made in
                 ' sHtmlOutput do not shift the search. An attribute that appears twice is handed
                 ' to globalClass.jh again on its second match.
                 sScanHtml = Strings.Right(sScanHtml, Len(sScanHtml) - (iSrcPos + 5))
                 ' Sources already written as "cid:" (the product thumbnails) are left alone. Only
                 ' sHtmlOutput is rewritten; the preview keeps its original sources.
-                If InStr(1, UCase(sSrcAttr), "CID:", CompareMethod.Text) = 0 Then
+                If Len(sSrcAttr) > 0 AndAlso InStr(1, UCase(sSrcAttr), "CID:", CompareMethod.Text) = 0 Then
                     sImgSrc = globalClass.GetImageSource(sSrcAttr, bEMBEDLOGO, sEmbedLogo, dtIMGSRC)
                     sHtmlOutput = Replace(sHtmlOutput, sSrcAttr, sImgSrc, 1, -1, CompareMethod.Text)
                 End If

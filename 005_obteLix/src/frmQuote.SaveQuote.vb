@@ -730,6 +730,11 @@ Partial Public Class frmQuote
                         sSQL = "INSERT INTO tbQuotes_Audit SELECT * FROM tbQuotes WHERE quote_id = '" & nQuoteId.ToString() & "' AND (bINVOICE = " & nInvoiceNum & " OR bINVOICE IS NULL) AND (bPURCHORDER = " & nPO_Number & " OR bPURCHORDER IS NULL) "
                         nRecords = 0
                         bOK = globalClass.GetDataAndUpdate(sSQL, nRecords, "", "", False)
+
+                        ' The pictures go into their audit table before they are deleted below.
+                        sSQL = "INSERT INTO tbQuotesPictures_Audit SELECT * FROM tbQuotesPictures WHERE quote_id = '" & nQuoteId.ToString() & "' AND (bINVOICE = " & nInvoiceNum & " OR bINVOICE IS NULL) AND (bPURCHORDER = " & nPO_Number & " OR bPURCHORDER IS NULL) "
+                        nRecords = 0
+                        bOK = globalClass.GetDataAndUpdate(sSQL, nRecords, "", "", False)
                     End If
 
                     sSQL = "DELETE FROM tbQuotesPictures WHERE quote_id = '" & nQuoteId.ToString() & "' AND (bINVOICE = " & nInvoiceNum & " OR bINVOICE IS NULL) AND (bPURCHORDER = " & nPO_Number & " OR bPURCHORDER IS NULL) "
@@ -741,9 +746,6 @@ Partial Public Class frmQuote
                     bOK = globalClass.GetDataAndUpdate(sSQL, nRecords, "", "", False)
 
                     If bOK And bSaveAudit Then
-                        sSQL = "INSERT INTO tbQuotesPictures_Audit SELECT * FROM tbQuotesPictures WHERE quote_id = '" & nQuoteId.ToString() & "' AND (bINVOICE = " & nInvoiceNum & " OR bINVOICE IS NULL) AND (bPURCHORDER = " & nPO_Number & " OR bPURCHORDER IS NULL) "
-                        nRecords = 0
-                        bOK = globalClass.GetDataAndUpdate(sSQL, nRecords, "", "", False)
                         If bOK Then
                             bSUCCESS = True
                         Else
@@ -1081,7 +1083,6 @@ Partial Public Class frmQuote
                                     sSQL = "DELETE FROM tbQuotesPictures WHERE quote_id = '" & nQuoteId.ToString() & "' AND inventory_id = " & CInt(nINV_ID) & " AND (bINVOICE = " & nInvoiceNum & " OR bINVOICE IS NULL) AND (bPURCHORDER = " & nPO_Number & " OR bPURCHORDER IS NULL) "
                                     nRecords = 0
                                     bOK = globalClass.GetDataAndUpdate(sSQL, nRecords, "", "", False)
-                                    Exit For
                                 End If
                             End If
 

@@ -259,6 +259,11 @@ Partial Public Class frmQuote
             sINV_ID = Me.txtInvoiceNumber.Text
             If sID <> "0" And Len(sID) > 0 Then
                 If Len(sINV_ID) > 0 Then
+                    ' A reversed invoice has already put its lines back into the stock.
+                    If Me.lblInvoiced.Text = "REVERSED" Then
+                        MessageBox.Show("Invoice # " & sINV_ID.ToString & " has already been reversed.", "Reverse Invoice Transaction", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                        Exit Sub
+                    End If
                     iRESPONSE = MessageBox.Show("Would you like to Reverse Invoice # " & sINV_ID.ToString & "?", "Reverse Invoice Transaction", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                     sTYPE = "Invoice"
                 Else

@@ -836,7 +836,8 @@ Partial Public Class globalClass
                     Exit Do
                 End If
             Loop
-            nDot = InStr(sImagePath, ".", CompareMethod.Text)
+            ' The extension's dot: the last one, as a folder or host may hold dots too.
+            nDot = InStrRev(sImagePath, ".", -1, CompareMethod.Text)
             If nSrcType = 1 Then
                 strSrc = "src=""cid:" & Replace(Mid(sImagePath, nSlash + 1, nDot + 3 - nSlash), " ", "-", , , CompareMethod.Text) & """"
             Else
@@ -1698,10 +1699,9 @@ Partial Public Class globalClass
                     End If
                 End If
 
-                If Len(nINV_StatusCodes) = 0 Then
-                    sWhereClause = ""
-                Else
-                    sWhereClause = " WHERE tbInventory.[STATUS] NOT IN (" & nINV_StatusCodes & ")"
+                ' The status codes chosen are left out of the items that the active filter shows.
+                If Len(nINV_StatusCodes) > 0 Then
+                    sWhereClause = sWhereClause & " AND tbInventory.[STATUS] NOT IN (" & nINV_StatusCodes & ")"
                 End If
             End If
 

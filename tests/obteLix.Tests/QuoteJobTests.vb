@@ -173,8 +173,9 @@ Public Class QuoteJobTests
         InProgram(Sub()
                       Dim frmM As frmMain = Begin()
                       AddItem(1, "W-100", "Widget", 100, 5, 60)
-                      ' The template lists the lines a second time, in a section of its own.
-                      globalClass.ExecuteParameterSQL("UPDATE refQuoteTemplate SET sHTML = REPLACE(sHTML, '[END_PRODUCTS]</table>', '[END_PRODUCTS]</table><table>[BEGIN_PRODUCTS]<tr><td>Also: [QUOTE_INV_DESCRIPTION]</td></tr>[END_PRODUCTS]</table>')")
+                      ' The template lists the lines a second time, in a section of its own, and shows a
+                      ' picture from a folder with a dot in its name.
+                      globalClass.ExecuteParameterSQL("UPDATE refQuoteTemplate SET sHTML = REPLACE(sHTML, '[END_PRODUCTS]</table>', '[END_PRODUCTS]</table><table>[BEGIN_PRODUCTS]<tr><td>Also: [QUOTE_INV_DESCRIPTION]</td></tr>[END_PRODUCTS]</table><img src=""C:\Logos.v2\logo.jpg"">')")
                       Dim frm As Form = NewQuote(frmM, 41000, "W-100")
                       Assert.Equal("Sample Company", Find(frm, "lblCompany").Text)
                       Assert.Equal("Total: $100.00", Find(frm, "lblQuoteTotal").Text)
@@ -196,13 +197,14 @@ Public Class QuoteJobTests
                       Assert.Contains("Document # 41001.1.01", sPrint)
                       Assert.Contains("<b>Widget</b>", sPrint)
                       Assert.Contains("Also: Widget", sPrint)
-                      Assert.True(File.Exists(QuoteFile("q-41001.1.01_Email.HTM")))
+                      ' The e-mail file embeds the picture under its file name.
+                      Assert.Contains("<img src=""cid:logo.jpg"">", File.ReadAllText(QuoteFile("q-41001.1.01_Email.HTM")))
                   End Sub)
     End Sub
 
     ''' <summary>
-    ''' Saving a saved document again keeps its former lines in the audit table and stores the
-    ''' lines under the next revision of its number, with an "Updated" history entry.
+    ''' Saving a saved document again keeps its former lines and pictures in the audit tables and
+    ''' stores the lines under the next revision of its number, with an "Updated" history entry.
     ''' </summary>
     <Fact>
     Public Sub Save_SavedDocumentGetsNextRevisionAndAudit()
@@ -210,16 +212,25 @@ Public Class QuoteJobTests
                       Dim frmM As frmMain = Begin("EmailReminder=0")
                       AddItem(1, "W-100", "Widget", 100, 5, 60)
                       AddItem(2, "G-200", "Gadget", 50, 5, 20)
-                      Dim frm As Form = NewQuote(frmM, 42000, "W-100")
+                      ' The item is on two lines, each with its pictures 1 and 11.
+                      Dim frm As Form = NewQuote(frmM, 42000, "W-100", "W-100")
+                      Dim SetPictures As Action = Sub()
+                                                      For nRow As Integer = 0 To 1
+                                                          Grid(frm).Rows(nRow).Cells(CType(Grid(frm), DataGridView).Columns.Cast(Of DataGridViewColumn)().First(Function(c) c.DataPropertyName = "sInvPics").Index).Value = "1.jpg,11.jpg"
+                                                      Next
+                                                  End Sub
+                      SetPictures()
                       ClickTool(frm, "Save")
                       WhileShown("frmSearch_InvCategory", Sub() Click(Find(frm, "pictQuoteAdd")), Sub(dlg) Pick(dlg, "G-200"))
+                      SetPictures()
 
                       ClickTool(frm, "Save")
 
                       Assert.Equal("42001.1.02", Find(frm, "lblQuoteId").Text)
-                      Assert.Equal(New String() {"Widget", "Gadget"}, Rows("SELECT [description] FROM tbQuotes WHERE quote_id = '42001.1.02' ORDER BY id").Select(Function(r) r(0).ToString()))
+                      Assert.Equal(New String() {"Widget", "Widget", "Gadget"}, Rows("SELECT [description] FROM tbQuotes WHERE quote_id = '42001.1.02' ORDER BY id").Select(Function(r) r(0).ToString()))
                       Assert.Empty(Rows("SELECT id FROM tbQuotes WHERE quote_id = '42001.1.01'"))
-                      Assert.Equal(New String() {"Widget"}, Rows("SELECT [description] FROM tbQuotes_Audit WHERE quote_id = '42001.1.01'").Select(Function(r) r(0).ToString()))
+                      Assert.Equal(New String() {"Widget", "Widget"}, Rows("SELECT [description] FROM tbQuotes_Audit WHERE quote_id = '42001.1.01'").Select(Function(r) r(0).ToString()))
+                      Assert.Equal(New Long() {1, 1, 11, 11}, Rows("SELECT pic_id FROM tbQuotesPictures_Audit WHERE quote_id = '42001.1.01' ORDER BY pic_id").Select(Function(r) CLng(r(0))))
                       Assert.Equal(New String() {"Generated document # 42001.1.01", "Updated document # 42001.1.02"}, Rows("SELECT history_title FROM tbClientHistory").Select(Function(r) r(0).ToString()).OrderBy(Function(s) s))
                       Assert.Contains("<b>Gadget</b>", File.ReadAllText(QuoteFile("q-42001.1.02_Print.HTM")))
                   End Sub)
@@ -284,7 +295,8 @@ Public Class QuoteJobTests
 
     ''' <summary>
     ''' A document whose lines were all deleted cannot be saved: its toolbar is disabled, and the
-    ''' grid menu's save says that it needs a product and stores nothing.
+    ''' grid menu's save says that it needs a product and stores nothing. Blank lines alone give
+    ''' no document to print.
     ''' </summary>
     <Fact>
     Public Sub Save_WithoutLinesIsRefused()
@@ -305,6 +317,12 @@ Public Class QuoteJobTests
                       Assert.Equal("0", Find(frm, "lblQuoteId").Text)
                       Assert.Empty(Rows("SELECT id FROM tbQuotes"))
                       Assert.Empty(Rows("SELECT client_id FROM tbClientHistory"))
+
+                      ' Blank lines alone give no document to print.
+                      ClickGridMenu(frm, "Add Blank Line")
+                      ClickGridMenu(frm, "Save Document")
+                      Assert.Equal("Did not retrieve inventory information for document.  Please contact your administrator.", Messages(0))
+                      Messages.Clear()
                   End Sub)
     End Sub
 
@@ -712,6 +730,11 @@ Public Class QuoteJobTests
                       Assert.Equal({"Would you like to Reverse Invoice # 1?", "Successfully reversed Invoice # 1 and replenished the Inventory." & vbCrLf & vbCrLf & "You may use the {Copy} feature to create a new transaction with the correct detail."}, Messages)
                       Messages.Clear()
                       Assert.Equal("REVERSED", Find(frmInvoice, "lblInvoiced").Text)
+                      Assert.Equal(5.0, CDbl(Rows("SELECT [quantity] FROM tbInventory WHERE id = 1").Single()(0)))
+                      ' A second reversal restocks nothing.
+                      ClickTool(frmInvoice, "Delete / Reverse")
+                      Assert.Equal("Invoice # 1 has already been reversed.", Messages.Single())
+                      Messages.Clear()
                       Assert.Equal(5.0, CDbl(Rows("SELECT [quantity] FROM tbInventory WHERE id = 1").Single()(0)))
                       Assert.Equal("1", Rows("SELECT bReversed FROM tbInvoices WHERE id = 1").Single()(0).ToString())
                   End Sub)
