@@ -614,15 +614,16 @@ Partial Public Class frmInventory
 
                 Dim sFileName As String
                 Dim sImagePath As String
+                Dim nPictIndex As Integer = pictureInvList.SelectedIndex
 
                 sFileName = pictureInvList.Items(pictureInvList.SelectedIndex).ToString
                 sImagePath = globalClass.FilePathCheck(globalClass.gIMAGE_PATH.ToString) & globalClass.sInvId & "_"
 
                 ' The list entry is removed before the file is checked, so a missing file still
-                ' drops the picture from the list.
-                pictureInvList.Items.Remove(pictureInvList.Items(pictureInvList.SelectedIndex))
+                ' drops the picture from the list. Its description has the same index.
+                pictureInvList.Items.RemoveAt(nPictIndex)
                 Try
-                    pictureInvDescription.Items.Remove(pictureInvList.Items(pictureInvList.SelectedIndex))
+                    pictureInvDescription.Items.RemoveAt(nPictIndex)
                 Catch exDescription As Exception
                 End Try
 

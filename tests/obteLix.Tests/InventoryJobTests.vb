@@ -209,6 +209,24 @@ Public Class InventoryJobTests
                       Click(frm, "Button1")
                       ClickTab(frm, "tabInvMain2", "tabPictures2")
                       Assert.Equal(New Size(40, 30), CType(Find(frm, "pictureInventory"), PictureBox).Image.Size)
+
+                      ' The picture deleted takes its description with it; the other keeps its own.
+                      Using msDesk As New MemoryStream()
+                          Call New Bitmap(8, 8).Save(msDesk, Imaging.ImageFormat.Jpeg)
+                          Sql("UPDATE tbInventoryPictures SET [description] = 'Lamp' WHERE inventory_id = 1")
+                          Sql("INSERT INTO tbInventoryPictures (inventory_id, picture_name, [description], pic_image) VALUES (1, 'desk.jpg', 'Desk', ?)", msDesk.ToArray())
+                      End Using
+                      ClickTab(frm, "tabInvMain2", "tabDetail2")
+                      Click(frm, "Button3")
+                      Click(frm, "Button1")
+                      ClickTab(frm, "tabInvMain2", "tabPictures2")
+                      Dim cboDescription As ComboBox = CType(Find(frm, "pictureInvDescription"), ComboBox)
+                      Assert.Equal(New String() {"Desk", "Lamp"}, cboDescription.Items.Cast(Of Object)().Select(Function(o) o.ToString()))
+                      CType(Find(frm, "pictureInvList"), ListBox).SelectedIndex = 0
+                      Click(frm, "pictDelete")
+                      Messages.Clear()
+                      Assert.Equal(New String() {"lamp.jpg"}, CType(Find(frm, "pictureInvList"), ListBox).Items.Cast(Of Object)().Select(Function(o) o.ToString()))
+                      Assert.Equal(New String() {"Lamp"}, cboDescription.Items.Cast(Of Object)().Select(Function(o) o.ToString()))
                   End Sub)
     End Sub
 
