@@ -467,6 +467,7 @@ Partial Public Class frmEmailMappings
                             "VALUES(" & lnewMapping_id.ToString & " , '" & sFreeForm.ToString & "' ," & _
                             sUserId.ToString & ", " & bUseMapping.ToString & ")"
                     bSuccess = globalClass.GetDataAndUpdate(sSQL, 0, "", "", False)
+                    If Not bSuccess Then Throw New ApplicationException("The mapping " & ds_ClientMappingAdmin.Tables(0).Rows(iCounter).Item("field_desc").ToString & " was not saved.")
 
                     sThisControl_ChkBox = ""
                     sThisControl_TxtBox = ""

@@ -139,6 +139,8 @@ Private Sub goAttachTo_Customer()
 
                         If Directory.Exists(sWorkingPath.ToString) Then
 
+                            ' The message file's name, after either separator (Mono lists with "/").
+                            Dim sMessageName As String = Path.GetFileNameWithoutExtension(sEntryID.Split("\"c, "/"c).Last())
                             For Each sAttachFile In Directory.GetFiles(globalClass.FilePathCheck(sWorkingPath.ToString))
 
                                 imagePath = sAttachFile.ToString
@@ -146,12 +148,14 @@ Private Sub goAttachTo_Customer()
 
                                 Try
 
+                                    ' The copy is named after its message file too, so a same-named
+                                    ' attachment of another message keeps its own copy.
                                     Try
-                                        File.Copy(globalClass.FilePathCheck(sWorkingPath.ToString) & sAttachTemp, globalClass.FilePathCheck(globalClass.gIMAGE_PATH.ToString) & sAttachTemp)
+                                        File.Copy(globalClass.FilePathCheck(sWorkingPath.ToString) & sAttachTemp, globalClass.FilePathCheck(globalClass.gIMAGE_PATH.ToString) & sMessageName & "_" & sAttachTemp)
                                     Catch ex As Exception
                                     End Try
 
-                                    imagePath = globalClass.FilePathCheck(globalClass.gIMAGE_PATH.ToString) & sAttachTemp
+                                    imagePath = globalClass.FilePathCheck(globalClass.gIMAGE_PATH.ToString) & sMessageName & "_" & sAttachTemp
 
                                     If InStr(imagePath.ToString, "thumbs.db", CompareMethod.Text) > 0 Then
                                         imagePath = ""

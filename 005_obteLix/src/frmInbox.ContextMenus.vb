@@ -28,7 +28,8 @@ Partial Public Class frmInbox
                 ' map onto folders under the Email folder beside the executable.
                 strFolderPath = Application.StartupPath.ToString & "\Email\" & nodSelected.FullPath.ToString & "\" & strFolderName.ToString & "\"
                 blnResult = globalClass.CheckPathExists(strFolderPath.ToString)
-                nodSelected.Nodes.Add(New TreeNode(strFolderName))
+                ' As the listed folders' nodes, the new one keeps its folder path in its Tag.
+                If blnResult Then nodSelected.Nodes.Add(strFolderName).Tag = strFolderPath.TrimEnd("\"c)
             End If
         Catch ex As Exception
             ' do nothing

@@ -337,6 +337,20 @@ Public Class InboxJobTests
                           Assert.Contains("Price request", FlagLines(Path.Combine("Inbox", "Quotes")).Single())
                           ' The list is the Inbox's again, without the message.
                           Assert.Equal({"Hello"}, InboxList(frm).Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text))
+
+                          ' A second new folder is deleted once the user confirms.
+                          tvw.SelectedNode = tvw.Nodes(0)
+                          WhileShown("Form", Sub() tvw.ContextMenu.MenuItems.Cast(Of MenuItem)().Single(Function(m) m.Text = "Add New Folder").PerformClick(),
+                                     Sub(dlg)
+                                         dlg.Controls.OfType(Of TextBox)().Single().Text = "Orders"
+                                         CType(dlg.AcceptButton, Button).PerformClick()
+                                     End Sub)
+                          tvw.SelectedNode = tvw.Nodes(0).Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = "Orders")
+                          tvw.ContextMenu.MenuItems.Cast(Of MenuItem)().Single(Function(m) m.Text = "Delete").PerformClick()
+                          Assert.StartsWith("Are you sure that you want to delete folder?", Messages.Single())
+                          Messages.Clear()
+                          Assert.False(Directory.Exists(Path.Combine(EmailFolder, "Inbox", "Orders")))
+                          Assert.Equal({"Quotes"}, tvw.Nodes(0).Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
                       Finally
                           MailFolders.Clear()
                       End Try
@@ -350,6 +364,9 @@ Public Class InboxJobTests
                       Try
                           KeepInInbox(PriceRequest(), Greeting())
                           Dim frm As Form = OpenInbox()
+                          ' An earlier mail's file of the same name, kept with the customer's pictures.
+                          Dim sEarlier As String = Path.Combine(globalClass.gIMAGE_PATH, "specs.txt")
+                          File.WriteAllText(sEarlier, "5 gadgets")
                           For Each sSubject As String In {"Price request", "Hello"}
                               SelectMessage(frm, sSubject)
                               WhileShown("frmSearch_Customer", Sub() ClickTool(frm, "Attach Email", "Attach Email to Customer"),
@@ -367,11 +384,15 @@ Public Class InboxJobTests
                           Assert.Equal(6, CInt(oHistory("type_id")))
                           Assert.Equal("Generated Letter for: Carol Buyer <carol@buyer.test>", oHistory("history_title"))
                           Assert.StartsWith("SUBJECT: Price request BODY: Please send your prices.", CStr(oHistory("history_details")))
-                          ' The attached file is kept with the customer's pictures and named in the history.
-                          Dim sKept As String = Path.Combine(globalClass.gIMAGE_PATH, "specs.txt")
-                          Assert.EndsWith("ATTACHMENT: " & globalClass.FilePathCheck(globalClass.gIMAGE_PATH) & "specs.txt", CStr(oHistory("history_details")))
+                          ' The attached file is kept with the customer's pictures, under its message's name, and
+                          ' named in the history; the earlier file stays as it was.
+                          Dim sKept As String = Split(CStr(oHistory("history_details")), "ATTACHMENT: ").Last()
+                          Assert.StartsWith(globalClass.FilePathCheck(globalClass.gIMAGE_PATH), sKept)
+                          Assert.EndsWith("_specs.txt", sKept)
                           Assert.Equal("10 widgets", File.ReadAllText(sKept))
+                          Assert.Equal("5 gadgets", File.ReadAllText(sEarlier))
                           File.Delete(sKept)
+                          File.Delete(sEarlier)
                       Finally
                           MailFolders.Clear()
                       End Try
@@ -416,6 +437,16 @@ Public Class InboxJobTests
                           ' Fields not mapped stay empty; the country defaults.
                           Assert.Equal("", oCustomer("address_city"))
                           Assert.Equal("US", oCustomer("address_country"))
+
+                          ' Mappings that the database does not take are not reported saved.
+                          globalClass.ExecuteParameterSQL("CREATE TRIGGER tgMappingRefused BEFORE INSERT ON tbClientEmailMappings BEGIN SELECT RAISE(ABORT, 'disk full'); END")
+                          WhileShown("frmEmailMappings", Sub() ClickTool(frm, "Attach Email", "Manage Mappings"),
+                                     Sub(dlg)
+                                         CType(Find(dlg, "cmdApply"), Button).PerformClick()
+                                         Assert.StartsWith("Saving the email mappings data has encountered problems.", Messages.Single())
+                                         Messages.Clear()
+                                         dlg.Close()
+                                     End Sub)
                       Finally
                           MailFolders.Clear()
                       End Try
