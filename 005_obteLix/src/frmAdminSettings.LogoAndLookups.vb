@@ -341,15 +341,18 @@ Partial Public Class frmAdminSettings
             If (cmd Is Nothing) = False Then
                 cmd = Nothing
             End If
-            If (AdsConnection2 Is Nothing) = False Then
-                Me.AdsConnection2.Close()
-            End If
 
         Catch ex As Exception
-
+            ' Without a logo (none chosen) there is nothing to save, and nothing is said.
+            If Not Me.pictQuoteLogo.Image Is Nothing Then
+                MessageBox.Show("Problem saving the logo image - " & ex.Message.ToString & vbCrLf & vbCrLf & "Please try again or contact Support.", "Admin Settings: Save logo image", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            End If
         Finally
             If (stream Is Nothing) = False Then
                 stream = Nothing
+            End If
+            If (AdsConnection2 Is Nothing) = False Then
+                Me.AdsConnection2.Close()
             End If
 
         End Try

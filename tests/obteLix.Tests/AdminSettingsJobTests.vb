@@ -70,6 +70,16 @@ Public Class AdminSettingsJobTests
                                      Assert.Equal("ftpuser", Find(frm, "txtFTPUser").Text)
                                      Assert.Equal("ftppass", Find(frm, "txtFTPPassword").Text)
                                  End Sub)
+
+                      ' A logo that the database does not take is said so.
+                      globalClass.ExecuteParameterSQL("CREATE TRIGGER tgLogoRefused BEFORE UPDATE OF pictLogo ON refQuoteTemplate BEGIN SELECT RAISE(ABORT, 'disk full'); END")
+                      WhileShown("frmAdminSettings", Sub() ClickMenu(frmM, "Admin", "Settings..."),
+                                 Sub(frm)
+                                     CType(Find(frm, "pictQuoteLogo"), PictureBox).Image = New Drawing.Bitmap(30, 20)
+                                     CType(Find(frm, "cmdApply"), Button).PerformClick()
+                                     Assert.StartsWith("Problem saving the logo image - ", Messages(0))
+                                     Messages.Clear()
+                                 End Sub)
                   End Sub)
     End Sub
     ''' <summary>
