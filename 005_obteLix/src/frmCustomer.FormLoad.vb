@@ -414,14 +414,13 @@ Partial Public Class frmCustomer
 
                     Try
 
-                        ' A failed fill is swallowed and leaves the field Nothing. The grid is
-                        ' then left untouched, and later calls skip the Clear until the form loads
-                        ' again.
+                        ' A failed fill is shown by the Catch below and keeps the dataset, so
+                        ' the next call fills it again.
                         OleDbDataAdapter_CustActivity.Fill(DataSet_CustActivity1, "tbClientHistory")
 
                     Catch ex As Exception
 
-                        DataSet_CustActivity1 = Nothing
+                        Throw
 
                     End Try
 

@@ -49,9 +49,9 @@ Partial Public Class frmReportPreview
           End Try
 
           Try
-              sEndDate = frmMain.oGLOBAL_CLASS.FormatDBDate(FormatDateTime(CDate(sEndDate), DateFormat.ShortDate)) & " 11:59:59 "
+              sEndDate = frmMain.oGLOBAL_CLASS.FormatDBDate(FormatDateTime(CDate(iEndDate), DateFormat.ShortDate)) & " 23:59:59 "
           Catch ex As Exception
-              sEndDate = sEndDate & " 11:59:59 "
+              sEndDate = iEndDate & " 23:59:59 "
           End Try
 
           sTmpWhere = "1"

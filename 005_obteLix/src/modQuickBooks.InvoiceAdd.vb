@@ -58,6 +58,7 @@ Partial Module modQuickBooks
             bExists = globalClass.GetDataIntoDataSet(sSql, "tbInvoiceDetail", rsInv, True)
             If bExists = False Then
                 MessageBox.Show("There were problems sending Invoice.  Please try again - {BuildInvoiceAddRq}" & vbCrLf & vbCrLf & "If the problem persists, please contact Support.", "Invoice Send [5]", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                bERROR = True
                 Exit Sub
             End If
 
